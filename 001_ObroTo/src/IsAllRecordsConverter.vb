@@ -1,0 +1,28 @@
+''' <summary>
+''' Declares text in, Boolean out, for binding tools.
+''' </summary>
+<System.Windows.Data.ValueConversion(GetType(String), GetType(Boolean))>
+Public Class IsAllRecordsConverter
+	Implements System.Windows.Data.IValueConverter
+
+	Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
+
+		Stop
+        ' Null or empty text yields False.
+        If value Is Nothing OrElse String.IsNullOrEmpty(value.ToString()) = True Then
+            Return False
+        End If
+
+        If value.ToString() = "" Then
+            Return True
+        Else
+            Return False
+        End If
+
+	End Function
+
+	Public Function ConvertBack(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
+		' One-way only: any binding that writes back to its source gets NotSupportedException.
+		Throw New System.NotSupportedException()
+	End Function
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class form_kharid
+    Inherits System.Windows.Controls.UserControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frosh_form_tala
+    Inherits System.Windows.Controls.UserControl
+
+End Class

@@ -1,0 +1,74 @@
+Imports DevExpress.Xpf.Editors
+Imports DevExpress.Xpf.Editors.Validation
+Imports Intek.PcPosLibrary.Members
+Imports SabteAhvalLibrary
+Imports System.Windows.Media.Animation
+Imports System.Drawing
+Partial Public Class marjoei_moshtari
+    Inherits System.Windows.Controls.UserControl
+
+    ''' <summary>
+    ''' One handler serves every toolbar image listed here, and the sender is forwarded unchanged. A
+    ''' new toolbar image is not routed to Image_MouseDown_1 until its MouseDown is added to this
+    ''' Handles list.
+    ''' </summary>
+    Private Sub toolbar_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles factor_jadid.MouseDown, avalin_factor.MouseDown, ghbli.MouseDown, badi.MouseDown, akharin_factor.MouseDown, delete_factor.MouseDown, bargasht_kharid.MouseDown, namayesh_motalebat.MouseDown, namayesh_motalebat_tala.MouseDown, namayesh_sorat_hesab.MouseDown, namayesh_sanad.MouseDown, namayesh_daryaft.MouseDown, namayesh_pardakht.MouseDown, image_print.MouseDown, image_excel.MouseDown, image_imail.MouseDown, image_refresh.MouseDown, image_frosh.MouseDown
+        Image_MouseDown_1(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Raised when text typed into combokala matches no item. The event args are not forwarded, so
+    ''' nothing here changes them.
+    ''' </summary>
+    Private Sub combokala_NewValue(sender As System.Windows.DependencyObject, e As DevExpress.Xpf.Editors.ProcessNewValueEventArgs) Handles combokala.ProcessNewValue
+        combokala_ProcessNewValue()
+    End Sub
+End Class
+
+Partial Public Class klid_mashin
+
+    Private _adad As String
+
+    ''' <summary>
+    ''' The tile header mirrors this value. Assign through the property, not _adad, or the caption
+    ''' and the value drift apart.
+    ''' </summary>
+    Public Property adad As String
+        Set(ByVal value As String)
+            _adad = value
+            ' Whatever is stored is shown as is, including Nothing or an empty string, since there
+            ' is no check.
+            tile_1.Header = _adad
+        End Set
+        Get
+            Return _adad
+        End Get
+
+    End Property
+
+    Private Sub tile_1_Click(sender As System.Object, e As System.EventArgs) Handles tile_1.Click
+        ' Background mode returns at once, so the click is not held up while the sound plays.
+        My.Computer.Audio.Play(My.Resources.press, AudioPlayMode.Background)
+    End Sub
+End Class
+    Partial Public Class mashin_hesab
+        Sub New()
+            InitializeComponent()
+            ' ShowDialog runs inside the constructor, so New blocks until the user closes the
+            ' calculator. The caller gets the instance back only after the window has closed. WPF
+            ' does not let a closed window be shown again, so each use needs a new instance.
+            Me.ShowDialog()
+        End Sub
+
+
+        ''' <summary>
+        ''' Loaded is raised while ShowDialog is starting, after InitializeComponent has created
+        ''' mashinhesab.
+        ''' </summary>
+        Private Sub mashin_hesab_Loaded(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+            ' This moves keyboard focus into the calculator, so digits typed right away go to it
+            ' and not to the window.
+            mashinhesab.Focus()
+        End Sub
+
+    End Class

@@ -1,0 +1,5 @@
+Partial Class print_grid
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class print_grid
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+End Class

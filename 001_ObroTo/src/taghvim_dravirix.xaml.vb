@@ -1,0 +1,2 @@
+Partial Public Class taghvim_dravirix
+End Class

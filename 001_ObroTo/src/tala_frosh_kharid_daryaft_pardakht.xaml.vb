@@ -1,0 +1,3 @@
+Partial Public Class tala_frosh_kharid_daryaft_pardakht
+
+End Class
