@@ -54,6 +54,18 @@ Partial Friend NotInheritable Class Settings
         End Set
     End Property
 
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("")> _
+    Public Property javadabasalti() As String
+        Get
+            Return CType(Me("javadabasalti"), String)
+        End Get
+        Set(ByVal value As String)
+            Me("javadabasalti") = value
+        End Set
+    End Property
+
     <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString), _

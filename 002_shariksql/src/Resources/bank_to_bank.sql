@@ -1,0 +1,1 @@
+-- bank_to_bank

@@ -1,0 +1,1 @@
+-- bazsazi_amval

@@ -1,0 +1,1 @@
+-- bazsazi_bank12

@@ -1,0 +1,819 @@
+-- bazsazi_bank13: ledgers and statements, trial balances, debtors, cheques, dashboard charts,
+-- partners' profit, production cost. Uses dbo.sal_jari() from bazsazi_hoghogh.
+
+-- Movements of persons' accounts, read from the documents themselves (so that invoices not yet
+-- posted to hesab_asnad_auto show) plus the manual and opening vouchers of hesab_asnad_auto.
+-- @kod NULL = every person; @sal NULL = every fiscal year; @joze 1 = one row per invoice line,
+-- 0 = one row per document; @vagheei 1 = cheques dated by their due date.
+-- noe (statement type, as the statement screens open documents): 1 opening voucher,
+-- 2 accounting voucher, 6 purchase, 7 purchase return, 8 sale, 9 sale return, 10 receipt, 11 payment.
+IF OBJECT_ID(N'dbo.harekat_ashkhas') IS NOT NULL DROP FUNCTION dbo.harekat_ashkhas
+GO
+CREATE FUNCTION dbo.harekat_ashkhas(@kod nvarchar(50), @sal nvarchar(10), @joze bit, @vagheei bit)
+RETURNS @t TABLE (
+    kod nvarchar(50), noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, bedehi_talaei float, talab_talaei float, mazaneh float, tartib int)
+AS
+BEGIN
+    -- manual, opening and closing vouchers on balance-sheet accounts (classes 1 and 2)
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), h.tafzil_1),
+           CASE WHEN h.noe = 10 THEN 1 ELSE 2 END,
+           h.tarikh, CONVERT(nvarchar(50), ISNULL(h.shomareh_update, h.shomareh)),
+           ISNULL(h.sharh, N'سند حسابداری'),
+           ISNULL(h.debit, 0), ISNULL(h.credit, 0),
+           CASE WHEN ISNULL(h.debit, 0) > 0 OR (ISNULL(h.credit, 0) = 0 AND ISNULL(h.vazn, 0) > 0) THEN ABS(ISNULL(h.vazn, 0)) ELSE 0 END,
+           CASE WHEN ISNULL(h.credit, 0) > 0 OR (ISNULL(h.debit, 0) = 0 AND ISNULL(h.vazn, 0) < 0) THEN ABS(ISNULL(h.vazn, 0)) ELSE 0 END,
+           0, h.id
+    FROM dbo.hesab_asnad_auto h
+    WHERE (h.noe = 0 OR h.noe = 10 OR h.noe > 1000)
+      AND LEFT(h.moi_id, 1) IN ('1', '2')
+      AND (@kod IS NULL OR CONVERT(nvarchar(50), h.tafzil_1) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), h.bayegani) = @sal)
+
+    -- sales (not consumption 7/8 nor warehouse transfers 333); sold for gold: the weight is owed
+    -- in gold and the labour in rials
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), f.kod_kharidar), 8, f.tarikh_frosh, CONVERT(nvarchar(50), f.frosh_shomareh_factor),
+           CASE WHEN @joze = 1
+                THEN ISNULL(k.name, N'') + N' تعداد ' + CONVERT(nvarchar(30), ISNULL(f.tedad, 0)) + ISNULL(N' ' + f.sharh_kala_dar_in_kharid, N'')
+                ELSE N'فاکتور فروش شماره ' + CONVERT(nvarchar(30), f.frosh_shomareh_factor) END,
+           SUM(CASE WHEN ISNULL(f.frosh_ba_tala, 0) = 1 THEN ISNULL(f.ojrat_ril, 0) ELSE ISNULL(f.arzesh_kol, 0) END), 0,
+           SUM(CASE WHEN ISNULL(f.frosh_ba_tala, 0) = 1 THEN ISNULL(f.vazn, 0) ELSE 0 END), 0,
+           MAX(ISNULL(f.arzesh_roz_tala, 0)), MIN(f.id)
+    FROM dbo.frosh f LEFT OUTER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    WHERE ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+      AND (@kod IS NULL OR CONVERT(nvarchar(50), f.kod_kharidar) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), f.bayegani) = @sal)
+    GROUP BY f.kod_kharidar, f.tarikh_frosh, f.frosh_shomareh_factor,
+             CASE WHEN @joze = 1 THEN f.id ELSE 0 END,
+             CASE WHEN @joze = 1
+                  THEN ISNULL(k.name, N'') + N' تعداد ' + CONVERT(nvarchar(30), ISNULL(f.tedad, 0)) + ISNULL(N' ' + f.sharh_kala_dar_in_kharid, N'')
+                  ELSE N'فاکتور فروش شماره ' + CONVERT(nvarchar(30), f.frosh_shomareh_factor) END
+
+    -- sale returns, on the return date
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), f.kod_kharidar), 9, f.tarikh_bargasht, CONVERT(nvarchar(50), f.frosh_shomareh_factor),
+           N'برگشت از فروش فاکتور ' + CONVERT(nvarchar(30), f.frosh_shomareh_factor)
+             + CASE WHEN @joze = 1 THEN N' ' + ISNULL(k.name, N'') ELSE N'' END,
+           0, SUM(CASE WHEN ISNULL(f.frosh_ba_tala, 0) = 1 THEN ISNULL(f.ojrat_ril, 0) ELSE ISNULL(f.arzesh_kol, 0) END),
+           0, SUM(CASE WHEN ISNULL(f.frosh_ba_tala, 0) = 1 THEN ISNULL(f.vazn, 0) ELSE 0 END),
+           MAX(ISNULL(f.arzesh_roz_tala, 0)), MIN(f.id)
+    FROM dbo.frosh f LEFT OUTER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    WHERE ISNULL(f.tarikh_bargasht, N'') > N''
+      AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+      AND (@kod IS NULL OR CONVERT(nvarchar(50), f.kod_kharidar) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), f.bayegani) = @sal)
+    GROUP BY f.kod_kharidar, f.tarikh_bargasht, f.frosh_shomareh_factor,
+             CASE WHEN @joze = 1 THEN f.id ELSE 0 END,
+             CASE WHEN @joze = 1 THEN N' ' + ISNULL(k.name, N'') ELSE N'' END
+
+    -- purchases (opening stock rows are not purchases)
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), b.kod_froshandeh), 6, b.tarikh, CONVERT(nvarchar(50), b.shomareh_factor),
+           CASE WHEN @joze = 1
+                THEN ISNULL(k.name, N'') + N' تعداد ' + CONVERT(nvarchar(30), ISNULL(b.tedad, 0)) + ISNULL(N' ' + b.sharh_kala_dar_in_kharid, N'')
+                ELSE N'فاکتور خرید شماره ' + CONVERT(nvarchar(30), b.shomareh_factor) END,
+           0, SUM(CASE WHEN ISNULL(b.kharid_ba_tala, 0) = 1 THEN ISNULL(b.ojrat_ril, 0) ELSE ISNULL(b.arzesh_kol, 0) END),
+           0, SUM(CASE WHEN ISNULL(b.kharid_ba_tala, 0) = 1 THEN ISNULL(b.vazn, 0) ELSE 0 END),
+           MAX(ISNULL(b.arzesh_roz_tala, 0)), MIN(b.id)
+    FROM dbo.kharid b LEFT OUTER JOIN dbo.kala k ON k.full_kod = b.kod_kala
+    WHERE ISNULL(b.mojodi_aval_doreh, 0) = 0
+      AND (@kod IS NULL OR CONVERT(nvarchar(50), b.kod_froshandeh) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), b.bayegani) = @sal)
+    GROUP BY b.kod_froshandeh, b.tarikh, b.shomareh_factor,
+             CASE WHEN @joze = 1 THEN b.id ELSE 0 END,
+             CASE WHEN @joze = 1
+                  THEN ISNULL(k.name, N'') + N' تعداد ' + CONVERT(nvarchar(30), ISNULL(b.tedad, 0)) + ISNULL(N' ' + b.sharh_kala_dar_in_kharid, N'')
+                  ELSE N'فاکتور خرید شماره ' + CONVERT(nvarchar(30), b.shomareh_factor) END
+
+    -- purchase returns
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), b.kod_froshandeh), 7, b.tarikh_bargasht, CONVERT(nvarchar(50), b.shomareh_factor),
+           N'برگشت از خرید فاکتور ' + CONVERT(nvarchar(30), b.shomareh_factor)
+             + CASE WHEN @joze = 1 THEN N' ' + ISNULL(k.name, N'') ELSE N'' END,
+           SUM(CASE WHEN ISNULL(b.arzesh_bargashti, 0) > 0 THEN b.arzesh_bargashti
+                    WHEN ISNULL(b.kharid_ba_tala, 0) = 1 THEN ISNULL(b.ojrat_ril, 0) ELSE ISNULL(b.arzesh_kol, 0) END), 0,
+           SUM(CASE WHEN ISNULL(b.kharid_ba_tala, 0) = 1 THEN ISNULL(b.vazn, 0) ELSE 0 END), 0,
+           MAX(ISNULL(b.arzesh_roz_tala, 0)), MIN(b.id)
+    FROM dbo.kharid b LEFT OUTER JOIN dbo.kala k ON k.full_kod = b.kod_kala
+    WHERE ISNULL(b.tarikh_bargasht, N'') > N'' AND ISNULL(b.mojodi_aval_doreh, 0) = 0
+      AND (@kod IS NULL OR CONVERT(nvarchar(50), b.kod_froshandeh) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), b.bayegani) = @sal)
+    GROUP BY b.kod_froshandeh, b.tarikh_bargasht, b.shomareh_factor,
+             CASE WHEN @joze = 1 THEN b.id ELSE 0 END,
+             CASE WHEN @joze = 1 THEN N' ' + ISNULL(k.name, N'') ELSE N'' END
+
+    -- receipts from the person (cash, card, cheque, currency)
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), d.kod_pardakht_konandeh), 10,
+           CASE WHEN @vagheei = 1 AND ISNULL(d.tarikh_chek, N'') > N'' THEN d.tarikh_chek
+                ELSE ISNULL(NULLIF(d.tarikh_ghabz_daryaft, N''), d.tarikh) END,
+           CONVERT(nvarchar(50), d.shomareh_ghabz_daryaft),
+           CASE WHEN d.noe_daryaft IN (1, 4) THEN N'دریافت نقدی'
+                WHEN d.noe_daryaft IN (2, 5) THEN N'دریافت کارتخوان'
+                WHEN d.noe_daryaft IN (3, 6, 12) THEN N'دریافت چک ' + ISNULL(d.shomareh_chek, N'') + N' سررسید ' + ISNULL(d.tarikh_chek, N'') + N' ' + ISNULL(d.bank_name, N'')
+                WHEN d.noe_daryaft > 6 THEN N'دریافت ارز ' + ISNULL(d.bank_name, N'')
+                ELSE N'دریافت' END + ISNULL(N' ' + d.sharh, N''),
+           0, ISNULL(d.ril, 0) + ISNULL(d.ril_taffikh_ezafeh_kasri, 0), 0, 0, 0, d.id
+    FROM dbo.daryaft d
+    WHERE (@kod IS NULL OR CONVERT(nvarchar(50), d.kod_pardakht_konandeh) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), d.bayegani) = @sal)
+
+    -- payments to the person
+    INSERT INTO @t
+    SELECT CONVERT(nvarchar(50), p.kod_daryaft_konandeh), 11,
+           CASE WHEN @vagheei = 1 AND ISNULL(p.tarikh_chek, N'') > N'' THEN p.tarikh_chek ELSE p.tarikh END,
+           CONVERT(nvarchar(50), p.shomareh),
+           CASE WHEN p.noe_pardakht = 2 THEN N'پرداخت چک ' + ISNULL(p.shomareh_chek, N'') + N' سررسید ' + ISNULL(p.tarikh_chek, N'') + N' ' + ISNULL(p.namebank, N'')
+                ELSE N'پرداخت' END + ISNULL(N' ' + p.sharh, N''),
+           ISNULL(p.mablagh, 0), 0, 0, 0, 0, p.id
+    FROM dbo.pardakht p
+    WHERE (@kod IS NULL OR CONVERT(nvarchar(50), p.kod_daryaft_konandeh) = @kod)
+      AND (@sal IS NULL OR CONVERT(nvarchar(10), p.bayegani) = @sal)
+
+    RETURN
+END
+GO
+
+-- Statement of one person. @noe = accounting type (0 gold, 1 general) + 10 for all fiscal years.
+-- Column order is read by position by the screens: radif, noe, tarikh, shomareh, ...
+IF OBJECT_ID(N'dbo.sorat_hesab') IS NOT NULL DROP FUNCTION dbo.sorat_hesab
+GO
+CREATE FUNCTION dbo.sorat_hesab(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    INSERT INTO @t
+    SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
+           bedehi_ril, talab_ril,
+           SUM(bedehi_ril - talab_ril) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           bedehi_talaei, talab_talaei,
+           SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           mazaneh
+    FROM dbo.harekat_ashkhas(@kod, @sal, 1, 0)
+    RETURN
+END
+GO
+
+-- Statement of one person, one row per document.
+IF OBJECT_ID(N'dbo.sorat_hesab_kol') IS NOT NULL DROP FUNCTION dbo.sorat_hesab_kol
+GO
+CREATE FUNCTION dbo.sorat_hesab_kol(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    INSERT INTO @t
+    SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
+           bedehi_ril, talab_ril,
+           SUM(bedehi_ril - talab_ril) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           bedehi_talaei, talab_talaei,
+           SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           mazaneh
+    FROM dbo.harekat_ashkhas(@kod, @sal, 0, 0)
+    RETURN
+END
+GO
+
+-- Statement of a walk-in ("miscellaneous") account: current year, latest 1000 lines, newest first
+-- numbered last so that radif keeps date order.
+IF OBJECT_ID(N'dbo.sorat_hesab_motafaregheh') IS NOT NULL DROP FUNCTION dbo.sorat_hesab_motafaregheh
+GO
+CREATE FUNCTION dbo.sorat_hesab_motafaregheh(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    INSERT INTO @t
+    SELECT TOP (1000) * FROM dbo.sorat_hesab(@kod, @noe % 10) ORDER BY radif DESC
+    RETURN
+END
+GO
+
+IF OBJECT_ID(N'dbo.sorat_hesab_kol_motafaregheh') IS NOT NULL DROP FUNCTION dbo.sorat_hesab_kol_motafaregheh
+GO
+CREATE FUNCTION dbo.sorat_hesab_kol_motafaregheh(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    INSERT INTO @t
+    SELECT TOP (1000) * FROM dbo.sorat_hesab_kol(@kod, @noe % 10) ORDER BY radif DESC
+    RETURN
+END
+GO
+
+-- Settlement statement (opened from the purchase settlement screen): purchases, purchase
+-- returns and payments of the current year, one row per document.
+IF OBJECT_ID(N'dbo.sorat_hesab_tasvihe') IS NOT NULL DROP FUNCTION dbo.sorat_hesab_tasvihe
+GO
+CREATE FUNCTION dbo.sorat_hesab_tasvihe(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    INSERT INTO @t
+    SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
+           bedehi_ril, talab_ril,
+           SUM(bedehi_ril - talab_ril) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           bedehi_talaei, talab_talaei,
+           SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           mazaneh
+    FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    WHERE noe IN (6, 7, 11)
+    RETURN
+END
+GO
+
+-- Statement by due date: cheques are placed on their due date (instalment screens).
+IF OBJECT_ID(N'dbo.sorat_hesab_tarikh_vagheei') IS NOT NULL DROP FUNCTION dbo.sorat_hesab_tarikh_vagheei
+GO
+CREATE FUNCTION dbo.sorat_hesab_tarikh_vagheei(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    bedehi_ril float, talab_ril float, mandeh float,
+    bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
+AS
+BEGIN
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    INSERT INTO @t
+    SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
+           bedehi_ril, talab_ril,
+           SUM(bedehi_ril - talab_ril) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           bedehi_talaei, talab_talaei,
+           SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
+           mazaneh
+    FROM dbo.harekat_ashkhas(@kod, @sal, 0, 1)
+    RETURN
+END
+GO
+
+-- Rial balance of a person in the current year (positive: the person owes us).
+IF OBJECT_ID(N'dbo.mandeh_sorat_hesab_new') IS NOT NULL DROP FUNCTION dbo.mandeh_sorat_hesab_new
+GO
+CREATE FUNCTION dbo.mandeh_sorat_hesab_new(@kod nvarchar(50))
+RETURNS float
+AS
+BEGIN
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0))
+END
+GO
+
+-- Rial balance of a person before the given date (printed on the invoice as the earlier debt).
+IF OBJECT_ID(N'dbo.motalebat_ril_ashkhas') IS NOT NULL DROP FUNCTION dbo.motalebat_ril_ashkhas
+GO
+CREATE FUNCTION dbo.motalebat_ril_ashkhas(@kod nvarchar(50), @tarikh nvarchar(10))
+RETURNS float
+AS
+BEGIN
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+            WHERE tarikh < @tarikh)
+END
+GO
+
+-- Rial balance of a person up to and including the given date.
+IF OBJECT_ID(N'dbo.motalebat_ril_ashkhas_ta_emroz') IS NOT NULL DROP FUNCTION dbo.motalebat_ril_ashkhas_ta_emroz
+GO
+CREATE FUNCTION dbo.motalebat_ril_ashkhas_ta_emroz(@kod nvarchar(50), @tarikh nvarchar(10))
+RETURNS float
+AS
+BEGIN
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+            WHERE tarikh <= @tarikh)
+END
+GO
+
+-- Debtors (@noe 0) or creditors (@noe 1) in rials for the current year; @kod '' = every person.
+IF OBJECT_ID(N'dbo.motalebat_ril_jadid') IS NOT NULL DROP FUNCTION dbo.motalebat_ril_jadid
+GO
+CREATE FUNCTION dbo.motalebat_ril_jadid(@kod nvarchar(50), @noe int)
+RETURNS @t TABLE (kod nvarchar(50), name nvarchar(200), debit float, addres nvarchar(600))
+AS
+BEGIN
+    INSERT INTO @t
+    SELECT m.kod, a.name, CASE WHEN @noe = 1 THEN -m.mandeh ELSE m.mandeh END,
+           RTRIM(ISNULL(a.address, N'')) + N' (M ' + ISNULL(a.mobile_1, N'') + N') (T ' + ISNULL(a.tel, N'') + N')'
+    FROM (SELECT kod, SUM(bedehi_ril - talab_ril) AS mandeh
+          FROM dbo.harekat_ashkhas(NULLIF(@kod, N''), dbo.sal_jari(), 0, 0)
+          GROUP BY kod) m
+    INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
+    WHERE (@noe = 1 AND m.mandeh < 0) OR (ISNULL(@noe, 0) <> 1 AND m.mandeh > 0)
+    RETURN
+END
+GO
+
+-- Gold debit and credit totals per person for the current year; @kod '' or 0 = every person.
+IF OBJECT_ID(N'dbo.motalebat_tala') IS NOT NULL DROP FUNCTION dbo.motalebat_tala
+GO
+CREATE FUNCTION dbo.motalebat_tala(@kod nvarchar(50))
+RETURNS @t TABLE (kod nvarchar(50), name nvarchar(200), debit float, credit float)
+AS
+BEGIN
+    INSERT INTO @t
+    SELECT m.kod, a.name, m.debit, m.credit
+    FROM (SELECT kod, SUM(bedehi_talaei) AS debit, SUM(talab_talaei) AS credit
+          FROM dbo.harekat_ashkhas(CASE WHEN ISNULL(@kod, N'') IN (N'', N'0') THEN NULL ELSE @kod END, dbo.sal_jari(), 0, 0)
+          GROUP BY kod) m
+    INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
+    WHERE m.debit <> 0 OR m.credit <> 0
+    RETURN
+END
+GO
+
+-- Lines of one accounting voucher (number as shown, shomareh_update) in a fiscal year, with names.
+IF OBJECT_ID(N'dbo.vouch_filter_for_asnad') IS NOT NULL DROP FUNCTION dbo.vouch_filter_for_asnad
+GO
+CREATE FUNCTION dbo.vouch_filter_for_asnad(@shomareh nvarchar(50), @sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.shomareh_update AS shomareh_sanad, h.shomareh_update,
+       h.shomareh_auto, h.shomareh_factor, h.tarikh_factor, h.moi_id, m.moi_title, LEFT(h.moi_id, 4) AS kod_kol, k.kol_title,
+       h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name,
+       h.tafzil_2, COALESCE(a2.name, t2.name) AS tafzil_2_name,
+       h.tafzil_3, COALESCE(a3.name, t3.name) AS tafzil_3_name,
+       h.sharh, ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.vazn, h.tedad, h.noe, h.sabt,
+       h.kod_hesabdar, h.atf, h.id_other, h.modir_id, h.bayegani
+FROM dbo.hesab_asnad_auto h
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
+LEFT OUTER JOIN dbo.hesab_kol k ON k.id = LEFT(h.moi_id, 4)
+LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = h.tafzil_3
+LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
+WHERE CONVERT(nvarchar(50), h.shomareh_update) = @shomareh
+  AND CONVERT(nvarchar(10), h.bayegani) = @sal
+GO
+
+-- Voucher for printing: lines of voucher @shomareh dated @tarikh in the current year.
+IF OBJECT_ID(N'dbo.sanad_jadid') IS NOT NULL DROP FUNCTION dbo.sanad_jadid
+GO
+CREATE FUNCTION dbo.sanad_jadid(@shomareh nvarchar(50), @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT v.*
+FROM dbo.vouch_filter_for_asnad(@shomareh, dbo.sal_jari()) v
+WHERE v.tarikh = @tarikh OR ISNULL(@tarikh, N'') = N''
+GO
+
+-- Voucher numbers of the current year for the number picker: @auto 1 = every voucher,
+-- 0 = manual vouchers only.
+IF OBJECT_ID(N'dbo.shomareh_asnad_hesabdari') IS NOT NULL DROP FUNCTION dbo.shomareh_asnad_hesabdari
+GO
+CREATE FUNCTION dbo.shomareh_asnad_hesabdari(@auto int)
+RETURNS TABLE
+AS
+RETURN
+SELECT h.shomareh_update AS shomareh, MIN(h.tarikh) AS tarikh,
+       SUM(ISNULL(h.debit, 0)) AS debit, SUM(ISNULL(h.credit, 0)) AS credit
+FROM dbo.hesab_asnad_auto h
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+  AND (@auto = 1 OR h.noe = 0 OR h.noe > 1000)
+  AND h.shomareh_update IS NOT NULL
+GROUP BY h.shomareh_update
+GO
+
+-- Every voucher line of the current year with its names (search screen).
+IF OBJECT_ID(N'dbo.vouch') IS NOT NULL DROP FUNCTION dbo.vouch
+GO
+CREATE FUNCTION dbo.vouch()
+RETURNS TABLE
+AS
+RETURN
+SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.moi_id, m.moi_title,
+       h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name,
+       h.tafzil_2, COALESCE(a2.name, t2.name) AS tafzil_2_name,
+       h.tafzil_3, COALESCE(a3.name, t3.name) AS tafzil_3_name,
+       h.sharh, ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.noe, h.shomareh_factor
+FROM dbo.hesab_asnad_auto h
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
+LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = h.tafzil_3
+LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+GO
+
+-- Account book of a moein account in the current year. @tafzili 0 = every detail account;
+-- @sath5/@sath6: -1 = rows without that level, 0 = any, else that code.
+IF OBJECT_ID(N'dbo.vouch_filter_for_dafater') IS NOT NULL DROP FUNCTION dbo.vouch_filter_for_dafater
+GO
+CREATE FUNCTION dbo.vouch_filter_for_dafater(@moein nvarchar(20), @tafzili bigint, @sath5 bigint, @sath6 bigint)
+RETURNS TABLE
+AS
+RETURN
+SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.moi_id, m.moi_title,
+       h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name, h.tafzil_2, h.tafzil_3,
+       h.noe, h.shomareh_factor, h.tarikh_factor, h.sharh,
+       ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.vazn, h.shomareh_update, h.bayegani
+FROM dbo.hesab_asnad_auto h
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
+LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+  AND CONVERT(nvarchar(20), h.moi_id) = @moein
+  AND (ISNULL(@tafzili, 0) <= 0 OR h.tafzil_1 = @tafzili)
+  AND (ISNULL(@sath5, 0) = 0 OR (@sath5 = -1 AND ISNULL(h.tafzil_2, 0) = 0) OR h.tafzil_2 = @sath5)
+  AND (ISNULL(@sath6, 0) = 0 OR (@sath6 = -1 AND ISNULL(h.tafzil_3, 0) = 0) OR h.tafzil_3 = @sath6)
+GO
+
+-- The same book limited to its latest 1000 lines.
+IF OBJECT_ID(N'dbo.vouch_filter_for_dafater_1000') IS NOT NULL DROP FUNCTION dbo.vouch_filter_for_dafater_1000
+GO
+CREATE FUNCTION dbo.vouch_filter_for_dafater_1000(@moein nvarchar(20), @tafzili bigint, @sath5 bigint, @sath6 bigint)
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (1000) v.*
+FROM dbo.vouch_filter_for_dafater(@moein, @tafzili, @sath5, @sath6) v
+ORDER BY v.tarikh DESC, v.id DESC
+GO
+
+-- Chart of used accounts of a year: moein / detail / level 5 / level 6 combinations with names.
+IF OBJECT_ID(N'dbo.sarfasl_moi_tafzil_sath5_sath6') IS NOT NULL DROP FUNCTION dbo.sarfasl_moi_tafzil_sath5_sath6
+GO
+CREATE FUNCTION dbo.sarfasl_moi_tafzil_sath5_sath6(@sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT s.moi_id, m.moi_title, s.tafzil_1, COALESCE(a1.name, t1.name) AS tafzili_name,
+       s.tafzil_2, COALESCE(a2.name, t2.name) AS sath5_name,
+       s.tafzil_3, COALESCE(a3.name, t3.name) AS sath6_name
+FROM (SELECT DISTINCT moi_id, tafzil_1, tafzil_2, tafzil_3
+      FROM dbo.hesab_asnad_auto
+      WHERE CONVERT(nvarchar(10), bayegani) = @sal) s
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = s.moi_id
+LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = s.tafzil_1
+LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = s.tafzil_1
+LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = s.tafzil_2
+LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = s.tafzil_2
+LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = s.tafzil_3
+LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = s.tafzil_3
+GO
+
+-- Moein accounts in which a detail account (by name) has lines in the current year.
+IF OBJECT_ID(N'dbo.moinhaye_tafzili_moshakhas') IS NOT NULL DROP FUNCTION dbo.moinhaye_tafzili_moshakhas
+GO
+CREATE FUNCTION dbo.moinhaye_tafzili_moshakhas(@name nvarchar(200))
+RETURNS TABLE
+AS
+RETURN
+SELECT m.id AS moi_id, m.moi_title
+FROM dbo.hesab_moi m
+WHERE m.id IN (SELECT h.moi_id FROM dbo.hesab_asnad_auto h
+               WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+                 AND (h.tafzil_1 IN (SELECT id FROM dbo.ashkhas WHERE name = @name)
+                      OR h.tafzil_1 IN (SELECT id FROM dbo.tafzil WHERE name = @name)))
+GO
+
+-- Trial balances between two dates of the current year. @gardesh 1 = the period's turnover
+-- only (opening and closing vouchers, noe 10, left out); 0 = everything.
+IF OBJECT_ID(N'dbo.traz_kol') IS NOT NULL DROP FUNCTION dbo.traz_kol
+GO
+CREATE FUNCTION dbo.traz_kol(@az nvarchar(10), @ta nvarchar(10), @gardesh int)
+RETURNS TABLE
+AS
+RETURN
+SELECT LEFT(h.moi_id, 4) AS kod_kol, MAX(k.kol_title) AS kol_title,
+       SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar,
+       CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) > 0 THEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bedehkar,
+       CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
+FROM dbo.hesab_asnad_auto h
+LEFT OUTER JOIN dbo.hesab_kol k ON k.id = LEFT(h.moi_id, 4)
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+  AND h.tarikh BETWEEN @az AND @ta
+  AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
+GROUP BY LEFT(h.moi_id, 4)
+GO
+
+-- @kol 0 = every general account.
+IF OBJECT_ID(N'dbo.traz_moein') IS NOT NULL DROP FUNCTION dbo.traz_moein
+GO
+CREATE FUNCTION dbo.traz_moein(@kol nvarchar(10), @az nvarchar(10), @ta nvarchar(10), @gardesh int)
+RETURNS TABLE
+AS
+RETURN
+SELECT h.moi_id, MAX(m.moi_title) AS moi_title, LEFT(h.moi_id, 4) AS kod_kol,
+       SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar,
+       CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) > 0 THEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bedehkar,
+       CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
+FROM dbo.hesab_asnad_auto h
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+  AND h.tarikh BETWEEN @az AND @ta
+  AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
+  AND (ISNULL(@kol, N'0') = N'0' OR LEFT(h.moi_id, 4) = @kol)
+GROUP BY h.moi_id
+GO
+
+-- @moein 0 = every moein account.
+IF OBJECT_ID(N'dbo.traz_tafzili') IS NOT NULL DROP FUNCTION dbo.traz_tafzili
+GO
+CREATE FUNCTION dbo.traz_tafzili(@moein nvarchar(20), @az nvarchar(10), @ta nvarchar(10), @gardesh int)
+RETURNS TABLE
+AS
+RETURN
+SELECT s.moi_id, m.moi_title, s.kod_tafzili, COALESCE(a.name, t.name) AS tafzil_1_name,
+       s.bedehkar, s.bestankar,
+       CASE WHEN s.bedehkar - s.bestankar > 0 THEN s.bedehkar - s.bestankar ELSE 0 END AS mandeh_bedehkar,
+       CASE WHEN s.bedehkar - s.bestankar < 0 THEN s.bestankar - s.bedehkar ELSE 0 END AS mandeh_bestankar
+FROM (SELECT h.moi_id, ISNULL(h.tafzil_1, 0) AS kod_tafzili,
+             SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar
+      FROM dbo.hesab_asnad_auto h
+      WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+        AND h.tarikh BETWEEN @az AND @ta
+        AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
+        AND (ISNULL(@moein, N'0') = N'0' OR CONVERT(nvarchar(20), h.moi_id) = @moein)
+      GROUP BY h.moi_id, ISNULL(h.tafzil_1, 0)) s
+LEFT OUTER JOIN dbo.hesab_moi m ON m.id = s.moi_id
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = s.kod_tafzili
+LEFT OUTER JOIN dbo.tafzil t ON t.id = s.kod_tafzili
+GO
+
+-- Transfer vouchers between accounts ("other receipts"), atf 6313999: one row per debit line and
+-- the credit line after it. @tarikh '' = the whole year.
+IF OBJECT_ID(N'dbo.hazineh_daramad_sayer_daryafta') IS NOT NULL DROP FUNCTION dbo.hazineh_daramad_sayer_daryafta
+GO
+CREATE FUNCTION dbo.hazineh_daramad_sayer_daryafta(@sal nvarchar(10), @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT d.tarikh, d.shomareh_update AS shomareh, d.sharh, ISNULL(d.debit, 0) AS jam,
+       d.id AS id_bed, ISNULL(c.id, d.id) AS id_bes, d.modir_id,
+       d.moi_id AS moi_id_bed, mb.moi_title AS moi_title_bed, d.tafzil_1 AS tafzil_bed, COALESCE(ab.name, tb.name) AS name_bed,
+       c.moi_id AS moi_id_bes, ms.moi_title AS moi_title_bes, c.tafzil_1 AS tafzil_bes, COALESCE(as1.name, ts.name) AS name_bes
+FROM dbo.hesab_asnad_auto d
+LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = 6313999
+LEFT OUTER JOIN dbo.hesab_moi mb ON mb.id = d.moi_id
+LEFT OUTER JOIN dbo.hesab_moi ms ON ms.id = c.moi_id
+LEFT OUTER JOIN dbo.ashkhas ab ON ab.id = d.tafzil_1
+LEFT OUTER JOIN dbo.tafzil tb ON tb.id = d.tafzil_1
+LEFT OUTER JOIN dbo.ashkhas as1 ON as1.id = c.tafzil_1
+LEFT OUTER JOIN dbo.tafzil ts ON ts.id = c.tafzil_1
+WHERE d.atf = 6313999 AND ISNULL(d.debit, 0) > 0
+  AND CONVERT(nvarchar(10), d.bayegani) = @sal
+  AND (ISNULL(@tarikh, N'') = N'' OR d.tarikh = @tarikh)
+GO
+
+-- Issued cheques not yet cleared (every year).
+IF OBJECT_ID(N'dbo.asnad_pardakhtani') IS NOT NULL DROP FUNCTION dbo.asnad_pardakhtani
+GO
+CREATE FUNCTION dbo.asnad_pardakhtani()
+RETURNS TABLE
+AS
+RETURN
+SELECT p.id, p.tarikh, p.shomareh, p.kod_daryaft_konandeh, COALESCE(a.name, t.name) AS name_daryaftkonandeh,
+       p.mablagh, p.namebank, p.shomareh_jari, p.shomareh_chek, p.tarikh_chek, p.tarikh_pass_chek,
+       p.sharh, p.noe_pardakht, p.bayegani
+FROM dbo.pardakht p
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = p.kod_daryaft_konandeh
+LEFT OUTER JOIN dbo.tafzil t ON t.id = p.kod_daryaft_konandeh
+WHERE p.noe_pardakht = 2 AND ISNULL(p.tarikh_pass_chek, N'') = N''
+GO
+
+-- Issued cheques cleared in the current fiscal year.
+IF OBJECT_ID(N'dbo.asnad_pardakhtani_pass_shodeh') IS NOT NULL DROP FUNCTION dbo.asnad_pardakhtani_pass_shodeh
+GO
+CREATE FUNCTION dbo.asnad_pardakhtani_pass_shodeh()
+RETURNS TABLE
+AS
+RETURN
+SELECT p.id, p.tarikh, p.shomareh, p.kod_daryaft_konandeh, COALESCE(a.name, t.name) AS name_daryaftkonandeh,
+       p.mablagh, p.namebank, p.shomareh_jari, p.shomareh_chek, p.tarikh_chek, p.tarikh_pass_chek,
+       p.sharh, p.noe_pardakht, p.bayegani
+FROM dbo.pardakht p
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = p.kod_daryaft_konandeh
+LEFT OUTER JOIN dbo.tafzil t ON t.id = p.kod_daryaft_konandeh
+WHERE p.noe_pardakht = 2 AND ISNULL(p.tarikh_pass_chek, N'') > N''
+  AND (CONVERT(nvarchar(10), p.bayegani) = dbo.sal_jari() OR LEFT(p.tarikh_pass_chek, 4) = dbo.sal_jari())
+GO
+
+-- Received cheques still in the cash box: neither deposited at a bank nor passed on (every year).
+IF OBJECT_ID(N'dbo.asnad_daryafti_sandogh') IS NOT NULL DROP FUNCTION dbo.asnad_daryafti_sandogh
+GO
+CREATE FUNCTION dbo.asnad_daryafti_sandogh()
+RETURNS TABLE
+AS
+RETURN
+SELECT d.id, d.tarikh, d.shomareh_ghabz_daryaft, d.kod_pardakht_konandeh, COALESCE(a.name, t.name) AS pardakht_konandeh_name,
+       d.kod_daryaf_konandeh, d.kod_daryaf_konandeh AS kod_daryaft_konandeh,
+       d.ril, d.ril AS mablagh, d.bank_name, d.bank_name AS namebank, d.shomareh_chek, d.shomareh_jari, d.serial_chek,
+       d.tarikh_chek, d.tarikh_chek AS tarikh_sarresid, d.sharh, d.noe_daryaft, d.bayegani
+FROM dbo.daryaft d
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = d.kod_pardakht_konandeh
+LEFT OUTER JOIN dbo.tafzil t ON t.id = d.kod_pardakht_konandeh
+WHERE d.noe_daryaft IN (3, 6, 12)
+  AND ISNULL(d.tarikh_vagozari, N'') = N''
+  AND ISNULL(d.tarikh_vosul_vagozari, N'') = N''
+  AND ISNULL(CONVERT(nvarchar(50), d.kod_bank_vagozari), N'') IN (N'', N'0')
+GO
+
+-- Customers' instalments (hesab_aghsati) of kind @noe (0 rial, 1 gold) with the customer's name.
+IF OBJECT_ID(N'dbo.sorat_motalebat_shenavar_aghsat') IS NOT NULL DROP FUNCTION dbo.sorat_motalebat_shenavar_aghsat
+GO
+CREATE FUNCTION dbo.sorat_motalebat_shenavar_aghsat(@noe int)
+RETURNS TABLE
+AS
+RETURN
+SELECT g.kod_kharidar AS id, a.name, g.id AS id_ghest, g.tarikh_sarresid, g.ril, g.noe_ghest,
+       a.mobile_1, a.tel, a.address
+FROM dbo.hesab_aghsati g
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = g.kod_kharidar
+WHERE ISNULL(g.noe_ghest, 0) = ISNULL(@noe, 0)
+GO
+
+-- Receipts, payments and returns of a person in a year, net (receipts minus payments), for the
+-- settlement screen.
+IF OBJECT_ID(N'dbo.maneh_hesab_daryaft_pardakht_bargashti') IS NOT NULL DROP FUNCTION dbo.maneh_hesab_daryaft_pardakht_bargashti
+GO
+CREATE FUNCTION dbo.maneh_hesab_daryaft_pardakht_bargashti(@sal nvarchar(10), @kod nvarchar(50))
+RETURNS float
+AS
+BEGIN
+    RETURN (SELECT ISNULL(SUM(talab_ril - bedehi_ril), 0)
+            FROM dbo.harekat_ashkhas(@kod, @sal, 0, 0)
+            WHERE noe IN (7, 9, 10, 11))
+END
+GO
+
+-- Cash box summary of a user for a day (@noe 0) or for the year up to that day (@noe 1), as text.
+IF OBJECT_ID(N'dbo.gozaresh_sandogh') IS NOT NULL DROP FUNCTION dbo.gozaresh_sandogh
+GO
+CREATE FUNCTION dbo.gozaresh_sandogh(@sal nvarchar(10), @tarikh nvarchar(10), @user nvarchar(50), @noe int)
+RETURNS nvarchar(400)
+AS
+BEGIN
+    DECLARE @naghd float, @kart float, @chek float, @pardakht float
+    SELECT @naghd = SUM(CASE WHEN noe_daryaft IN (1, 4) THEN ISNULL(ril, 0) ELSE 0 END),
+           @kart = SUM(CASE WHEN noe_daryaft IN (2, 5) THEN ISNULL(ril, 0) ELSE 0 END),
+           @chek = SUM(CASE WHEN noe_daryaft IN (3, 6, 12) THEN ISNULL(ril, 0) ELSE 0 END)
+    FROM dbo.daryaft
+    WHERE CONVERT(nvarchar(10), bayegani) = @sal
+      AND ((@noe = 0 AND ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh) = @tarikh)
+           OR (@noe <> 0 AND ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh) <= @tarikh))
+      AND (ISNULL(@user, N'') IN (N'', N'0') OR CONVERT(nvarchar(50), kod_sandoghdar) = @user)
+    SELECT @pardakht = SUM(ISNULL(mablagh, 0))
+    FROM dbo.pardakht
+    WHERE CONVERT(nvarchar(10), bayegani) = @sal AND ISNULL(noe_pardakht, 0) <> 2
+      AND ((@noe = 0 AND tarikh = @tarikh) OR (@noe <> 0 AND tarikh <= @tarikh))
+      AND (ISNULL(@user, N'') IN (N'', N'0') OR CONVERT(nvarchar(50), kod_sandoghdar) = @user)
+    RETURN N'دریافت نقدی: ' + FORMAT(ISNULL(@naghd, 0), N'N0')
+         + N'   کارتخوان: ' + FORMAT(ISNULL(@kart, 0), N'N0')
+         + N'   چک: ' + FORMAT(ISNULL(@chek, 0), N'N0')
+         + N'   پرداخت نقدی: ' + FORMAT(ISNULL(@pardakht, 0), N'N0')
+         + N'   مانده صندوق: ' + FORMAT(ISNULL(@naghd, 0) - ISNULL(@pardakht, 0), N'N0')
+END
+GO
+
+-- Gold credit vouchers (type 1003) of a person in a year.
+IF OBJECT_ID(N'dbo.talaei_talab_1003') IS NOT NULL DROP FUNCTION dbo.talaei_talab_1003
+GO
+CREATE FUNCTION dbo.talaei_talab_1003(@sal nvarchar(10), @kod nvarchar(50))
+RETURNS TABLE
+AS
+RETURN
+SELECT h.id, h.tarikh, h.shomareh_update, h.moi_id, h.tafzil_1, h.sharh,
+       ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, ISNULL(h.vazn, 0) AS vazn
+FROM dbo.hesab_asnad_auto h
+WHERE h.noe = 1003 AND CONVERT(nvarchar(10), h.bayegani) = @sal AND CONVERT(nvarchar(50), h.tafzil_1) = @kod
+GO
+
+-- Gold debit vouchers (type 1004) of a person on the gold account @moein in a year.
+IF OBJECT_ID(N'dbo.talaei_bedehi_1004') IS NOT NULL DROP FUNCTION dbo.talaei_bedehi_1004
+GO
+CREATE FUNCTION dbo.talaei_bedehi_1004(@sal nvarchar(10), @kod nvarchar(50), @moein nvarchar(20))
+RETURNS TABLE
+AS
+RETURN
+SELECT h.id, h.tarikh, h.shomareh_update, h.moi_id, h.tafzil_1, h.sharh,
+       ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, ISNULL(h.vazn, 0) AS vazn
+FROM dbo.hesab_asnad_auto h
+WHERE h.noe = 1004 AND CONVERT(nvarchar(10), h.bayegani) = @sal AND CONVERT(nvarchar(50), h.tafzil_1) = @kod
+  AND (ISNULL(@moein, N'') = N'' OR CONVERT(nvarchar(20), h.moi_id) = @moein)
+GO
+
+-- Gold position of the current year: opening stock and balances, purchases, sales, receipts,
+-- payments and labour, in rials and weight.
+IF OBJECT_ID(N'dbo.sorat_vazeiat_tala') IS NOT NULL DROP FUNCTION dbo.sorat_vazeiat_tala
+GO
+CREATE FUNCTION dbo.sorat_vazeiat_tala()
+RETURNS TABLE
+AS
+RETURN
+SELECT
+  (SELECT ISNULL(SUM(arzesh_kol), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 1) AS aval_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 1) AS aval_vazn,
+  (SELECT ISNULL(SUM(ISNULL(debit, 0) - ISNULL(credit, 0)), 0) FROM dbo.hesab_asnad_auto WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND noe = 10 AND LEFT(moi_id, 1) IN ('1', '2')) AS aval_mandeh_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.hesab_asnad_auto WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND noe = 10 AND LEFT(moi_id, 1) IN ('1', '2')) AS aval_mandeh_vazn,
+  (SELECT ISNULL(SUM(arzesh_kol), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS kharid_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS kharid_vazn,
+  (SELECT ISNULL(SUM(arzesh_kol), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS frosh_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS frosh_vazn,
+  (SELECT ISNULL(SUM(ril), 0) FROM dbo.daryaft WHERE CONVERT(nvarchar(10), bayegani) = s.sal) AS daryaft_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(tarikh_bargasht, N'') > N'') AS dardaft_vazn,
+  (SELECT ISNULL(SUM(mablagh), 0) FROM dbo.pardakht WHERE CONVERT(nvarchar(10), bayegani) = s.sal) AS pardakht_ril,
+  (SELECT ISNULL(SUM(vazn), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(tarikh_bargasht, N'') > N'') AS pardakht_vazn,
+  (SELECT ISNULL(SUM(ojrat_ril), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS ojrat_daryafti_ril,
+  (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS ojrat_daryafti_vazn,
+  (SELECT ISNULL(SUM(ojrat_ril), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_ril,
+  (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_vazn
+FROM (SELECT dbo.sal_jari() AS sal) s
+GO
+
+-- Dashboard charts, current year: column 0 the value (adad), column 1 the name.
+IF OBJECT_ID(N'dbo.bishtarin_kala_tedad') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_tedad
+GO
+CREATE FUNCTION dbo.bishtarin_kala_tedad()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+ORDER BY SUM(ISNULL(f.tedad, 0)) DESC
+GO
+
+IF OBJECT_ID(N'dbo.bishtarin_kala_ril') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_ril
+GO
+CREATE FUNCTION dbo.bishtarin_kala_ril()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(k.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
+GO
+
+IF OBJECT_ID(N'dbo.bishtarin_kala_kharidar') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_kharidar
+GO
+CREATE FUNCTION dbo.bishtarin_kala_kharidar()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(a.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.ashkhas a ON a.id = f.kod_kharidar
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kharidar
+ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
+GO
+
+IF OBJECT_ID(N'dbo.bishtarin_kala_sood') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_sood
+GO
+CREATE FUNCTION dbo.bishtarin_kala_sood()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) DESC
+GO
+
+IF OBJECT_ID(N'dbo.kamtarin_kala_tedad') IS NOT NULL DROP FUNCTION dbo.kamtarin_kala_tedad
+GO
+CREATE FUNCTION dbo.kamtarin_kala_tedad()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+ORDER BY SUM(ISNULL(f.tedad, 0))
+GO
+
+IF OBJECT_ID(N'dbo.kamtarin_kala_sood') IS NOT NULL DROP FUNCTION dbo.kamtarin_kala_sood
+GO
+CREATE FUNCTION dbo.kamtarin_kala_sood()
+RETURNS TABLE
+AS
+RETURN
+SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0))
+GO

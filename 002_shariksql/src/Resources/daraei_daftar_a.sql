@@ -1,0 +1,1 @@
+-- daraei_daftar_a

@@ -1,0 +1,1 @@
+-- daraei_gozaresh_fasli

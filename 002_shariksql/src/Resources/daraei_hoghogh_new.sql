@@ -1,0 +1,1 @@
+-- daraei_hoghogh_new

@@ -1,0 +1,1 @@
+-- dastrasi_mdb_file

@@ -1,0 +1,1 @@
+-- delete_all_bank

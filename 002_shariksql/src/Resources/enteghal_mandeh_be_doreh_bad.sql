@@ -1,0 +1,1 @@
+-- enteghal_mandeh_be_doreh_bad

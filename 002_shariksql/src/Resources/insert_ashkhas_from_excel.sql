@@ -1,0 +1,1 @@
+-- insert_ashkhas_from_excel

@@ -1,0 +1,1 @@
+-- insert_coding_from_excel

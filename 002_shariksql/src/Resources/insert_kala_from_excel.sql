@@ -1,0 +1,1 @@
+-- insert_kala_from_excel

@@ -1,0 +1,1 @@
+-- sanad_frosh_froshgahi

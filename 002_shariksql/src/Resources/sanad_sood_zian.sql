@@ -1,0 +1,1 @@
+-- sanad_sood_zian
