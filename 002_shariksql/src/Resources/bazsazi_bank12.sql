@@ -1,1 +1,555 @@
--- bazsazi_bank12
+-- bazsazi_bank12: posting documents to the ledger (hesab_asnad_auto) and voucher numbering.
+-- Accounts come from hesab_moi.sanad_auto (dbo.moein_auto): 224 stock, 240 cash, 2402 currency
+-- cash, 241 bank, 23900/23901 cheques received in cash box / at bank, 23902 debtors,
+-- 33901 cheques payable, 339 creditors, 600 sales, 601 sales discounts, 629 other income,
+-- 700 expenses, 711 cost of sales, 901/902 gold weight control.
+-- noe of a line: 1 purchase, 2 sale, 88 sale cost/return, 3 receipt, 4 payment, 6 made jewellery,
+-- 8 purchase return, 0 manual (atf 6313999 = transfer voucher), > 1000 gold exchange.
+
+-- Voucher numbers: shomareh_auto from dbo.shomareh_sanad, then shomareh_update numbered
+-- 1.. per fiscal year in date order (closing voucher noe 10 last on its day).
+-- @noe = 1: the working fiscal year; otherwise every year.
+IF OBJECT_ID(N'dbo.asnad_shomareh_sanad_update', N'P') IS NOT NULL DROP PROCEDURE dbo.asnad_shomareh_sanad_update
+GO
+CREATE PROCEDURE dbo.asnad_shomareh_sanad_update @noe int = 1
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = CASE WHEN @noe = 1 THEN dbo.sal_jari_user() END
+    UPDATE dbo.hesab_asnad_auto
+    SET shomareh_auto = dbo.shomareh_sanad(CASE WHEN noe = 0 AND ISNULL(atf, 0) <> 6313999 THEN 33
+                                                WHEN noe = 0 AND ISNULL(atf, 0) = 6313999 THEN 3 ELSE noe END, tarikh, shomareh)
+    WHERE (@sal IS NULL OR bayegani = @sal)
+    ;WITH s AS (
+        SELECT shomareh_update,
+               DENSE_RANK() OVER (PARTITION BY bayegani
+                                  ORDER BY tarikh, CASE WHEN noe = 10 THEN 1 ELSE 0 END, shomareh_auto) AS n
+        FROM dbo.hesab_asnad_auto
+        WHERE (@sal IS NULL OR bayegani = @sal))
+    UPDATE s SET shomareh_update = n WHERE ISNULL(shomareh_update, -1) <> n
+END
+GO
+-- Tidies the amounts of the ledger lines: no NULLs, no negative sides.
+IF OBJECT_ID(N'dbo.update_hesab_moein_bed_bes', N'P') IS NOT NULL DROP PROCEDURE dbo.update_hesab_moein_bed_bes
+GO
+CREATE PROCEDURE dbo.update_hesab_moein_bed_bes
+AS
+BEGIN
+    SET NOCOUNT ON
+    UPDATE dbo.hesab_asnad_auto SET debit = ISNULL(debit, 0), credit = ISNULL(credit, 0)
+    WHERE debit IS NULL OR credit IS NULL
+    UPDATE dbo.hesab_asnad_auto
+    SET debit = CASE WHEN debit < 0 THEN 0 ELSE debit END + CASE WHEN credit < 0 THEN -credit ELSE 0 END,
+        credit = CASE WHEN credit < 0 THEN 0 ELSE credit END + CASE WHEN debit < 0 THEN -debit ELSE 0 END
+    WHERE debit < 0 OR credit < 0
+    -- a line with both sides keeps only the net
+    UPDATE dbo.hesab_asnad_auto
+    SET debit = CASE WHEN debit > credit THEN debit - credit ELSE 0 END,
+        credit = CASE WHEN credit > debit THEN credit - debit ELSE 0 END
+    WHERE debit > 0 AND credit > 0
+END
+GO
+-- Voucher number of a posted document, or the next free one of the year.
+IF OBJECT_ID(N'dbo.shomareh_sanad_sanad_jadid', N'P') IS NOT NULL DROP PROCEDURE dbo.shomareh_sanad_sanad_jadid
+GO
+CREATE PROCEDURE dbo.shomareh_sanad_sanad_jadid @sal nvarchar(4), @shomareh int OUTPUT
+AS
+BEGIN
+    SET NOCOUNT ON
+    SET @shomareh = ISNULL((SELECT MAX(shomareh_update) FROM dbo.hesab_asnad_auto WHERE bayegani = @sal), 0) + 1
+END
+GO
+-- Transfer voucher between cash, bank, persons, expenses and income (daryaft_sayer, aghsati).
+-- @noe_enteghal 1 payment, 2 receipt, 3 transfer. @kod: 3 characters for the receiving side,
+-- 3 for the paying side: 240 cash, 239 persons, 241 bank, 242 petty cash, 500/555 expenses,
+-- 600/666 income (555/666 carry the project in tafzil_2).
+IF OBJECT_ID(N'dbo.enteghal_bank_va_sandogh', N'P') IS NOT NULL DROP PROCEDURE dbo.enteghal_bank_va_sandogh
+GO
+CREATE PROCEDURE dbo.enteghal_bank_va_sandogh
+    @noe_enteghal int, @id_sanad int, @kod nvarchar(6), @tarikh nvarchar(10), @kod_daryaft_konandeh nvarchar(20),
+    @tafzil_2 nvarchar(20), @kod_pardakht_konandeh nvarchar(20), @mablagh money, @sharh nvarchar(500), @id_user nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF ISNULL(@mablagh, 0) <= 0 OR LEN(ISNULL(@kod, N'')) <> 6 RETURN
+    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh)
+    DECLARE @k_bed nvarchar(3) = LEFT(@kod, 3), @k_bes nvarchar(3) = RIGHT(@kod, 3)
+    DECLARE @moi_bed nvarchar(20) = dbo.moein_auto(CASE @k_bed WHEN N'240' THEN 240 WHEN N'239' THEN 23902 WHEN N'241' THEN 241
+                                   WHEN N'242' THEN 242 WHEN N'500' THEN 700 WHEN N'555' THEN 700 WHEN N'600' THEN 629 WHEN N'666' THEN 629 END)
+    DECLARE @moi_bes nvarchar(20) = dbo.moein_auto(CASE @k_bes WHEN N'240' THEN 240 WHEN N'239' THEN 23902 WHEN N'241' THEN 241
+                                   WHEN N'242' THEN 242 WHEN N'500' THEN 700 WHEN N'555' THEN 700 WHEN N'600' THEN 629 WHEN N'666' THEN 629 END)
+    IF @moi_bed IS NULL OR @moi_bes IS NULL RETURN
+    DECLARE @sh int
+    IF ISNULL(@id_sanad, 0) > 0 SET @sh = @id_sanad
+    ELSE EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani)
+    VALUES (@tarikh, @sh, @sh, @moi_bed, @kod_daryaft_konandeh, CASE WHEN @k_bed IN (N'555', N'666') THEN @tafzil_2 ELSE N'0' END, N'0',
+            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, 1, @sharh, @mablagh, 0, @sal),
+           (@tarikh, @sh, @sh, @moi_bes, @kod_pardakht_konandeh, CASE WHEN @k_bes IN (N'555', N'666') THEN @tafzil_2 ELSE N'0' END, N'0',
+            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, 1, @sharh, 0, @mablagh, @sal)
+    UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(3, tarikh, shomareh)
+    WHERE bayegani = @sal AND tarikh = @tarikh AND shomareh = @sh AND atf = 6313999
+END
+GO
+-- Gold/rial exchange voucher of a person: rial side in the debtors account, weight side in
+-- the account options.kod_bes_bed_tala names (default 339, as talaei_kardan_faktor), line noe = @noe (> 1000).
+-- Odd @noe: the person gives rials for gold; even: gives gold for rials.
+-- @hesab_havaleh (non-zero) takes the rial side instead of the person.
+IF OBJECT_ID(N'dbo.sanad_tabdilat_tala', N'P') IS NOT NULL DROP PROCEDURE dbo.sanad_tabdilat_tala
+GO
+IF OBJECT_ID(N'dbo.sanad_tabdilat_tala', N'FN') IS NOT NULL DROP FUNCTION dbo.sanad_tabdilat_tala
+GO
+CREATE PROCEDURE dbo.sanad_tabdilat_tala
+    @shomareh int, @shomareh_update int, @tarikh nvarchar(10), @sal nvarchar(4), @kod_ashkhas nvarchar(20),
+    @vazn float, @ayar float, @mablagh money, @noe int, @id_user nvarchar(20), @hesab_havaleh nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF ISNULL(@mablagh, 0) = 0 AND ISNULL(@vazn, 0) = 0 RETURN
+    DECLARE @moi_ril nvarchar(20) = dbo.moein_auto(23902)
+    DECLARE @moi_tala nvarchar(20) = dbo.moein_auto(ISNULL((SELECT TOP (1) kod_bes_bed_tala FROM dbo.options), 339))
+    IF @moi_tala IS NULL SET @moi_tala = dbo.moein_auto(902)
+    DECLARE @tafzil_ril nvarchar(20) = CASE WHEN ISNULL(@hesab_havaleh, N'0') NOT IN (N'', N'0') THEN @hesab_havaleh ELSE @kod_ashkhas END
+    DECLARE @bed bit = CASE WHEN ABS(ISNULL(@noe, 0)) % 2 = 1 THEN 1 ELSE 0 END
+    DECLARE @sharh nvarchar(300) = N'تبادل طلا و ریال - وزن ' + dbo.format_number(@vazn) + N' عیار ' + dbo.format_number(@ayar)
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 kod_hesabdar, sabt, sharh, debit, credit, vazn, bayegani)
+    VALUES (@tarikh, @shomareh, @shomareh_update, @moi_ril, @tafzil_ril, N'0', N'0', @noe, @shomareh, @tarikh, @id_user, 1, @sharh,
+            CASE WHEN @bed = 0 THEN @mablagh ELSE 0 END, CASE WHEN @bed = 1 THEN @mablagh ELSE 0 END, 0, @sal),
+           (@tarikh, @shomareh, @shomareh_update, @moi_tala, @kod_ashkhas, N'0', N'0', @noe, @shomareh, @tarikh, @id_user, 1, @sharh,
+            CASE WHEN @bed = 1 THEN @mablagh ELSE 0 END, CASE WHEN @bed = 0 THEN @mablagh ELSE 0 END,
+            ISNULL(@vazn, 0) * ISNULL(NULLIF(@ayar, 0), 750) / 750.0, @sal)
+    UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(@noe, tarikh, shomareh)
+    WHERE bayegani = @sal AND tarikh = @tarikh AND shomareh = @shomareh AND noe = @noe
+END
+GO
+-- Purchase invoice voucher (noe 1): stock debit per warehouse, supplier credit; goods made
+-- in house (tolidi) credit expenses. @noe 2 (re)posts, 3 removes, 36 posts as made jewellery (noe 6).
+IF OBJECT_ID(N'dbo.update_asnad_kharid_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_kharid_kol
+GO
+CREATE PROCEDURE dbo.update_asnad_kharid_kol @noe int, @tarikh nvarchar(10), @shomareh nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @noe_sanad int = CASE WHEN @noe = 36 THEN 6 ELSE 1 END
+    DECLARE @sal nvarchar(4) = (SELECT TOP (1) bayegani FROM dbo.kharid WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh)
+    IF @sal IS NULL SET @sal = dbo.sal_mali(@tarikh)
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto
+                       WHERE noe = @noe_sanad AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(id_other, 0) = 0)
+    DELETE dbo.hesab_asnad_auto WHERE noe IN (1, 6) AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(id_other, 0) = 0
+    IF @noe = 3 RETURN
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @moi_anbar nvarchar(20) = dbo.moein_auto(224), @moi_froshandeh nvarchar(20) = dbo.moein_auto(339), @moi_hazineh nvarchar(20) = dbo.moein_auto(700)
+    DECLARE @k TABLE (kod_anbar nvarchar(20), kod_froshandeh nvarchar(20), tolidi int, ril money, hesabdar nvarchar(20), sharh nvarchar(300))
+    INSERT @k
+    SELECT CONVERT(nvarchar(20), kod_anbar), CONVERT(nvarchar(20), kod_froshandeh), CASE WHEN ISNULL(TRY_CONVERT(int, tolidi), 0) <> 0 THEN 1 ELSE 0 END,
+           SUM(ISNULL(arzesh_kol, 0)), MAX(CONVERT(nvarchar(20), kod_hesabdar)),
+           N'خرید طی فاکتور ' + @shomareh + ISNULL(N' فروشنده ' + MAX(shomareh_factor_froshandeh), N'')
+    FROM dbo.kharid
+    WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh
+      AND ISNULL(TRY_CONVERT(int, kod_noe_kharid), 0) NOT IN (333) AND ISNULL(TRY_CONVERT(int, mojodi_aval_doreh), 0) = 0
+      AND ISNULL(tarikh_bargasht, N'') = N''
+    GROUP BY kod_anbar, kod_froshandeh, CASE WHEN ISNULL(TRY_CONVERT(int, tolidi), 0) <> 0 THEN 1 ELSE 0 END
+    HAVING SUM(ISNULL(arzesh_kol, 0)) <> 0
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 kod_hesabdar, sabt, sharh, debit, credit, bayegani, id_other)
+    SELECT @tarikh, @shomareh, @sh, @moi_anbar, kod_anbar, N'0', N'0', @noe_sanad, @shomareh, @tarikh, hesabdar, 1, sharh, ril, 0, @sal, 0 FROM @k
+    UNION ALL
+    SELECT @tarikh, @shomareh, @sh, CASE WHEN tolidi = 1 THEN @moi_hazineh ELSE @moi_froshandeh END, kod_froshandeh, N'0', N'0',
+           @noe_sanad, @shomareh, @tarikh, hesabdar, 1, sharh, 0, ril, @sal, 0 FROM @k
+    UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(noe, tarikh, shomareh)
+    WHERE noe = @noe_sanad AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh
+    UPDATE dbo.kharid SET sabt_hesabdari = 1 WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh
+END
+GO
+-- Voucher of one purchase line (made jewellery): lines noe 1 with id_other = the line id.
+-- @akharin = 1 also posts the rest of its invoice.
+IF OBJECT_ID(N'dbo.update_asnad_kharid', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_kharid
+GO
+CREATE PROCEDURE dbo.update_asnad_kharid @noe int, @id bigint, @akharin int = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 1 AND id_other = @id
+    IF @noe = 3 RETURN
+    DECLARE @tarikh nvarchar(10), @shomareh nvarchar(20), @sal nvarchar(4), @ril money, @anbar nvarchar(20), @froshandeh nvarchar(20), @hesabdar nvarchar(20)
+    SELECT @tarikh = tarikh, @shomareh = CONVERT(nvarchar(20), shomareh_factor), @sal = bayegani, @ril = ISNULL(arzesh_kol, 0),
+           @anbar = CONVERT(nvarchar(20), kod_anbar), @froshandeh = CONVERT(nvarchar(20), kod_froshandeh), @hesabdar = CONVERT(nvarchar(20), kod_hesabdar)
+    FROM dbo.kharid WHERE id = @id
+    IF @tarikh IS NULL OR @ril = 0 RETURN
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe IN (1, 6) AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @sharh nvarchar(300) = N'خرید طی فاکتور ' + @shomareh
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 kod_hesabdar, sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    VALUES (@tarikh, @shomareh, @sh, dbo.moein_auto(224), @anbar, N'0', N'0', 1, @shomareh, @tarikh, @hesabdar, 1, @sharh, @ril, 0, @sal, @id, dbo.shomareh_sanad(1, @tarikh, @shomareh)),
+           (@tarikh, @shomareh, @sh, dbo.moein_auto(339), @froshandeh, N'0', N'0', 1, @shomareh, @tarikh, @hesabdar, 1, @sharh, 0, @ril, @sal, @id, dbo.shomareh_sanad(1, @tarikh, @shomareh))
+    UPDATE dbo.kharid SET sabt_hesabdari = 1 WHERE id = @id
+    IF @akharin = 1 AND EXISTS (SELECT 1 FROM dbo.kharid WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND id <> @id
+                                AND ISNULL(sabt_hesabdari, 0) = 0 AND ISNULL(TRY_CONVERT(int, kod_noe_kharid), 0) NOT IN (30, 333))
+        EXEC dbo.update_asnad_kharid_kol 2, @tarikh, @shomareh
+END
+GO
+-- Posts every unposted purchase invoice of a year (shop mode).
+IF OBJECT_ID(N'dbo.update_asnad_kharid_kol_froshgahi', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_kharid_kol_froshgahi
+GO
+CREATE PROCEDURE dbo.update_asnad_kharid_kol_froshgahi @sal nvarchar(4)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @f TABLE (n int IDENTITY(1, 1), tarikh nvarchar(10), shomareh nvarchar(20))
+    INSERT @f (tarikh, shomareh)
+    SELECT tarikh, CONVERT(nvarchar(20), shomareh_factor) FROM dbo.kharid
+    WHERE bayegani = @sal AND ISNULL(sabt_hesabdari, 0) = 0 AND ISNULL(TRY_CONVERT(int, mojodi_aval_doreh), 0) = 0
+      AND ISNULL(TRY_CONVERT(int, kod_noe_kharid), 0) IN (0, 1, 2, 3, 9, 103)
+    GROUP BY tarikh, shomareh_factor
+    DECLARE @i int = 1, @max int = (SELECT COUNT(*) FROM @f), @t nvarchar(10), @s nvarchar(20)
+    WHILE @i <= @max
+    BEGIN
+        SELECT @t = tarikh, @s = shomareh FROM @f WHERE n = @i
+        EXEC dbo.update_asnad_kharid_kol 2, @t, @s
+        SET @i = @i + 1
+    END
+END
+GO
+-- Purchase return (noe 8, id_other = purchase line): supplier debit, stock credit.
+IF OBJECT_ID(N'dbo.update_sanad_kharid_bargashti', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_kharid_bargashti
+GO
+CREATE PROCEDURE dbo.update_sanad_kharid_bargashti @kod_kala nvarchar(50), @kod_anbar nvarchar(20), @tarikh_bargasht nvarchar(10),
+                                                   @tedad float, @id bigint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 8 AND id_other = @id
+    DECLARE @ril money, @sal nvarchar(4), @froshandeh nvarchar(20), @shomareh nvarchar(20), @tarikh nvarchar(10)
+    SELECT @ril = CASE WHEN ISNULL(arzesh_bargashti, 0) > 0 THEN arzesh_bargashti
+                       ELSE ISNULL(arzesh_kol, 0) * CASE WHEN ISNULL(tedad, 0) > 0 AND ISNULL(@tedad, 0) > 0 THEN @tedad / tedad ELSE 1 END END,
+           @froshandeh = CONVERT(nvarchar(20), kod_froshandeh), @shomareh = CONVERT(nvarchar(20), shomareh_factor), @tarikh = tarikh
+    FROM dbo.kharid WHERE id = @id
+    IF ISNULL(@ril, 0) = 0 OR ISNULL(@tarikh_bargasht, N'') = N'' RETURN
+    SET @sal = dbo.sal_mali(@tarikh_bargasht)
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 8 AND tarikh = @tarikh_bargasht AND bayegani = @sal)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @sharh nvarchar(300) = N'برگشت از خرید فاکتور ' + @shomareh + N' مورخ ' + @tarikh
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, tedad, bayegani, id_other, shomareh_auto)
+    VALUES (@tarikh_bargasht, 0, @sh, dbo.moein_auto(339), @froshandeh, N'0', N'0', 8, @shomareh, @tarikh, 1, @sharh, @ril, 0, @tedad, @sal, @id, dbo.shomareh_sanad(8, @tarikh_bargasht, 0)),
+           (@tarikh_bargasht, 0, @sh, dbo.moein_auto(224), @kod_anbar, N'0', N'0', 8, @shomareh, @tarikh, 1, @sharh, 0, @ril, @tedad, @sal, @id, dbo.shomareh_sanad(8, @tarikh_bargasht, 0))
+END
+GO
+-- Sale invoice voucher (noe 2 sale, noe 88 its cost), one voucher per sale day:
+-- customer debit / sales credit; cost of sales debit / stock credit; consumption (noe_frosh 7)
+-- expense debit at cost (project in tafzil_2). Transfers (333) and returned lines post nothing.
+-- @noe 2 (re)posts, 3 removes.
+IF OBJECT_ID(N'dbo.update_asnad_frosh_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_frosh_kol
+GO
+CREATE PROCEDURE dbo.update_asnad_frosh_kol @noe int, @tarikh nvarchar(10), @shomareh nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe IN (2, 88) AND tarikh_factor = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(id_other, 0) = 0
+    IF @noe = 3 RETURN
+    DECLARE @sal nvarchar(4) = (SELECT TOP (1) bayegani FROM dbo.frosh WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh)
+    IF @sal IS NULL RETURN
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe IN (2, 88) AND tarikh = @tarikh AND bayegani = @sal AND shomareh = 0)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @f TABLE (noe_sanad int, moi_id nvarchar(20), tafzil_1 nvarchar(20), tafzil_2 nvarchar(20), debit money, credit money, sharh nvarchar(300))
+    DECLARE @sharh nvarchar(300) = N'فروش طی فاکتور ' + @shomareh
+    INSERT @f
+    SELECT 2, dbo.moein_auto(23902), CONVERT(nvarchar(20), kod_kharidar), N'0', SUM(ISNULL(arzesh_kol, 0)), 0, @sharh
+    FROM dbo.frosh WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
+      AND ISNULL(TRY_CONVERT(int, noe_frosh), 0) NOT IN (7, 333) AND ISNULL(tarikh_bargasht, N'') = N''
+    GROUP BY kod_kharidar
+    INSERT @f
+    SELECT 2, dbo.moein_auto(600), N'0', N'0', 0, debit, @sharh FROM @f WHERE noe_sanad = 2
+    INSERT @f
+    SELECT 88, CASE WHEN ISNULL(TRY_CONVERT(int, noe_frosh), 0) = 7 THEN dbo.moein_auto(700) ELSE dbo.moein_auto(711) END,
+           CASE WHEN ISNULL(TRY_CONVERT(int, noe_frosh), 0) = 7 THEN CONVERT(nvarchar(20), kod_bed_bes_va_raygan) ELSE N'0' END, N'0',
+           SUM(ISNULL(ghimat_tamam_shodeh_frosh, 0)), 0, N'بهای تمام شده ' + @sharh
+    FROM dbo.frosh WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
+      AND ISNULL(TRY_CONVERT(int, noe_frosh), 0) NOT IN (333) AND ISNULL(tarikh_bargasht, N'') = N''
+    GROUP BY CASE WHEN ISNULL(TRY_CONVERT(int, noe_frosh), 0) = 7 THEN 1 ELSE 0 END, CASE WHEN ISNULL(TRY_CONVERT(int, noe_frosh), 0) = 7 THEN CONVERT(nvarchar(20), kod_bed_bes_va_raygan) ELSE N'0' END
+    INSERT @f
+    SELECT 88, dbo.moein_auto(224), CONVERT(nvarchar(20), kod_anbar), N'0', 0, SUM(ISNULL(ghimat_tamam_shodeh_frosh, 0)), N'بهای تمام شده ' + @sharh
+    FROM dbo.frosh WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
+      AND ISNULL(TRY_CONVERT(int, noe_frosh), 0) NOT IN (333) AND ISNULL(tarikh_bargasht, N'') = N''
+    GROUP BY kod_anbar
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT @tarikh, 0, @sh, moi_id, tafzil_1, tafzil_2, N'0', noe_sanad, @shomareh, @tarikh, 1, sharh, debit, credit, @sal, 0,
+           dbo.shomareh_sanad(2, @tarikh, 0)
+    FROM @f WHERE ISNULL(debit, 0) + ISNULL(credit, 0) <> 0 AND moi_id IS NOT NULL
+    UPDATE dbo.frosh SET sabt_hesabdari = 1 WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
+END
+GO
+-- Posts every sale invoice of a year (daily sale vouchers).
+IF OBJECT_ID(N'dbo.update_sanad_frosh_rozaneh_tala', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_frosh_rozaneh_tala
+GO
+CREATE PROCEDURE dbo.update_sanad_frosh_rozaneh_tala @sal nvarchar(4)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @f TABLE (n int IDENTITY(1, 1), tarikh nvarchar(10), shomareh nvarchar(20))
+    INSERT @f (tarikh, shomareh)
+    SELECT tarikh_frosh, CONVERT(nvarchar(20), frosh_shomareh_factor) FROM dbo.frosh
+    WHERE bayegani = @sal GROUP BY tarikh_frosh, frosh_shomareh_factor ORDER BY tarikh_frosh, frosh_shomareh_factor
+    DECLARE @i int = 1, @max int = (SELECT COUNT(*) FROM @f), @t nvarchar(10), @s nvarchar(20)
+    WHILE @i <= @max
+    BEGIN
+        SELECT @t = tarikh, @s = shomareh FROM @f WHERE n = @i
+        EXEC dbo.update_asnad_frosh_kol 2, @t, @s
+        SET @i = @i + 1
+    END
+END
+GO
+-- Sale return of one line (noe 88, id_other = the sale line) on @tarikh:
+-- sales debit / customer credit, stock debit / cost of sales credit. @noe 3 removes it.
+IF OBJECT_ID(N'dbo.update_sanad_frosh_bargashti', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_frosh_bargashti
+GO
+CREATE PROCEDURE dbo.update_sanad_frosh_bargashti @noe int, @noe_2 int, @tarikh nvarchar(10), @id bigint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 88 AND id_other = @id
+    IF @noe = 3 RETURN
+    DECLARE @ril money, @cost money, @kharidar nvarchar(20), @anbar nvarchar(20), @shomareh nvarchar(20), @tarikh_frosh nvarchar(10)
+    SELECT @ril = ISNULL(arzesh_kol, 0), @cost = ISNULL(ghimat_tamam_shodeh_frosh, 0), @kharidar = CONVERT(nvarchar(20), kod_kharidar),
+           @anbar = CONVERT(nvarchar(20), kod_anbar), @shomareh = CONVERT(nvarchar(20), frosh_shomareh_factor), @tarikh_frosh = tarikh_frosh
+    FROM dbo.frosh WHERE id = @id
+    IF @tarikh_frosh IS NULL RETURN
+    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh)
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe IN (2, 88) AND tarikh = @tarikh AND bayegani = @sal AND shomareh = 0)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @sharh nvarchar(300) = N'برگشت از فروش فاکتور ' + @shomareh + N' مورخ ' + @tarikh_frosh
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT @tarikh, 0, @sh, m, t, N'0', N'0', 88, @shomareh, @tarikh_frosh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(2, @tarikh, 0)
+    FROM (VALUES (dbo.moein_auto(600), N'0', @ril, CONVERT(money, 0)), (dbo.moein_auto(23902), @kharidar, 0, @ril),
+                 (dbo.moein_auto(224), @anbar, @cost, 0), (dbo.moein_auto(711), N'0', 0, @cost)) v (m, t, d, c)
+    WHERE d + c <> 0 AND m IS NOT NULL
+END
+GO
+-- Receipt voucher (noe 3, id_other = the receipt line): cash 240 / card 241 / cheque in cash
+-- box 23900 / currency 2402 debit, payer credit (debtors). A surplus or shortage
+-- (ril_taffikh_ezafeh_kasri) goes to sales discounts 601. @noe 2 (re)posts, 3 removes
+-- (with the cheque's later bank lines). @akharin = 1 (last line of the receipt) marks it posted.
+IF OBJECT_ID(N'dbo.update_asnad_daryaft', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft
+GO
+CREATE PROCEDURE dbo.update_asnad_daryaft @noe int, @id bigint, @akharin int = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 3 AND id_other = @id AND ISNULL(atf, 0) = 0
+    IF @noe = 3
+    BEGIN
+        DELETE dbo.hesab_asnad_auto WHERE noe = 3 AND id_other = @id
+        RETURN
+    END
+    DECLARE @tarikh nvarchar(10), @shomareh nvarchar(20), @sal nvarchar(4), @ril money, @ezafeh money, @noe_d int,
+            @payer nvarchar(20), @gerendeh nvarchar(20), @sharh nvarchar(300)
+    SELECT @tarikh = ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh), @shomareh = CONVERT(nvarchar(20), shomareh_ghabz_daryaft),
+           @ril = ISNULL(ril, 0), @ezafeh = ISNULL(ril_taffikh_ezafeh_kasri, 0), @noe_d = ISNULL(noe_daryaft, 1),
+           @payer = CONVERT(nvarchar(20), kod_pardakht_konandeh), @gerendeh = CONVERT(nvarchar(20), kod_daryaf_konandeh),
+           @sharh = N'دریافت طی قبض ' + ISNULL(CONVERT(nvarchar(20), shomareh_ghabz_daryaft), N'')
+                  + CASE WHEN noe_daryaft IN (3, 6, 12) THEN N' چک ' + ISNULL(shomareh_chek, N'') + N' تاریخ ' + ISNULL(tarikh_chek, N'') + N' ' + ISNULL(bank_name, N'')
+                         ELSE N'' END + ISNULL(N' ' + sharh, N'')
+    FROM dbo.daryaft WHERE id = @id
+    IF @tarikh IS NULL OR (@ril = 0 AND @ezafeh = 0) RETURN
+    SET @sal = dbo.sal_mali(@tarikh)
+    DECLARE @moi nvarchar(20) = dbo.moein_auto(CASE WHEN @noe_d IN (1, 4) THEN 240 WHEN @noe_d IN (2, 5) THEN 241
+                                                    WHEN @noe_d IN (3, 6, 12) THEN 23900 ELSE 2402 END)
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 3 AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(atf, 0) = 0)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT @tarikh, @shomareh, @sh, m, t, N'0', N'0', 3, 0, @shomareh, @tarikh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(3, @tarikh, TRY_CONVERT(bigint, @shomareh))
+    FROM (VALUES (@moi, @gerendeh, @ril, CONVERT(money, 0)),
+                 (dbo.moein_auto(601), N'0', CASE WHEN @ezafeh > 0 THEN @ezafeh ELSE 0 END, CASE WHEN @ezafeh < 0 THEN -@ezafeh ELSE 0 END),
+                 (dbo.moein_auto(23902), @payer, 0, @ril + @ezafeh)) v (m, t, d, c)
+    WHERE d + c <> 0 AND m IS NOT NULL
+    IF @akharin = 1 UPDATE dbo.daryaft SET sabt = 1 WHERE tarikh_ghabz_daryaft = @tarikh AND CONVERT(nvarchar(20), shomareh_ghabz_daryaft) = @shomareh
+END
+GO
+-- Posts every unposted receipt of the working year.
+IF OBJECT_ID(N'dbo.update_asnad_daryaft_kol_sabt_nashodeh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft_kol_sabt_nashodeh
+GO
+CREATE PROCEDURE dbo.update_asnad_daryaft_kol_sabt_nashodeh
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = dbo.sal_jari_user()
+    DECLARE @d TABLE (n int IDENTITY(1, 1), id bigint)
+    INSERT @d (id) SELECT id FROM dbo.daryaft WHERE bayegani = @sal AND ISNULL(sabt, 0) = 0 ORDER BY id
+    DECLARE @i int = 1, @max int = (SELECT COUNT(*) FROM @d), @id bigint
+    WHILE @i <= @max
+    BEGIN
+        SELECT @id = id FROM @d WHERE n = @i
+        EXEC dbo.update_asnad_daryaft 2, @id, 0
+        SET @i = @i + 1
+    END
+END
+GO
+-- Cheques handed to a bank (tarikh_vagozari in the working year): cheques at bank 23901 debit
+-- (bank kod_bank_vagozari), cheques in cash box 23900 credit. Lines noe 3, atf 1.
+IF OBJECT_ID(N'dbo.update_asnad_daryaft_nazd_bank_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft_nazd_bank_kol
+GO
+CREATE PROCEDURE dbo.update_asnad_daryaft_nazd_bank_kol
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = dbo.sal_jari_user()
+    DELETE h FROM dbo.hesab_asnad_auto h WHERE h.noe = 3 AND h.atf = 1 AND h.bayegani = @sal
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT d.tarikh_vagozari, 0, 0, v.m, v.t, N'0', N'0', 3, 1, d.shomareh_ghabz_daryaft, d.tarikh_ghabz_daryaft, 1,
+           N'واگذاری چک ' + ISNULL(d.shomareh_chek, N'') + N' به بانک', v.d, v.c, @sal, d.id, dbo.shomareh_sanad(3, d.tarikh_vagozari, 0)
+    FROM dbo.daryaft d
+    CROSS APPLY (VALUES (dbo.moein_auto(23901), CONVERT(nvarchar(20), d.kod_bank_vagozari), d.ril, CONVERT(money, 0)),
+                        (dbo.moein_auto(23900), CONVERT(nvarchar(20), d.kod_daryaf_konandeh), 0, d.ril)) v (m, t, d, c)
+    WHERE d.noe_daryaft IN (3, 6, 12) AND ISNULL(d.tarikh_vagozari, N'') <> N'' AND dbo.sal_mali(d.tarikh_vagozari) = @sal
+      AND ISNULL(d.ril, 0) <> 0 AND v.m IS NOT NULL
+END
+GO
+-- Cheques collected (tarikh_vosul_vagozari in the working year): bank 241 debit, cheques at
+-- bank 23901 (or in cash box 23900 when never handed over) credit. Lines noe 3, atf 2.
+IF OBJECT_ID(N'dbo.update_asnad_daryaft_vosul_shodeh_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft_vosul_shodeh_kol
+GO
+CREATE PROCEDURE dbo.update_asnad_daryaft_vosul_shodeh_kol
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = dbo.sal_jari_user()
+    DELETE h FROM dbo.hesab_asnad_auto h WHERE h.noe = 3 AND h.atf = 2 AND h.bayegani = @sal
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT d.tarikh_vosul_vagozari, 0, 0, v.m, v.t, N'0', N'0', 3, 2, d.shomareh_ghabz_daryaft, d.tarikh_ghabz_daryaft, 1,
+           N'وصول چک ' + ISNULL(d.shomareh_chek, N''), v.d, v.c, @sal, d.id, dbo.shomareh_sanad(3, d.tarikh_vosul_vagozari, 0)
+    FROM dbo.daryaft d
+    CROSS APPLY (VALUES (dbo.moein_auto(241), CONVERT(nvarchar(20), ISNULL(d.kod_bank_vagozari, d.kod_daryaf_konandeh)), d.ril, CONVERT(money, 0)),
+                        (CASE WHEN ISNULL(d.tarikh_vagozari, N'') <> N'' THEN dbo.moein_auto(23901) ELSE dbo.moein_auto(23900) END,
+                         CONVERT(nvarchar(20), CASE WHEN ISNULL(d.tarikh_vagozari, N'') <> N'' THEN d.kod_bank_vagozari ELSE d.kod_daryaf_konandeh END), 0, d.ril)) v (m, t, d, c)
+    WHERE d.noe_daryaft IN (3, 6, 12) AND ISNULL(d.tarikh_vosul_vagozari, N'') <> N'' AND dbo.sal_mali(d.tarikh_vosul_vagozari) = @sal
+      AND ISNULL(d.ril, 0) <> 0 AND v.m IS NOT NULL
+    EXEC dbo.asnad_shomareh_sanad_update 1
+END
+GO
+-- Payment voucher (noe 4, id_other = the payment line): payee debit (creditors; expenses for
+-- noe_pardakht 5), paying account credit: cash 240 (1), cheques payable 33901 (2), bank 241
+-- (3, 6), others' cheques 23900 (4), currency cash 2402 (> 100). @noe 2 (re)posts, 3 removes.
+IF OBJECT_ID(N'dbo.update_asnad_pardakht', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_pardakht
+GO
+CREATE PROCEDURE dbo.update_asnad_pardakht @noe int, @id bigint, @akharin int = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 4 AND id_other = @id AND ISNULL(atf, 0) = 0
+    IF @noe = 3
+    BEGIN
+        DELETE dbo.hesab_asnad_auto WHERE noe = 4 AND id_other = @id
+        RETURN
+    END
+    DECLARE @tarikh nvarchar(10), @shomareh nvarchar(20), @sal nvarchar(4), @ril money, @noe_p int, @payee nvarchar(20), @payer nvarchar(20), @sharh nvarchar(300)
+    SELECT @tarikh = tarikh, @shomareh = CONVERT(nvarchar(20), shomareh), @ril = ISNULL(mablagh, 0), @noe_p = ISNULL(noe_pardakht, 1),
+           @payee = CONVERT(nvarchar(20), ISNULL(kod_daryaft_konandeh, kod_daryaf_konandeh)), @payer = CONVERT(nvarchar(20), kod_pardakht_konandeh),
+           @sharh = N'پرداخت طی قبض ' + ISNULL(CONVERT(nvarchar(20), shomareh), N'')
+                  + CASE WHEN noe_pardakht IN (2, 4, 6) THEN N' چک ' + ISNULL(shomareh_chek, N'') + N' تاریخ ' + ISNULL(tarikh_chek, N'') ELSE N'' END
+                  + ISNULL(N' ' + sharh, N'')
+    FROM dbo.pardakht WHERE id = @id
+    IF @tarikh IS NULL OR @ril = 0 RETURN
+    SET @sal = dbo.sal_mali(@tarikh)
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 4 AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(atf, 0) = 0)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT @tarikh, @shomareh, @sh, m, t, N'0', N'0', 4, 0, @shomareh, @tarikh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(4, @tarikh, TRY_CONVERT(bigint, @shomareh))
+    FROM (VALUES (dbo.moein_auto(CASE WHEN @noe_p = 5 THEN 700 ELSE 339 END), @payee, @ril, CONVERT(money, 0)),
+                 (dbo.moein_auto(CASE WHEN @noe_p = 1 THEN 240 WHEN @noe_p = 2 THEN 33901 WHEN @noe_p IN (3, 5, 6) THEN 241
+                                      WHEN @noe_p = 4 THEN 23900 ELSE 2402 END), @payer, 0, @ril)) v (m, t, d, c)
+    WHERE m IS NOT NULL
+    IF @akharin = 1 UPDATE dbo.pardakht SET sabt = 1 WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh) = @shomareh
+END
+GO
+-- Posts every unposted payment of a year.
+IF OBJECT_ID(N'dbo.update_asnad_pardakht_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_pardakht_kol
+GO
+CREATE PROCEDURE dbo.update_asnad_pardakht_kol @sal nvarchar(4)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @d TABLE (n int IDENTITY(1, 1), id bigint)
+    INSERT @d (id) SELECT id FROM dbo.pardakht WHERE bayegani = @sal AND ISNULL(sabt, 0) = 0 ORDER BY id
+    DECLARE @i int = 1, @max int = (SELECT COUNT(*) FROM @d), @id bigint
+    WHILE @i <= @max
+    BEGIN
+        SELECT @id = id FROM @d WHERE n = @i
+        EXEC dbo.update_asnad_pardakht 2, @id, 0
+        SET @i = @i + 1
+    END
+END
+GO
+-- Issued cheque passed (tarikh_pass_chek): cheques payable 33901 debit, bank 241 credit
+-- (noe 4, atf 1). @noe 2 posts, 3 removes.
+IF OBJECT_ID(N'dbo.update_asnad_pardakhtani_pass_shodeh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_pardakhtani_pass_shodeh
+GO
+CREATE PROCEDURE dbo.update_asnad_pardakhtani_pass_shodeh @noe int, @id bigint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 4 AND atf = 1 AND id_other = @id
+    IF @noe = 3 RETURN
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT p.tarikh_pass_chek, 0, 0, v.m, CONVERT(nvarchar(20), p.kod_pardakht_konandeh), N'0', N'0', 4, 1, p.shomareh, p.tarikh, 1,
+           N'پاس شدن چک ' + ISNULL(p.shomareh_chek, N''), v.d, v.c, dbo.sal_mali(p.tarikh_pass_chek), p.id, dbo.shomareh_sanad(4, p.tarikh_pass_chek, 0)
+    FROM dbo.pardakht p
+    CROSS APPLY (VALUES (dbo.moein_auto(33901), p.mablagh, CONVERT(money, 0)), (dbo.moein_auto(241), 0, p.mablagh)) v (m, d, c)
+    WHERE p.id = @id AND ISNULL(p.tarikh_pass_chek, N'') <> N'' AND ISNULL(p.mablagh, 0) <> 0 AND v.m IS NOT NULL
+    EXEC dbo.asnad_shomareh_sanad_update 1
+END
+GO
+-- Issued cheque returned unpaid: the debt comes back to the payee (cheques payable 33901
+-- debit, creditors 339 credit) on vajhe_bargashti's date or today (noe 4, atf 2).
+IF OBJECT_ID(N'dbo.update_asnad_pardakhtani_bargashti', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_pardakhtani_bargashti
+GO
+CREATE PROCEDURE dbo.update_asnad_pardakhtani_bargashti @id bigint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.hesab_asnad_auto WHERE noe = 4 AND atf = 2 AND id_other = @id
+    DECLARE @tarikh nvarchar(10) = dbo.fardate(GETDATE())
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
+                                 sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
+    SELECT @tarikh, 0, 0, v.m, v.t, N'0', N'0', 4, 2, p.shomareh, p.tarikh, 1,
+           N'برگشت چک ' + ISNULL(p.shomareh_chek, N''), v.d, v.c, dbo.sal_mali(@tarikh), p.id, dbo.shomareh_sanad(4, @tarikh, 0)
+    FROM dbo.pardakht p
+    CROSS APPLY (VALUES (dbo.moein_auto(33901), CONVERT(nvarchar(20), p.kod_pardakht_konandeh), p.mablagh, CONVERT(money, 0)),
+                        (dbo.moein_auto(339), CONVERT(nvarchar(20), ISNULL(p.kod_daryaft_konandeh, p.kod_daryaf_konandeh)), 0, p.mablagh)) v (m, t, d, c)
+    WHERE p.id = @id AND ISNULL(p.mablagh, 0) <> 0 AND v.m IS NOT NULL
+    EXEC dbo.asnad_shomareh_sanad_update 1
+END
+GO
+-- Cost of one sale line: quantity times the item's average cost up to the sale date.
+IF OBJECT_ID(N'dbo.ghimat_tamam_shodeh_update', N'P') IS NOT NULL DROP PROCEDURE dbo.ghimat_tamam_shodeh_update
+GO
+CREATE PROCEDURE dbo.ghimat_tamam_shodeh_update @id bigint
+AS
+BEGIN
+    SET NOCOUNT ON
+    UPDATE dbo.frosh
+    SET ghimat_tamam_shodeh_frosh = ISNULL(tedad, 0) * dbo.fi_vahed_mavad_masrafi(bayegani, tarikh_frosh, kod_kala)
+    WHERE id = @id
+END
+GO
+-- Cost of every sale line of a year.
+IF OBJECT_ID(N'dbo.ghimat_update', N'P') IS NOT NULL DROP PROCEDURE dbo.ghimat_update
+GO
+CREATE PROCEDURE dbo.ghimat_update @sal nvarchar(4)
+AS
+BEGIN
+    SET NOCOUNT ON
+    UPDATE dbo.frosh
+    SET ghimat_tamam_shodeh_frosh = ISNULL(tedad, 0) * dbo.fi_vahed_mavad_masrafi(bayegani, tarikh_frosh, kod_kala)
+    WHERE bayegani = @sal
+END
+GO

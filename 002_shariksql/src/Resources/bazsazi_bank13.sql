@@ -562,14 +562,14 @@ SELECT d.tarikh, d.shomareh_update AS shomareh, d.sharh, ISNULL(d.debit, 0) AS j
        d.moi_id AS moi_id_bed, mb.moi_title AS moi_title_bed, d.tafzil_1 AS tafzil_bed, COALESCE(ab.name, tb.name) AS name_bed,
        c.moi_id AS moi_id_bes, ms.moi_title AS moi_title_bes, c.tafzil_1 AS tafzil_bes, COALESCE(as1.name, ts.name) AS name_bes
 FROM dbo.hesab_asnad_auto d
-LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = 6313999
+LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = N'6313999'
 LEFT OUTER JOIN dbo.hesab_moi mb ON mb.id = d.moi_id
 LEFT OUTER JOIN dbo.hesab_moi ms ON ms.id = c.moi_id
 LEFT OUTER JOIN dbo.ashkhas ab ON ab.id = d.tafzil_1
 LEFT OUTER JOIN dbo.tafzil tb ON tb.id = d.tafzil_1
 LEFT OUTER JOIN dbo.ashkhas as1 ON as1.id = c.tafzil_1
 LEFT OUTER JOIN dbo.tafzil ts ON ts.id = c.tafzil_1
-WHERE d.atf = 6313999 AND ISNULL(d.debit, 0) > 0
+WHERE d.atf = N'6313999' AND ISNULL(d.debit, 0) > 0
   AND CONVERT(nvarchar(10), d.bayegani) = @sal
   AND (ISNULL(@tarikh, N'') = N'' OR d.tarikh = @tarikh)
 GO
