@@ -1,5 +1,5 @@
 -- bazsazi_bank13: ledgers and statements, trial balances, debtors, cheques, dashboard charts,
--- partners' profit, production cost. Uses dbo.sal_jari() from bazsazi_hoghogh.
+-- partners' profit, production cost. Uses dbo.sal_jari_user() from bazsazi_bank11.
 
 -- Movements of persons' accounts, read from the documents themselves (so that invoices not yet
 -- posted to hesab_asnad_auto show) plus the manual and opening vouchers of hesab_asnad_auto.
@@ -147,7 +147,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -170,7 +170,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -233,7 +233,7 @@ BEGIN
            bedehi_talaei, talab_talaei,
            SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
            mazaneh
-    FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
     WHERE noe IN (6, 7, 11)
     RETURN
 END
@@ -249,7 +249,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -269,7 +269,7 @@ CREATE FUNCTION dbo.mandeh_sorat_hesab_new(@kod nvarchar(50))
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0))
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0))
 END
 GO
 
@@ -280,7 +280,7 @@ CREATE FUNCTION dbo.motalebat_ril_ashkhas(@kod nvarchar(50), @tarikh nvarchar(10
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
             WHERE tarikh < @tarikh)
 END
 GO
@@ -292,7 +292,7 @@ CREATE FUNCTION dbo.motalebat_ril_ashkhas_ta_emroz(@kod nvarchar(50), @tarikh nv
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
             WHERE tarikh <= @tarikh)
 END
 GO
@@ -308,7 +308,7 @@ BEGIN
     SELECT m.kod, a.name, CASE WHEN @noe = 1 THEN -m.mandeh ELSE m.mandeh END,
            RTRIM(ISNULL(a.address, N'')) + N' (M ' + ISNULL(a.mobile_1, N'') + N') (T ' + ISNULL(a.tel, N'') + N')'
     FROM (SELECT kod, SUM(bedehi_ril - talab_ril) AS mandeh
-          FROM dbo.harekat_ashkhas(NULLIF(@kod, N''), dbo.sal_jari(), 0, 0)
+          FROM dbo.harekat_ashkhas(NULLIF(@kod, N''), dbo.sal_jari_user(), 0, 0)
           GROUP BY kod) m
     INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
     WHERE (@noe = 1 AND m.mandeh < 0) OR (ISNULL(@noe, 0) <> 1 AND m.mandeh > 0)
@@ -326,7 +326,7 @@ BEGIN
     INSERT INTO @t
     SELECT m.kod, a.name, m.debit, m.credit
     FROM (SELECT kod, SUM(bedehi_talaei) AS debit, SUM(talab_talaei) AS credit
-          FROM dbo.harekat_ashkhas(CASE WHEN ISNULL(@kod, N'') IN (N'', N'0') THEN NULL ELSE @kod END, dbo.sal_jari(), 0, 0)
+          FROM dbo.harekat_ashkhas(CASE WHEN ISNULL(@kod, N'') IN (N'', N'0') THEN NULL ELSE @kod END, dbo.sal_jari_user(), 0, 0)
           GROUP BY kod) m
     INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
     WHERE m.debit <> 0 OR m.credit <> 0
@@ -369,7 +369,7 @@ RETURNS TABLE
 AS
 RETURN
 SELECT v.*
-FROM dbo.vouch_filter_for_asnad(@shomareh, dbo.sal_jari()) v
+FROM dbo.vouch_filter_for_asnad(@shomareh, dbo.sal_jari_user()) v
 WHERE v.tarikh = @tarikh OR ISNULL(@tarikh, N'') = N''
 GO
 
@@ -384,7 +384,7 @@ RETURN
 SELECT h.shomareh_update AS shomareh, MIN(h.tarikh) AS tarikh,
        SUM(ISNULL(h.debit, 0)) AS debit, SUM(ISNULL(h.credit, 0)) AS credit
 FROM dbo.hesab_asnad_auto h
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND (@auto = 1 OR h.noe = 0 OR h.noe > 1000)
   AND h.shomareh_update IS NOT NULL
 GROUP BY h.shomareh_update
@@ -410,7 +410,7 @@ LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = h.tafzil_2
 LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = h.tafzil_2
 LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = h.tafzil_3
 LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
 GO
 
 -- Account book of a moein account in the current year. @tafzili 0 = every detail account;
@@ -429,7 +429,7 @@ FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
 LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
 LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND CONVERT(nvarchar(20), h.moi_id) = @moein
   AND (ISNULL(@tafzili, 0) <= 0 OR h.tafzil_1 = @tafzili)
   AND (ISNULL(@sath5, 0) = 0 OR (@sath5 = -1 AND ISNULL(h.tafzil_2, 0) = 0) OR h.tafzil_2 = @sath5)
@@ -480,7 +480,7 @@ RETURN
 SELECT m.id AS moi_id, m.moi_title
 FROM dbo.hesab_moi m
 WHERE m.id IN (SELECT h.moi_id FROM dbo.hesab_asnad_auto h
-               WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+               WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
                  AND (h.tafzil_1 IN (SELECT id FROM dbo.ashkhas WHERE name = @name)
                       OR h.tafzil_1 IN (SELECT id FROM dbo.tafzil WHERE name = @name)))
 GO
@@ -499,7 +499,7 @@ SELECT LEFT(h.moi_id, 4) AS kod_kol, MAX(k.kol_title) AS kol_title,
        CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_kol k ON k.id = LEFT(h.moi_id, 4)
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND h.tarikh BETWEEN @az AND @ta
   AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
 GROUP BY LEFT(h.moi_id, 4)
@@ -518,7 +518,7 @@ SELECT h.moi_id, MAX(m.moi_title) AS moi_title, LEFT(h.moi_id, 4) AS kod_kol,
        CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND h.tarikh BETWEEN @az AND @ta
   AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
   AND (ISNULL(@kol, N'0') = N'0' OR LEFT(h.moi_id, 4) = @kol)
@@ -539,7 +539,7 @@ SELECT s.moi_id, m.moi_title, s.kod_tafzili, COALESCE(a.name, t.name) AS tafzil_
 FROM (SELECT h.moi_id, ISNULL(h.tafzil_1, 0) AS kod_tafzili,
              SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar
       FROM dbo.hesab_asnad_auto h
-      WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+      WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
         AND h.tarikh BETWEEN @az AND @ta
         AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
         AND (ISNULL(@moein, N'0') = N'0' OR CONVERT(nvarchar(20), h.moi_id) = @moein)
@@ -604,7 +604,7 @@ FROM dbo.pardakht p
 LEFT OUTER JOIN dbo.ashkhas a ON a.id = p.kod_daryaft_konandeh
 LEFT OUTER JOIN dbo.tafzil t ON t.id = p.kod_daryaft_konandeh
 WHERE p.noe_pardakht = 2 AND ISNULL(p.tarikh_pass_chek, N'') > N''
-  AND (CONVERT(nvarchar(10), p.bayegani) = dbo.sal_jari() OR LEFT(p.tarikh_pass_chek, 4) = dbo.sal_jari())
+  AND (CONVERT(nvarchar(10), p.bayegani) = dbo.sal_jari_user() OR LEFT(p.tarikh_pass_chek, 4) = dbo.sal_jari_user())
 GO
 
 -- Received cheques still in the cash box: neither deposited at a bank nor passed on (every year).
@@ -736,7 +736,7 @@ SELECT
   (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS ojrat_daryafti_vazn,
   (SELECT ISNULL(SUM(ojrat_ril), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_ril,
   (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_vazn
-FROM (SELECT dbo.sal_jari() AS sal) s
+FROM (SELECT dbo.sal_jari_user() AS sal) s
 GO
 
 -- Dashboard charts, current year: column 0 the value (adad), column 1 the name.
@@ -748,7 +748,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.tedad, 0)) DESC
 GO
@@ -761,7 +761,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
 GO
@@ -774,7 +774,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(a.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.ashkhas a ON a.id = f.kod_kharidar
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kharidar
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
 GO
@@ -787,7 +787,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) DESC
 GO
@@ -800,7 +800,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.tedad, 0))
 GO
@@ -813,7 +813,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0))
 GO

@@ -83,7 +83,7 @@ BEGIN
     SET NOCOUNT ON
     IF OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer', N'U') IS NULL
         CREATE TABLE dbo._avaldoreh_ashkhas_and_sayer (id bigint NOT NULL PRIMARY KEY, name nvarchar(200), bed_bes float, bed_bes_tala_soot float)
-    DECLARE @sal nvarchar(10) = dbo.sal_jari()
+    DECLARE @sal nvarchar(10) = dbo.sal_jari_user()
     INSERT INTO dbo._avaldoreh_ashkhas_and_sayer (id, name, bed_bes, bed_bes_tala_soot)
     SELECT a.id, a.name, 0, 0 FROM dbo.ashkhas a
     WHERE a.id NOT IN (SELECT id FROM dbo._avaldoreh_ashkhas_and_sayer)
@@ -104,7 +104,7 @@ BEGIN
     SET NOCOUNT ON
     IF OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer', N'U') IS NULL
         EXEC dbo.update_ashkhas_bed_bes_ril_from_sanad
-    DECLARE @sal nvarchar(10) = dbo.sal_jari()
+    DECLARE @sal nvarchar(10) = dbo.sal_jari_user()
     UPDATE w SET bed_bes_tala_soot =
         ISNULL((SELECT SUM(CASE WHEN ISNULL(h.credit, 0) > 0 OR ISNULL(h.vazn, 0) < 0 THEN -ABS(ISNULL(h.vazn, 0)) ELSE ABS(ISNULL(h.vazn, 0)) END)
                 FROM dbo.hesab_asnad_auto h
@@ -125,7 +125,7 @@ AS
 BEGIN
     SET NOCOUNT ON
     IF OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer', N'U') IS NULL RETURN
-    DECLARE @sal nvarchar(10) = dbo.sal_jari()
+    DECLARE @sal nvarchar(10) = dbo.sal_jari_user()
     DECLARE @tarikh nvarchar(10) = (SELECT MIN(tarikh) FROM dbo.hesab_asnad_auto WHERE noe = 10 AND CONVERT(nvarchar(10), bayegani) = @sal)
     IF @tarikh IS NULL SET @tarikh = @sal + N'/' + ISNULL((SELECT TOP (1) sal_shoroe FROM dbo.options), N'01/01')
     DECLARE @moi_bed nvarchar(20), @moi_bes nvarchar(20), @moi_tala nvarchar(20)
