@@ -796,3 +796,427 @@ RETURN
 GO
 -- motalebat_ril_ashkhas(_ta_emroz), mandeh_sorat_hesab_new, maneh_hesab_daryaft_pardakht_bargashti and
 -- gozaresh_sandogh are in bazsazi_bank13, estehlak in bazsazi_amval (later in the chain).
+
+-- ===================== invoices, prices and documents (second part) =====================
+
+-- Lines of a deleted sale invoice (frosh_del), for the deleted-invoices screen.
+IF OBJECT_ID(N'dbo.frosh_del_faktor', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_del_faktor
+GO
+CREATE FUNCTION dbo.frosh_del_faktor (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT ROW_NUMBER() OVER (ORDER BY f.id) AS radif,
+           f.id, f.noe_frosh, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kharidar, f.kod_anbar, f.kod_anbardar, f.kod_kala,
+           f.sharh_kala_dar_in_kharid, f.tedad, f.vazn, f.ayar_tala, f.standard_vazn, f.ojrat_ril, f.ojrat_darsad_tala,
+           f.arzesh_roz_tala, f.arzesh_kol, f.javaher_ril, f.darsad_takhfif, f.bayegani, f.time_hazf,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi_frosh,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS pish_farz_frosh_vahed,
+           SUM(ISNULL(f.arzesh_kol, 0)) OVER () AS sum_seton,
+           k.name AS kala_name, a.name AS anbar_name, ISNULL(p.name, t.name) AS kharidar_name
+    FROM dbo.frosh_del f
+    LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    LEFT JOIN dbo.anbar a ON a.id = f.kod_anbar
+    LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+    LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+    WHERE f.frosh_shomareh_factor = @shomareh AND f.tarikh_frosh = @tarikh
+GO
+-- Sale invoice in the tax office's layout: gross, discount, net, VAT (options.daraei_maliat +
+-- daraei_avarez, default 6 % + 3 %) on taxable items (kala.maliat <> 0), total; buyer's details.
+IF OBJECT_ID(N'dbo.frosh_faktor_daraei', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_faktor_daraei
+GO
+CREATE FUNCTION dbo.frosh_faktor_daraei (@shomareh bigint, @tarikh nvarchar(10), @sal nvarchar(4))
+RETURNS TABLE
+AS
+RETURN
+    SELECT x.id, x.tarikh_frosh, x.frosh_shomareh_factor, x.kod_kala, x.nam_kala, x.tedad, x.vahed, x.fi,
+           x.arzesh_kol, x.takhdif, x.ril_khales, x.maliat, x.ril_khales + x.maliat AS ril_kol,
+           x.nam_kharidar, x.address, x.tel, x.kod_posti, x.sh_eghtesadi, x.sh_sabt_meli, x.shahr, x.ostan
+    FROM (SELECT f.id, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kala, k.name AS nam_kala, f.tedad, v.name AS vahed,
+                 CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi,
+                 CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad) * ISNULL(f.tedad, 0)) AS arzesh_kol,
+                 CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad) * ISNULL(f.tedad, 0) - ISNULL(f.arzesh_kol, 0)) AS takhdif,
+                 CONVERT(money, ISNULL(f.arzesh_kol, 0)) AS ril_khales,
+                 CONVERT(money, CASE WHEN ISNULL(k.maliat, 0) <> 0
+                                     THEN ISNULL(f.arzesh_kol, 0) * (ISNULL(o.daraei_maliat, 0.06) + ISNULL(o.daraei_avarez, 0.03)) ELSE 0 END) AS maliat,
+                 ISNULL(p.name, t.name) AS nam_kharidar, p.address, ISNULL(p.tel, p.mobile_1) AS tel, p.kod_posti, p.sh_eghtesadi, p.sh_sabt_meli,
+                 c.city AS shahr, pr.provincename AS ostan
+          FROM dbo.frosh f
+          LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+          LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
+          LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+          LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+          LEFT JOIN dbo.city c ON c.cityid = p.adress_shahr
+          LEFT JOIN dbo.province pr ON pr.provinceid = c.provinceid
+          OUTER APPLY (SELECT TOP (1) daraei_maliat, daraei_avarez FROM dbo.options) o
+          WHERE f.frosh_shomareh_factor = @shomareh AND f.tarikh_frosh = @tarikh AND f.bayegani = @sal
+            AND ISNULL(f.tarikh_bargasht, N'') = N'' AND ISNULL(f.noe_frosh, 0) NOT IN (333)) x
+GO
+-- The same for a gold invoice: VAT is due on the making charge (ojrat_ril) only.
+IF OBJECT_ID(N'dbo.frosh_faktor_daraei_tala', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_faktor_daraei_tala
+GO
+CREATE FUNCTION dbo.frosh_faktor_daraei_tala (@shomareh bigint, @tarikh nvarchar(10), @sal nvarchar(4))
+RETURNS TABLE
+AS
+RETURN
+    SELECT x.id, x.tarikh_frosh, x.frosh_shomareh_factor, x.kod_kala, x.nam_kala, x.tedad, x.vazn, x.ayar_tala, x.vahed, x.fi,
+           x.arzesh_kol, x.ojrat_ril, x.takhdif, x.ril_khales, x.maliat, x.ril_khales + x.maliat AS ril_kol,
+           x.nam_kharidar, x.address, x.tel, x.kod_posti, x.sh_eghtesadi, x.sh_sabt_meli, x.shahr, x.ostan
+    FROM (SELECT f.id, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kala, k.name AS nam_kala, f.tedad, f.vazn, f.ayar_tala, v.name AS vahed,
+                 CONVERT(money, ISNULL(f.arzesh_roz_tala, 0)) AS fi,
+                 CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad) * ISNULL(f.tedad, 0)) AS arzesh_kol,
+                 CONVERT(money, ISNULL(f.ojrat_ril, 0)) AS ojrat_ril,
+                 CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad) * ISNULL(f.tedad, 0) - ISNULL(f.arzesh_kol, 0)) AS takhdif,
+                 CONVERT(money, ISNULL(f.arzesh_kol, 0)) AS ril_khales,
+                 CONVERT(money, ISNULL(f.ojrat_ril, 0) * (ISNULL(o.daraei_maliat, 0.06) + ISNULL(o.daraei_avarez, 0.03))) AS maliat,
+                 ISNULL(p.name, t.name) AS nam_kharidar, p.address, ISNULL(p.tel, p.mobile_1) AS tel, p.kod_posti, p.sh_eghtesadi, p.sh_sabt_meli,
+                 c.city AS shahr, pr.provincename AS ostan
+          FROM dbo.frosh f
+          LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+          LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
+          LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+          LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+          LEFT JOIN dbo.city c ON c.cityid = p.adress_shahr
+          LEFT JOIN dbo.province pr ON pr.provinceid = c.provinceid
+          OUTER APPLY (SELECT TOP (1) daraei_maliat, daraei_avarez FROM dbo.options) o
+          WHERE f.frosh_shomareh_factor = @shomareh AND f.tarikh_frosh = @tarikh AND f.bayegani = @sal
+            AND ISNULL(f.tarikh_bargasht, N'') = N'' AND ISNULL(f.noe_frosh, 0) NOT IN (333)) x
+GO
+-- Printed gold invoice: weights (vazn_sot in milligrams), stones of the piece (javaher_sang),
+-- gold value at the day's price, making charge and total; buyer's details.
+IF OBJECT_ID(N'dbo.print_factor_tala', N'IF') IS NOT NULL DROP FUNCTION dbo.print_factor_tala
+GO
+CREATE FUNCTION dbo.print_factor_tala (@sal nvarchar(4), @tarikh nvarchar(10), @shomareh bigint)
+RETURNS TABLE
+AS
+RETURN
+    SELECT ROW_NUMBER() OVER (ORDER BY f.id) AS row,
+           f.id, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kala, k.name, f.ayar_tala AS ayar, f.tedad,
+           ISNULL(f.vazn, 0) AS vazn_asli, ISNULL(f.vazn, 0) - ISNULL(s.vazn_sang, 0) AS vazn,
+           (ISNULL(f.vazn, 0) - ISNULL(s.vazn_sang, 0)) * 1000 AS vazn_sot,
+           ISNULL(s.vazn_sang, 0) AS vazn_sang, CONVERT(money, ISNULL(f.javaher_ril, 0)) AS ril_sang,
+           CONVERT(money, (ISNULL(f.vazn, 0) - ISNULL(s.vazn_sang, 0)) * ISNULL(f.arzesh_roz_tala, 0)) AS arzesh_tala,
+           CONVERT(money, ISNULL(f.ojrat_ril, 0)) AS ojrat_khales, CONVERT(money, ISNULL(f.arzesh_kol, 0)) AS jam_kol,
+           f.arzesh_roz_tala, CONVERT(nvarchar(5), f.frosh_time, 108) AS saat,
+           ISNULL(p.name, t.name) AS name_kharidar, p.address, ISNULL(p.tel, p.mobile_1) AS tel, p.kod_posti, p.sh_eghtesadi, p.sh_sabt_meli
+    FROM dbo.frosh f
+    LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+    LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+    OUTER APPLY (SELECT SUM(ISNULL(js.vazn, 0) * ISNULL(vm.zarib_tabdil_vazn_to_garam, 1)) AS vazn_sang
+                 FROM dbo.javaher_sang js
+                 LEFT JOIN dbo.kala ks ON ks.name = js.name_sang
+                 LEFT JOIN dbo.vahed_meghdari vm ON vm.id = ks.vahed_meghdari
+                 WHERE js.id_javaher = f.kod_kala AND ISNULL(js.noe, 1) = 1) s
+    WHERE f.bayegani = @sal AND f.tarikh_frosh = @tarikh AND f.frosh_shomareh_factor = @shomareh
+      AND ISNULL(f.tarikh_bargasht, N'') = N''
+GO
+-- Sale lines of a year whose cost (ghimat_tamam_shodeh_frosh) is still missing, e.g. sold before
+-- their purchase was entered; the screen recomputes and re-posts them.
+IF OBJECT_ID(N'dbo.frosh_sabt_mojadad', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_sabt_mojadad
+GO
+CREATE FUNCTION dbo.frosh_sabt_mojadad (@sal nvarchar(4))
+RETURNS TABLE
+AS
+RETURN
+    SELECT f.id, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kala, k.name AS kala_name, f.kod_anbar, f.tedad,
+           f.arzesh_kol, ISNULL(f.ghimat_tamam_shodeh_frosh, 0) AS ghimat_tamam_shodeh_frosh, ISNULL(p.name, t.name) AS kharidar_name
+    FROM dbo.frosh f
+    LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+    LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+    WHERE f.bayegani = @sal AND ISNULL(f.ghimat_tamam_shodeh_frosh, 0) = 0 AND ISNULL(f.tedad, 0) > 0
+      AND ISNULL(f.noe_frosh, 0) NOT IN (333) AND ISNULL(f.tarikh_bargasht, N'') = N''
+GO
+-- Every sale of one item, latest first in the screen (ojrat_ril carries the quantity there).
+IF OBJECT_ID(N'dbo.frosh_kala_khas', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_kala_khas
+GO
+CREATE FUNCTION dbo.frosh_kala_khas (@kod_kala nvarchar(50))
+RETURNS TABLE
+AS
+RETURN
+    SELECT f.id, f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kala, ISNULL(p.name, t.name) AS kharidar_name,
+           f.tedad, f.vazn, CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi_frosh,
+           f.darsad_takhfif, f.arzesh_kol, f.ojrat_ril, f.bayegani
+    FROM dbo.frosh f
+    LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
+    LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
+    WHERE f.kod_kala = @kod_kala AND ISNULL(f.noe_frosh, 0) NOT IN (333) AND ISNULL(f.tarikh_bargasht, N'') = N''
+GO
+-- Every purchase of one item.
+IF OBJECT_ID(N'dbo.kharid_kala_khas', N'IF') IS NOT NULL DROP FUNCTION dbo.kharid_kala_khas
+GO
+CREATE FUNCTION dbo.kharid_kala_khas (@kod_kala nvarchar(50))
+RETURNS TABLE
+AS
+RETURN
+    SELECT h.id, h.tarikh AS tarikh_kharid, h.shomareh_factor AS kharid_shomareh_factor, h.kod_kala,
+           ISNULL(p.name, t.name) AS frosher_name, h.tedad, h.vazn,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, 0, h.tedad)) AS fi_kharid,
+           h.darsad_takhfif, h.arzesh_kol, h.ojrat_ril, h.pish_farz_1_frosh, h.bayegani
+    FROM dbo.kharid h
+    LEFT JOIN dbo.ashkhas p ON p.id = h.kod_froshandeh
+    LEFT JOIN dbo.tafzil t ON t.id = h.kod_froshandeh
+    WHERE h.kod_kala = @kod_kala AND ISNULL(h.kod_noe_kharid, 0) NOT IN (333) AND ISNULL(h.tarikh_bargasht, N'') = N''
+      AND ISNULL(h.mojodi_aval_doreh, 0) = 0
+GO
+-- Sale prices of an item up to a date: last to this customer, last to anyone, lowest,
+-- highest, average, and the list price.
+IF OBJECT_ID(N'dbo.frosh_fi_min_max', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_fi_min_max
+GO
+CREATE FUNCTION dbo.frosh_fi_min_max (@kod_kala nvarchar(50), @kod_ashkhas nvarchar(20), @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT (SELECT TOP (1) CONVERT(money, arzesh_kol / tedad) FROM dbo.frosh
+            WHERE kod_kala = @kod_kala AND CONVERT(nvarchar(20), kod_kharidar) = @kod_ashkhas AND tarikh_frosh <= @tarikh AND tedad > 0
+              AND ISNULL(tarikh_bargasht, N'') = N'' ORDER BY tarikh_frosh DESC, id DESC) AS fi_akharin_ashkhas,
+           (SELECT TOP (1) tarikh_frosh FROM dbo.frosh
+            WHERE kod_kala = @kod_kala AND CONVERT(nvarchar(20), kod_kharidar) = @kod_ashkhas AND tarikh_frosh <= @tarikh AND tedad > 0
+              AND ISNULL(tarikh_bargasht, N'') = N'' ORDER BY tarikh_frosh DESC, id DESC) AS tarikh_akharin_ashkhas,
+           (SELECT TOP (1) CONVERT(money, arzesh_kol / tedad) FROM dbo.frosh
+            WHERE kod_kala = @kod_kala AND tarikh_frosh <= @tarikh AND tedad > 0 AND ISNULL(tarikh_bargasht, N'') = N''
+            ORDER BY tarikh_frosh DESC, id DESC) AS fi_akharin,
+           m.fi_min, m.fi_max, m.fi_miangin, dbo.fi_vahed_frosh_new(@kod_kala) AS fi_list
+    FROM (SELECT CONVERT(money, MIN(arzesh_kol / tedad)) AS fi_min, CONVERT(money, MAX(arzesh_kol / tedad)) AS fi_max,
+                 CONVERT(money, SUM(arzesh_kol) / NULLIF(SUM(tedad), 0)) AS fi_miangin
+          FROM dbo.frosh
+          WHERE kod_kala = @kod_kala AND tarikh_frosh <= @tarikh AND tedad > 0 AND ISNULL(tarikh_bargasht, N'') = N''
+            AND ISNULL(noe_frosh, 0) NOT IN (333)) m
+GO
+-- Purchase prices of an item up to a date: last from this supplier, last from anyone, lowest,
+-- highest, average.
+IF OBJECT_ID(N'dbo.kharid_fi_min_max', N'IF') IS NOT NULL DROP FUNCTION dbo.kharid_fi_min_max
+GO
+CREATE FUNCTION dbo.kharid_fi_min_max (@kod_kala nvarchar(50), @kod_ashkhas nvarchar(20), @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT (SELECT TOP (1) CONVERT(money, arzesh_kol / tedad) FROM dbo.kharid
+            WHERE kod_kala = @kod_kala AND CONVERT(nvarchar(20), kod_froshandeh) = @kod_ashkhas AND tarikh <= @tarikh AND tedad > 0
+              AND ISNULL(tarikh_bargasht, N'') = N'' ORDER BY tarikh DESC, id DESC) AS fi_akharin_ashkhas,
+           (SELECT TOP (1) tarikh FROM dbo.kharid
+            WHERE kod_kala = @kod_kala AND CONVERT(nvarchar(20), kod_froshandeh) = @kod_ashkhas AND tarikh <= @tarikh AND tedad > 0
+              AND ISNULL(tarikh_bargasht, N'') = N'' ORDER BY tarikh DESC, id DESC) AS tarikh_akharin_ashkhas,
+           (SELECT TOP (1) CONVERT(money, arzesh_kol / tedad) FROM dbo.kharid
+            WHERE kod_kala = @kod_kala AND tarikh <= @tarikh AND tedad > 0 AND ISNULL(tarikh_bargasht, N'') = N''
+            ORDER BY tarikh DESC, id DESC) AS fi_akharin,
+           m.fi_min, m.fi_max, m.fi_miangin
+    FROM (SELECT CONVERT(money, MIN(arzesh_kol / tedad)) AS fi_min, CONVERT(money, MAX(arzesh_kol / tedad)) AS fi_max,
+                 CONVERT(money, SUM(arzesh_kol) / NULLIF(SUM(tedad), 0)) AS fi_miangin
+          FROM dbo.kharid
+          WHERE kod_kala = @kod_kala AND tarikh <= @tarikh AND tedad > 0 AND ISNULL(tarikh_bargasht, N'') = N''
+            AND ISNULL(kod_noe_kharid, 0) NOT IN (333) AND ISNULL(mojodi_aval_doreh, 0) = 0) m
+GO
+-- What is left of an item in a warehouse this year (quantity, weight, making charge) and its
+-- sale unit price; the sale screens divide by tedad for the per-piece defaults.
+IF OBJECT_ID(N'dbo.frosh_ght_kala', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_ght_kala
+GO
+CREATE FUNCTION dbo.frosh_ght_kala (@kod_kala nvarchar(50), @kod_anbar nvarchar(20))
+RETURNS TABLE
+AS
+RETURN
+    SELECT k.full_kod AS kod_kala, k.name AS kala_name, @kod_anbar AS kod_anbar,
+           ISNULL(g.tedad, 0) AS tedad, ISNULL(g.vazn, 0) AS vazn, ISNULL(g.ojrat_ril, 0) AS ojrat_ril,
+           dbo.fi_vahed_frosh_new(k.full_kod) AS pish_farz_frosh_vahed
+    FROM dbo.kala k
+    OUTER APPLY (SELECT SUM(x.tedad) AS tedad, SUM(x.vazn) AS vazn,
+                        SUM(CASE WHEN x.jahat = 1 THEN ISNULL(h.ojrat_ril, 0) ELSE -ISNULL(f.ojrat_ril, 0) END) AS ojrat_ril
+                 FROM dbo.gardesh_kala(dbo.sal_jari_user()) x
+                 LEFT JOIN dbo.kharid h ON x.jahat = 1 AND h.id = x.id
+                 LEFT JOIN dbo.frosh f ON x.jahat = -1 AND f.id = x.id
+                 WHERE x.kod_kala = k.full_kod AND (ISNULL(@kod_anbar, N'') IN (N'', N'0') OR x.kod_anbar = @kod_anbar)) g
+    WHERE k.full_kod = @kod_kala
+GO
+-- Price list of the items in stock this year (kala_book reads the first ten columns by position):
+-- name, group names, code, image, stock weight, stock value at the sale price, details, unit; stock quantity.
+IF OBJECT_ID(N'dbo.list_ghimat_ha', N'IF') IS NOT NULL DROP FUNCTION dbo.list_ghimat_ha
+GO
+CREATE FUNCTION dbo.list_ghimat_ha ()
+RETURNS TABLE
+AS
+RETURN
+    SELECT ISNULL(k.name, N'') AS name, ISNULL(d.name, N'') AS dasteh_kala_name, ISNULL(g.name, N'') AS groh_kala_name,
+           k.full_kod AS kod_kala, ISNULL(k.image_kod, N'') AS image_kod, ISNULL(m.vazn, 0) AS vazn,
+           CONVERT(money, ISNULL(dbo.fi_vahed_frosh_new(k.full_kod), 0) * m.tedad) AS ril,
+           ISNULL(k.moshakhasat, N'') AS moshakhasat, ISNULL(k.sharh, N'') AS sharh, ISNULL(v.name, N'') AS weight_name,
+           m.tedad
+    FROM (SELECT kod_kala, SUM(tedad) AS tedad, SUM(vazn) AS vazn FROM dbo.gardesh_kala(dbo.sal_jari_user()) GROUP BY kod_kala) m
+    JOIN dbo.kala k ON k.full_kod = m.kod_kala
+    LEFT JOIN dbo.tafzil g ON g.id = k.groh_kala_id
+    LEFT JOIN dbo.tafzil d ON d.id = k.dasteh_kala_id
+    LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
+    WHERE m.tedad > 0 AND ISNULL(k.kala_active, 1) <> 0
+GO
+-- Items' second barcodes (kala_new_barcode) as item rows; with @ril_jadid true the barcode's own
+-- prices replace the item's where set.
+IF OBJECT_ID(N'dbo.kala_2_barcode', N'IF') IS NOT NULL DROP FUNCTION dbo.kala_2_barcode
+GO
+CREATE FUNCTION dbo.kala_2_barcode (@ril_jadid nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT k.id, k.full_kod, b.barcode, k.groh_kala_id, k.dasteh_kala_id, k.name, k.vahed_meghdari, k.darsad_sood, k.image_kod,
+           CASE WHEN @ril_jadid IN (N'1', N'True', N'true') AND ISNULL(b.ril, 0) > 0 THEN b.ril ELSE k.ril END AS ril,
+           CASE WHEN @ril_jadid IN (N'1', N'True', N'true') AND ISNULL(b.fi_hamkar, 0) > 0 THEN b.fi_hamkar ELSE k.fi_hamkar END AS fi_hamkar,
+           CASE WHEN @ril_jadid IN (N'1', N'True', N'true') AND ISNULL(b.fi_karkhaneh, 0) > 0 THEN b.fi_karkhaneh ELSE k.fi_karkhaneh END AS fi_karkhaneh
+    FROM dbo.kala_new_barcode b
+    JOIN dbo.kala k ON k.full_kod = b.full_kod
+    WHERE ISNULL(b.barcode, N'') <> N''
+GO
+-- Pricing sheet: the last purchase line of each item bought since last fiscal year (23 columns
+-- in the order form_kharid_fi's UNION ALL repeats). @kod_kala '' = every item; @noe <> 0 = only
+-- this year's purchases.
+IF OBJECT_ID(N'dbo.ghimat_gozari_kalaha', N'IF') IS NOT NULL DROP FUNCTION dbo.ghimat_gozari_kalaha
+GO
+CREATE FUNCTION dbo.ghimat_gozari_kalaha (@kod_kala nvarchar(50), @noe int)
+RETURNS TABLE
+AS
+RETURN
+    SELECT h.id, h.tarikh, h.shomareh_factor, ISNULL(ISNULL(p.name, t.name), N'') AS frosher_name,
+           ISNULL(h.shomareh_factor_froshandeh, N'') AS shomareh_factor_froshandeh, h.tedad, h.arzesh_kol, k.full_kod AS kod_kala,
+           ISNULL(h.barcode_froshandeh, N'') AS barcode_froshandeh, k.barcode AS barcode_kala, d.name AS dasteh_kala_name,
+           g.name AS groh_kala_name, k.name, v.name AS vahed_name, k.darsad_sood, k.ril AS pish_farz_1_frosh,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, 0, h.tedad)) AS fi_kharid, k.image_kod,
+           dbo.mojodi_kala(k.full_kod, N'', h.bayegani) AS mojodi, h.vazn,
+           CONVERT(money, ISNULL(k.ril, 0) - dbo.fi_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, 0, h.tedad)) AS sood,
+           ISNULL(k.fi_hamkar, 0) AS fi_hamkar, ISNULL(k.fi_karkhaneh, 0) AS fi_karkhaneh
+    FROM (SELECT x.*, ROW_NUMBER() OVER (PARTITION BY x.kod_kala ORDER BY x.tarikh DESC, x.id DESC) AS rn
+          FROM dbo.kharid x
+          WHERE (ISNULL(@kod_kala, N'') = N'' OR x.kod_kala = @kod_kala) AND ISNULL(x.tedad, 0) > 0
+            AND ISNULL(x.kod_noe_kharid, 0) NOT IN (333) AND ISNULL(x.tarikh_bargasht, N'') = N''
+            AND x.bayegani >= CASE WHEN ISNULL(@noe, 0) <> 0 THEN dbo.sal_jari_user()
+                                   ELSE CONVERT(nvarchar(4), CONVERT(int, dbo.sal_jari_user()) - 1) END) h
+    JOIN dbo.kala k ON k.full_kod = h.kod_kala
+    LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
+    LEFT JOIN dbo.tafzil g ON g.id = k.groh_kala_id
+    LEFT JOIN dbo.tafzil d ON d.id = k.dasteh_kala_id
+    LEFT JOIN dbo.ashkhas p ON p.id = h.kod_froshandeh
+    LEFT JOIN dbo.tafzil t ON t.id = h.kod_froshandeh
+    WHERE h.rn = 1
+GO
+-- Unpaid part of each sale invoice of the working year: invoice total (arzesh_kol), received
+-- against it (daryaft.shomareh_frosh / tarikh, with surplus or shortage) and the rest.
+-- @tarikh '' = every invoice; otherwise the invoices of that day.
+IF OBJECT_ID(N'dbo.daryaft_mandeh', N'IF') IS NOT NULL DROP FUNCTION dbo.daryaft_mandeh
+GO
+CREATE FUNCTION dbo.daryaft_mandeh (@tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT f.tarikh_frosh, f.frosh_shomareh_factor, f.kod_kharidar, f.arzesh_kol, f.sharh_kala_dar_in_kharid,
+           ISNULL(d.daryafti, 0) AS daryafti, f.arzesh_kol - ISNULL(d.daryafti, 0) AS mandeh
+    FROM (SELECT tarikh_frosh, frosh_shomareh_factor, MAX(kod_kharidar) AS kod_kharidar, SUM(ISNULL(arzesh_kol, 0)) AS arzesh_kol,
+                 MAX(ISNULL(sharh_kala_dar_in_kharid, N'')) AS sharh_kala_dar_in_kharid
+          FROM dbo.frosh
+          WHERE bayegani = dbo.sal_jari_user() AND (ISNULL(@tarikh, N'') = N'' OR tarikh_frosh = @tarikh)
+            AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(noe_ashkhas, 0) <> 71 AND ISNULL(tarikh_bargasht, N'') = N''
+          GROUP BY tarikh_frosh, frosh_shomareh_factor) f
+    OUTER APPLY (SELECT SUM(ISNULL(x.ril, 0) + ISNULL(x.ril_taffikh_ezafeh_kasri, 0)) AS daryafti FROM dbo.daryaft x
+                 WHERE x.shomareh_frosh = f.frosh_shomareh_factor AND x.tarikh = f.tarikh_frosh) d
+GO
+-- Lines of one receipt (number, date) with the payer's name.
+IF OBJECT_ID(N'dbo.daryaft_shomareh', N'IF') IS NOT NULL DROP FUNCTION dbo.daryaft_shomareh
+GO
+CREATE FUNCTION dbo.daryaft_shomareh (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT d.id, d.shomareh_ghabz_daryaft, d.tarikh_ghabz_daryaft, d.kod_pardakht_konandeh, d.noe_daryaft, d.tarikh, d.shomareh_frosh,
+           d.sharh, d.sabt, d.ril, d.ril AS ril_daryafti, d.ril_taffikh_ezafeh_kasri, d.shomareh_chek, d.shomareh_jari, d.tarikh_chek,
+           d.bank_name, d.serial_chek, d.kod_daryaf_konandeh, d.kod_sandoghdar, d.kod_bank_vagozari, d.tarikh_vagozari,
+           d.tarikh_vosul_vagozari, d.noe_ashkhas, d.bayegani,
+           ISNULL(p.name, t.name) AS pardakht_konandeh_name, t2.name AS daryaft_konandeh_name
+    FROM dbo.daryaft d
+    LEFT JOIN dbo.ashkhas p ON p.id = d.kod_pardakht_konandeh
+    LEFT JOIN dbo.tafzil t ON t.id = d.kod_pardakht_konandeh
+    LEFT JOIN dbo.tafzil t2 ON t2.id = d.kod_daryaf_konandeh
+    WHERE d.shomareh_ghabz_daryaft = @shomareh AND d.tarikh_ghabz_daryaft = @tarikh
+GO
+-- Lines of one payment (number, date) with the payee's and the paying account's names.
+IF OBJECT_ID(N'dbo.pardakht_shomareh', N'IF') IS NOT NULL DROP FUNCTION dbo.pardakht_shomareh
+GO
+CREATE FUNCTION dbo.pardakht_shomareh (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT d.id, d.shomareh, d.tarikh, d.kod_daryaft_konandeh, d.noe_pardakht, d.pardakht_date, d.sharh, d.sabt, d.mablagh,
+           d.shomareh_chek, d.shomareh_jari, d.tarikh_chek, d.namebank, d.kod_pardakht_konandeh, d.kod_sandoghdar, d.tarikh_pass_chek,
+           d.vajhe_bargashti, d.noe_ashkhas, d.bayegani,
+           ISNULL(p.name, t.name) AS name_daryaftkonandeh, t2.name AS pardakht_konandeh_name
+    FROM dbo.pardakht d
+    LEFT JOIN dbo.ashkhas p ON p.id = d.kod_daryaft_konandeh
+    LEFT JOIN dbo.tafzil t ON t.id = d.kod_daryaft_konandeh
+    LEFT JOIN dbo.tafzil t2 ON t2.id = d.kod_pardakht_konandeh
+    WHERE d.shomareh = @shomareh AND d.tarikh = @tarikh
+GO
+-- Purchase order proposal from this year's stock. @noe 1: stock at or below @adad;
+-- 2: stock at or below @adad percent of what came in; 3: stock lasting less than @adad days
+-- at this year's sale rate. pishnahad = quantity to bring stock back to the year's average monthly sale (at least 1).
+IF OBJECT_ID(N'dbo.sefaresh_kharid_data', N'IF') IS NOT NULL DROP FUNCTION dbo.sefaresh_kharid_data
+GO
+CREATE FUNCTION dbo.sefaresh_kharid_data (@adad float, @noe int)
+RETURNS TABLE
+AS
+RETURN
+    SELECT k.full_kod AS kod_kala, k.name, k.barcode, g.name AS groh_kala_name, v.name AS vahed_name,
+           m.vared, m.sader, m.mojodi, CONVERT(money, dbo.fi_vahed_kharid(k.full_kod)) AS fi_kharid,
+           CASE WHEN m.sader / 12.0 - m.mojodi > 1 THEN CEILING(m.sader / 12.0 - m.mojodi) ELSE 1 END AS pishnahad
+    FROM (SELECT kod_kala, SUM(CASE WHEN jahat = 1 THEN tedad ELSE 0 END) AS vared,
+                 SUM(CASE WHEN jahat = -1 THEN -tedad ELSE 0 END) AS sader, SUM(tedad) AS mojodi,
+                 DATEDIFF(day, dbo.engdate(dbo.shoroe_sal_mali(dbo.sal_jari_user())), GETDATE()) + 1 AS rozha
+          FROM dbo.gardesh_kala(dbo.sal_jari_user()) GROUP BY kod_kala) m
+    JOIN dbo.kala k ON k.full_kod = m.kod_kala
+    LEFT JOIN dbo.tafzil g ON g.id = k.groh_kala_id
+    LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
+    WHERE ISNULL(k.kala_active, 1) <> 0
+      AND ((ISNULL(@noe, 1) NOT IN (2, 3) AND m.mojodi <= ISNULL(@adad, 0))
+        OR (@noe = 2 AND m.vared > 0 AND m.mojodi * 100.0 / m.vared <= ISNULL(@adad, 0))
+        OR (@noe = 3 AND m.sader > 0 AND m.mojodi / (m.sader / NULLIF(m.rozha, 0)) < ISNULL(@adad, 0)))
+GO
+-- Lines of a production receipt (purchase rows made in house, kharid.tolidi).
+IF OBJECT_ID(N'dbo.tolid_faktor', N'IF') IS NOT NULL DROP FUNCTION dbo.tolid_faktor
+GO
+CREATE FUNCTION dbo.tolid_faktor (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT * FROM dbo.kharid_faktor(@shomareh, @tarikh, 1) WHERE ISNULL(tolidi, 0) = 1
+GO
+-- Lines of a materials-consumption invoice (frosh rows written by mavad_masrafi_insert).
+IF OBJECT_ID(N'dbo.tolid_masraf_faktor', N'IF') IS NOT NULL DROP FUNCTION dbo.tolid_masraf_faktor
+GO
+CREATE FUNCTION dbo.tolid_masraf_faktor (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT * FROM dbo.frosh_faktor(@shomareh, @tarikh)
+GO
+-- Pieces of a jewellery-making invoice: one row per piece (kod_javaher) with its parts added up
+-- (31 gold, 32/35 stones, 33 labour), the purchase row made from it (id_kharid) and kod_kharid,
+-- the purchase type the piece is posted with (30 = made piece).
+IF OBJECT_ID(N'dbo.javaher_sakht_kol', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht_kol
+GO
+CREATE FUNCTION dbo.javaher_sakht_kol (@shomareh bigint, @tarikh nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+    SELECT j.kod_javaher AS id, j.kod_javaher, MAX(k.name) AS name_javaher, 30 AS kod_kharid,
+           MAX(j.id_kharid) AS id_kharid, CONVERT(bit, MIN(CONVERT(int, ISNULL(j.sabt, 0)))) AS sabt,
+           j.tarikh, j.shomareh_factor, MAX(j.kod_anbar) AS kod_anbar, MAX(j.kod_anbardar) AS kod_anbardar,
+           MAX(j.kod_mekhrajkar) AS kod_mekhrajkar, MAX(ISNULL(p.name, t.name)) AS name_froshandeh,
+           SUM(CASE WHEN j.kod_noe_kharid = 31 THEN ISNULL(j.vazn, 0) ELSE 0 END) AS vazn,
+           SUM(CASE WHEN j.kod_noe_kharid = 31 THEN ISNULL(j.standard_vazn, 0) ELSE 0 END) AS standard_vazn,
+           SUM(CASE WHEN j.kod_noe_kharid = 31 THEN ISNULL(j.standard_vazn, 0) ELSE 0 END) AS vazn_payeh,
+           MAX(ISNULL(j.tedad, 1)) AS tedad,
+           SUM(CASE WHEN j.kod_noe_kharid IN (33, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS ojrat_ril,
+           SUM(CASE WHEN j.kod_noe_kharid IN (32, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS kharid_sang_ril,
+           SUM(CASE WHEN j.kod_noe_kharid IN (32, 33, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS jam_sang_ojrat,
+           SUM(ISNULL(j.ril, 0)) AS ril
+    FROM dbo.javaher j
+    LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
+    LEFT JOIN dbo.ashkhas p ON p.id = j.kod_mekhrajkar
+    LEFT JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
+    WHERE j.shomareh_factor = @shomareh AND j.tarikh = @tarikh AND j.kod_noe_kharid IN (31, 32, 33, 35)
+    GROUP BY j.kod_javaher, j.tarikh, j.shomareh_factor
+GO

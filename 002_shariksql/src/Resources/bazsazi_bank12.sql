@@ -553,3 +553,291 @@ BEGIN
     WHERE bayegani = @sal
 END
 GO
+
+-- ===================== opening balances, fixed assets, payroll, jewellery (second part) =====================
+
+-- Opening voucher (noe 10), stock part: the year's opening stock rows (kharid.mojodi_aval_doreh)
+-- per warehouse on the stock account 224; gold rows without a value are valued at
+-- @arzesh_roz_tala a gram of 750 gold. Earlier stock lines of the opening voucher are replaced.
+IF OBJECT_ID(N'dbo.update_asnad_avaldoreh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_avaldoreh
+GO
+CREATE PROCEDURE dbo.update_asnad_avaldoreh @tarikh nvarchar(10), @arzesh_roz_tala float = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = NULLIF(dbo.sal_mali(@tarikh), N'')
+    DECLARE @moi nvarchar(20) = dbo.moein_auto(224)
+    IF @sal IS NULL OR @moi IS NULL RETURN
+    DECLARE @sh int = ISNULL((SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal ORDER BY id), 1)
+    DELETE dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal AND moi_id = @moi
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, sabt, sharh, debit, credit, vazn, bayegani)
+    SELECT @tarikh, @sh, @sh, @moi, CONVERT(nvarchar(20), kod_anbar), N'0', N'0', 10, 1, 0, 0, @tarikh, 1,
+           N'موجودی کالای اول دوره', SUM(r), 0, SUM(ISNULL(vazn, 0)), @sal
+    FROM (SELECT kod_anbar, vazn,
+                 CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
+                      ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0) * ISNULL(NULLIF(ayar_tala, 0), 750) / 750.0) * ISNULL(@arzesh_roz_tala, 0) END AS r
+          FROM dbo.kharid
+          WHERE bayegani = @sal AND ISNULL(mojodi_aval_doreh, 0) = 1 AND ISNULL(tarikh_bargasht, N'') = N'') x
+    GROUP BY kod_anbar
+    HAVING SUM(r) <> 0
+END
+GO
+-- Opening voucher, bank part (the opening-balance screen calls it in this order):
+-- @noe 0 removes the bank lines (account 241) of the working year's opening voucher;
+-- @noe 1 adds the opening balance @debit of bank @kod_bank (credit when negative);
+-- @noe 2 balances the opening voucher on the capital account (300, else profit and loss 441).
+IF OBJECT_ID(N'dbo.update_asnad_avaldoreh_bank', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_avaldoreh_bank
+GO
+CREATE PROCEDURE dbo.update_asnad_avaldoreh_bank @noe int, @tarikh nvarchar(10), @kod_bank int, @debit money
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = CASE WHEN ISNULL(@tarikh, N'') = N'' THEN dbo.sal_jari_user() ELSE NULLIF(dbo.sal_mali(@tarikh), N'') END
+    IF @sal IS NULL RETURN
+    IF ISNULL(@tarikh, N'') = N'' SET @tarikh = dbo.shoroe_sal_mali(@sal)
+    DECLARE @sh int = ISNULL((SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal ORDER BY id), 1)
+    DECLARE @moi_bank nvarchar(20) = dbo.moein_auto(241)
+    IF @noe = 0
+    BEGIN
+        DELETE dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal AND moi_id = @moi_bank
+        RETURN
+    END
+    IF @noe = 1
+    BEGIN
+        IF ISNULL(@debit, 0) = 0 OR @moi_bank IS NULL RETURN
+        INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                     shomareh_factor, tarikh_factor, sabt, sharh, debit, credit, bayegani)
+        VALUES (@tarikh, @sh, @sh, @moi_bank, CONVERT(nvarchar(20), @kod_bank), N'0', N'0', 10, 2, 0, 0, @tarikh, 1,
+                N'موجودی اول دوره بانک ' + ISNULL((SELECT TOP (1) name FROM dbo.tafzil WHERE id = @kod_bank), N''),
+                CASE WHEN @debit > 0 THEN @debit ELSE 0 END, CASE WHEN @debit < 0 THEN -@debit ELSE 0 END, @sal)
+        RETURN
+    END
+    IF @noe = 2
+    BEGIN
+        DECLARE @moi_sarmayeh nvarchar(20) = ISNULL(dbo.moein_auto(300), dbo.moein_auto(441))
+        IF @moi_sarmayeh IS NULL RETURN
+        DELETE dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal AND atf = N'9'
+        DECLARE @fargh money = ISNULL((SELECT SUM(ISNULL(debit, 0) - ISNULL(credit, 0)) FROM dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal), 0)
+        IF @fargh = 0 RETURN
+        INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                     shomareh_factor, tarikh_factor, sabt, sharh, debit, credit, bayegani)
+        VALUES (@tarikh, @sh, @sh, @moi_sarmayeh, N'0', N'0', N'0', 10, 9, 0, 0, @tarikh, 1, N'تراز سند افتتاحیه',
+                CASE WHEN @fargh < 0 THEN -@fargh ELSE 0 END, CASE WHEN @fargh > 0 THEN @fargh ELSE 0 END, @sal)
+    END
+END
+GO
+-- Opening voucher, cheques entered on the opening-balance screens (placeholder person 999999):
+-- received cheques on hand debit 23900 (holder kod_daryaf_konandeh), issued cheques not yet
+-- passed credit cheques payable 33901 (bank kod_pardakht_konandeh). Lines atf 3, replaced.
+IF OBJECT_ID(N'dbo.update_asnad_avaldoreh_asnad_daryafti_pardakhti', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_avaldoreh_asnad_daryafti_pardakhti
+GO
+CREATE PROCEDURE dbo.update_asnad_avaldoreh_asnad_daryafti_pardakhti @tarikh nvarchar(10)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = NULLIF(dbo.sal_mali(@tarikh), N'')
+    IF @sal IS NULL RETURN
+    DECLARE @sh int = ISNULL((SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal ORDER BY id), 1)
+    DELETE dbo.hesab_asnad_auto WHERE noe = 10 AND bayegani = @sal AND atf = N'3'
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, sabt, sharh, debit, credit, bayegani)
+    SELECT @tarikh, @sh, @sh, dbo.moein_auto(23900), CONVERT(nvarchar(20), d.kod_daryaf_konandeh), N'0', N'0', 10, 3, d.id,
+           d.shomareh_ghabz_daryaft, @tarikh, 1,
+           N'چک دریافتی اول دوره ' + ISNULL(d.shomareh_chek, N'') + N' سررسید ' + ISNULL(d.tarikh_chek, N'') + N' ' + ISNULL(d.bank_name, N''),
+           d.ril, 0, @sal
+    FROM dbo.daryaft d
+    WHERE d.bayegani = @sal AND d.kod_pardakht_konandeh = 999999 AND ISNULL(d.ril, 0) <> 0 AND dbo.moein_auto(23900) IS NOT NULL
+    UNION ALL
+    SELECT @tarikh, @sh, @sh, dbo.moein_auto(33901), CONVERT(nvarchar(20), p.kod_pardakht_konandeh), N'0', N'0', 10, 3, p.id,
+           p.shomareh, @tarikh, 1,
+           N'چک پرداختی اول دوره ' + ISNULL(p.shomareh_chek, N'') + N' سررسید ' + ISNULL(p.tarikh_chek, N''),
+           0, p.mablagh, @sal
+    FROM dbo.pardakht p
+    WHERE p.bayegani = @sal AND p.kod_daryaft_konandeh = 999999 AND ISNULL(p.mablagh, 0) <> 0 AND dbo.moein_auto(33901) IS NOT NULL
+    -- the opening cheques are not receipts or payments of the year
+    UPDATE dbo.daryaft SET sabt = 1 WHERE bayegani = @sal AND kod_pardakht_konandeh = 999999
+    UPDATE dbo.pardakht SET sabt = 1 WHERE bayegani = @sal AND kod_daryaft_konandeh = 999999
+END
+GO
+-- Depreciation voucher of the fixed assets of a year up to @tarikh (noe 0, atf 72, one voucher,
+-- id_other = the asset's sale line amval.id_frosh): amval.estehlak_jari is recomputed with
+-- dbo.estehlak (to the sale date for a sold asset); expense 700 (detail: cost centre) debit,
+-- accumulated depreciation (amval_nerkh.moein_zakhireh of the asset group, detail the group) credit.
+IF OBJECT_ID(N'dbo.update_sanad_estehlak_amval', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_estehlak_amval
+GO
+CREATE PROCEDURE dbo.update_sanad_estehlak_amval @sal nvarchar(4), @tarikh nvarchar(10), @shoroe nvarchar(10), @payan nvarchar(10), @id_user nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    UPDATE a SET estehlak_jari = ROUND(dbo.estehlak(f.arzesh_kol, ISNULL(a.estehlak_anbashteh, 0), a.tarikh_shoroe,
+                                                    CASE WHEN ISNULL(a.tarikh_frosh, N'') > N'' THEN a.tarikh_frosh ELSE @tarikh END,
+                                                    @shoroe, @payan, f.kod_kharidar, ISNULL(a.arzesh_esghat, 1)), 0)
+    FROM dbo.amval a JOIN dbo.frosh f ON f.id = a.id_frosh
+    WHERE a.bayegani = @sal
+    DECLARE @sh int = (SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE bayegani = @sal AND noe = 0 AND atf = N'72')
+    DELETE dbo.hesab_asnad_auto WHERE bayegani = @sal AND noe = 0 AND atf = N'72'
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani)
+    SELECT @tarikh, @sh, @sh, v.m, v.t, N'0', N'0', 0, 72, a.id_frosh, 0, @tarikh, @id_user, 1,
+           N'استهلاک ' + ISNULL(k.name, ISNULL(a.sharh_daraei, N'')) + N' تا ' + @tarikh, v.d, v.c, @sal
+    FROM dbo.amval a
+    JOIN dbo.frosh f ON f.id = a.id_frosh
+    LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    OUTER APPLY (SELECT TOP (1) CONVERT(nvarchar(20), n.moein_zakhireh) AS moein_zakhireh FROM dbo.amval_nerkh n WHERE n.kod_daraei = f.kod_kharidar ORDER BY n.id) z
+    CROSS APPLY (VALUES (dbo.moein_auto(700), CONVERT(nvarchar(20), ISNULL(a.markaz_hazineh, 0)), CONVERT(money, a.estehlak_jari), CONVERT(money, 0)),
+                        (z.moein_zakhireh, CONVERT(nvarchar(20), f.kod_kharidar), 0, CONVERT(money, a.estehlak_jari))) v (m, t, d, c)
+    WHERE a.bayegani = @sal AND ISNULL(a.estehlak_jari, 0) <> 0 AND z.moein_zakhireh IS NOT NULL AND v.m IS NOT NULL
+    UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(33, tarikh, shomareh) WHERE bayegani = @sal AND noe = 0 AND atf = N'72'
+END
+GO
+-- Sale of a fixed asset (noe 0, atf 71, id_other = amval.id_frosh, on amval.tarikh_frosh):
+-- buyer 23902 debit ril_frosh; depreciation of the year to the sale date not yet posted by
+-- update_sanad_estehlak_amval (expense 700 / accumulated depreciation); accumulated
+-- depreciation debit; asset account (111, else 23902; detail the asset group) credit at cost;
+-- gain to other income 629, loss to expenses 700.
+IF OBJECT_ID(N'dbo.update_sanad_frosh_amval', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_frosh_amval
+GO
+CREATE PROCEDURE dbo.update_sanad_frosh_amval @sal nvarchar(4), @id_frosh int, @id_user nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @tarikh nvarchar(10), @ril money, @kharidar nvarchar(20), @arzesh money, @daraei int, @anbashteh money,
+            @shoroe nvarchar(10), @esghat float, @markaz nvarchar(20), @name nvarchar(300)
+    SELECT @tarikh = a.tarikh_frosh, @ril = ISNULL(a.ril_frosh, 0), @kharidar = CONVERT(nvarchar(20), a.kod_kharidar),
+           @arzesh = ISNULL(f.arzesh_kol, 0), @daraei = f.kod_kharidar, @anbashteh = ISNULL(a.estehlak_anbashteh, 0),
+           @shoroe = a.tarikh_shoroe, @esghat = ISNULL(a.arzesh_esghat, 1), @markaz = CONVERT(nvarchar(20), ISNULL(a.markaz_hazineh, 0)),
+           @name = ISNULL(k.name, ISNULL(a.sharh_daraei, N''))
+    FROM dbo.amval a JOIN dbo.frosh f ON f.id = a.id_frosh LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    WHERE a.bayegani = @sal AND a.id_frosh = @id_frosh
+    DELETE dbo.hesab_asnad_auto WHERE noe = 0 AND atf = N'71' AND id_other = @id_frosh AND bayegani = @sal
+    IF ISNULL(@tarikh, N'') = N'' RETURN
+    DECLARE @jari money = ROUND(dbo.estehlak(@arzesh, @anbashteh, @shoroe, @tarikh, dbo.shoroe_sal_mali(@sal), dbo.payan_sal_mali(@sal), @daraei, @esghat), 0)
+    UPDATE dbo.amval SET estehlak_jari = @jari WHERE bayegani = @sal AND id_frosh = @id_frosh
+    DECLARE @posted money = ISNULL((SELECT SUM(ISNULL(credit, 0)) FROM dbo.hesab_asnad_auto
+                                    WHERE noe = 0 AND atf = N'72' AND id_other = @id_frosh AND bayegani = @sal AND moi_id <> dbo.moein_auto(700)), 0)
+    DECLARE @ezafeh money = @jari - @posted
+    DECLARE @sood money = @ril + @anbashteh + @jari - @arzesh
+    DECLARE @zakhireh nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), moein_zakhireh) FROM dbo.amval_nerkh WHERE kod_daraei = @daraei ORDER BY id)
+    DECLARE @sh int
+    EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @sharh nvarchar(300) = N'فروش دارائی ' + @name
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani, shomareh_auto)
+    SELECT @tarikh, @sh, @sh, m, t, N'0', N'0', 0, 71, @id_frosh, 0, @tarikh, @id_user, 1, @sharh, d, c, @sal, dbo.shomareh_sanad(33, @tarikh, @sh)
+    FROM (VALUES (dbo.moein_auto(23902), @kharidar, @ril, CONVERT(money, 0)),
+                 (dbo.moein_auto(700), @markaz, CASE WHEN @ezafeh > 0 THEN @ezafeh ELSE 0 END, CASE WHEN @ezafeh < 0 THEN -@ezafeh ELSE 0 END),
+                 (ISNULL(@zakhireh, ISNULL(dbo.moein_auto(111), dbo.moein_auto(23902))), CONVERT(nvarchar(20), @daraei), @anbashteh + @posted, 0),
+                 (ISNULL(dbo.moein_auto(111), dbo.moein_auto(23902)), CONVERT(nvarchar(20), @daraei), 0, @arzesh),
+                 (dbo.moein_auto(629), N'0', 0, CASE WHEN @sood > 0 THEN @sood ELSE 0 END),
+                 (dbo.moein_auto(700), @markaz, CASE WHEN @sood < 0 THEN -@sood ELSE 0 END, 0)) v (m, t, d, c)
+    WHERE d + c <> 0 AND m IS NOT NULL
+END
+GO
+-- Payroll voucher of month @mah (noe 0, atf 6313998, id_other = the month): computes the month
+-- (mohasebeh_hoghogh -> _hoghogh2) and posts per employee, rounded to rials:
+-- expense 700 (detail: the group's cost centre) = gross - absence deduction + employer's insurance;
+-- credit: insurance payable 339 (detail hoghogh_zarib_bimeh.kod_hesab_bimeh of the group) employee's
+-- and employer's share, tax payable 339 (detail hoghogh_zarib_maliat.kod_hesab_darari), loans 23904,
+-- advances 23903, and the rest to the employee's current account 23905 (else creditors 339).
+IF OBJECT_ID(N'dbo.update_sanad_hoghogh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_hoghogh
+GO
+CREATE PROCEDURE dbo.update_sanad_hoghogh @sal nvarchar(4), @mah int, @tarikh nvarchar(10), @id_user nvarchar(20)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sh int = (SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE bayegani = @sal AND atf = N'6313998' AND id_other = @mah)
+    DELETE dbo.hesab_asnad_auto WHERE bayegani = @sal AND atf = N'6313998' AND id_other = @mah
+    EXEC dbo.mohasebeh_hoghogh @sal, @mah
+    IF OBJECT_ID(N'dbo._hoghogh2', N'U') IS NULL RETURN
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @moi_jari nvarchar(20) = ISNULL(dbo.moein_auto(23905), dbo.moein_auto(339))
+    DECLARE @h TABLE (id_ashkhas nvarchar(20), markaz nvarchar(20), bimeh_tafzil nvarchar(20), maliat_tafzil nvarchar(20),
+                      hazineh money, bimeh money, maliat money, vam money, mosaedeh money)
+    INSERT @h
+    SELECT CONVERT(nvarchar(20), h.id_ashkhas), CONVERT(nvarchar(20), ISNULL(g.kod_markaz_hazineh, 0)),
+           CONVERT(nvarchar(20), ISNULL(b.kod_hesab_bimeh, 0)), CONVERT(nvarchar(20), ISNULL(m.kod_hesab_darari, 0)),
+           ROUND(ISNULL(h.jam_hoghogh, 0) - ISNULL(h.ril_kasri_kar, 0) + ISNULL(h.ril_bimeh_karfarma, 0), 0),
+           ROUND(ISNULL(h.ril_bimeh_kargar, 0) + ISNULL(h.ril_bimeh_karfarma, 0), 0), ROUND(ISNULL(h.ril_maliat, 0), 0),
+           ROUND(ISNULL(h.vam, 0), 0), ROUND(ISNULL(h.mosaedeh, 0), 0)
+    FROM dbo._hoghogh2 h
+    LEFT JOIN dbo.hoghogh_groh g ON g.id_groh = h.kod_groh
+    LEFT JOIN dbo.hoghogh_zarib_bimeh b ON b.id = g.kod_mohasebeh_bimeh
+    LEFT JOIN dbo.hoghogh_zarib_maliat m ON m.id = g.kod_mohasebeh_maliat
+    WHERE ISNULL(h.jam_hoghogh, 0) <> 0
+    DECLARE @sharh nvarchar(300) = N'حقوق و دستمزد ' + dbo.name_mah(CONVERT(nvarchar(2), @mah)) + @sal
+    INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
+                                 shomareh_factor, tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani, shomareh_auto)
+    SELECT @tarikh, @sh, @sh, m, t, N'0', N'0', 0, 6313998, @mah, 0, @tarikh, @id_user, 1, @sharh, d, c, @sal, dbo.shomareh_sanad(33, @tarikh, @sh)
+    FROM (SELECT dbo.moein_auto(700) AS m, markaz AS t, SUM(hazineh) AS d, CONVERT(money, 0) AS c FROM @h GROUP BY markaz
+          UNION ALL SELECT dbo.moein_auto(339), bimeh_tafzil, 0, SUM(bimeh) FROM @h GROUP BY bimeh_tafzil
+          UNION ALL SELECT dbo.moein_auto(339), maliat_tafzil, 0, SUM(maliat) FROM @h GROUP BY maliat_tafzil
+          UNION ALL SELECT ISNULL(dbo.moein_auto(23904), @moi_jari), id_ashkhas, 0, vam FROM @h
+          UNION ALL SELECT ISNULL(dbo.moein_auto(23903), @moi_jari), id_ashkhas, 0, mosaedeh FROM @h
+          UNION ALL SELECT @moi_jari, id_ashkhas, 0, hazineh - bimeh - maliat - vam - mosaedeh FROM @h) x
+    WHERE ISNULL(d, 0) + ISNULL(c, 0) <> 0 AND m IS NOT NULL
+END
+GO
+-- Value of a part taken into a jewellery-making invoice (javaher row @id_javaher) when none was
+-- entered: @meghdar (750 weight, or a count) times the part's average cost this year up to
+-- @tarikh in warehouse @kod_anbar (else any warehouse, else its last purchase price).
+IF OBJECT_ID(N'dbo.update_arzesh_kalay_cikl_tolid', N'P') IS NOT NULL DROP PROCEDURE dbo.update_arzesh_kalay_cikl_tolid
+GO
+CREATE PROCEDURE dbo.update_arzesh_kalay_cikl_tolid @kod_kala nvarchar(50), @kod_anbar nvarchar(20), @tarikh nvarchar(10), @meghdar float, @id_javaher int
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh), @fi money, @i int = 0
+    WHILE @i < 2 AND @fi IS NULL
+    BEGIN
+        SELECT @fi = CONVERT(money, SUM(CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
+                                             ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0)) * ISNULL(arzesh_roz_tala, 0) END)
+                                    / NULLIF(SUM(CASE WHEN ISNULL(standard_vazn, 0) > 0 THEN standard_vazn
+                                                      WHEN ISNULL(vazn, 0) > 0 THEN vazn ELSE ISNULL(tedad, 0) END), 0))
+        FROM dbo.kharid
+        WHERE kod_kala = @kod_kala AND bayegani = @sal AND tarikh <= @tarikh AND ISNULL(tarikh_bargasht, N'') = N''
+          AND ISNULL(kod_noe_kharid, 0) NOT IN (30, 333)
+          AND (@i = 1 OR ISNULL(@kod_anbar, N'') IN (N'', N'0') OR CONVERT(nvarchar(20), kod_anbar) = @kod_anbar)
+        SET @i = @i + 1
+    END
+    IF @fi IS NULL SET @fi = dbo.fi_vahed_kharid(@kod_kala)
+    UPDATE dbo.javaher SET ril = ROUND(ISNULL(@meghdar, 0) * ISNULL(@fi, 0), 0)
+    WHERE id = @id_javaher AND ISNULL(ril, 0) = 0
+END
+GO
+-- Default sale price of a piece made on a jewellery-making invoice: its purchase row (type 30)
+-- gets pish_farz_1_frosh = cost x (1 + the item's margin, else options.darsad_sood_omomi).
+IF OBJECT_ID(N'dbo.update_arzesh_frosh_javaher_sakhteh_shodeh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_arzesh_frosh_javaher_sakhteh_shodeh
+GO
+CREATE PROCEDURE dbo.update_arzesh_frosh_javaher_sakhteh_shodeh @kod_javaher nvarchar(50), @tarikh nvarchar(10), @shomareh int
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sood float = (SELECT TOP (1) darsad_sood FROM dbo.kala WHERE full_kod = @kod_javaher)
+    IF ISNULL(@sood, 0) = 0 SET @sood = ISNULL((SELECT TOP (1) darsad_sood_omomi FROM dbo.options), 0)
+    IF @sood > 1 SET @sood = @sood / 100.0
+    UPDATE dbo.kharid
+    SET pish_farz_1_frosh = dbo.round_adad_sql(ISNULL(arzesh_kol, 0) / NULLIF(ISNULL(tedad, 1), 0) * (1 + @sood)),
+        darsad_sood = @sood * 100
+    WHERE kod_kala = @kod_javaher AND tarikh = @tarikh AND shomareh_factor = @shomareh AND kod_noe_kharid = 30
+END
+GO
+-- Stones (32, 35) and labour (33) of a made piece copied to javaher_sang for its new purchase row
+-- @id_kharid (noe 1 stone, 2 labour), as the stone/labour grids and reports read them.
+IF OBJECT_ID(N'dbo.sang_javaher_afzodan_sakht_javaher', N'P') IS NOT NULL DROP PROCEDURE dbo.sang_javaher_afzodan_sakht_javaher
+GO
+CREATE PROCEDURE dbo.sang_javaher_afzodan_sakht_javaher @kod_javaher nvarchar(50), @id_kharid int
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE dbo.javaher_sang WHERE id_kharid = @id_kharid AND id_javaher = @kod_javaher
+    INSERT dbo.javaher_sang (id_javaher, name_sang, vazn, tedad, ril, noe, id_kharid)
+    SELECT @kod_javaher, ISNULL(k.name, N''), ISNULL(j.vazn, 0), ISNULL(j.tedad, 0), ISNULL(j.ril, 0),
+           CASE WHEN j.kod_noe_kharid IN (32, 35) THEN 1 ELSE 2 END, @id_kharid
+    FROM dbo.javaher j
+    LEFT JOIN dbo.kala k ON TRY_CONVERT(decimal(20, 0), k.full_kod) = TRY_CONVERT(decimal(20, 0), j.kod_payeh_ojrat)
+    WHERE j.id_kharid = @id_kharid AND j.kod_javaher = @kod_javaher AND j.kod_noe_kharid IN (32, 33, 35)
+      AND (ISNULL(j.tedad, 0) <> 0 OR ISNULL(j.ril, 0) <> 0)
+END
+GO

@@ -817,3 +817,149 @@ WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_f
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0))
 GO
+
+-- Seasonal sales list for the tax office: net sales per buyer and item between two dates of a
+-- year (returned lines left out), with the value-added tax of the invoice (lines of the items
+-- named "ارزش افزوده") shared over its other lines by value.
+IF OBJECT_ID(N'dbo.gozaresh_daraei') IS NOT NULL DROP FUNCTION dbo.gozaresh_daraei
+GO
+CREATE FUNCTION dbo.gozaresh_daraei(@sal nvarchar(10), @az nvarchar(10), @ta nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH satr AS (
+    SELECT f.frosh_shomareh_factor, f.tarikh_frosh, f.kod_kharidar, f.kod_kala, ISNULL(f.arzesh_kol, 0) AS ril,
+           CASE WHEN k.name LIKE N'%ارزش%افزوده%' THEN 1 ELSE 0 END AS maliat
+    FROM dbo.frosh f LEFT OUTER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    WHERE CONVERT(nvarchar(10), f.bayegani) = @sal AND f.tarikh_frosh BETWEEN @az AND @ta
+      AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(f.tarikh_bargasht, N'') = N''
+), faktor AS (
+    SELECT frosh_shomareh_factor, tarikh_frosh,
+           SUM(CASE WHEN maliat = 0 THEN ril ELSE 0 END) AS jam, SUM(CASE WHEN maliat = 1 THEN ril ELSE 0 END) AS jam_maliat
+    FROM satr GROUP BY frosh_shomareh_factor, tarikh_frosh
+)
+SELECT s.kod_kharidar, a.name AS kharidar, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti,
+       MAX(k.name) AS Name, s.kod_kala AS full_kod,
+       SUM(s.ril) AS frosh_khales,
+       SUM(CASE WHEN f.jam <> 0 THEN s.ril * f.jam_maliat / f.jam ELSE 0 END) AS afzodeh
+FROM satr s
+INNER JOIN faktor f ON f.frosh_shomareh_factor = s.frosh_shomareh_factor AND f.tarikh_frosh = s.tarikh_frosh
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = s.kod_kharidar
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = s.kod_kala
+WHERE s.maliat = 0
+GROUP BY s.kod_kharidar, a.name, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti, s.kod_kala
+GO
+
+-- Seasonal purchase list for the tax office: net purchases of goods (types 0-3, not opening
+-- stock nor customer returns) per supplier and item, with the invoice's value-added tax shared
+-- the same way.
+IF OBJECT_ID(N'dbo.gozaresh_daraei_kharid') IS NOT NULL DROP FUNCTION dbo.gozaresh_daraei_kharid
+GO
+CREATE FUNCTION dbo.gozaresh_daraei_kharid(@sal nvarchar(10), @az nvarchar(10), @ta nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH satr AS (
+    SELECT b.shomareh_factor, b.tarikh, b.kod_froshandeh, b.kod_kala, ISNULL(b.arzesh_kol, 0) AS ril,
+           CASE WHEN k.name LIKE N'%ارزش%افزوده%' THEN 1 ELSE 0 END AS maliat
+    FROM dbo.kharid b LEFT OUTER JOIN dbo.kala k ON k.full_kod = b.kod_kala
+    WHERE CONVERT(nvarchar(10), b.bayegani) = @sal AND b.tarikh BETWEEN @az AND @ta
+      AND ISNULL(b.kod_noe_kharid, 0) IN (0, 1, 2, 3, 9) AND ISNULL(b.mojodi_aval_doreh, 0) = 0
+      AND ISNULL(b.nahveh_tasvieh, 0) <> 13 AND ISNULL(b.tarikh_bargasht, N'') = N''
+), faktor AS (
+    SELECT shomareh_factor, tarikh,
+           SUM(CASE WHEN maliat = 0 THEN ril ELSE 0 END) AS jam, SUM(CASE WHEN maliat = 1 THEN ril ELSE 0 END) AS jam_maliat
+    FROM satr GROUP BY shomareh_factor, tarikh
+)
+SELECT s.kod_froshandeh, a.name AS froshandeh, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti,
+       MAX(k.name) AS Name, s.kod_kala AS full_kod,
+       SUM(s.ril) AS kharid_khales,
+       SUM(CASE WHEN f.jam <> 0 THEN s.ril * f.jam_maliat / f.jam ELSE 0 END) AS afzodeh
+FROM satr s
+INNER JOIN faktor f ON f.shomareh_factor = s.shomareh_factor AND f.tarikh = s.tarikh
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = s.kod_froshandeh
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = s.kod_kala
+WHERE s.maliat = 0
+GROUP BY s.kod_froshandeh, a.name, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti, s.kod_kala
+GO
+
+-- Jewels handed to a setter (javaher.kod_mekhrajkar) in a year and whether they came back:
+-- back once the made piece has its purchase row (id_kharid), sold once that piece was sold.
+IF OBJECT_ID(N'dbo.vazeiat_javaher_nazd_mekhrajkar') IS NOT NULL DROP FUNCTION dbo.vazeiat_javaher_nazd_mekhrajkar
+GO
+CREATE FUNCTION dbo.vazeiat_javaher_nazd_mekhrajkar(@sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT j.id, j.shomareh_factor, j.tarikh, j.kod_javaher, j.kod_mekhrajkar, COALESCE(a.name, t.name) AS name,
+       k.name AS name_javaher, j.vazn, j.tedad, j.ril,
+       CASE WHEN EXISTS (SELECT 1 FROM dbo.frosh f WHERE f.kod_kala = j.kod_javaher AND ISNULL(f.tarikh_bargasht, N'') = N''
+                                                     AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)) THEN N'فروخته شده'
+            WHEN ISNULL(j.id_kharid, 0) > 0 THEN N'ساخته و تحویل گرفته شده'
+            ELSE N'نزد مخراج کار' END AS vazeiat
+FROM dbo.javaher j
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = j.kod_mekhrajkar
+LEFT OUTER JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = j.kod_javaher
+WHERE CONVERT(nvarchar(10), j.bayegani) = @sal AND ISNULL(j.kod_mekhrajkar, 0) > 0
+GO
+
+-- Production overhead lines of a year shared to the production batches. A line is on the
+-- production-cost moein (sanad_auto 700) with the cost code in tafzil_1 and the target in
+-- tafzil_2: one product (code > '777777', noe 2), a product group (tafzil tepe 6, noe 3) or every
+-- batch ('3', noe 4). A line reaches the batches whose date range holds its date and whose share
+-- factor for that cost (zarib_hazineh_in_kala, 99999 = none) is not zero, pro rata to the factors.
+-- One row per voucher line and batch; id_tolid is the batch's tolid_id (0 while in progress).
+IF OBJECT_ID(N'dbo.sahm_hazineh_tolid') IS NOT NULL DROP FUNCTION dbo.sahm_hazineh_tolid
+GO
+CREATE FUNCTION dbo.sahm_hazineh_tolid(@sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH khat AS (
+    SELECT h.id, h.tarikh, h.tafzil_1, h.tafzil_2, CONVERT(nvarchar(50), h.tafzil_2) AS hadaf, h.sharh,
+           ISNULL(h.debit, 0) AS debit, ISNULL(h.debit, 0) - ISNULL(h.credit, 0) AS ril,
+           CASE WHEN CONVERT(nvarchar(50), h.tafzil_2) = N'3' THEN 4
+                WHEN h.tafzil_2 IN (SELECT id FROM dbo.tafzil WHERE tepe = 6) THEN 3 ELSE 2 END AS noe
+    FROM dbo.hesab_asnad_auto h
+    WHERE CONVERT(nvarchar(10), h.bayegani) = @sal AND ISNULL(h.noe, 0) <> 10
+      AND h.moi_id = (SELECT TOP (1) id FROM dbo.hesab_moi WHERE sanad_auto = 700)
+      AND ISNULL(h.tafzil_1, 0) <> 3
+      AND (CONVERT(nvarchar(50), h.tafzil_2) > N'777777' OR CONVERT(nvarchar(50), h.tafzil_2) = N'3'
+           OR h.tafzil_2 IN (SELECT id FROM dbo.tafzil WHERE tepe = 6))
+), part AS (
+    SELECT z.kod_kala, z.party, z.kod_hazineh, p.tarikh_az, p.tarikh_ta, ISNULL(p.tolid_id, 0) AS tolid_id,
+           CASE WHEN ISNULL(z.zarib_hazineh, 0) = 99999 THEN 0 ELSE ISNULL(z.zarib_hazineh, 0) END AS zarib
+    FROM dbo.zarib_hazineh_in_kala z
+    INNER JOIN dbo.tolid_part p ON p.kod_kala_tolidi = z.kod_kala AND ISNULL(p.name_party, N'') = ISNULL(z.party, N'')
+                               AND CONVERT(nvarchar(10), p.bayegani) = @sal
+    WHERE CONVERT(nvarchar(10), z.bayegani) = @sal
+), jor AS (
+    SELECT k.id AS id_khat, k.tarikh, k.tafzil_1, k.tafzil_2, k.sharh, k.debit, k.ril, k.noe,
+           p.kod_kala, p.party, p.tolid_id, p.zarib,
+           SUM(p.zarib) OVER (PARTITION BY k.id) AS jam_zarib
+    FROM khat k
+    INNER JOIN part p ON p.kod_hazineh = k.tafzil_1
+                     AND k.tarikh BETWEEN ISNULL(p.tarikh_az, N'') AND ISNULL(NULLIF(p.tarikh_ta, N''), N'9999/99/99')
+                     AND (k.noe = 4 OR (k.noe = 2 AND k.hadaf = p.kod_kala) OR (k.noe = 3 AND LEFT(p.kod_kala, 3) = k.hadaf))
+)
+SELECT tolid_id AS id_tolid, tafzil_1 AS kod_hazineh, kod_kala, party, tafzil_2 AS kod_tafzil, noe,
+       CASE WHEN jam_zarib <> 0 THEN ril * zarib / jam_zarib ELSE 0 END AS ril_hazineh,
+       id_khat AS shomareh_sanad, tarikh AS tarikh_sanad, @sal AS bayegani, sharh, debit, zarib
+FROM jor
+WHERE zarib <> 0
+GO
+
+-- Cost shares of one batch still in production (product @kod_kala, batch @party), one row per
+-- voucher line, in the columns of tolid_hazineh; id_tolid is 1 for "in progress".
+IF OBJECT_ID(N'dbo.sahm_hazineh_kalay_tolidi_dar_jarian') IS NOT NULL DROP FUNCTION dbo.sahm_hazineh_kalay_tolidi_dar_jarian
+GO
+CREATE FUNCTION dbo.sahm_hazineh_kalay_tolidi_dar_jarian(@sal nvarchar(10), @kod_kala nvarchar(50), @party nvarchar(100))
+RETURNS TABLE
+AS
+RETURN
+SELECT 1 AS id_tolid, s.kod_hazineh, s.kod_kala, s.party, s.kod_tafzil, s.noe, s.ril_hazineh,
+       s.shomareh_sanad, s.tarikh_sanad, s.bayegani, s.sharh, s.debit
+FROM dbo.sahm_hazineh_tolid(@sal) s
+WHERE s.kod_kala = @kod_kala AND ISNULL(s.party, N'') = ISNULL(@party, N'') AND s.id_tolid = 0
+GO

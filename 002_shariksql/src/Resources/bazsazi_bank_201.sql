@@ -160,11 +160,14 @@ BEGIN
 END
 GO
 
--- Production cost work tables of a year:
--- __temp_tolid_hazineh: production overhead lines (moein with sanad_auto 700) by cost code
---   (tafzil_1) and target (tafzil_2): noe 2 one product, 3 a product group (tafzil tepe 6), 4 all.
--- __temp_tolid_hazineh_kol: cost shares (zarib_hazineh_in_kala) per product batch with the
---   batch's date range from tolid_part.
+-- Production cost work tables of a year (the production screen reads them):
+-- __temp_tolid_hazineh: production overhead lines (moein with sanad_auto 700) by date, cost code
+--   (tafzil_1) and target (full_kod = tafzil_2): noe 2 one product, 3 a product group (tafzil
+--   tepe 6), 4 all.
+-- __temp_tolid_hazineh_kol: one row per share factor (zarib_hazineh_in_kala) of a batch with the
+--   batch's date range and quantity (tolid_part) and the cost it receives (dbo.sahm_hazineh_tolid)
+--   split into direct (noe 2), group (noe 3) and general (noe 4) costs. @noe 1 = batches still
+--   in production only.
 IF OBJECT_ID(N'dbo.sakht_table_mohasebat_tolid_ght') IS NOT NULL DROP PROCEDURE dbo.sakht_table_mohasebat_tolid_ght
 GO
 CREATE PROCEDURE dbo.sakht_table_mohasebat_tolid_ght @sal nvarchar(10), @noe int = 0
@@ -173,7 +176,7 @@ BEGIN
     SET NOCOUNT ON
     IF OBJECT_ID(N'dbo.__temp_tolid_hazineh', N'U') IS NOT NULL DROP TABLE dbo.__temp_tolid_hazineh
     IF OBJECT_ID(N'dbo.__temp_tolid_hazineh_kol', N'U') IS NOT NULL DROP TABLE dbo.__temp_tolid_hazineh_kol
-    DECLARE @moi nvarchar(20) = (SELECT TOP (1) id FROM dbo.hesab_moi WHERE sanad_auto = 700)
+    DECLARE @moi int = (SELECT TOP (1) id FROM dbo.hesab_moi WHERE sanad_auto = 700)
 
     SELECT h.tarikh, h.tafzil_1, CONVERT(nvarchar(50), h.tafzil_2) AS full_kod,
            CASE WHEN CONVERT(nvarchar(50), h.tafzil_2) = N'3' THEN 4
@@ -183,17 +186,26 @@ BEGIN
     INTO dbo.__temp_tolid_hazineh
     FROM dbo.hesab_asnad_auto h
     WHERE CONVERT(nvarchar(10), h.bayegani) = @sal AND h.moi_id = @moi AND ISNULL(h.tafzil_1, 0) <> 3
+      AND ISNULL(h.noe, 0) <> 10
       AND (CONVERT(nvarchar(50), h.tafzil_2) > N'777777' OR CONVERT(nvarchar(50), h.tafzil_2) = N'3'
            OR h.tafzil_2 IN (SELECT id FROM dbo.tafzil WHERE tepe = 6))
     GROUP BY h.tarikh, h.tafzil_1, h.tafzil_2
 
     SELECT ROW_NUMBER() OVER (ORDER BY z.kod_kala, z.party, z.kod_hazineh) AS id,
-           z.kod_hazineh, z.kod_kala, z.party, p.tarikh_az, p.tarikh_ta,
-           CASE WHEN ISNULL(z.zarib_hazineh, 0) = 99999 THEN 0 ELSE ISNULL(z.zarib_hazineh, 0) END AS zarib_hazineh
+           z.kod_hazineh, z.kod_kala, z.party, p.tarikh_az, p.tarikh_ta, ISNULL(p.tedad_tolid, 0) AS tedad_tolid,
+           CASE WHEN ISNULL(z.zarib_hazineh, 0) = 99999 THEN 0 ELSE ISNULL(z.zarib_hazineh, 0) END AS zarib_hazineh,
+           ISNULL(s.mostaghim, 0) AS hazineh_mostaghim, ISNULL(s.takmili, 0) AS hazineh_takmili, ISNULL(s.omomi, 0) AS hazineh_omomi
     INTO dbo.__temp_tolid_hazineh_kol
     FROM dbo.zarib_hazineh_in_kala z
     INNER JOIN dbo.tolid_part p ON p.kod_kala_tolidi = z.kod_kala AND ISNULL(p.name_party, N'') = ISNULL(z.party, N'')
                                AND CONVERT(nvarchar(10), p.bayegani) = @sal
+    LEFT OUTER JOIN (SELECT kod_kala, party, kod_hazineh,
+                            SUM(CASE WHEN noe = 2 THEN ril_hazineh ELSE 0 END) AS mostaghim,
+                            SUM(CASE WHEN noe = 3 THEN ril_hazineh ELSE 0 END) AS takmili,
+                            SUM(CASE WHEN noe = 4 THEN ril_hazineh ELSE 0 END) AS omomi
+                     FROM dbo.sahm_hazineh_tolid(@sal)
+                     GROUP BY kod_kala, party, kod_hazineh) s
+        ON s.kod_kala = z.kod_kala AND ISNULL(s.party, N'') = ISNULL(z.party, N'') AND s.kod_hazineh = z.kod_hazineh
     WHERE CONVERT(nvarchar(10), z.bayegani) = @sal
       AND (ISNULL(@noe, 0) = 0 OR ISNULL(p.tolid_id, 0) = 0)
 END
@@ -300,4 +312,260 @@ FROM dbo.sharik_jadval j
 LEFT OUTER JOIN dbo.ashkhas a ON a.id = j.kod_sahamdar
 LEFT OUTER JOIN dbo.tafzil t ON t.id = j.kod_sahamdar
 WHERE CONVERT(nvarchar(20), j.shomareh) = @shomareh
+GO
+
+-- Partners' work tables, rebuilt by the task script sharik (mohasebeh_sharik); created empty
+-- here so that the partner reports open before the first calculation.
+IF OBJECT_ID(N'dbo._sod_zian_kala', N'U') IS NULL
+CREATE TABLE dbo._sod_zian_kala (
+    row bigint NULL, id_gharardad int NULL, shomareh_jadval int NULL, darsad_sahm float NULL,
+    kod_anbar int NULL, kod_kala nvarchar(16) NULL, tarikh nvarchar(10) NULL,
+    ril_sader money NULL, ril_frosh money NULL, sod_nakhales money NULL, sahm_hazineh money NULL, sod_zian_khales money NULL)
+GO
+IF OBJECT_ID(N'dbo._gardesh_sarmayeh', N'U') IS NULL
+CREATE TABLE dbo._gardesh_sarmayeh (
+    tafzil_1 int NULL, tafzil_1_name nvarchar(200) NULL, tarikh nvarchar(10) NULL,
+    debit money NULL, credit money NULL, roz int NULL, gardesh money NULL)
+GO
+IF OBJECT_ID(N'dbo._gardesh_sarmayeh_kol', N'U') IS NULL
+CREATE TABLE dbo._gardesh_sarmayeh_kol (
+    tafzil_1 int NULL, tafzil_1_name nvarchar(200) NULL, gardesh_sarmayeh_kol money NULL, mian_sarmayeh_doreh money NULL)
+GO
+IF OBJECT_ID(N'dbo._sood_zian', N'U') IS NULL
+CREATE TABLE dbo._sood_zian (
+    name nvarchar(200) NULL, shomareh int NULL, sharh_jadval nvarchar(200) NULL, sahm_sood money NULL, kod_sahamdar int NULL)
+GO
+
+-- Closes a production batch (product @kod_kala, batch @party) before its goods are received:
+-- its current cost shares (dbo.sahm_hazineh_kalay_tolidi_dar_jarian) are stored in
+-- tolid_hazineh under a new batch id, which goes to tolid_part.tolid_id, with the direct costs
+-- (noe 2) as hazineh_kar and the shared ones as hazineh_sarbar. The only caller passes @noe 0.
+IF OBJECT_ID(N'dbo.tolid_sahm_hazineh_kalay_tolidi') IS NOT NULL DROP PROCEDURE dbo.tolid_sahm_hazineh_kalay_tolidi
+GO
+CREATE PROCEDURE dbo.tolid_sahm_hazineh_kalay_tolidi @sal nvarchar(10), @noe int, @kod_kala nvarchar(50), @party nvarchar(100)
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF NOT EXISTS (SELECT 1 FROM dbo.tolid_part WHERE CONVERT(nvarchar(10), bayegani) = @sal AND kod_kala_tolidi = @kod_kala
+                                                  AND ISNULL(name_party, N'') = ISNULL(@party, N'') AND ISNULL(tolid_id, 0) = 0)
+        RETURN
+    BEGIN TRANSACTION
+    -- 1 is the "in progress" marker of the report, so ids start at 2
+    DECLARE @id int = 1 + (SELECT MAX(m) FROM (SELECT ISNULL(MAX(tolid_id), 1) AS m FROM dbo.tolid_part
+                                               UNION ALL SELECT ISNULL(MAX(id_tolid), 1) FROM dbo.tolid_hazineh) x)
+    INSERT INTO dbo.tolid_hazineh (id_tolid, kod_kala, party, kod_hazineh, kod_tafzil, noe, ril_hazineh, shomareh_sanad, tarikh_sanad, bayegani)
+    SELECT @id, kod_kala, party, kod_hazineh, kod_tafzil, noe, ril_hazineh, shomareh_sanad, tarikh_sanad, @sal
+    FROM dbo.sahm_hazineh_kalay_tolidi_dar_jarian(@sal, @kod_kala, @party)
+    WHERE ril_hazineh <> 0
+    UPDATE dbo.tolid_part
+    SET tolid_id = @id,
+        hazineh_kar = ISNULL((SELECT SUM(ril_hazineh) FROM dbo.tolid_hazineh WHERE id_tolid = @id AND noe = 2), 0),
+        hazineh_sarbar = ISNULL((SELECT SUM(ril_hazineh) FROM dbo.tolid_hazineh WHERE id_tolid = @id AND noe IN (3, 4)), 0)
+    WHERE CONVERT(nvarchar(10), bayegani) = @sal AND kod_kala_tolidi = @kod_kala
+      AND ISNULL(name_party, N'') = ISNULL(@party, N'') AND ISNULL(tolid_id, 0) = 0
+    COMMIT TRANSACTION
+END
+GO
+
+-- Investment pool valuation (bors screen): from @tarikh on, each valuation (bors.sarmayeh) is
+-- compared with the investors' capital on that date (persons with noe 4: credit - debit on the
+-- debtors/creditors accounts, sanad_auto 23902/339, opening vouchers left out); the difference is
+-- shared among the investors by their capital and posted as an adjustment voucher (atf '9899',
+-- id_other 13): investors on the creditors account, the other side on the broker @kargozar
+-- (debtors account) or, without a broker, on other income (sanad_auto 629).
+IF OBJECT_ID(N'dbo.bors_update') IS NOT NULL DROP PROCEDURE dbo.bors_update
+GO
+CREATE PROCEDURE dbo.bors_update @tarikh nvarchar(10), @kargozar nvarchar(20), @id_user int
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @moi_sarmayeh nvarchar(20) = dbo.moein_auto(339)
+    DECLARE @moi_moghabel nvarchar(20) = CASE WHEN ISNULL(@kargozar, N'') <> N'' THEN dbo.moein_auto(23902) ELSE dbo.moein_auto(629) END
+    DECLARE @tafzil_moghabel int = CASE WHEN ISNULL(@kargozar, N'') <> N'' THEN TRY_CONVERT(int, @kargozar) ELSE 0 END
+    DELETE FROM dbo.hesab_asnad_auto WHERE atf = N'9899' AND id_other = 13 AND tarikh >= ISNULL(@tarikh, N'')
+    IF @moi_sarmayeh IS NULL OR @moi_moghabel IS NULL RETURN
+
+    DECLARE @d nvarchar(10), @sarmayeh float, @kol float, @sood float, @sal nvarchar(4), @sh int
+    DECLARE cur CURSOR LOCAL FAST_FORWARD FOR
+        SELECT b.tarikh, b.sarmayeh FROM dbo.bors b
+        WHERE b.tarikh >= ISNULL(@tarikh, N'') AND b.id = (SELECT MAX(b2.id) FROM dbo.bors b2 WHERE b2.tarikh = b.tarikh)
+        ORDER BY b.tarikh
+    OPEN cur
+    FETCH NEXT FROM cur INTO @d, @sarmayeh
+    WHILE @@FETCH_STATUS = 0
+    BEGIN
+        DECLARE @m TABLE (kod int PRIMARY KEY, mandeh float)
+        DELETE FROM @m
+        INSERT INTO @m
+        SELECT h.tafzil_1, SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0))
+        FROM dbo.hesab_asnad_auto h INNER JOIN dbo.ashkhas a ON a.id = h.tafzil_1
+        WHERE a.noe = 4 AND h.tarikh <= @d AND ISNULL(h.noe, 0) <> 10
+          AND h.moi_id IN (SELECT id FROM dbo.hesab_moi WHERE sanad_auto IN (23902, 339))
+        GROUP BY h.tafzil_1
+        HAVING SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0)) > 0
+        SET @kol = (SELECT SUM(mandeh) FROM @m)
+        SET @sood = ROUND(ISNULL(@sarmayeh, 0) - ISNULL(@kol, 0), 0)
+        IF ISNULL(@kol, 0) > 0 AND @sood <> 0
+        BEGIN
+            SET @sal = dbo.sal_mali(@d)
+            SET @sh = 1 + ISNULL((SELECT MAX(shomareh) FROM dbo.hesab_asnad_auto WHERE CONVERT(nvarchar(4), bayegani) = @sal), 0)
+            INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, sharh,
+                                              debit, credit, bayegani, atf, id_other, kod_hesabdar, sabt)
+            SELECT @d, @sh, @sh, @moi_sarmayeh, m.kod, 0, 0, 0, N'تعدیل سود و زیان سرمایه تا تاریخ ' + @d,
+                   CASE WHEN @sood < 0 THEN ROUND(-@sood * m.mandeh / @kol, 0) ELSE 0 END,
+                   CASE WHEN @sood > 0 THEN ROUND(@sood * m.mandeh / @kol, 0) ELSE 0 END,
+                   @sal, N'9899', 13, @id_user, 1
+            FROM @m m
+            -- the other side takes the sum of the rounded shares so that the voucher balances
+            INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, sharh,
+                                              debit, credit, bayegani, atf, id_other, kod_hesabdar, sabt)
+            SELECT @d, @sh, @sh, @moi_moghabel, ISNULL(@tafzil_moghabel, 0), 0, 0, 0, N'تعدیل سود و زیان سرمایه تا تاریخ ' + @d,
+                   SUM(ISNULL(credit, 0)), SUM(ISNULL(debit, 0)), @sal, N'9899', 13, @id_user, 1
+            FROM dbo.hesab_asnad_auto
+            WHERE atf = N'9899' AND id_other = 13 AND tarikh = @d AND shomareh = @sh
+        END
+        FETCH NEXT FROM cur INTO @d, @sarmayeh
+    END
+    CLOSE cur
+    DEALLOCATE cur
+END
+GO
+
+-- Moves an item to another group/category (taghir_groh_dasteh_kala): the item code full_kod is
+-- group (3) + category (3) + item number; the new code keeps the item number unless it is taken,
+-- then takes the next free number there. Every table that holds the code follows.
+IF OBJECT_ID(N'dbo.taghir_groh_dasteh') IS NOT NULL DROP PROCEDURE dbo.taghir_groh_dasteh
+GO
+CREATE PROCEDURE dbo.taghir_groh_dasteh @full_kod nvarchar(16), @groh nvarchar(10), @dasteh nvarchar(10)
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF NOT EXISTS (SELECT 1 FROM dbo.kala WHERE full_kod = @full_kod) OR TRY_CONVERT(int, @groh) IS NULL OR TRY_CONVERT(int, @dasteh) IS NULL RETURN
+    DECLARE @pish nvarchar(6) = RIGHT(N'000' + CONVERT(nvarchar(10), TRY_CONVERT(int, @groh)), 3) + RIGHT(N'000' + CONVERT(nvarchar(10), TRY_CONVERT(int, @dasteh)), 3)
+    DECLARE @shomareh nvarchar(10) = SUBSTRING(@full_kod, 7, 10)
+    IF LEFT(@full_kod, 6) = @pish RETURN
+    DECLARE @jadid nvarchar(16) = @pish + @shomareh
+    IF EXISTS (SELECT 1 FROM dbo.kala WHERE full_kod = @jadid)
+    BEGIN
+        SET @shomareh = RIGHT(REPLICATE(N'0', LEN(@shomareh)) + CONVERT(nvarchar(10),
+                        1 + ISNULL((SELECT MAX(TRY_CONVERT(int, SUBSTRING(full_kod, 7, 10))) FROM dbo.kala WHERE LEFT(full_kod, 6) = @pish), 0)), LEN(@shomareh))
+        SET @jadid = @pish + @shomareh
+        IF EXISTS (SELECT 1 FROM dbo.kala WHERE full_kod = @jadid) RETURN
+    END
+    BEGIN TRANSACTION
+    UPDATE dbo.kala SET full_kod = @jadid, groh_kala_id = TRY_CONVERT(int, @groh), dasteh_kala_id = TRY_CONVERT(int, @dasteh),
+                        kala_id = ISNULL(TRY_CONVERT(int, @shomareh), kala_id)
+    WHERE full_kod = @full_kod
+    UPDATE dbo.kharid SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.frosh SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.tabdili SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.tabdili SET kod_tabdili = @jadid WHERE kod_tabdili = @full_kod
+    UPDATE dbo.tabdili_tolid SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.tabdili_tolid SET kod_tabdili = @jadid WHERE kod_tabdili = @full_kod
+    UPDATE dbo.tolid_part SET kod_kala_tolidi = @jadid WHERE kod_kala_tolidi = @full_kod
+    UPDATE dbo.tolid_hazineh SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.zarib_hazineh_in_kala SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.kala_new_barcode SET full_kod = @jadid WHERE full_kod = @full_kod
+    UPDATE dbo.kala_sayer SET full_kod = @jadid WHERE full_kod = @full_kod
+    UPDATE dbo.kala_fehrest SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.kontrol_projeh SET kod_kala = @jadid WHERE kod_kala = @full_kod
+    UPDATE dbo.afzodani_kharid_frosh SET full_kod = @jadid WHERE full_kod = @full_kod
+    COMMIT TRANSACTION
+END
+GO
+
+-- Moves sale invoice @shomareh of year @sal from date @tarikh_ghadim to @tarikh_jadid, with its
+-- voucher lines (noe 2 and 88), the receipts recorded for it on the same day and its orders.
+-- Refused (message) when that number already exists on the new date.
+IF OBJECT_ID(N'dbo.taghir_tarikh_frosh') IS NOT NULL DROP PROCEDURE dbo.taghir_tarikh_frosh
+GO
+CREATE PROCEDURE dbo.taghir_tarikh_frosh @sal nvarchar(10), @shomareh nvarchar(20), @tarikh_ghadim nvarchar(10), @tarikh_jadid nvarchar(10)
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF ISNULL(@tarikh_jadid, N'') NOT LIKE N'[1-9][0-9][0-9][0-9]/[0-1][0-9]/[0-3][0-9]' OR @tarikh_jadid = @tarikh_ghadim RETURN
+    IF EXISTS (SELECT 1 FROM dbo.frosh WHERE CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh AND tarikh_frosh = @tarikh_jadid
+                                         AND CONVERT(nvarchar(10), bayegani) = @sal)
+    BEGIN
+        RAISERROR (N'فاکتوری با این شماره در تاریخ جدید وجود دارد', 16, 1)
+        RETURN
+    END
+    BEGIN TRANSACTION
+    UPDATE dbo.frosh SET tarikh_frosh = @tarikh_jadid
+    WHERE CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh AND tarikh_frosh = @tarikh_ghadim AND CONVERT(nvarchar(10), bayegani) = @sal
+    UPDATE dbo.hesab_asnad_auto SET tarikh = CASE WHEN tarikh = @tarikh_ghadim THEN @tarikh_jadid ELSE tarikh END, tarikh_factor = @tarikh_jadid
+    WHERE noe IN (2, 88) AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND tarikh_factor = @tarikh_ghadim
+      AND CONVERT(nvarchar(10), bayegani) = @sal
+    UPDATE dbo.daryaft SET tarikh = CASE WHEN tarikh = @tarikh_ghadim THEN @tarikh_jadid ELSE tarikh END,
+                           tarikh_ghabz_daryaft = CASE WHEN tarikh_ghabz_daryaft = @tarikh_ghadim THEN @tarikh_jadid ELSE tarikh_ghabz_daryaft END
+    WHERE CONVERT(nvarchar(20), shomareh_frosh) = @shomareh AND CONVERT(nvarchar(10), bayegani) = @sal
+      AND (tarikh = @tarikh_ghadim OR tarikh_ghabz_daryaft = @tarikh_ghadim)
+    UPDATE dbo.sefaresh SET tarikh_frosh = @tarikh_jadid
+    WHERE CONVERT(nvarchar(20), shomareh_frosh) = @shomareh AND tarikh_frosh = @tarikh_ghadim AND CONVERT(nvarchar(10), bayegani) = @sal
+    COMMIT TRANSACTION
+    -- voucher numbers follow the dates
+    EXEC dbo.asnad_shomareh_sanad_update 1
+END
+GO
+
+-- Costs of a purchase paid to others (commission, freight, ...; kharid_porsant_hagholamal):
+-- a credit line for the payee in the purchase voucher (cash account when the payee is the
+-- cash box, i.e. the user @id_user; otherwise creditors), tied to the invoice by atf; the
+-- invoice's goods lines (arzesh_kol, sahm_digaran) and its stock debit lines grow by the amount
+-- pro rata (the screen's delete undoes exactly this).
+IF OBJECT_ID(N'dbo.kharid_porsant_ezafeh') IS NOT NULL DROP PROCEDURE dbo.kharid_porsant_ezafeh
+GO
+CREATE PROCEDURE dbo.kharid_porsant_ezafeh @shomareh int, @shomareh_sanad nvarchar(20), @tarikh nvarchar(10), @id_ashkhas int,
+                                           @id_tarafemo int, @ril float, @sharh nvarchar(500), @id_user int
+AS
+BEGIN
+    SET NOCOUNT ON
+    IF ISNULL(@ril, 0) <= 0 RETURN
+    DECLARE @sal nvarchar(4), @anbar int, @jam float
+    SELECT @sal = MAX(CONVERT(nvarchar(4), bayegani)), @anbar = MAX(kod_anbar), @jam = SUM(ISNULL(arzesh_kol, 0))
+    FROM dbo.kharid
+    WHERE shomareh_factor = @shomareh AND tarikh = @tarikh AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3) AND ISNULL(tolidi, 0) = 0
+    IF @sal IS NULL RETURN
+    DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto
+                       WHERE noe = 1 AND tarikh_factor = @tarikh AND shomareh_factor = @shomareh AND CONVERT(nvarchar(4), bayegani) = @sal)
+    IF @sh IS NULL SET @sh = TRY_CONVERT(int, @shomareh_sanad)
+    IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
+    DECLARE @moi_anbar nvarchar(20) = dbo.moein_auto(224)
+    DECLARE @moi nvarchar(20) = CASE WHEN @id_tarafemo = @id_user THEN dbo.moein_auto(240) ELSE dbo.moein_auto(339) END
+    IF @moi IS NULL OR @moi_anbar IS NULL RETURN
+
+    BEGIN TRANSACTION
+    INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor,
+                                      tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani, atf, modir_id)
+    VALUES (@tarikh, @sh, @sh, @moi, @id_tarafemo, 0, 0, 1, @shomareh, @tarikh, @id_user, 1, @sharh, 0, @ril, @sal,
+            CONVERT(nvarchar(20), @shomareh), @id_ashkhas)
+
+    IF ISNULL(@jam, 0) <> 0
+    BEGIN
+        UPDATE dbo.kharid
+        SET arzesh_kol = ROUND(ISNULL(arzesh_kol, 0) + @ril * ISNULL(arzesh_kol, 0) / @jam, 0),
+            sahm_digaran = ISNULL(sahm_digaran, 0) + ROUND(@ril * ISNULL(arzesh_kol, 0) / @jam, 0),
+            sabt_hesabdari = 1
+        WHERE shomareh_factor = @shomareh AND tarikh = @tarikh AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3) AND ISNULL(tolidi, 0) = 0
+        -- rounding remainder on one line
+        UPDATE TOP (1) dbo.kharid
+        SET arzesh_kol = arzesh_kol + (@jam + @ril - x.jam_now), sahm_digaran = sahm_digaran + (@jam + @ril - x.jam_now)
+        FROM (SELECT SUM(ISNULL(arzesh_kol, 0)) AS jam_now FROM dbo.kharid
+              WHERE shomareh_factor = @shomareh AND tarikh = @tarikh AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3) AND ISNULL(tolidi, 0) = 0) x
+        WHERE shomareh_factor = @shomareh AND tarikh = @tarikh AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3) AND ISNULL(tolidi, 0) = 0
+    END
+
+    DECLARE @bed float = (SELECT SUM(ISNULL(debit, 0)) FROM dbo.hesab_asnad_auto
+                          WHERE noe = 1 AND moi_id = @moi_anbar AND tarikh_factor = @tarikh AND shomareh_factor = @shomareh
+                            AND CONVERT(nvarchar(4), bayegani) = @sal AND ISNULL(debit, 0) > 0)
+    IF ISNULL(@bed, 0) > 0
+        UPDATE dbo.hesab_asnad_auto SET debit = debit + @ril * debit / @bed
+        WHERE noe = 1 AND moi_id = @moi_anbar AND tarikh_factor = @tarikh AND shomareh_factor = @shomareh
+          AND CONVERT(nvarchar(4), bayegani) = @sal AND ISNULL(debit, 0) > 0
+    ELSE
+        INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor,
+                                          tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani)
+        VALUES (@tarikh, @sh, @sh, @moi_anbar, ISNULL(@anbar, 0), 0, 0, 1, @shomareh, @tarikh, @id_user, 1, @sharh, @ril, 0, @sal)
+    COMMIT TRANSACTION
+END
 GO
