@@ -1,0 +1,1404 @@
+' Stand-in for DevExpress 13.1 (DevExpress.Xpf.Editors): the editors. Each holds its EditValue and raises EditValueChanging/EditValueChanged when it changes; the text editors show a plain TextBox.
+
+Imports System.Globalization
+Imports System.Windows.Controls.Primitives
+Namespace DevExpress.Xpf.Editors
+    Public Enum MaskType
+        None
+        DateTime
+        DateTimeAdvancingCaret
+        Numeric
+        RegEx
+        Regular
+        Simple
+    End Enum
+
+    Public Enum AutoCompleteType
+        [Default]
+        None
+        Strong
+        Optimistic
+    End Enum
+
+    Public Enum GlyphKind
+        None
+        User
+        Custom
+        Apply
+        Cancel
+        Down
+        DropDown
+        Edit
+        Left
+        OK
+        Plus
+        Minus
+        Redo
+        Refresh
+        Right
+        Search
+        Undo
+        Up
+        Regular
+    End Enum
+
+    Public Enum EditMode
+        Standalone
+        InplaceInactive
+        InplaceActive
+    End Enum
+
+    Public Class EditValueChangingEventArgs
+        Inherits RoutedEventArgs
+        Public Sub New(oldValue As Object, newValue As Object)
+            Me.OldValue = oldValue
+            Me.NewValue = newValue
+        End Sub
+        Public Property OldValue As Object
+        Public Property NewValue As Object
+        Public Property IsCancel As Boolean
+    End Class
+
+    Public Class EditValueChangedEventArgs
+        Inherits RoutedEventArgs
+        Public Sub New(oldValue As Object, newValue As Object)
+            Me.OldValue = oldValue
+            Me.NewValue = newValue
+        End Sub
+        Public ReadOnly Property OldValue As Object
+        Public ReadOnly Property NewValue As Object
+    End Class
+
+    Public Class ProcessNewValueEventArgs
+        Inherits RoutedEventArgs
+        Public Sub New(displayText As String)
+            Me.DisplayText = displayText
+        End Sub
+        Public Property DisplayText As String
+        Public Property PostponedValidation As Boolean
+    End Class
+
+    Public Delegate Sub EditValueChangingEventHandler(sender As Object, e As EditValueChangingEventArgs)
+    Public Delegate Sub EditValueChangedEventHandler(sender As Object, e As EditValueChangedEventArgs)
+    Public Delegate Sub ProcessNewValueEventHandler(sender As Object, e As ProcessNewValueEventArgs)
+    Public Class BaseEditStyleSettings
+        Inherits DependencyObject
+    End Class
+
+    Public Class TextEditStyleSettings
+        Inherits BaseEditStyleSettings
+    End Class
+
+    Public Class TextEditIncrementalSearchStyleSettings
+        Inherits TextEditStyleSettings
+    End Class
+
+    Public MustInherit Class BaseEdit
+        Inherits Control
+        Public Shared ReadOnly EditValueProperty As DependencyProperty = DependencyProperty.Register("EditValue", GetType(Object), GetType(BaseEdit), New FrameworkPropertyMetadata(Nothing, AddressOf EditValueChangedCallback))
+        Public Property EditValue As Object
+            Get
+                Return CType(GetValue(EditValueProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(EditValueProperty, value)
+            End Set
+        End Property
+        Private Shared Sub EditValueChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, BaseEdit).OnEditValueChanged(e)
+        End Sub
+        Public Shared ReadOnly IsReadOnlyProperty As DependencyProperty = DependencyProperty.Register("IsReadOnly", GetType(Boolean), GetType(BaseEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property IsReadOnly As Boolean
+            Get
+                Return CType(GetValue(IsReadOnlyProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsReadOnlyProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ShowBorderProperty As DependencyProperty = DependencyProperty.Register("ShowBorder", GetType(Boolean), GetType(BaseEdit), New FrameworkPropertyMetadata(True))
+        Public Property ShowBorder As Boolean
+            Get
+                Return CType(GetValue(ShowBorderProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ShowBorderProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly DisplayFormatStringProperty As DependencyProperty = DependencyProperty.Register("DisplayFormatString", GetType(String), GetType(BaseEdit), New FrameworkPropertyMetadata(Nothing, AddressOf DisplayFormatStringChangedCallback))
+        Public Property DisplayFormatString As String
+            Get
+                Return CType(GetValue(DisplayFormatStringProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(DisplayFormatStringProperty, value)
+            End Set
+        End Property
+        Private Shared Sub DisplayFormatStringChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, BaseEdit).OnDisplayFormatStringChanged(e)
+        End Sub
+        Public Shared ReadOnly NullTextProperty As DependencyProperty = DependencyProperty.Register("NullText", GetType(String), GetType(BaseEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property NullText As String
+            Get
+                Return CType(GetValue(NullTextProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(NullTextProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly EditModeProperty As DependencyProperty = DependencyProperty.Register("EditMode", GetType(EditMode), GetType(BaseEdit), New FrameworkPropertyMetadata(CType(Nothing, EditMode)))
+        Public Property EditMode As EditMode
+            Get
+                Return CType(GetValue(EditModeProperty), EditMode)
+            End Get
+            Set(value As EditMode)
+                SetValue(EditModeProperty, value)
+            End Set
+        End Property
+        Public Event EditValueChanging As EditValueChangingEventHandler
+        Public Event EditValueChanged As EditValueChangedEventHandler
+        Private _reverting As Boolean
+
+        Protected Overridable Sub OnEditValueChanged(e As DependencyPropertyChangedEventArgs)
+            If _reverting Then Return
+            Dim changing As New EditValueChangingEventArgs(e.OldValue, e.NewValue)
+            RaiseEvent EditValueChanging(Me, changing)
+            If changing.IsCancel Then
+                _reverting = True
+                Try
+                    EditValue = e.OldValue
+                Finally
+                    _reverting = False
+                End Try
+                Return
+            End If
+            OnEditValueApplied(e.OldValue, e.NewValue)
+            RaiseEvent EditValueChanged(Me, New EditValueChangedEventArgs(e.OldValue, e.NewValue))
+        End Sub
+
+        ''' The editor brings its own state (text, value, selection) in line with a new EditValue.
+        Protected Overridable Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+        End Sub
+
+        Protected Overridable Sub OnDisplayFormatStringChanged(e As DependencyPropertyChangedEventArgs)
+        End Sub
+
+        Public Overridable Function GetDisplayText(value As Object) As String
+            If value Is Nothing OrElse TypeOf value Is DBNull Then Return ""
+            If Not String.IsNullOrEmpty(DisplayFormatString) AndAlso TypeOf value Is IFormattable Then
+                Dim f As String = DisplayFormatString
+                If f.Contains("{") Then Return String.Format(CultureInfo.CurrentCulture, f, value)
+                Return CType(value, IFormattable).ToString(f, CultureInfo.CurrentCulture)
+            End If
+            Return Convert.ToString(value, CultureInfo.CurrentCulture)
+        End Function
+
+        Public Property DisplayText As String
+            Get
+                Return GetDisplayText(EditValue)
+            End Get
+            Set(value As String)
+                EditValue = value
+            End Set
+        End Property
+
+        Public Sub ClearError()
+        End Sub
+
+        Public Function DoValidate() As Boolean
+            Return True
+        End Function
+    End Class
+
+    Public Class TextEditBase
+        Inherits BaseEdit
+        Public Shared ReadOnly TextProperty As DependencyProperty = DependencyProperty.Register("Text", GetType(String), GetType(TextEditBase), New FrameworkPropertyMetadata("", AddressOf TextChangedCallback))
+        Public Property Text As String
+            Get
+                Return CType(GetValue(TextProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(TextProperty, value)
+            End Set
+        End Property
+        Private Shared Sub TextChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, TextEditBase).OnTextChanged(e)
+        End Sub
+        Public Shared ReadOnly MaxLengthProperty As DependencyProperty = DependencyProperty.Register("MaxLength", GetType(Integer), GetType(TextEditBase), New FrameworkPropertyMetadata(CType(Nothing, Integer)))
+        Public Property MaxLength As Integer
+            Get
+                Return CType(GetValue(MaxLengthProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(MaxLengthProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly TextWrappingProperty As DependencyProperty = DependencyProperty.Register("TextWrapping", GetType(TextWrapping), GetType(TextEditBase), New FrameworkPropertyMetadata(TextWrapping.NoWrap))
+        Public Property TextWrapping As TextWrapping
+            Get
+                Return CType(GetValue(TextWrappingProperty), TextWrapping)
+            End Get
+            Set(value As TextWrapping)
+                SetValue(TextWrappingProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly AcceptsReturnProperty As DependencyProperty = DependencyProperty.Register("AcceptsReturn", GetType(Boolean), GetType(TextEditBase), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property AcceptsReturn As Boolean
+            Get
+                Return CType(GetValue(AcceptsReturnProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(AcceptsReturnProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly HorizontalScrollBarVisibilityProperty As DependencyProperty = DependencyProperty.Register("HorizontalScrollBarVisibility", GetType(ScrollBarVisibility), GetType(TextEditBase), New FrameworkPropertyMetadata(ScrollBarVisibility.Hidden))
+        Public Property HorizontalScrollBarVisibility As ScrollBarVisibility
+            Get
+                Return CType(GetValue(HorizontalScrollBarVisibilityProperty), ScrollBarVisibility)
+            End Get
+            Set(value As ScrollBarVisibility)
+                SetValue(HorizontalScrollBarVisibilityProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly VerticalScrollBarVisibilityProperty As DependencyProperty = DependencyProperty.Register("VerticalScrollBarVisibility", GetType(ScrollBarVisibility), GetType(TextEditBase), New FrameworkPropertyMetadata(ScrollBarVisibility.Hidden))
+        Public Property VerticalScrollBarVisibility As ScrollBarVisibility
+            Get
+                Return CType(GetValue(VerticalScrollBarVisibilityProperty), ScrollBarVisibility)
+            End Get
+            Set(value As ScrollBarVisibility)
+                SetValue(VerticalScrollBarVisibilityProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly TextAlignmentProperty As DependencyProperty = DependencyProperty.Register("TextAlignment", GetType(TextAlignment), GetType(TextEditBase), New FrameworkPropertyMetadata(TextAlignment.Left))
+        Public Property TextAlignment As TextAlignment
+            Get
+                Return CType(GetValue(TextAlignmentProperty), TextAlignment)
+            End Get
+            Set(value As TextAlignment)
+                SetValue(TextAlignmentProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly SelectionStartProperty As DependencyProperty = DependencyProperty.Register("SelectionStart", GetType(Integer), GetType(TextEditBase), New FrameworkPropertyMetadata(CType(Nothing, Integer)))
+        Public Property SelectionStart As Integer
+            Get
+                Return CType(GetValue(SelectionStartProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(SelectionStartProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly SelectionLengthProperty As DependencyProperty = DependencyProperty.Register("SelectionLength", GetType(Integer), GetType(TextEditBase), New FrameworkPropertyMetadata(CType(Nothing, Integer)))
+        Public Property SelectionLength As Integer
+            Get
+                Return CType(GetValue(SelectionLengthProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(SelectionLengthProperty, value)
+            End Set
+        End Property
+        Private _syncing As Boolean
+        Protected Friend TextBoxPart As TextBox
+
+        Private Shared ReadOnly TextTemplate As ControlTemplate = MakeTemplate()
+
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim border As New FrameworkElementFactory(GetType(System.Windows.Controls.Border))
+            border.SetValue(System.Windows.Controls.Border.BorderBrushProperty, New TemplateBindingExtension(Control.BorderBrushProperty))
+            border.SetValue(System.Windows.Controls.Border.BorderThicknessProperty, New TemplateBindingExtension(Control.BorderThicknessProperty))
+            border.SetValue(System.Windows.Controls.Border.BackgroundProperty, New TemplateBindingExtension(Control.BackgroundProperty))
+            Dim box As New FrameworkElementFactory(GetType(TextBox), "PART_Editor")
+            box.SetValue(TextBox.BorderThicknessProperty, New Thickness(0))
+            box.SetValue(TextBox.BackgroundProperty, Brushes.Transparent)
+            box.SetValue(TextBox.PaddingProperty, New TemplateBindingExtension(Control.PaddingProperty))
+            box.SetValue(TextBox.HorizontalContentAlignmentProperty, New TemplateBindingExtension(Control.HorizontalContentAlignmentProperty))
+            box.SetValue(TextBox.VerticalContentAlignmentProperty, New TemplateBindingExtension(Control.VerticalContentAlignmentProperty))
+            box.SetValue(TextBox.TextWrappingProperty, New TemplateBindingExtension(TextWrappingProperty))
+            box.SetValue(TextBox.AcceptsReturnProperty, New TemplateBindingExtension(AcceptsReturnProperty))
+            box.SetValue(TextBox.MaxLengthProperty, New TemplateBindingExtension(MaxLengthProperty))
+            box.SetValue(TextBox.IsReadOnlyProperty, New TemplateBindingExtension(IsReadOnlyProperty))
+            box.SetValue(TextBox.TextAlignmentProperty, New TemplateBindingExtension(TextAlignmentProperty))
+            box.SetBinding(TextBox.TextProperty, New Binding("Text") With {.RelativeSource = RelativeSource.TemplatedParent, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+            border.AppendChild(box)
+            Return New ControlTemplate(GetType(TextEditBase)) With {.VisualTree = border}
+        End Function
+
+        Public Sub New()
+            Template = TextTemplate
+            Focusable = True
+            BorderThickness = New Thickness(1)
+            BorderBrush = Brushes.Gray
+            Background = Brushes.White
+        End Sub
+
+        Public Overrides Sub OnApplyTemplate()
+            MyBase.OnApplyTemplate()
+            TextBoxPart = TryCast(GetTemplateChild("PART_Editor"), TextBox)
+        End Sub
+
+        Protected Overrides Sub OnGotKeyboardFocus(e As KeyboardFocusChangedEventArgs)
+            MyBase.OnGotKeyboardFocus(e)
+            If TextBoxPart IsNot Nothing AndAlso e.NewFocus Is Me Then TextBoxPart.Focus()
+        End Sub
+
+        ''' The inner text box, as the editor's core element.
+        Public ReadOnly Property EditCore As IInputElement
+            Get
+                Return TextBoxPart
+            End Get
+        End Property
+
+        Protected Overridable Sub OnTextChanged(e As DependencyPropertyChangedEventArgs)
+            If _syncing Then Return
+            _syncing = True
+            Try
+                EditValue = ParseText(CStr(e.NewValue))
+            Finally
+                _syncing = False
+            End Try
+        End Sub
+
+        ''' The EditValue that the typed text stands for.
+        Protected Overridable Function ParseText(text As String) As Object
+            Return text
+        End Function
+
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            If _syncing Then Return
+            _syncing = True
+            Try
+                Text = GetDisplayText(newValue)
+            Finally
+                _syncing = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnDisplayFormatStringChanged(e As DependencyPropertyChangedEventArgs)
+            If Not _syncing AndAlso EditValue IsNot Nothing Then
+                _syncing = True
+                Try
+                    Text = GetDisplayText(EditValue)
+                Finally
+                    _syncing = False
+                End Try
+            End If
+        End Sub
+
+        Public Sub SelectAll()
+            If TextBoxPart IsNot Nothing Then TextBoxPart.SelectAll()
+            SelectionStart = 0
+            SelectionLength = If(Text, "").Length
+        End Sub
+
+        Public Sub [Select](start As Integer, length As Integer)
+            If TextBoxPart IsNot Nothing Then TextBoxPart.Select(start, length)
+            SelectionStart = start
+            SelectionLength = length
+        End Sub
+
+        Public Property SelectedText As String
+            Get
+                If TextBoxPart IsNot Nothing Then Return TextBoxPart.SelectedText
+                Dim t As String = If(Text, "")
+                If SelectionStart >= t.Length Then Return ""
+                Return t.Substring(SelectionStart, Math.Min(SelectionLength, t.Length - SelectionStart))
+            End Get
+            Set(value As String)
+                If TextBoxPart IsNot Nothing Then TextBoxPart.SelectedText = value
+            End Set
+        End Property
+
+        Public Property CaretIndex As Integer
+            Get
+                If TextBoxPart IsNot Nothing Then Return TextBoxPart.CaretIndex
+                Return SelectionStart
+            End Get
+            Set(value As Integer)
+                If TextBoxPart IsNot Nothing Then TextBoxPart.CaretIndex = value
+                SelectionStart = value
+            End Set
+        End Property
+    End Class
+
+    Public Class TextEdit
+        Inherits TextEditBase
+        Public Shared ReadOnly MaskProperty As DependencyProperty = DependencyProperty.Register("Mask", GetType(String), GetType(TextEdit), New FrameworkPropertyMetadata(Nothing, AddressOf MaskChangedCallback))
+        Public Property Mask As String
+            Get
+                Return CType(GetValue(MaskProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(MaskProperty, value)
+            End Set
+        End Property
+        Private Shared Sub MaskChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, TextEdit).OnMaskChanged(e)
+        End Sub
+        Public Shared ReadOnly MaskTypeProperty As DependencyProperty = DependencyProperty.Register("MaskType", GetType(MaskType), GetType(TextEdit), New FrameworkPropertyMetadata(CType(Nothing, MaskType), AddressOf MaskTypeChangedCallback))
+        Public Property MaskType As MaskType
+            Get
+                Return CType(GetValue(MaskTypeProperty), MaskType)
+            End Get
+            Set(value As MaskType)
+                SetValue(MaskTypeProperty, value)
+            End Set
+        End Property
+        Private Shared Sub MaskTypeChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, TextEdit).OnMaskTypeChanged(e)
+        End Sub
+        Public Shared ReadOnly MaskUseAsDisplayFormatProperty As DependencyProperty = DependencyProperty.Register("MaskUseAsDisplayFormat", GetType(Boolean), GetType(TextEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean), AddressOf MaskUseAsDisplayFormatChangedCallback))
+        Public Property MaskUseAsDisplayFormat As Boolean
+            Get
+                Return CType(GetValue(MaskUseAsDisplayFormatProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(MaskUseAsDisplayFormatProperty, value)
+            End Set
+        End Property
+        Private Shared Sub MaskUseAsDisplayFormatChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, TextEdit).OnMaskUseAsDisplayFormatChanged(e)
+        End Sub
+        Public Shared ReadOnly MaskShowPlaceHoldersProperty As DependencyProperty = DependencyProperty.Register("MaskShowPlaceHolders", GetType(Boolean), GetType(TextEdit), New FrameworkPropertyMetadata(True))
+        Public Property MaskShowPlaceHolders As Boolean
+            Get
+                Return CType(GetValue(MaskShowPlaceHoldersProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(MaskShowPlaceHoldersProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly MaskIgnoreBlankProperty As DependencyProperty = DependencyProperty.Register("MaskIgnoreBlank", GetType(Boolean), GetType(TextEdit), New FrameworkPropertyMetadata(True))
+        Public Property MaskIgnoreBlank As Boolean
+            Get
+                Return CType(GetValue(MaskIgnoreBlankProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(MaskIgnoreBlankProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly MaskAutoCompleteProperty As DependencyProperty = DependencyProperty.Register("MaskAutoComplete", GetType(AutoCompleteType), GetType(TextEdit), New FrameworkPropertyMetadata(CType(Nothing, AutoCompleteType)))
+        Public Property MaskAutoComplete As AutoCompleteType
+            Get
+                Return CType(GetValue(MaskAutoCompleteProperty), AutoCompleteType)
+            End Get
+            Set(value As AutoCompleteType)
+                SetValue(MaskAutoCompleteProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly LabelPositionProperty As DependencyProperty = DependencyProperty.Register("LabelPosition", GetType(Dock), GetType(TextEdit), New FrameworkPropertyMetadata(CType(Nothing, Dock)))
+        Public Property LabelPosition As Dock
+            Get
+                Return CType(GetValue(LabelPositionProperty), Dock)
+            End Get
+            Set(value As Dock)
+                SetValue(LabelPositionProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly StyleSettingsProperty As DependencyProperty = DependencyProperty.Register("StyleSettings", GetType(BaseEditStyleSettings), GetType(TextEdit), New FrameworkPropertyMetadata(CType(Nothing, BaseEditStyleSettings)))
+        Public Property StyleSettings As BaseEditStyleSettings
+            Get
+                Return CType(GetValue(StyleSettingsProperty), BaseEditStyleSettings)
+            End Get
+            Set(value As BaseEditStyleSettings)
+                SetValue(StyleSettingsProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ValidateOnTextInputProperty As DependencyProperty = DependencyProperty.Register("ValidateOnTextInput", GetType(Boolean), GetType(TextEdit), New FrameworkPropertyMetadata(True))
+        Public Property ValidateOnTextInput As Boolean
+            Get
+                Return CType(GetValue(ValidateOnTextInputProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ValidateOnTextInputProperty, value)
+            End Set
+        End Property
+        Protected Overridable Sub OnMaskChanged(e As DependencyPropertyChangedEventArgs)
+            OnDisplayFormatStringChanged(e)
+        End Sub
+        Protected Overridable Sub OnMaskTypeChanged(e As DependencyPropertyChangedEventArgs)
+            OnDisplayFormatStringChanged(e)
+        End Sub
+        Protected Overridable Sub OnMaskUseAsDisplayFormatChanged(e As DependencyPropertyChangedEventArgs)
+            OnDisplayFormatStringChanged(e)
+        End Sub
+
+        Public Overrides Function GetDisplayText(value As Object) As String
+            If MaskUseAsDisplayFormat AndAlso MaskType = MaskType.Numeric AndAlso Not String.IsNullOrEmpty(Mask) AndAlso String.IsNullOrEmpty(DisplayFormatString) Then
+                Dim d As Decimal
+                If value IsNot Nothing AndAlso Not TypeOf value Is DBNull AndAlso Decimal.TryParse(Convert.ToString(value, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then
+                    Try
+                        Return d.ToString(Mask, CultureInfo.CurrentCulture)
+                    Catch ex As FormatException
+                        Return d.ToString(CultureInfo.CurrentCulture)
+                    End Try
+                End If
+            End If
+            Return MyBase.GetDisplayText(value)
+        End Function
+
+        Protected Overrides Function ParseText(text As String) As Object
+            If MaskType = MaskType.Numeric Then
+                If String.IsNullOrEmpty(text) Then Return Nothing
+                Dim d As Decimal
+                If Decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Return d
+            End If
+            Return text
+        End Function
+    End Class
+
+    Public Class ButtonInfo
+        Inherits ContentControl
+        Public Shared ReadOnly GlyphKindProperty As DependencyProperty = DependencyProperty.Register("GlyphKind", GetType(GlyphKind), GetType(ButtonInfo), New FrameworkPropertyMetadata(CType(Nothing, GlyphKind)))
+        Public Property GlyphKind As GlyphKind
+            Get
+                Return CType(GetValue(GlyphKindProperty), GlyphKind)
+            End Get
+            Set(value As GlyphKind)
+                SetValue(GlyphKindProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IsDefaultButtonProperty As DependencyProperty = DependencyProperty.Register("IsDefaultButton", GetType(Boolean), GetType(ButtonInfo), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property IsDefaultButton As Boolean
+            Get
+                Return CType(GetValue(IsDefaultButtonProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsDefaultButtonProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly CommandProperty As DependencyProperty = DependencyProperty.Register("Command", GetType(ICommand), GetType(ButtonInfo), New FrameworkPropertyMetadata(CType(Nothing, ICommand)))
+        Public Property Command As ICommand
+            Get
+                Return CType(GetValue(CommandProperty), ICommand)
+            End Get
+            Set(value As ICommand)
+                SetValue(CommandProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly CommandParameterProperty As DependencyProperty = DependencyProperty.Register("CommandParameter", GetType(Object), GetType(ButtonInfo), New FrameworkPropertyMetadata(Nothing))
+        Public Property CommandParameter As Object
+            Get
+                Return CType(GetValue(CommandParameterProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(CommandParameterProperty, value)
+            End Set
+        End Property
+        Public Event Click As RoutedEventHandler
+        Public Sub PerformClick()
+            RaiseEvent Click(Me, New RoutedEventArgs())
+            If Command IsNot Nothing AndAlso Command.CanExecute(CommandParameter) Then Command.Execute(CommandParameter)
+        End Sub
+    End Class
+
+    <ContentProperty("Buttons")>
+    Public Class ButtonEdit
+        Inherits TextEdit
+        Public Shared ReadOnly AllowDefaultButtonProperty As DependencyProperty = DependencyProperty.Register("AllowDefaultButton", GetType(Boolean), GetType(ButtonEdit), New FrameworkPropertyMetadata(True))
+        Public Property AllowDefaultButton As Boolean
+            Get
+                Return CType(GetValue(AllowDefaultButtonProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(AllowDefaultButtonProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IsTextEditableProperty As DependencyProperty = DependencyProperty.Register("IsTextEditable", GetType(Boolean), GetType(ButtonEdit), New FrameworkPropertyMetadata(True))
+        Public Property IsTextEditable As Boolean
+            Get
+                Return CType(GetValue(IsTextEditableProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsTextEditableProperty, value)
+            End Set
+        End Property
+        Public Event DefaultButtonClick As RoutedEventHandler
+        Private ReadOnly _buttons As New ObservableCollection(Of ButtonInfo)
+        Public ReadOnly Property Buttons As ObservableCollection(Of ButtonInfo)
+            Get
+                Return _buttons
+            End Get
+        End Property
+    End Class
+
+    Public Class PopupBaseEdit
+        Inherits ButtonEdit
+        Public Shared ReadOnly IsPopupOpenProperty As DependencyProperty = DependencyProperty.Register("IsPopupOpen", GetType(Boolean), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean), AddressOf IsPopupOpenChangedCallback))
+        Public Property IsPopupOpen As Boolean
+            Get
+                Return CType(GetValue(IsPopupOpenProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsPopupOpenProperty, value)
+            End Set
+        End Property
+        Private Shared Sub IsPopupOpenChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, PopupBaseEdit).OnIsPopupOpenChanged(e)
+        End Sub
+        Public Shared ReadOnly PopupWidthProperty As DependencyProperty = DependencyProperty.Register("PopupWidth", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
+        Public Property PopupWidth As Double
+            Get
+                Return CType(GetValue(PopupWidthProperty), Double)
+            End Get
+            Set(value As Double)
+                SetValue(PopupWidthProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly PopupHeightProperty As DependencyProperty = DependencyProperty.Register("PopupHeight", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
+        Public Property PopupHeight As Double
+            Get
+                Return CType(GetValue(PopupHeightProperty), Double)
+            End Get
+            Set(value As Double)
+                SetValue(PopupHeightProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ImmediatePopupProperty As DependencyProperty = DependencyProperty.Register("ImmediatePopup", GetType(Boolean), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property ImmediatePopup As Boolean
+            Get
+                Return CType(GetValue(ImmediatePopupProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ImmediatePopupProperty, value)
+            End Set
+        End Property
+        Public Event PopupOpened As RoutedEventHandler
+        Public Event PopupClosed As RoutedEventHandler
+        Public Event PopupOpening As RoutedEventHandler
+        Protected Overridable Sub OnIsPopupOpenChanged(e As DependencyPropertyChangedEventArgs)
+            If CBool(e.NewValue) Then
+                RaiseEvent PopupOpening(Me, New RoutedEventArgs())
+                RaiseEvent PopupOpened(Me, New RoutedEventArgs())
+            Else
+                RaiseEvent PopupClosed(Me, New RoutedEventArgs())
+            End If
+        End Sub
+        Public Sub ShowPopup()
+            IsPopupOpen = True
+        End Sub
+        Public Sub ClosePopup()
+            IsPopupOpen = False
+        End Sub
+    End Class
+
+    Public Class PopupCalcEdit
+        Inherits PopupBaseEdit
+        Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal), GetType(PopupCalcEdit), New FrameworkPropertyMetadata(CType(Nothing, Decimal), AddressOf ValueChangedCallback))
+        Public Property Value As Decimal
+            Get
+                Return CType(GetValue(ValueProperty), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue(ValueProperty, value)
+            End Set
+        End Property
+        Private Shared Sub ValueChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, PopupCalcEdit).OnValueChanged(e)
+        End Sub
+        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(PopupCalcEdit), New FrameworkPropertyMetadata(6))
+        Public Property Precision As Integer
+            Get
+                Return CType(GetValue(PrecisionProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(PrecisionProperty, value)
+            End Set
+        End Property
+        Private _inValue As Boolean
+        Public Sub New()
+            MaskType = MaskType.Numeric
+        End Sub
+        Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
+            If _inValue Then Return
+            _inValue = True
+            Try
+                EditValue = e.NewValue
+            Finally
+                _inValue = False
+            End Try
+        End Sub
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            MyBase.OnEditValueApplied(oldValue, newValue)
+            If _inValue Then Return
+            _inValue = True
+            Try
+                Dim d As Decimal
+                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
+            Finally
+                _inValue = False
+            End Try
+        End Sub
+    End Class
+
+    Public Class SpinEdit
+        Inherits TextEdit
+        Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal), GetType(SpinEdit), New FrameworkPropertyMetadata(CType(Nothing, Decimal), AddressOf ValueChangedCallback))
+        Public Property Value As Decimal
+            Get
+                Return CType(GetValue(ValueProperty), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue(ValueProperty, value)
+            End Set
+        End Property
+        Private Shared Sub ValueChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, SpinEdit).OnValueChanged(e)
+        End Sub
+        Public Shared ReadOnly MinValueProperty As DependencyProperty = DependencyProperty.Register("MinValue", GetType(Nullable(Of Decimal)), GetType(SpinEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property MinValue As Nullable(Of Decimal)
+            Get
+                Return CType(GetValue(MinValueProperty), Nullable(Of Decimal))
+            End Get
+            Set(value As Nullable(Of Decimal))
+                SetValue(MinValueProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly MaxValueProperty As DependencyProperty = DependencyProperty.Register("MaxValue", GetType(Nullable(Of Decimal)), GetType(SpinEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property MaxValue As Nullable(Of Decimal)
+            Get
+                Return CType(GetValue(MaxValueProperty), Nullable(Of Decimal))
+            End Get
+            Set(value As Nullable(Of Decimal))
+                SetValue(MaxValueProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IncrementProperty As DependencyProperty = DependencyProperty.Register("Increment", GetType(Decimal), GetType(SpinEdit), New FrameworkPropertyMetadata(1D))
+        Public Property Increment As Decimal
+            Get
+                Return CType(GetValue(IncrementProperty), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue(IncrementProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IsFloatValueProperty As DependencyProperty = DependencyProperty.Register("IsFloatValue", GetType(Boolean), GetType(SpinEdit), New FrameworkPropertyMetadata(True))
+        Public Property IsFloatValue As Boolean
+            Get
+                Return CType(GetValue(IsFloatValueProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsFloatValueProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly AllowRoundOutOfRangeValueProperty As DependencyProperty = DependencyProperty.Register("AllowRoundOutOfRangeValue", GetType(Boolean), GetType(SpinEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property AllowRoundOutOfRangeValue As Boolean
+            Get
+                Return CType(GetValue(AllowRoundOutOfRangeValueProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(AllowRoundOutOfRangeValueProperty, value)
+            End Set
+        End Property
+        Private _inValue As Boolean
+        Public Sub New()
+            MaskType = MaskType.Numeric
+        End Sub
+        Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
+            If _inValue Then Return
+            _inValue = True
+            Try
+                EditValue = e.NewValue
+            Finally
+                _inValue = False
+            End Try
+        End Sub
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            MyBase.OnEditValueApplied(oldValue, newValue)
+            If _inValue Then Return
+            _inValue = True
+            Try
+                Dim d As Decimal
+                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
+            Finally
+                _inValue = False
+            End Try
+        End Sub
+        ''' Raises or lowers the value by Increment, kept within MinValue..MaxValue.
+        Public Sub SpinUp()
+            SetSpun(Value + Increment)
+        End Sub
+        Public Sub SpinDown()
+            SetSpun(Value - Increment)
+        End Sub
+        Private Sub SetSpun(v As Decimal)
+            If MinValue.HasValue AndAlso v < MinValue.Value Then v = MinValue.Value
+            If MaxValue.HasValue AndAlso v > MaxValue.Value Then v = MaxValue.Value
+            If Not IsFloatValue Then v = Decimal.Truncate(v)
+            EditValue = v
+        End Sub
+        Protected Overrides Sub OnPreviewKeyDown(e As KeyEventArgs)
+            MyBase.OnPreviewKeyDown(e)
+            If e.Handled OrElse IsReadOnly Then Return
+            If e.Key = Key.Up Then
+                SpinUp() : e.Handled = True
+            ElseIf e.Key = Key.Down Then
+                SpinDown() : e.Handled = True
+            End If
+        End Sub
+    End Class
+
+    Public Class ComboBoxEditItem
+        Inherits ContentControl
+    End Class
+
+    Public Class LookUpEditBase
+        Inherits PopupBaseEdit
+        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf ItemsSourceChangedCallback))
+        Public Property ItemsSource As IEnumerable
+            Get
+                Return CType(GetValue(ItemsSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(ItemsSourceProperty, value)
+            End Set
+        End Property
+        Private Shared Sub ItemsSourceChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, LookUpEditBase).OnItemsSourceChanged(e)
+        End Sub
+        Public Shared ReadOnly DisplayMemberProperty As DependencyProperty = DependencyProperty.Register("DisplayMember", GetType(String), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf DisplayMemberChangedCallback))
+        Public Property DisplayMember As String
+            Get
+                Return CType(GetValue(DisplayMemberProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(DisplayMemberProperty, value)
+            End Set
+        End Property
+        Private Shared Sub DisplayMemberChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, LookUpEditBase).OnDisplayMemberChanged(e)
+        End Sub
+        Public Shared ReadOnly ValueMemberProperty As DependencyProperty = DependencyProperty.Register("ValueMember", GetType(String), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf ValueMemberChangedCallback))
+        Public Property ValueMember As String
+            Get
+                Return CType(GetValue(ValueMemberProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(ValueMemberProperty, value)
+            End Set
+        End Property
+        Private Shared Sub ValueMemberChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, LookUpEditBase).OnValueMemberChanged(e)
+        End Sub
+        Public Shared ReadOnly SelectedIndexProperty As DependencyProperty = DependencyProperty.Register("SelectedIndex", GetType(Integer), GetType(LookUpEditBase), New FrameworkPropertyMetadata(-1, AddressOf SelectedIndexChangedCallback))
+        Public Property SelectedIndex As Integer
+            Get
+                Return CType(GetValue(SelectedIndexProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(SelectedIndexProperty, value)
+            End Set
+        End Property
+        Private Shared Sub SelectedIndexChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, LookUpEditBase).OnSelectedIndexChanged(e)
+        End Sub
+        Public Shared ReadOnly SelectedItemProperty As DependencyProperty = DependencyProperty.Register("SelectedItem", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf SelectedItemChangedCallback))
+        Public Property SelectedItem As Object
+            Get
+                Return CType(GetValue(SelectedItemProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(SelectedItemProperty, value)
+            End Set
+        End Property
+        Private Shared Sub SelectedItemChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, LookUpEditBase).OnSelectedItemChanged(e)
+        End Sub
+        Public Shared ReadOnly AutoCompleteProperty As DependencyProperty = DependencyProperty.Register("AutoComplete", GetType(Boolean), GetType(LookUpEditBase), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property AutoComplete As Boolean
+            Get
+                Return CType(GetValue(AutoCompleteProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(AutoCompleteProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IncrementalSearchProperty As DependencyProperty = DependencyProperty.Register("IncrementalSearch", GetType(Boolean), GetType(LookUpEditBase), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property IncrementalSearch As Boolean
+            Get
+                Return CType(GetValue(IncrementalSearchProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IncrementalSearchProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly AddNewButtonPlacementProperty As DependencyProperty = DependencyProperty.Register("AddNewButtonPlacement", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
+        Public Property AddNewButtonPlacement As Object
+            Get
+                Return CType(GetValue(AddNewButtonPlacementProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(AddNewButtonPlacementProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly FilterConditionProperty As DependencyProperty = DependencyProperty.Register("FilterCondition", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
+        Public Property FilterCondition As Object
+            Get
+                Return CType(GetValue(FilterConditionProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(FilterConditionProperty, value)
+            End Set
+        End Property
+        Public Event ProcessNewValue As ProcessNewValueEventHandler
+        Public Event SelectedIndexChanged As RoutedEventHandler
+        Private ReadOnly _items As New ObservableCollection(Of Object)
+        Private _selecting As Boolean
+
+        Public ReadOnly Property Items As ObservableCollection(Of Object)
+            Get
+                Return _items
+            End Get
+        End Property
+
+        ''' The rows the editor offers: ItemsSource when set, else Items.
+        Public Function GetItemList() As IList
+            Dim src As Object = ItemsSource
+            If src Is Nothing Then Return _items
+            If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
+            If TypeOf src Is IList Then Return CType(src, IList)
+            If TypeOf src Is IListSource Then Return CType(src, IListSource).GetList()
+            Return CType(src, IEnumerable).Cast(Of Object)().ToList()
+        End Function
+
+        Public Shared Function GetMember(item As Object, member As String) As Object
+            If item Is Nothing Then Return Nothing
+            If String.IsNullOrEmpty(member) Then
+                If TypeOf item Is ContentControl Then Return CType(item, ContentControl).Content
+                Return item
+            End If
+            If TypeOf item Is DataRowView Then
+                Dim rv As DataRowView = CType(item, DataRowView)
+                If rv.DataView.Table.Columns.Contains(member) Then Return rv(member)
+                Return Nothing
+            End If
+            If TypeOf item Is DataRow Then Return CType(item, DataRow)(member)
+            Dim pd As PropertyDescriptor = TypeDescriptor.GetProperties(item).Find(member, True)
+            If pd Is Nothing Then Return Nothing
+            Return pd.GetValue(item)
+        End Function
+
+        Public Function GetValueOf(item As Object) As Object
+            Return GetMember(item, ValueMember)
+        End Function
+
+        Public Function GetDisplayOf(item As Object) As Object
+            Return GetMember(item, DisplayMember)
+        End Function
+
+        Public Overrides Function GetDisplayText(value As Object) As String
+            Dim list As IList = GetItemList()
+            For Each item As Object In list
+                If Object.Equals(GetValueOf(item), value) OrElse (value IsNot Nothing AndAlso Convert.ToString(GetValueOf(item)) = Convert.ToString(value)) Then
+                    Return Convert.ToString(GetDisplayOf(item))
+                End If
+            Next
+            Return MyBase.GetDisplayText(value)
+        End Function
+
+        Protected Overrides Function ParseText(text As String) As Object
+            Dim list As IList = GetItemList()
+            For Each item As Object In list
+                If Convert.ToString(GetDisplayOf(item)) = text Then Return GetValueOf(item)
+            Next
+            If Not String.IsNullOrEmpty(text) Then
+                Dim e As New ProcessNewValueEventArgs(text)
+                RaiseEvent ProcessNewValue(Me, e)
+            End If
+            Return If(IsTextEditable, CObj(text), EditValue)
+        End Function
+
+        Protected Overridable Sub OnItemsSourceChanged(e As DependencyPropertyChangedEventArgs)
+            SyncSelectionFromValue()
+        End Sub
+        Protected Overridable Sub OnDisplayMemberChanged(e As DependencyPropertyChangedEventArgs)
+        End Sub
+        Protected Overridable Sub OnValueMemberChanged(e As DependencyPropertyChangedEventArgs)
+            SyncSelectionFromValue()
+        End Sub
+
+        Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
+            If _selecting Then Return
+            Dim list As IList = GetItemList()
+            Dim i As Integer = CInt(e.NewValue)
+            _selecting = True
+            Try
+                SelectedItem = If(i >= 0 AndAlso i < list.Count, list(i), Nothing)
+                EditValue = If(SelectedItem Is Nothing, Nothing, GetValueOf(SelectedItem))
+            Finally
+                _selecting = False
+            End Try
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+        End Sub
+
+        Protected Overridable Sub OnSelectedItemChanged(e As DependencyPropertyChangedEventArgs)
+            If _selecting Then Return
+            Dim list As IList = GetItemList()
+            _selecting = True
+            Try
+                SelectedIndex = If(e.NewValue Is Nothing, -1, list.IndexOf(e.NewValue))
+                EditValue = If(e.NewValue Is Nothing, Nothing, GetValueOf(e.NewValue))
+            Finally
+                _selecting = False
+            End Try
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+        End Sub
+
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            MyBase.OnEditValueApplied(oldValue, newValue)
+            If Not _selecting Then SyncSelectionFromValue()
+        End Sub
+
+        Private Sub SyncSelectionFromValue()
+            If _selecting Then Return
+            Dim list As IList = GetItemList()
+            Dim found As Integer = -1
+            Dim v As Object = EditValue
+            If v IsNot Nothing Then
+                For i As Integer = 0 To list.Count - 1
+                    Dim iv As Object = GetValueOf(list(i))
+                    If Object.Equals(iv, v) OrElse Convert.ToString(iv) = Convert.ToString(v) Then found = i : Exit For
+                Next
+            End If
+            Dim oldIndex As Integer = SelectedIndex
+            _selecting = True
+            Try
+                SelectedIndex = found
+                SelectedItem = If(found >= 0, list(found), Nothing)
+            Finally
+                _selecting = False
+            End Try
+            If oldIndex <> found Then RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+        End Sub
+    End Class
+
+    Public Class ComboBoxEdit
+        Inherits LookUpEditBase
+    End Class
+
+    Public Class FontEdit
+        Inherits ComboBoxEdit
+        Public Sub New()
+            For Each f As FontFamily In Fonts.SystemFontFamilies.OrderBy(Function(x) x.Source)
+                Items.Add(f.Source)
+            Next
+        End Sub
+    End Class
+
+    Public Class ListBoxEdit
+        Inherits BaseEdit
+        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property ItemsSource As IEnumerable
+            Get
+                Return CType(GetValue(ItemsSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(ItemsSourceProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly DisplayMemberProperty As DependencyProperty = DependencyProperty.Register("DisplayMember", GetType(String), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property DisplayMember As String
+            Get
+                Return CType(GetValue(DisplayMemberProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(DisplayMemberProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ValueMemberProperty As DependencyProperty = DependencyProperty.Register("ValueMember", GetType(String), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property ValueMember As String
+            Get
+                Return CType(GetValue(ValueMemberProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(ValueMemberProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly SelectedIndexProperty As DependencyProperty = DependencyProperty.Register("SelectedIndex", GetType(Integer), GetType(ListBoxEdit), New FrameworkPropertyMetadata(-1, AddressOf SelectedIndexChangedCallback))
+        Public Property SelectedIndex As Integer
+            Get
+                Return CType(GetValue(SelectedIndexProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(SelectedIndexProperty, value)
+            End Set
+        End Property
+        Private Shared Sub SelectedIndexChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, ListBoxEdit).OnSelectedIndexChanged(e)
+        End Sub
+        Public Shared ReadOnly SelectedItemProperty As DependencyProperty = DependencyProperty.Register("SelectedItem", GetType(Object), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing, AddressOf SelectedItemChangedCallback))
+        Public Property SelectedItem As Object
+            Get
+                Return CType(GetValue(SelectedItemProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(SelectedItemProperty, value)
+            End Set
+        End Property
+        Private Shared Sub SelectedItemChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, ListBoxEdit).OnSelectedItemChanged(e)
+        End Sub
+        Public Shared ReadOnly SelectionModeProperty As DependencyProperty = DependencyProperty.Register("SelectionMode", GetType(SelectionMode), GetType(ListBoxEdit), New FrameworkPropertyMetadata(SelectionMode.Single))
+        Public Property SelectionMode As SelectionMode
+            Get
+                Return CType(GetValue(SelectionModeProperty), SelectionMode)
+            End Get
+            Set(value As SelectionMode)
+                SetValue(SelectionModeProperty, value)
+            End Set
+        End Property
+        Public Event SelectedIndexChanged As RoutedEventHandler
+        Private ReadOnly _items As New ObservableCollection(Of Object)
+        Private ReadOnly _selectedItems As New ObservableCollection(Of Object)
+        Private _selecting As Boolean
+        Public ReadOnly Property Items As ObservableCollection(Of Object)
+            Get
+                Return _items
+            End Get
+        End Property
+        Public ReadOnly Property SelectedItems As ObservableCollection(Of Object)
+            Get
+                Return _selectedItems
+            End Get
+        End Property
+        Private Function GetItemList() As IList
+            Dim src As Object = ItemsSource
+            If src Is Nothing Then Return _items
+            If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
+            If TypeOf src Is IList Then Return CType(src, IList)
+            Return CType(src, IEnumerable).Cast(Of Object)().ToList()
+        End Function
+        Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
+            If _selecting Then Return
+            Dim list As IList = GetItemList()
+            Dim i As Integer = CInt(e.NewValue)
+            _selecting = True
+            Try
+                SelectedItem = If(i >= 0 AndAlso i < list.Count, list(i), Nothing)
+                _selectedItems.Clear()
+                If SelectedItem IsNot Nothing Then _selectedItems.Add(SelectedItem)
+                EditValue = LookUpEditBase.GetMember(SelectedItem, ValueMember)
+            Finally
+                _selecting = False
+            End Try
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+        End Sub
+        Protected Overridable Sub OnSelectedItemChanged(e As DependencyPropertyChangedEventArgs)
+            If _selecting Then Return
+            SelectedIndex = If(e.NewValue Is Nothing, -1, GetItemList().IndexOf(e.NewValue))
+        End Sub
+    End Class
+
+    Public Class PasswordBoxEdit
+        Inherits TextEditBase
+        Public Property Password As String
+            Get
+                Return Text
+            End Get
+            Set(value As String)
+                Text = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CheckEdit
+        Inherits BaseEdit
+        Public Shared ReadOnly IsCheckedProperty As DependencyProperty = DependencyProperty.Register("IsChecked", GetType(Nullable(Of Boolean)), GetType(CheckEdit), New FrameworkPropertyMetadata(False, AddressOf IsCheckedChangedCallback))
+        Public Property IsChecked As Nullable(Of Boolean)
+            Get
+                Return CType(GetValue(IsCheckedProperty), Nullable(Of Boolean))
+            End Get
+            Set(value As Nullable(Of Boolean))
+                SetValue(IsCheckedProperty, value)
+            End Set
+        End Property
+        Private Shared Sub IsCheckedChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, CheckEdit).OnIsCheckedChanged(e)
+        End Sub
+        Public Shared ReadOnly ContentProperty As DependencyProperty = DependencyProperty.Register("Content", GetType(Object), GetType(CheckEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Property Content As Object
+            Get
+                Return CType(GetValue(ContentProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(ContentProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly IsThreeStateProperty As DependencyProperty = DependencyProperty.Register("IsThreeState", GetType(Boolean), GetType(CheckEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property IsThreeState As Boolean
+            Get
+                Return CType(GetValue(IsThreeStateProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(IsThreeStateProperty, value)
+            End Set
+        End Property
+        Public Event Checked As RoutedEventHandler
+        Public Event Unchecked As RoutedEventHandler
+        Public Event Indeterminate As RoutedEventHandler
+        Private _sync As Boolean
+        Protected Overridable Sub OnIsCheckedChanged(e As DependencyPropertyChangedEventArgs)
+            If Not _sync Then
+                _sync = True
+                Try
+                    EditValue = e.NewValue
+                Finally
+                    _sync = False
+                End Try
+            End If
+            Dim v As Nullable(Of Boolean) = CType(e.NewValue, Nullable(Of Boolean))
+            If Not v.HasValue Then
+                RaiseEvent Indeterminate(Me, New RoutedEventArgs())
+            ElseIf v.Value Then
+                RaiseEvent Checked(Me, New RoutedEventArgs())
+            Else
+                RaiseEvent Unchecked(Me, New RoutedEventArgs())
+            End If
+        End Sub
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            If _sync Then Return
+            _sync = True
+            Try
+                If newValue Is Nothing OrElse TypeOf newValue Is DBNull Then IsChecked = If(IsThreeState, CType(Nothing, Nullable(Of Boolean)), False) Else IsChecked = CBool(newValue)
+            Finally
+                _sync = False
+            End Try
+        End Sub
+        Protected Overrides Sub OnMouseLeftButtonUp(e As MouseButtonEventArgs)
+            MyBase.OnMouseLeftButtonUp(e)
+            If Not IsReadOnly AndAlso IsEnabled Then IsChecked = Not (IsChecked = True)
+        End Sub
+    End Class
+
+    Public Class ImageEdit
+        Inherits BaseEdit
+        Public Shared ReadOnly SourceProperty As DependencyProperty = DependencyProperty.Register("Source", GetType(ImageSource), GetType(ImageEdit), New FrameworkPropertyMetadata(Nothing, AddressOf SourceChangedCallback))
+        Public Property Source As ImageSource
+            Get
+                Return CType(GetValue(SourceProperty), ImageSource)
+            End Get
+            Set(value As ImageSource)
+                SetValue(SourceProperty, value)
+            End Set
+        End Property
+        Private Shared Sub SourceChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            CType(d, ImageEdit).OnSourceChanged(e)
+        End Sub
+        Public Shared ReadOnly ShowMenuProperty As DependencyProperty = DependencyProperty.Register("ShowMenu", GetType(Boolean), GetType(ImageEdit), New FrameworkPropertyMetadata(True))
+        Public Property ShowMenu As Boolean
+            Get
+                Return CType(GetValue(ShowMenuProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ShowMenuProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly StretchProperty As DependencyProperty = DependencyProperty.Register("Stretch", GetType(Stretch), GetType(ImageEdit), New FrameworkPropertyMetadata(Stretch.Uniform))
+        Public Property Stretch As Stretch
+            Get
+                Return CType(GetValue(StretchProperty), Stretch)
+            End Get
+            Set(value As Stretch)
+                SetValue(StretchProperty, value)
+            End Set
+        End Property
+        Private Shared ReadOnly ImageTemplate As ControlTemplate = MakeTemplate()
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim img As New FrameworkElementFactory(GetType(Image))
+            img.SetValue(Image.SourceProperty, New TemplateBindingExtension(SourceProperty))
+            img.SetValue(Image.StretchProperty, New TemplateBindingExtension(StretchProperty))
+            Return New ControlTemplate(GetType(ImageEdit)) With {.VisualTree = img}
+        End Function
+        Public Sub New()
+            Template = ImageTemplate
+        End Sub
+        Protected Overridable Sub OnSourceChanged(e As DependencyPropertyChangedEventArgs)
+            If Not Object.Equals(EditValue, e.NewValue) Then EditValue = e.NewValue
+        End Sub
+        Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
+            If TypeOf newValue Is ImageSource Then
+                Source = CType(newValue, ImageSource)
+            ElseIf TypeOf newValue Is Byte() Then
+                Dim bmp As New System.Windows.Media.Imaging.BitmapImage()
+                bmp.BeginInit()
+                bmp.StreamSource = New IO.MemoryStream(CType(newValue, Byte()))
+                bmp.CacheOption = System.Windows.Media.Imaging.BitmapCacheOption.OnLoad
+                bmp.EndInit()
+                Source = bmp
+            ElseIf newValue Is Nothing OrElse TypeOf newValue Is DBNull Then
+                Source = Nothing
+            End If
+        End Sub
+    End Class
+
+    Public Class Calculator
+        Inherits Control
+        Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal), GetType(Calculator), New FrameworkPropertyMetadata(CType(Nothing, Decimal)))
+        Public Property Value As Decimal
+            Get
+                Return CType(GetValue(ValueProperty), Decimal)
+            End Get
+            Set(value As Decimal)
+                SetValue(ValueProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(Calculator), New FrameworkPropertyMetadata(6))
+        Public Property Precision As Integer
+            Get
+                Return CType(GetValue(PrecisionProperty), Integer)
+            End Get
+            Set(value As Integer)
+                SetValue(PrecisionProperty, value)
+            End Set
+        End Property
+    End Class
+
+    Public Class SearchControl
+        Inherits Control
+        Public Shared ReadOnly SearchTextProperty As DependencyProperty = DependencyProperty.Register("SearchText", GetType(String), GetType(SearchControl), New FrameworkPropertyMetadata(Nothing))
+        Public Property SearchText As String
+            Get
+                Return CType(GetValue(SearchTextProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(SearchTextProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly NullTextProperty As DependencyProperty = DependencyProperty.Register("NullText", GetType(String), GetType(SearchControl), New FrameworkPropertyMetadata(Nothing))
+        Public Property NullText As String
+            Get
+                Return CType(GetValue(NullTextProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(NullTextProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly FilterCriteriaProperty As DependencyProperty = DependencyProperty.Register("FilterCriteria", GetType(Object), GetType(SearchControl), New FrameworkPropertyMetadata(Nothing))
+        Public Property FilterCriteria As Object
+            Get
+                Return CType(GetValue(FilterCriteriaProperty), Object)
+            End Get
+            Set(value As Object)
+                SetValue(FilterCriteriaProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ShowFindButtonProperty As DependencyProperty = DependencyProperty.Register("ShowFindButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Property ShowFindButton As Boolean
+            Get
+                Return CType(GetValue(ShowFindButtonProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ShowFindButtonProperty, value)
+            End Set
+        End Property
+        Public Shared ReadOnly ShowClearButtonProperty As DependencyProperty = DependencyProperty.Register("ShowClearButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(True))
+        Public Property ShowClearButton As Boolean
+            Get
+                Return CType(GetValue(ShowClearButtonProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(ShowClearButtonProperty, value)
+            End Set
+        End Property
+    End Class
+
+End Namespace
+

@@ -1,0 +1,20 @@
+' Stand-in for DevExpress 13.1 (DevExpress.Xpf.Grid): the link between the grid and its drawn rows.
+
+Namespace DevExpress.Xpf.Grid
+    Partial Public Class GridControl
+        Friend Property Presenter As GridPresenter
+
+        Protected Overrides Sub OnRowsInvalidated()
+            If Presenter IsNot Nothing Then Presenter.Dispatcher.BeginInvoke(New Action(AddressOf Presenter.ShowRows), Windows.Threading.DispatcherPriority.DataBind)
+        End Sub
+
+        Protected Overrides Sub OnCurrentShown()
+            If Presenter IsNot Nothing Then Presenter.ShowCurrent()
+        End Sub
+
+        Public Sub ScrollRowIntoView(rowHandle As Integer)
+            Dim row As Object = GetRow(rowHandle)
+            If Presenter IsNot Nothing AndAlso row IsNot Nothing Then Presenter.ScrollIntoView(row)
+        End Sub
+    End Class
+End Namespace
