@@ -536,9 +536,9 @@ BEGIN
 
     BEGIN TRANSACTION
     INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor,
-                                      tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani, atf, modir_id)
+                                      tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani, atf)
     VALUES (@tarikh, @sh, @sh, @moi, @id_tarafemo, 0, 0, 1, @shomareh, @tarikh, @id_user, 1, @sharh, 0, @ril, @sal,
-            CONVERT(nvarchar(20), @shomareh), @id_ashkhas)
+            CONVERT(nvarchar(20), @shomareh))
 
     IF ISNULL(@jam, 0) <> 0
     BEGIN
@@ -567,5 +567,154 @@ BEGIN
                                           tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani)
         VALUES (@tarikh, @sh, @sh, @moi_anbar, ISNULL(@anbar, 0), 0, 0, 1, @shomareh, @tarikh, @id_user, 1, @sharh, @ril, 0, @sal)
     COMMIT TRANSACTION
+END
+GO
+
+-- Value-added tax and withheld tax of a transfer voucher (arzesh_afzodeh_replace). @id_sanad is
+-- the voucher's expense (debit) or income (credit) line; the tax line goes in the same voucher
+-- with the counterparty @id_ashkhas in tafzil_2:
+--   @noe 1  VAT of an expense: debit line (id_other 21) on the purchase VAT account; the expense
+--           line gives up that amount.
+--   @noe 2  VAT of an income: credit line (id_other 22) on the sales VAT account; the income line
+--           gives up that amount.
+--   @noe 11 withheld tax: credit line (id_other 121) on the tax payable account; the payment
+--           (largest credit) line gives up that amount.
+--   @noe 3, 4, 13 remove the line of 1, 2, 11 and give the amount back.
+-- Accounts by title: "ارزش افزوده" under class 1 (purchases) / class 2 (sales), "مالیات" under class 2.
+IF OBJECT_ID(N'dbo.daraei_arzesh_afzodeh_hazineh_daramad') IS NOT NULL DROP PROCEDURE dbo.daraei_arzesh_afzodeh_hazineh_daramad
+GO
+CREATE PROCEDURE dbo.daraei_arzesh_afzodeh_hazineh_daramad @sal nvarchar(10), @id_sanad int, @ril float, @noe int,
+                                                           @id_ashkhas nvarchar(20), @ghardad int = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @tarikh nvarchar(10), @sh int
+    SELECT @tarikh = tarikh, @sh = shomareh_update FROM dbo.hesab_asnad_auto WHERE id = @id_sanad AND CONVERT(nvarchar(10), bayegani) = @sal
+    IF @tarikh IS NULL RETURN
+    DECLARE @id_other int = CASE WHEN @noe IN (1, 3) THEN 21 WHEN @noe IN (2, 4) THEN 22 WHEN @noe IN (11, 13) THEN 121 END
+    IF @id_other IS NULL RETURN
+    -- the line that gives up (or gets back) the amount
+    DECLARE @id_asl int = @id_sanad
+    IF @id_other = 121
+        SELECT TOP (1) @id_asl = id FROM dbo.hesab_asnad_auto
+        WHERE tarikh = @tarikh AND shomareh_update = @sh AND CONVERT(nvarchar(10), bayegani) = @sal
+          AND ISNULL(credit, 0) > 0 AND ISNULL(id_other, 0) NOT IN (21, 22, 121)
+        ORDER BY credit DESC
+
+    BEGIN TRANSACTION
+    IF @noe IN (3, 4, 13)
+    BEGIN
+        DECLARE @bargasht float = ISNULL((SELECT SUM(ISNULL(debit, 0) + ISNULL(credit, 0)) FROM dbo.hesab_asnad_auto
+                                          WHERE tarikh = @tarikh AND shomareh_update = @sh AND CONVERT(nvarchar(10), bayegani) = @sal
+                                            AND id_other = @id_other), 0)
+        DELETE FROM dbo.hesab_asnad_auto
+        WHERE tarikh = @tarikh AND shomareh_update = @sh AND CONVERT(nvarchar(10), bayegani) = @sal AND id_other = @id_other
+        UPDATE dbo.hesab_asnad_auto
+        SET debit = CASE WHEN @id_other = 21 THEN ISNULL(debit, 0) + @bargasht ELSE debit END,
+            credit = CASE WHEN @id_other IN (22, 121) THEN ISNULL(credit, 0) + @bargasht ELSE credit END
+        WHERE id = @id_asl
+    END
+    ELSE IF ISNULL(@ril, 0) > 0 AND NOT EXISTS (SELECT 1 FROM dbo.hesab_asnad_auto WHERE tarikh = @tarikh AND shomareh_update = @sh
+                                                   AND CONVERT(nvarchar(10), bayegani) = @sal AND id_other = @id_other)
+    BEGIN
+        DECLARE @moi int =
+            CASE @id_other
+                WHEN 21 THEN (SELECT TOP (1) id FROM dbo.hesab_moi WHERE moi_title LIKE N'%ارزش%افزوده%' ORDER BY CASE WHEN LEFT(CONVERT(nvarchar(20), id), 1) = N'1' THEN 0 ELSE 1 END, id)
+                WHEN 22 THEN (SELECT TOP (1) id FROM dbo.hesab_moi WHERE moi_title LIKE N'%ارزش%افزوده%' ORDER BY CASE WHEN LEFT(CONVERT(nvarchar(20), id), 1) = N'2' THEN 0 ELSE 1 END, id)
+                ELSE (SELECT TOP (1) id FROM dbo.hesab_moi WHERE moi_title LIKE N'%مالیات%' AND moi_title NOT LIKE N'%ارزش%افزوده%'
+                      ORDER BY CASE WHEN LEFT(CONVERT(nvarchar(20), id), 1) = N'2' THEN 0 ELSE 1 END, id) END
+        IF @moi IS NULL
+        BEGIN
+            ROLLBACK TRANSACTION
+            RAISERROR (N'حساب معین مالیات / ارزش افزوده تعریف نشده است', 16, 1)
+            RETURN
+        END
+        INSERT INTO dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, shomareh_auto, moi_id, tafzil_1, tafzil_2, tafzil_3, noe,
+                                          sharh, debit, credit, bayegani, atf, id_other, kod_hesabdar, sabt, modir_id)
+        SELECT tarikh, shomareh, shomareh_update, shomareh_auto, @moi, 0, TRY_CONVERT(int, @id_ashkhas), 0, noe,
+               CASE WHEN ISNULL(@ghardad, 0) = 1 THEN N'قرارداد - ' ELSE N'' END
+                 + CASE WHEN @id_other = 121 THEN N'مالیات کسر شده ' ELSE N'ارزش افزوده ' END + ISNULL(sharh, N''),
+               CASE WHEN @id_other = 21 THEN @ril ELSE 0 END, CASE WHEN @id_other IN (22, 121) THEN @ril ELSE 0 END,
+               bayegani, atf, @id_other, kod_hesabdar, sabt, modir_id
+        FROM dbo.hesab_asnad_auto WHERE id = @id_sanad
+        UPDATE dbo.hesab_asnad_auto
+        SET debit = CASE WHEN @id_other = 21 THEN ISNULL(debit, 0) - @ril ELSE debit END,
+            credit = CASE WHEN @id_other IN (22, 121) THEN ISNULL(credit, 0) - @ril ELSE credit END
+        WHERE id = @id_asl
+    END
+    COMMIT TRANSACTION
+END
+GO
+
+-- Additions and deductions of an invoice by the rules of afzodani_kharid_frosh (active rules of
+-- kind 1 purchase / 2 sale / 3 both, in force on the invoice date, for invoices whose total is
+-- within where_ril_as..where_ril_to): amount = ril_fix + darsadi_faktor x the invoice's lines with
+-- item codes within kod_as..kod_ta; kahesh_afzayesh 1 adds, 0 deducts. Each becomes one line of
+-- the rule's item (full_kod) on the invoice: purchase lines kod_noe_kharid 9, sale lines
+-- noe_ashkhas 71, both marked fild_baz 'afzodani'. @noe 1 purchase, 2 sale: the lines are
+-- rebuilt; @noe 11, 12: the lines are removed.
+IF OBJECT_ID(N'dbo.afzodanihaye_kharid_frosh') IS NOT NULL DROP PROCEDURE dbo.afzodanihaye_kharid_frosh
+GO
+CREATE PROCEDURE dbo.afzodanihaye_kharid_frosh @noe int, @shomareh nvarchar(20), @tarikh nvarchar(10)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @noe_faktor int = CASE WHEN @noe IN (1, 11) THEN 1 WHEN @noe IN (2, 12) THEN 2 END
+    IF @noe_faktor IS NULL OR TRY_CONVERT(bigint, @shomareh) IS NULL RETURN
+    DECLARE @sh bigint = TRY_CONVERT(bigint, @shomareh)
+
+    IF @noe_faktor = 1
+        DELETE FROM dbo.kharid WHERE shomareh_factor = @sh AND tarikh = @tarikh AND kod_noe_kharid = 9 AND fild_baz = N'afzodani'
+    ELSE
+        DELETE FROM dbo.frosh WHERE frosh_shomareh_factor = @sh AND tarikh_frosh = @tarikh AND noe_ashkhas = 71 AND fild_baz = N'afzodani'
+    IF @noe > 10 RETURN
+
+    -- the invoice's own lines
+    DECLARE @satr TABLE (kod_kala nvarchar(16), ril float)
+    IF @noe_faktor = 1
+        INSERT INTO @satr SELECT kod_kala, ISNULL(arzesh_kol, 0) FROM dbo.kharid
+        WHERE shomareh_factor = @sh AND tarikh = @tarikh AND ISNULL(tolidi, 0) = 0 AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3)
+    ELSE
+        INSERT INTO @satr SELECT kod_kala, ISNULL(arzesh_kol, 0) FROM dbo.frosh
+        WHERE frosh_shomareh_factor = @sh AND tarikh_frosh = @tarikh AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(noe_ashkhas, 0) <> 71
+    IF NOT EXISTS (SELECT 1 FROM @satr) RETURN
+    DECLARE @jam float = (SELECT SUM(ril) FROM @satr)
+
+    DECLARE @ghavaed TABLE (full_kod nvarchar(16), sharh nvarchar(500), mablagh float)
+    INSERT INTO @ghavaed
+    SELECT g.full_kod, g.sharh,
+           ROUND((ISNULL(g.ril_fix, 0) + ISNULL(g.darsadi_faktor, 0)
+                  * ISNULL((SELECT SUM(s.ril) FROM @satr s
+                            WHERE (ISNULL(g.kod_as, N'') = N'' OR s.kod_kala >= g.kod_as)
+                              AND (ISNULL(g.kod_ta, N'') = N'' OR s.kod_kala <= g.kod_ta)), 0))
+                 * CASE WHEN ISNULL(g.kahesh_afzayesh, 0) = 1 THEN 1 ELSE -1 END, 0)
+    FROM dbo.afzodani_kharid_frosh g
+    WHERE ISNULL(g.active, 0) = 1 AND ISNULL(g.full_kod, N'') <> N''
+      AND ISNULL(g.noe_form, 0) IN (@noe_faktor, 3)
+      AND (ISNULL(g.tarikh_ejra_az, N'') = N'' OR @tarikh >= g.tarikh_ejra_az)
+      AND (ISNULL(g.tarikh_ejra_ta, N'') = N'' OR @tarikh <= g.tarikh_ejra_ta)
+      AND (ISNULL(g.where_ril_as, 0) = 0 OR @jam >= g.where_ril_as)
+      AND (ISNULL(g.where_ril_to, 0) = 0 OR @jam <= g.where_ril_to)
+    DELETE FROM @ghavaed WHERE ISNULL(mablagh, 0) = 0
+    IF NOT EXISTS (SELECT 1 FROM @ghavaed) RETURN
+
+    IF @noe_faktor = 1
+        INSERT INTO dbo.kharid (kod_noe_kharid, tarikh, shomareh_factor, kod_froshandeh, bayegani, kod_anbar, kod_anbardar, kod_sandoghdar,
+                                kod_hesabdar, kod_kala, sharh_kala_dar_in_kharid, tedad, vazn, arzesh_kol, mojodi_aval_doreh, sabt_hesabdari,
+                                noe_ashkhas, tolidi, nahveh_tasvieh, fild_baz)
+        SELECT 9, @tarikh, @sh, h.kod_froshandeh, h.bayegani, h.kod_anbar, h.kod_anbardar, h.kod_sandoghdar, h.kod_hesabdar,
+               g.full_kod, g.sharh, 1, 0, g.mablagh, 0, 0, h.noe_ashkhas, 0, h.nahveh_tasvieh, N'afzodani'
+        FROM @ghavaed g
+        CROSS APPLY (SELECT TOP (1) * FROM dbo.kharid WHERE shomareh_factor = @sh AND tarikh = @tarikh AND ISNULL(tolidi, 0) = 0
+                                                         AND ISNULL(kod_noe_kharid, 0) IN (0, 1, 2, 3) ORDER BY id) h
+    ELSE
+        INSERT INTO dbo.frosh (noe_frosh, tarikh_frosh, frosh_shomareh_factor, kod_kharidar, bayegani, kod_anbar, kod_anbardar, kod_sandoghdar,
+                               kod_hesabdar, kod_kala, sharh_kala_dar_in_kharid, tedad, vazn, arzesh_kol, sabt_hesabdari, frosh_ba_tala,
+                               vaziat_tasvieh, noe_ashkhas, fild_baz)
+        SELECT h.noe_frosh, @tarikh, @sh, h.kod_kharidar, h.bayegani, h.kod_anbar, h.kod_anbardar, h.kod_sandoghdar, h.kod_hesabdar,
+               g.full_kod, g.sharh, 1, 0, g.mablagh, 0, 0, h.vaziat_tasvieh, 71, N'afzodani'
+        FROM @ghavaed g
+        CROSS APPLY (SELECT TOP (1) * FROM dbo.frosh WHERE frosh_shomareh_factor = @sh AND tarikh_frosh = @tarikh
+                                                        AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(noe_ashkhas, 0) <> 71 ORDER BY id) h
 END
 GO
