@@ -16,18 +16,24 @@ CREATE TABLE dbo.[acc_user] (
     [user_sal_change] nvarchar(4) NULL,
     [markaz] int NULL,
     [style] nvarchar(100) NULL,
-    [factor_use_user] nvarchar(100) NULL
+    [factor_use_user] int NULL
 );
 GO
-IF COL_LENGTH('dbo.acc_user','acc_user_name') IS NULL ALTER TABLE dbo.[acc_user] ADD [acc_user_name] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.acc_user','acc_user_pass') IS NULL ALTER TABLE dbo.[acc_user] ADD [acc_user_pass] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.acc_user','user_login') IS NULL ALTER TABLE dbo.[acc_user] ADD [user_login] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.acc_user','user_noe') IS NULL ALTER TABLE dbo.[acc_user] ADD [user_noe] int NULL;
-IF COL_LENGTH('dbo.acc_user','user_noe_chap_frosh') IS NULL ALTER TABLE dbo.[acc_user] ADD [user_noe_chap_frosh] int NULL;
-IF COL_LENGTH('dbo.acc_user','user_sal_change') IS NULL ALTER TABLE dbo.[acc_user] ADD [user_sal_change] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.acc_user','markaz') IS NULL ALTER TABLE dbo.[acc_user] ADD [markaz] int NULL;
-IF COL_LENGTH('dbo.acc_user','style') IS NULL ALTER TABLE dbo.[acc_user] ADD [style] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.acc_user','factor_use_user') IS NULL ALTER TABLE dbo.[acc_user] ADD [factor_use_user] nvarchar(100) NULL;
+-- add the columns an older acc_user lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'acc_user_name', N'nvarchar(100) NULL'),
+    (N'acc_user_pass', N'nvarchar(500) NULL'),
+    (N'user_login', N'nvarchar(100) NULL'),
+    (N'user_noe', N'int NULL'),
+    (N'user_noe_chap_frosh', N'int NULL'),
+    (N'user_sal_change', N'nvarchar(4) NULL'),
+    (N'markaz', N'int NULL'),
+    (N'style', N'nvarchar(100) NULL'),
+    (N'factor_use_user', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[acc_user] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.acc_user', n) IS NULL;
+IF OBJECT_ID(N'dbo.acc_user', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.afzodani_kharid_frosh', N'U') IS NULL AND OBJECT_ID(N'dbo.afzodani_kharid_frosh') IS NULL
 CREATE TABLE dbo.[afzodani_kharid_frosh] (
@@ -49,21 +55,27 @@ CREATE TABLE dbo.[afzodani_kharid_frosh] (
     [active] bit NULL
 );
 GO
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','full_kod') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [full_kod] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','kod_as') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [kod_as] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','kod_ta') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [kod_ta] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','sharh') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [sharh] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','where_ril_as') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [where_ril_as] float NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','where_ril_to') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [where_ril_to] float NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','ril_fix') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [ril_fix] float NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','darsadi_faktor') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [darsadi_faktor] float NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','noe_form') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [noe_form] int NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','kod_moein') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [kod_moein] int NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','tarikh_ejra_az') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [tarikh_ejra_az] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','tarikh_ejra_ta') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [tarikh_ejra_ta] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','kahesh_afzayesh') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [kahesh_afzayesh] int NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','kod_tafzili') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [kod_tafzili] int NULL;
-IF COL_LENGTH('dbo.afzodani_kharid_frosh','active') IS NULL ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [active] bit NULL;
+-- add the columns an older afzodani_kharid_frosh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'full_kod', N'nvarchar(16) NULL'),
+    (N'kod_as', N'nvarchar(16) NULL'),
+    (N'kod_ta', N'nvarchar(16) NULL'),
+    (N'sharh', N'nvarchar(500) NULL'),
+    (N'where_ril_as', N'float NULL'),
+    (N'where_ril_to', N'float NULL'),
+    (N'ril_fix', N'float NULL'),
+    (N'darsadi_faktor', N'float NULL'),
+    (N'noe_form', N'int NULL'),
+    (N'kod_moein', N'int NULL'),
+    (N'tarikh_ejra_az', N'nvarchar(10) NULL'),
+    (N'tarikh_ejra_ta', N'nvarchar(10) NULL'),
+    (N'kahesh_afzayesh', N'int NULL'),
+    (N'kod_tafzili', N'int NULL'),
+    (N'active', N'bit NULL');
+SELECT @s += N'ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.afzodani_kharid_frosh', n) IS NULL;
+IF OBJECT_ID(N'dbo.afzodani_kharid_frosh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.amval', N'U') IS NULL AND OBJECT_ID(N'dbo.amval') IS NULL
 CREATE TABLE dbo.[amval] (
@@ -83,19 +95,25 @@ CREATE TABLE dbo.[amval] (
     [tarikh_frosh] nvarchar(10) NULL
 );
 GO
-IF COL_LENGTH('dbo.amval','id_frosh') IS NULL ALTER TABLE dbo.[amval] ADD [id_frosh] int NULL;
-IF COL_LENGTH('dbo.amval','tarikh_shoroe') IS NULL ALTER TABLE dbo.[amval] ADD [tarikh_shoroe] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.amval','arzesh_esghat') IS NULL ALTER TABLE dbo.[amval] ADD [arzesh_esghat] float NULL;
-IF COL_LENGTH('dbo.amval','markaz_hazineh') IS NULL ALTER TABLE dbo.[amval] ADD [markaz_hazineh] int NULL;
-IF COL_LENGTH('dbo.amval','bayegani') IS NULL ALTER TABLE dbo.[amval] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.amval','sharh_daraei') IS NULL ALTER TABLE dbo.[amval] ADD [sharh_daraei] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.amval','estehlak_anbashteh') IS NULL ALTER TABLE dbo.[amval] ADD [estehlak_anbashteh] float NULL;
-IF COL_LENGTH('dbo.amval','estehlak_jari') IS NULL ALTER TABLE dbo.[amval] ADD [estehlak_jari] float NULL;
-IF COL_LENGTH('dbo.amval','kod_kharidar') IS NULL ALTER TABLE dbo.[amval] ADD [kod_kharidar] int NULL;
-IF COL_LENGTH('dbo.amval','name_tahvil_girandeh') IS NULL ALTER TABLE dbo.[amval] ADD [name_tahvil_girandeh] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.amval','pelak') IS NULL ALTER TABLE dbo.[amval] ADD [pelak] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.amval','ril_frosh') IS NULL ALTER TABLE dbo.[amval] ADD [ril_frosh] float NULL;
-IF COL_LENGTH('dbo.amval','tarikh_frosh') IS NULL ALTER TABLE dbo.[amval] ADD [tarikh_frosh] nvarchar(10) NULL;
+-- add the columns an older amval lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_frosh', N'int NULL'),
+    (N'tarikh_shoroe', N'nvarchar(10) NULL'),
+    (N'arzesh_esghat', N'float NULL'),
+    (N'markaz_hazineh', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'sharh_daraei', N'nvarchar(500) NULL'),
+    (N'estehlak_anbashteh', N'float NULL'),
+    (N'estehlak_jari', N'float NULL'),
+    (N'kod_kharidar', N'int NULL'),
+    (N'name_tahvil_girandeh', N'nvarchar(250) NULL'),
+    (N'pelak', N'nvarchar(100) NULL'),
+    (N'ril_frosh', N'float NULL'),
+    (N'tarikh_frosh', N'nvarchar(10) NULL');
+SELECT @s += N'ALTER TABLE dbo.[amval] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.amval', n) IS NULL;
+IF OBJECT_ID(N'dbo.amval', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.amval_nerkh', N'U') IS NULL AND OBJECT_ID(N'dbo.amval_nerkh') IS NULL
 CREATE TABLE dbo.[amval_nerkh] (
@@ -105,9 +123,15 @@ CREATE TABLE dbo.[amval_nerkh] (
     [estehlak_nerkh] float NULL
 );
 GO
-IF COL_LENGTH('dbo.amval_nerkh','kod_daraei') IS NULL ALTER TABLE dbo.[amval_nerkh] ADD [kod_daraei] int NULL;
-IF COL_LENGTH('dbo.amval_nerkh','moein_zakhireh') IS NULL ALTER TABLE dbo.[amval_nerkh] ADD [moein_zakhireh] int NULL;
-IF COL_LENGTH('dbo.amval_nerkh','estehlak_nerkh') IS NULL ALTER TABLE dbo.[amval_nerkh] ADD [estehlak_nerkh] float NULL;
+-- add the columns an older amval_nerkh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_daraei', N'int NULL'),
+    (N'moein_zakhireh', N'int NULL'),
+    (N'estehlak_nerkh', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[amval_nerkh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.amval_nerkh', n) IS NULL;
+IF OBJECT_ID(N'dbo.amval_nerkh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.ashkhas', N'U') IS NULL AND OBJECT_ID(N'dbo.ashkhas') IS NULL
 CREATE TABLE dbo.[ashkhas] (
@@ -130,22 +154,28 @@ CREATE TABLE dbo.[ashkhas] (
     [ril_etebar] float NULL
 );
 GO
-IF COL_LENGTH('dbo.ashkhas','name') IS NULL ALTER TABLE dbo.[ashkhas] ADD [name] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.ashkhas','address') IS NULL ALTER TABLE dbo.[ashkhas] ADD [address] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.ashkhas','mobile_1') IS NULL ALTER TABLE dbo.[ashkhas] ADD [mobile_1] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','mobile_2') IS NULL ALTER TABLE dbo.[ashkhas] ADD [mobile_2] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','tel') IS NULL ALTER TABLE dbo.[ashkhas] ADD [tel] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','fax') IS NULL ALTER TABLE dbo.[ashkhas] ADD [fax] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','email') IS NULL ALTER TABLE dbo.[ashkhas] ADD [email] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.ashkhas','noe') IS NULL ALTER TABLE dbo.[ashkhas] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.ashkhas','image_kod') IS NULL ALTER TABLE dbo.[ashkhas] ADD [image_kod] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.ashkhas','noe_ashkhas') IS NULL ALTER TABLE dbo.[ashkhas] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.ashkhas','adress_shahr') IS NULL ALTER TABLE dbo.[ashkhas] ADD [adress_shahr] int NULL;
-IF COL_LENGTH('dbo.ashkhas','kod_posti') IS NULL ALTER TABLE dbo.[ashkhas] ADD [kod_posti] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','sh_eghtesadi') IS NULL ALTER TABLE dbo.[ashkhas] ADD [sh_eghtesadi] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','sh_sabt_meli') IS NULL ALTER TABLE dbo.[ashkhas] ADD [sh_sabt_meli] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','kontrol_kod_daraei') IS NULL ALTER TABLE dbo.[ashkhas] ADD [kontrol_kod_daraei] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.ashkhas','ril_etebar') IS NULL ALTER TABLE dbo.[ashkhas] ADD [ril_etebar] float NULL;
+-- add the columns an older ashkhas lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(250) NULL'),
+    (N'address', N'nvarchar(500) NULL'),
+    (N'mobile_1', N'nvarchar(50) NULL'),
+    (N'mobile_2', N'nvarchar(50) NULL'),
+    (N'tel', N'nvarchar(50) NULL'),
+    (N'fax', N'nvarchar(50) NULL'),
+    (N'email', N'nvarchar(100) NULL'),
+    (N'noe', N'int NULL'),
+    (N'image_kod', N'nvarchar(100) NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'adress_shahr', N'int NULL'),
+    (N'kod_posti', N'nvarchar(50) NULL'),
+    (N'sh_eghtesadi', N'nvarchar(50) NULL'),
+    (N'sh_sabt_meli', N'nvarchar(50) NULL'),
+    (N'kontrol_kod_daraei', N'nvarchar(50) NULL'),
+    (N'ril_etebar', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[ashkhas] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.ashkhas', n) IS NULL;
+IF OBJECT_ID(N'dbo.ashkhas', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.ashkhas_sayer', N'U') IS NULL AND OBJECT_ID(N'dbo.ashkhas_sayer') IS NULL
 CREATE TABLE dbo.[ashkhas_sayer] (
@@ -154,8 +184,14 @@ CREATE TABLE dbo.[ashkhas_sayer] (
     [control_sorat_hesab] int NULL
 );
 GO
-IF COL_LENGTH('dbo.ashkhas_sayer','sayer') IS NULL ALTER TABLE dbo.[ashkhas_sayer] ADD [sayer] nvarchar(4000) NULL;
-IF COL_LENGTH('dbo.ashkhas_sayer','control_sorat_hesab') IS NULL ALTER TABLE dbo.[ashkhas_sayer] ADD [control_sorat_hesab] int NULL;
+-- add the columns an older ashkhas_sayer lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'sayer', N'nvarchar(4000) NULL'),
+    (N'control_sorat_hesab', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[ashkhas_sayer] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.ashkhas_sayer', n) IS NULL;
+IF OBJECT_ID(N'dbo.ashkhas_sayer', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.bors', N'U') IS NULL AND OBJECT_ID(N'dbo.bors') IS NULL
 CREATE TABLE dbo.[bors] (
@@ -164,8 +200,14 @@ CREATE TABLE dbo.[bors] (
     [sarmayeh] float NULL
 );
 GO
-IF COL_LENGTH('dbo.bors','tarikh') IS NULL ALTER TABLE dbo.[bors] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.bors','sarmayeh') IS NULL ALTER TABLE dbo.[bors] ADD [sarmayeh] float NULL;
+-- add the columns an older bors lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'sarmayeh', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[bors] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.bors', n) IS NULL;
+IF OBJECT_ID(N'dbo.bors', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.city', N'U') IS NULL AND OBJECT_ID(N'dbo.city') IS NULL
 CREATE TABLE dbo.[city] (
@@ -174,8 +216,14 @@ CREATE TABLE dbo.[city] (
     [provinceid] int NULL
 );
 GO
-IF COL_LENGTH('dbo.city','city') IS NULL ALTER TABLE dbo.[city] ADD [city] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.city','provinceid') IS NULL ALTER TABLE dbo.[city] ADD [provinceid] int NULL;
+-- add the columns an older city lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'city', N'nvarchar(100) NULL'),
+    (N'provinceid', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[city] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.city', n) IS NULL;
+IF OBJECT_ID(N'dbo.city', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.daryaft', N'U') IS NULL AND OBJECT_ID(N'dbo.daryaft') IS NULL
 CREATE TABLE dbo.[daryaft] (
@@ -204,28 +252,34 @@ CREATE TABLE dbo.[daryaft] (
     [bayegani] nvarchar(4) NULL
 );
 GO
-IF COL_LENGTH('dbo.daryaft','shomareh_ghabz_daryaft') IS NULL ALTER TABLE dbo.[daryaft] ADD [shomareh_ghabz_daryaft] int NULL;
-IF COL_LENGTH('dbo.daryaft','tarikh_ghabz_daryaft') IS NULL ALTER TABLE dbo.[daryaft] ADD [tarikh_ghabz_daryaft] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.daryaft','kod_pardakht_konandeh') IS NULL ALTER TABLE dbo.[daryaft] ADD [kod_pardakht_konandeh] int NULL;
-IF COL_LENGTH('dbo.daryaft','noe_daryaft') IS NULL ALTER TABLE dbo.[daryaft] ADD [noe_daryaft] int NULL;
-IF COL_LENGTH('dbo.daryaft','tarikh') IS NULL ALTER TABLE dbo.[daryaft] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.daryaft','shomareh_frosh') IS NULL ALTER TABLE dbo.[daryaft] ADD [shomareh_frosh] int NULL;
-IF COL_LENGTH('dbo.daryaft','sharh') IS NULL ALTER TABLE dbo.[daryaft] ADD [sharh] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.daryaft','sabt') IS NULL ALTER TABLE dbo.[daryaft] ADD [sabt] bit NULL;
-IF COL_LENGTH('dbo.daryaft','ril') IS NULL ALTER TABLE dbo.[daryaft] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.daryaft','ril_taffikh_ezafeh_kasri') IS NULL ALTER TABLE dbo.[daryaft] ADD [ril_taffikh_ezafeh_kasri] float NULL;
-IF COL_LENGTH('dbo.daryaft','shomareh_chek') IS NULL ALTER TABLE dbo.[daryaft] ADD [shomareh_chek] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.daryaft','shomareh_jari') IS NULL ALTER TABLE dbo.[daryaft] ADD [shomareh_jari] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.daryaft','tarikh_chek') IS NULL ALTER TABLE dbo.[daryaft] ADD [tarikh_chek] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.daryaft','bank_name') IS NULL ALTER TABLE dbo.[daryaft] ADD [bank_name] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.daryaft','serial_chek') IS NULL ALTER TABLE dbo.[daryaft] ADD [serial_chek] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.daryaft','kod_daryaf_konandeh') IS NULL ALTER TABLE dbo.[daryaft] ADD [kod_daryaf_konandeh] int NULL;
-IF COL_LENGTH('dbo.daryaft','kod_sandoghdar') IS NULL ALTER TABLE dbo.[daryaft] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.daryaft','kod_bank_vagozari') IS NULL ALTER TABLE dbo.[daryaft] ADD [kod_bank_vagozari] int NULL;
-IF COL_LENGTH('dbo.daryaft','tarikh_vagozari') IS NULL ALTER TABLE dbo.[daryaft] ADD [tarikh_vagozari] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.daryaft','tarikh_vosul_vagozari') IS NULL ALTER TABLE dbo.[daryaft] ADD [tarikh_vosul_vagozari] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.daryaft','noe_ashkhas') IS NULL ALTER TABLE dbo.[daryaft] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.daryaft','bayegani') IS NULL ALTER TABLE dbo.[daryaft] ADD [bayegani] nvarchar(4) NULL;
+-- add the columns an older daryaft lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'shomareh_ghabz_daryaft', N'int NULL'),
+    (N'tarikh_ghabz_daryaft', N'nvarchar(10) NULL'),
+    (N'kod_pardakht_konandeh', N'int NULL'),
+    (N'noe_daryaft', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'shomareh_frosh', N'int NULL'),
+    (N'sharh', N'nvarchar(500) NULL'),
+    (N'sabt', N'bit NULL'),
+    (N'ril', N'float NULL'),
+    (N'ril_taffikh_ezafeh_kasri', N'float NULL'),
+    (N'shomareh_chek', N'nvarchar(50) NULL'),
+    (N'shomareh_jari', N'nvarchar(50) NULL'),
+    (N'tarikh_chek', N'nvarchar(10) NULL'),
+    (N'bank_name', N'nvarchar(100) NULL'),
+    (N'serial_chek', N'nvarchar(50) NULL'),
+    (N'kod_daryaf_konandeh', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'kod_bank_vagozari', N'int NULL'),
+    (N'tarikh_vagozari', N'nvarchar(10) NULL'),
+    (N'tarikh_vosul_vagozari', N'nvarchar(10) NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL');
+SELECT @s += N'ALTER TABLE dbo.[daryaft] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.daryaft', n) IS NULL;
+IF OBJECT_ID(N'dbo.daryaft', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.dastrasi_new', N'U') IS NULL AND OBJECT_ID(N'dbo.dastrasi_new') IS NULL
 CREATE TABLE dbo.[dastrasi_new] (
@@ -250,24 +304,30 @@ CREATE TABLE dbo.[dastrasi_new] (
     [sayer5] int NULL
 );
 GO
-IF COL_LENGTH('dbo.dastrasi_new','name_form') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [name_form] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.dastrasi_new','noe') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','modir') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [modir] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','modir_mali') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [modir_mali] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','modir_frosh') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [modir_frosh] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','raeis_hesabdari') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [raeis_hesabdari] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','hesabdar') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [hesabdar] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sandoghdar') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sandoghdar] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','anbardar') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [anbardar] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','karpardaz') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [karpardaz] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','froshandeh1') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [froshandeh1] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','froshandeh2') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [froshandeh2] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','froshandeh3') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [froshandeh3] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sayer1') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sayer1] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sayer2') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sayer2] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sayer3') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sayer3] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sayer4') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sayer4] int NULL;
-IF COL_LENGTH('dbo.dastrasi_new','sayer5') IS NULL ALTER TABLE dbo.[dastrasi_new] ADD [sayer5] int NULL;
+-- add the columns an older dastrasi_new lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name_form', N'nvarchar(100) NULL'),
+    (N'noe', N'int NULL'),
+    (N'modir', N'int NULL'),
+    (N'modir_mali', N'int NULL'),
+    (N'modir_frosh', N'int NULL'),
+    (N'raeis_hesabdari', N'int NULL'),
+    (N'hesabdar', N'int NULL'),
+    (N'sandoghdar', N'int NULL'),
+    (N'anbardar', N'int NULL'),
+    (N'karpardaz', N'int NULL'),
+    (N'froshandeh1', N'int NULL'),
+    (N'froshandeh2', N'int NULL'),
+    (N'froshandeh3', N'int NULL'),
+    (N'sayer1', N'int NULL'),
+    (N'sayer2', N'int NULL'),
+    (N'sayer3', N'int NULL'),
+    (N'sayer4', N'int NULL'),
+    (N'sayer5', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[dastrasi_new] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.dastrasi_new', n) IS NULL;
+IF OBJECT_ID(N'dbo.dastrasi_new', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.frosh', N'U') IS NULL AND OBJECT_ID(N'dbo.frosh') IS NULL
 CREATE TABLE dbo.[frosh] (
@@ -309,41 +369,47 @@ CREATE TABLE dbo.[frosh] (
     [frosh_time] datetime NULL CONSTRAINT DF_frosh_frosh_time DEFAULT (getdate())
 );
 GO
-IF COL_LENGTH('dbo.frosh','noe_frosh') IS NULL ALTER TABLE dbo.[frosh] ADD [noe_frosh] int NULL;
-IF COL_LENGTH('dbo.frosh','tarikh_frosh') IS NULL ALTER TABLE dbo.[frosh] ADD [tarikh_frosh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh','kod_kharidar') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_kharidar] int NULL;
-IF COL_LENGTH('dbo.frosh','frosh_shomareh_factor') IS NULL ALTER TABLE dbo.[frosh] ADD [frosh_shomareh_factor] int NULL;
-IF COL_LENGTH('dbo.frosh','vaziat_tasvieh') IS NULL ALTER TABLE dbo.[frosh] ADD [vaziat_tasvieh] int NULL;
-IF COL_LENGTH('dbo.frosh','shomareh_sanad') IS NULL ALTER TABLE dbo.[frosh] ADD [shomareh_sanad] int NULL;
-IF COL_LENGTH('dbo.frosh','sabt_hesabdari') IS NULL ALTER TABLE dbo.[frosh] ADD [sabt_hesabdari] bit NULL;
-IF COL_LENGTH('dbo.frosh','bayegani') IS NULL ALTER TABLE dbo.[frosh] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.frosh','kod_anbardar') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_anbardar] int NULL;
-IF COL_LENGTH('dbo.frosh','kod_sandoghdar') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.frosh','kod_hesabdar') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_hesabdar] int NULL;
-IF COL_LENGTH('dbo.frosh','tarikh_eslah') IS NULL ALTER TABLE dbo.[frosh] ADD [tarikh_eslah] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh','kod_eslah_konandeh') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_eslah_konandeh] int NULL;
-IF COL_LENGTH('dbo.frosh','kod_anbar') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.frosh','kod_kala') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.frosh','sharh_kala_dar_in_kharid') IS NULL ALTER TABLE dbo.[frosh] ADD [sharh_kala_dar_in_kharid] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.frosh','vazn') IS NULL ALTER TABLE dbo.[frosh] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.frosh','tedad') IS NULL ALTER TABLE dbo.[frosh] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.frosh','ayar_tala') IS NULL ALTER TABLE dbo.[frosh] ADD [ayar_tala] float NULL;
-IF COL_LENGTH('dbo.frosh','standard_vazn') IS NULL ALTER TABLE dbo.[frosh] ADD [standard_vazn] float NULL;
-IF COL_LENGTH('dbo.frosh','ojrat_ril') IS NULL ALTER TABLE dbo.[frosh] ADD [ojrat_ril] float NULL;
-IF COL_LENGTH('dbo.frosh','ojrat_darsad_tala') IS NULL ALTER TABLE dbo.[frosh] ADD [ojrat_darsad_tala] float NULL;
-IF COL_LENGTH('dbo.frosh','arzesh_roz_tala') IS NULL ALTER TABLE dbo.[frosh] ADD [arzesh_roz_tala] float NULL;
-IF COL_LENGTH('dbo.frosh','arzesh_kol') IS NULL ALTER TABLE dbo.[frosh] ADD [arzesh_kol] float NULL;
-IF COL_LENGTH('dbo.frosh','javaher_ril') IS NULL ALTER TABLE dbo.[frosh] ADD [javaher_ril] float NULL;
-IF COL_LENGTH('dbo.frosh','frosh_ba_tala') IS NULL ALTER TABLE dbo.[frosh] ADD [frosh_ba_tala] bit NULL;
-IF COL_LENGTH('dbo.frosh','tarikh_bargasht') IS NULL ALTER TABLE dbo.[frosh] ADD [tarikh_bargasht] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh','darsad_arzesh_amani') IS NULL ALTER TABLE dbo.[frosh] ADD [darsad_arzesh_amani] float NULL;
-IF COL_LENGTH('dbo.frosh','darsad_takhfif') IS NULL ALTER TABLE dbo.[frosh] ADD [darsad_takhfif] float NULL;
-IF COL_LENGTH('dbo.frosh','ghimat_tamam_shodeh_frosh') IS NULL ALTER TABLE dbo.[frosh] ADD [ghimat_tamam_shodeh_frosh] float NULL;
-IF COL_LENGTH('dbo.frosh','kod_bed_bes_va_raygan') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_bed_bes_va_raygan] int NULL;
-IF COL_LENGTH('dbo.frosh','noe_ashkhas') IS NULL ALTER TABLE dbo.[frosh] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.frosh','kod_frosh') IS NULL ALTER TABLE dbo.[frosh] ADD [kod_frosh] int NULL;
-IF COL_LENGTH('dbo.frosh','fild_baz') IS NULL ALTER TABLE dbo.[frosh] ADD [fild_baz] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.frosh','frosh_time') IS NULL ALTER TABLE dbo.[frosh] ADD [frosh_time] datetime NULL CONSTRAINT DF_frosh_frosh_time DEFAULT (getdate());
+-- add the columns an older frosh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'noe_frosh', N'int NULL'),
+    (N'tarikh_frosh', N'nvarchar(10) NULL'),
+    (N'kod_kharidar', N'int NULL'),
+    (N'frosh_shomareh_factor', N'int NULL'),
+    (N'vaziat_tasvieh', N'int NULL'),
+    (N'shomareh_sanad', N'int NULL'),
+    (N'sabt_hesabdari', N'bit NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'kod_anbardar', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'kod_hesabdar', N'int NULL'),
+    (N'tarikh_eslah', N'nvarchar(10) NULL'),
+    (N'kod_eslah_konandeh', N'int NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'sharh_kala_dar_in_kharid', N'nvarchar(500) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'ayar_tala', N'float NULL'),
+    (N'standard_vazn', N'float NULL'),
+    (N'ojrat_ril', N'float NULL'),
+    (N'ojrat_darsad_tala', N'float NULL'),
+    (N'arzesh_roz_tala', N'float NULL'),
+    (N'arzesh_kol', N'float NULL'),
+    (N'javaher_ril', N'float NULL'),
+    (N'frosh_ba_tala', N'bit NULL'),
+    (N'tarikh_bargasht', N'nvarchar(10) NULL'),
+    (N'darsad_arzesh_amani', N'float NULL'),
+    (N'darsad_takhfif', N'float NULL'),
+    (N'ghimat_tamam_shodeh_frosh', N'float NULL'),
+    (N'kod_bed_bes_va_raygan', N'int NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'kod_frosh', N'int NULL'),
+    (N'fild_baz', N'nvarchar(100) NULL'),
+    (N'frosh_time', N'datetime NULL CONSTRAINT DF_frosh_frosh_time DEFAULT (getdate())');
+SELECT @s += N'ALTER TABLE dbo.[frosh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.frosh', n) IS NULL;
+IF OBJECT_ID(N'dbo.frosh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.frosh_del', N'U') IS NULL AND OBJECT_ID(N'dbo.frosh_del') IS NULL
 CREATE TABLE dbo.[frosh_del] (
@@ -386,43 +452,49 @@ CREATE TABLE dbo.[frosh_del] (
     [time_hazf] datetime NULL CONSTRAINT DF_frosh_del_time_hazf DEFAULT (getdate())
 );
 GO
-IF COL_LENGTH('dbo.frosh_del','id') IS NULL ALTER TABLE dbo.[frosh_del] ADD [id] int NULL;
-IF COL_LENGTH('dbo.frosh_del','noe_frosh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [noe_frosh] int NULL;
-IF COL_LENGTH('dbo.frosh_del','tarikh_frosh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [tarikh_frosh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_kharidar') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_kharidar] int NULL;
-IF COL_LENGTH('dbo.frosh_del','frosh_shomareh_factor') IS NULL ALTER TABLE dbo.[frosh_del] ADD [frosh_shomareh_factor] int NULL;
-IF COL_LENGTH('dbo.frosh_del','vaziat_tasvieh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [vaziat_tasvieh] int NULL;
-IF COL_LENGTH('dbo.frosh_del','shomareh_sanad') IS NULL ALTER TABLE dbo.[frosh_del] ADD [shomareh_sanad] int NULL;
-IF COL_LENGTH('dbo.frosh_del','sabt_hesabdari') IS NULL ALTER TABLE dbo.[frosh_del] ADD [sabt_hesabdari] bit NULL;
-IF COL_LENGTH('dbo.frosh_del','bayegani') IS NULL ALTER TABLE dbo.[frosh_del] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_anbardar') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_anbardar] int NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_sandoghdar') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_hesabdar') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_hesabdar] int NULL;
-IF COL_LENGTH('dbo.frosh_del','tarikh_eslah') IS NULL ALTER TABLE dbo.[frosh_del] ADD [tarikh_eslah] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_eslah_konandeh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_eslah_konandeh] int NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_anbar') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_kala') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.frosh_del','sharh_kala_dar_in_kharid') IS NULL ALTER TABLE dbo.[frosh_del] ADD [sharh_kala_dar_in_kharid] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.frosh_del','vazn') IS NULL ALTER TABLE dbo.[frosh_del] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.frosh_del','tedad') IS NULL ALTER TABLE dbo.[frosh_del] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.frosh_del','ayar_tala') IS NULL ALTER TABLE dbo.[frosh_del] ADD [ayar_tala] float NULL;
-IF COL_LENGTH('dbo.frosh_del','standard_vazn') IS NULL ALTER TABLE dbo.[frosh_del] ADD [standard_vazn] float NULL;
-IF COL_LENGTH('dbo.frosh_del','ojrat_ril') IS NULL ALTER TABLE dbo.[frosh_del] ADD [ojrat_ril] float NULL;
-IF COL_LENGTH('dbo.frosh_del','ojrat_darsad_tala') IS NULL ALTER TABLE dbo.[frosh_del] ADD [ojrat_darsad_tala] float NULL;
-IF COL_LENGTH('dbo.frosh_del','arzesh_roz_tala') IS NULL ALTER TABLE dbo.[frosh_del] ADD [arzesh_roz_tala] float NULL;
-IF COL_LENGTH('dbo.frosh_del','arzesh_kol') IS NULL ALTER TABLE dbo.[frosh_del] ADD [arzesh_kol] float NULL;
-IF COL_LENGTH('dbo.frosh_del','javaher_ril') IS NULL ALTER TABLE dbo.[frosh_del] ADD [javaher_ril] float NULL;
-IF COL_LENGTH('dbo.frosh_del','frosh_ba_tala') IS NULL ALTER TABLE dbo.[frosh_del] ADD [frosh_ba_tala] bit NULL;
-IF COL_LENGTH('dbo.frosh_del','tarikh_bargasht') IS NULL ALTER TABLE dbo.[frosh_del] ADD [tarikh_bargasht] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.frosh_del','darsad_arzesh_amani') IS NULL ALTER TABLE dbo.[frosh_del] ADD [darsad_arzesh_amani] float NULL;
-IF COL_LENGTH('dbo.frosh_del','darsad_takhfif') IS NULL ALTER TABLE dbo.[frosh_del] ADD [darsad_takhfif] float NULL;
-IF COL_LENGTH('dbo.frosh_del','ghimat_tamam_shodeh_frosh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [ghimat_tamam_shodeh_frosh] float NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_bed_bes_va_raygan') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_bed_bes_va_raygan] int NULL;
-IF COL_LENGTH('dbo.frosh_del','noe_ashkhas') IS NULL ALTER TABLE dbo.[frosh_del] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.frosh_del','kod_frosh') IS NULL ALTER TABLE dbo.[frosh_del] ADD [kod_frosh] int NULL;
-IF COL_LENGTH('dbo.frosh_del','fild_baz') IS NULL ALTER TABLE dbo.[frosh_del] ADD [fild_baz] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.frosh_del','frosh_time') IS NULL ALTER TABLE dbo.[frosh_del] ADD [frosh_time] datetime NULL;
-IF COL_LENGTH('dbo.frosh_del','time_hazf') IS NULL ALTER TABLE dbo.[frosh_del] ADD [time_hazf] datetime NULL CONSTRAINT DF_frosh_del_time_hazf DEFAULT (getdate());
+-- add the columns an older frosh_del lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id', N'int NULL'),
+    (N'noe_frosh', N'int NULL'),
+    (N'tarikh_frosh', N'nvarchar(10) NULL'),
+    (N'kod_kharidar', N'int NULL'),
+    (N'frosh_shomareh_factor', N'int NULL'),
+    (N'vaziat_tasvieh', N'int NULL'),
+    (N'shomareh_sanad', N'int NULL'),
+    (N'sabt_hesabdari', N'bit NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'kod_anbardar', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'kod_hesabdar', N'int NULL'),
+    (N'tarikh_eslah', N'nvarchar(10) NULL'),
+    (N'kod_eslah_konandeh', N'int NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'sharh_kala_dar_in_kharid', N'nvarchar(500) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'ayar_tala', N'float NULL'),
+    (N'standard_vazn', N'float NULL'),
+    (N'ojrat_ril', N'float NULL'),
+    (N'ojrat_darsad_tala', N'float NULL'),
+    (N'arzesh_roz_tala', N'float NULL'),
+    (N'arzesh_kol', N'float NULL'),
+    (N'javaher_ril', N'float NULL'),
+    (N'frosh_ba_tala', N'bit NULL'),
+    (N'tarikh_bargasht', N'nvarchar(10) NULL'),
+    (N'darsad_arzesh_amani', N'float NULL'),
+    (N'darsad_takhfif', N'float NULL'),
+    (N'ghimat_tamam_shodeh_frosh', N'float NULL'),
+    (N'kod_bed_bes_va_raygan', N'int NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'kod_frosh', N'int NULL'),
+    (N'fild_baz', N'nvarchar(100) NULL'),
+    (N'frosh_time', N'datetime NULL'),
+    (N'time_hazf', N'datetime NULL CONSTRAINT DF_frosh_del_time_hazf DEFAULT (getdate())');
+SELECT @s += N'ALTER TABLE dbo.[frosh_del] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.frosh_del', n) IS NULL;
+IF OBJECT_ID(N'dbo.frosh_del', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.frosh_kharid_sayer', N'U') IS NULL AND OBJECT_ID(N'dbo.frosh_kharid_sayer') IS NULL
 CREATE TABLE dbo.[frosh_kharid_sayer] (
@@ -434,11 +506,17 @@ CREATE TABLE dbo.[frosh_kharid_sayer] (
     [sharh] nvarchar(4000) NULL
 );
 GO
-IF COL_LENGTH('dbo.frosh_kharid_sayer','bayegani') IS NULL ALTER TABLE dbo.[frosh_kharid_sayer] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.frosh_kharid_sayer','shomareh') IS NULL ALTER TABLE dbo.[frosh_kharid_sayer] ADD [shomareh] int NULL;
-IF COL_LENGTH('dbo.frosh_kharid_sayer','noe_form') IS NULL ALTER TABLE dbo.[frosh_kharid_sayer] ADD [noe_form] int NULL;
-IF COL_LENGTH('dbo.frosh_kharid_sayer','noe_groh') IS NULL ALTER TABLE dbo.[frosh_kharid_sayer] ADD [noe_groh] int NULL;
-IF COL_LENGTH('dbo.frosh_kharid_sayer','sharh') IS NULL ALTER TABLE dbo.[frosh_kharid_sayer] ADD [sharh] nvarchar(4000) NULL;
+-- add the columns an older frosh_kharid_sayer lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'shomareh', N'int NULL'),
+    (N'noe_form', N'int NULL'),
+    (N'noe_groh', N'int NULL'),
+    (N'sharh', N'nvarchar(4000) NULL');
+SELECT @s += N'ALTER TABLE dbo.[frosh_kharid_sayer] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.frosh_kharid_sayer', n) IS NULL;
+IF OBJECT_ID(N'dbo.frosh_kharid_sayer', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_aghsati', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_aghsati') IS NULL
 CREATE TABLE dbo.[hesab_aghsati] (
@@ -449,10 +527,16 @@ CREATE TABLE dbo.[hesab_aghsati] (
     [noe_ghest] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hesab_aghsati','kod_kharidar') IS NULL ALTER TABLE dbo.[hesab_aghsati] ADD [kod_kharidar] int NULL;
-IF COL_LENGTH('dbo.hesab_aghsati','tarikh_sarresid') IS NULL ALTER TABLE dbo.[hesab_aghsati] ADD [tarikh_sarresid] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hesab_aghsati','ril') IS NULL ALTER TABLE dbo.[hesab_aghsati] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.hesab_aghsati','noe_ghest') IS NULL ALTER TABLE dbo.[hesab_aghsati] ADD [noe_ghest] int NULL;
+-- add the columns an older hesab_aghsati lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_kharidar', N'int NULL'),
+    (N'tarikh_sarresid', N'nvarchar(10) NULL'),
+    (N'ril', N'float NULL'),
+    (N'noe_ghest', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hesab_aghsati] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_aghsati', n) IS NULL;
+IF OBJECT_ID(N'dbo.hesab_aghsati', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_asnad_auto') IS NULL
 CREATE TABLE dbo.[hesab_asnad_auto] (
@@ -486,33 +570,39 @@ CREATE TABLE dbo.[hesab_asnad_auto] (
     [sabt_kol] bit NULL
 );
 GO
-IF COL_LENGTH('dbo.hesab_asnad_auto','id_other') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [id_other] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tarikh') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','shomareh') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [shomareh] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','shomareh_auto') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [shomareh_auto] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','moi_id') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [moi_id] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tafzil_1') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tafzil_1] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tafzil_2') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tafzil_2] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tafzil_3') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tafzil_3] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','modir_id') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [modir_id] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','noe') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','shomareh_factor') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [shomareh_factor] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tarikh_factor') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tarikh_factor] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','kod_hesabdar') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [kod_hesabdar] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','sabt') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [sabt] bit NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tarikh_eslah_sanad') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tarikh_eslah_sanad] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','kod_eslah_konandeh') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [kod_eslah_konandeh] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','sharh') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [sharh] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','debit') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [debit] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','credit') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [credit] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','vazn') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','vazn_darsadi') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [vazn_darsadi] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','tedad') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','ojrat') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [ojrat] float NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','atf') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [atf] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','bayegani') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','shomareh_update') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [shomareh_update] int NULL;
-IF COL_LENGTH('dbo.hesab_asnad_auto','sabt_kol') IS NULL ALTER TABLE dbo.[hesab_asnad_auto] ADD [sabt_kol] bit NULL;
+-- add the columns an older hesab_asnad_auto lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_other', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'shomareh', N'int NULL'),
+    (N'shomareh_auto', N'int NULL'),
+    (N'moi_id', N'int NULL'),
+    (N'tafzil_1', N'int NULL'),
+    (N'tafzil_2', N'int NULL'),
+    (N'tafzil_3', N'int NULL'),
+    (N'modir_id', N'int NULL'),
+    (N'noe', N'int NULL'),
+    (N'shomareh_factor', N'int NULL'),
+    (N'tarikh_factor', N'nvarchar(10) NULL'),
+    (N'kod_hesabdar', N'int NULL'),
+    (N'sabt', N'bit NULL'),
+    (N'tarikh_eslah_sanad', N'nvarchar(10) NULL'),
+    (N'kod_eslah_konandeh', N'int NULL'),
+    (N'sharh', N'nvarchar(500) NULL'),
+    (N'debit', N'float NULL'),
+    (N'credit', N'float NULL'),
+    (N'vazn', N'float NULL'),
+    (N'vazn_darsadi', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'ojrat', N'float NULL'),
+    (N'atf', N'nvarchar(100) NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'shomareh_update', N'int NULL'),
+    (N'sabt_kol', N'bit NULL');
+SELECT @s += N'ALTER TABLE dbo.[hesab_asnad_auto] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_asnad_auto', n) IS NULL;
+IF OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_groh') IS NULL
 CREATE TABLE dbo.[hesab_groh] (
@@ -520,7 +610,13 @@ CREATE TABLE dbo.[hesab_groh] (
     [group_title] nvarchar(250) NULL
 );
 GO
-IF COL_LENGTH('dbo.hesab_groh','group_title') IS NULL ALTER TABLE dbo.[hesab_groh] ADD [group_title] nvarchar(250) NULL;
+-- add the columns an older hesab_groh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'group_title', N'nvarchar(250) NULL');
+SELECT @s += N'ALTER TABLE dbo.[hesab_groh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_groh', n) IS NULL;
+IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_kol') IS NULL
 CREATE TABLE dbo.[hesab_kol] (
@@ -529,8 +625,14 @@ CREATE TABLE dbo.[hesab_kol] (
     [type] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hesab_kol','kol_title') IS NULL ALTER TABLE dbo.[hesab_kol] ADD [kol_title] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.hesab_kol','type') IS NULL ALTER TABLE dbo.[hesab_kol] ADD [type] int NULL;
+-- add the columns an older hesab_kol lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kol_title', N'nvarchar(250) NULL'),
+    (N'type', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hesab_kol] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_kol', n) IS NULL;
+IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_moi') IS NULL
 CREATE TABLE dbo.[hesab_moi] (
@@ -540,9 +642,15 @@ CREATE TABLE dbo.[hesab_moi] (
     [sanad_auto] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hesab_moi','moi_title') IS NULL ALTER TABLE dbo.[hesab_moi] ADD [moi_title] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.hesab_moi','type') IS NULL ALTER TABLE dbo.[hesab_moi] ADD [type] int NULL;
-IF COL_LENGTH('dbo.hesab_moi','sanad_auto') IS NULL ALTER TABLE dbo.[hesab_moi] ADD [sanad_auto] int NULL;
+-- add the columns an older hesab_moi lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'moi_title', N'nvarchar(250) NULL'),
+    (N'type', N'int NULL'),
+    (N'sanad_auto', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hesab_moi] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_moi', n) IS NULL;
+IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_ahkam', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_ahkam') IS NULL
 CREATE TABLE dbo.[hoghogh_ahkam] (
@@ -590,47 +698,53 @@ CREATE TABLE dbo.[hoghogh_ahkam] (
     [name_famil] nvarchar(250) NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_ahkam','id_ashkhas') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [id_ashkhas] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','sharh_hokm') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [sharh_hokm] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','shomareh_hokm') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [shomareh_hokm] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','tarikh_shoroe') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [tarikh_shoroe] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_shoghl') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_shoghl] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_estekhtam') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_estekhtam] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_jensiat') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_jensiat] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_tahaol') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_tahaol] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','tedad_farzand') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [tedad_farzand] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','shomareh_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [shomareh_bimeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','shomareh_hesab') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [shomareh_hesab] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_bank') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_bank] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_madrak_tahsili') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_madrak_tahsili] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','reshteh_tahsili') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [reshteh_tahsili] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_noe_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_noe_bimeh] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','tarikh_estekhtam') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [tarikh_estekhtam] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_mohasebeh_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_mohasebeh_bimeh] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_mohasebeh_maliat') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_mohasebeh_maliat] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_mohasebeh_ezafeh_kari') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_mohasebeh_ezafeh_kari] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_mohasebeh_item_kamel') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_mohasebeh_item_kamel] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_tark_kar') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_tark_kar] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item1') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item1] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item2') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item2] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item3') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item3] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item4') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item4] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item5') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item5] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item6') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item6] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item7') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item7] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item8') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item8] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item9') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item9] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item10') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item10] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item11') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item11] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item12') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item12] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item13') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item13] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item14') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item14] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','item15') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [item15] float NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_groh') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_groh] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','bayegani') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','tarikh_tark_kar') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [tarikh_tark_kar] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','kod_shobeh_daraei') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [kod_shobeh_daraei] int NULL;
-IF COL_LENGTH('dbo.hoghogh_ahkam','name_famil') IS NULL ALTER TABLE dbo.[hoghogh_ahkam] ADD [name_famil] nvarchar(250) NULL;
+-- add the columns an older hoghogh_ahkam lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_ashkhas', N'int NULL'),
+    (N'sharh_hokm', N'nvarchar(500) NULL'),
+    (N'shomareh_hokm', N'int NULL'),
+    (N'tarikh_shoroe', N'nvarchar(10) NULL'),
+    (N'kod_shoghl', N'nvarchar(50) NULL'),
+    (N'kod_estekhtam', N'int NULL'),
+    (N'kod_jensiat', N'int NULL'),
+    (N'kod_tahaol', N'int NULL'),
+    (N'tedad_farzand', N'int NULL'),
+    (N'shomareh_bimeh', N'nvarchar(50) NULL'),
+    (N'shomareh_hesab', N'nvarchar(50) NULL'),
+    (N'kod_bank', N'int NULL'),
+    (N'kod_madrak_tahsili', N'int NULL'),
+    (N'reshteh_tahsili', N'nvarchar(100) NULL'),
+    (N'kod_noe_bimeh', N'int NULL'),
+    (N'tarikh_estekhtam', N'nvarchar(10) NULL'),
+    (N'kod_mohasebeh_bimeh', N'int NULL'),
+    (N'kod_mohasebeh_maliat', N'int NULL'),
+    (N'kod_mohasebeh_ezafeh_kari', N'int NULL'),
+    (N'kod_mohasebeh_item_kamel', N'int NULL'),
+    (N'kod_tark_kar', N'int NULL'),
+    (N'item1', N'float NULL'),
+    (N'item2', N'float NULL'),
+    (N'item3', N'float NULL'),
+    (N'item4', N'float NULL'),
+    (N'item5', N'float NULL'),
+    (N'item6', N'float NULL'),
+    (N'item7', N'float NULL'),
+    (N'item8', N'float NULL'),
+    (N'item9', N'float NULL'),
+    (N'item10', N'float NULL'),
+    (N'item11', N'float NULL'),
+    (N'item12', N'float NULL'),
+    (N'item13', N'float NULL'),
+    (N'item14', N'float NULL'),
+    (N'item15', N'float NULL'),
+    (N'kod_groh', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'tarikh_tark_kar', N'nvarchar(10) NULL'),
+    (N'kod_shobeh_daraei', N'int NULL'),
+    (N'name_famil', N'nvarchar(250) NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_ahkam] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_ahkam', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_ahkam', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_groh', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_groh') IS NULL
 CREATE TABLE dbo.[hoghogh_groh] (
@@ -645,14 +759,20 @@ CREATE TABLE dbo.[hoghogh_groh] (
     [kar_rate] float NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_groh','name_groh') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [name_groh] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kod_markaz_hazineh') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kod_markaz_hazineh] int NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kod_mohasebeh_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kod_mohasebeh_bimeh] int NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kod_mohasebeh_maliat') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kod_mohasebeh_maliat] int NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kod_mohasebeh_ezafeh_kari') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kod_mohasebeh_ezafeh_kari] int NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kod_mohasebeh_item_kamel') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kod_mohasebeh_item_kamel] int NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kar_code') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kar_code] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.hoghogh_groh','kar_rate') IS NULL ALTER TABLE dbo.[hoghogh_groh] ADD [kar_rate] float NULL;
+-- add the columns an older hoghogh_groh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name_groh', N'nvarchar(250) NULL'),
+    (N'kod_markaz_hazineh', N'int NULL'),
+    (N'kod_mohasebeh_bimeh', N'int NULL'),
+    (N'kod_mohasebeh_maliat', N'int NULL'),
+    (N'kod_mohasebeh_ezafeh_kari', N'int NULL'),
+    (N'kod_mohasebeh_item_kamel', N'int NULL'),
+    (N'kar_code', N'nvarchar(50) NULL'),
+    (N'kar_rate', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_groh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_groh', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_groh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_item_hoghogh', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_item_hoghogh') IS NULL
 CREATE TABLE dbo.[hoghogh_item_hoghogh] (
@@ -669,16 +789,22 @@ CREATE TABLE dbo.[hoghogh_item_hoghogh] (
     [name_item10] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item1') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item1] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item2') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item2] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item3') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item3] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item4') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item4] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item5') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item5] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item6') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item6] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item7') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item7] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item8') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item8] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item9') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item9] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.hoghogh_item_hoghogh','name_item10') IS NULL ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [name_item10] nvarchar(100) NULL;
+-- add the columns an older hoghogh_item_hoghogh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name_item1', N'nvarchar(100) NULL'),
+    (N'name_item2', N'nvarchar(100) NULL'),
+    (N'name_item3', N'nvarchar(100) NULL'),
+    (N'name_item4', N'nvarchar(100) NULL'),
+    (N'name_item5', N'nvarchar(100) NULL'),
+    (N'name_item6', N'nvarchar(100) NULL'),
+    (N'name_item7', N'nvarchar(100) NULL'),
+    (N'name_item8', N'nvarchar(100) NULL'),
+    (N'name_item9', N'nvarchar(100) NULL'),
+    (N'name_item10', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_item_hoghogh', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_item_hoghogh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel') IS NULL
 CREATE TABLE dbo.[hoghogh_itemhaye_kamel] (
@@ -686,7 +812,13 @@ CREATE TABLE dbo.[hoghogh_itemhaye_kamel] (
     [sharh_noe_kamel] nvarchar(250) NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_itemhaye_kamel','sharh_noe_kamel') IS NULL ALTER TABLE dbo.[hoghogh_itemhaye_kamel] ADD [sharh_noe_kamel] nvarchar(250) NULL;
+-- add the columns an older hoghogh_itemhaye_kamel lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'sharh_noe_kamel', N'nvarchar(250) NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_itemhaye_kamel] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_itemhaye_kamel', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar') IS NULL
 CREATE TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] (
@@ -694,7 +826,13 @@ CREATE TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] (
     [sharh_noe_mohasebeh_ezafeh_kar] nvarchar(250) NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_itemhayeh_mashmol_ezafehkar','sharh_noe_mohasebeh_ezafeh_kar') IS NULL ALTER TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] ADD [sharh_noe_mohasebeh_ezafeh_kar] nvarchar(250) NULL;
+-- add the columns an older hoghogh_itemhayeh_mashmol_ezafehkar lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'sharh_noe_mohasebeh_ezafeh_kar', N'nvarchar(250) NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_karkard', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_karkard') IS NULL
 CREATE TABLE dbo.[hoghogh_karkard] (
@@ -704,9 +842,15 @@ CREATE TABLE dbo.[hoghogh_karkard] (
     [mah] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_karkard','kod_karkonan') IS NULL ALTER TABLE dbo.[hoghogh_karkard] ADD [kod_karkonan] int NULL;
-IF COL_LENGTH('dbo.hoghogh_karkard','sal') IS NULL ALTER TABLE dbo.[hoghogh_karkard] ADD [sal] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.hoghogh_karkard','mah') IS NULL ALTER TABLE dbo.[hoghogh_karkard] ADD [mah] int NULL;
+-- add the columns an older hoghogh_karkard lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_karkonan', N'int NULL'),
+    (N'sal', N'nvarchar(4) NULL'),
+    (N'mah', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_karkard] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_karkard', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_karkard', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_vam', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_vam') IS NULL
 CREATE TABLE dbo.[hoghogh_vam] (
@@ -717,10 +861,16 @@ CREATE TABLE dbo.[hoghogh_vam] (
     [tedad_ghest] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_vam','id_ashkhas') IS NULL ALTER TABLE dbo.[hoghogh_vam] ADD [id_ashkhas] int NULL;
-IF COL_LENGTH('dbo.hoghogh_vam','tarikh_vam') IS NULL ALTER TABLE dbo.[hoghogh_vam] ADD [tarikh_vam] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.hoghogh_vam','ril_vam') IS NULL ALTER TABLE dbo.[hoghogh_vam] ADD [ril_vam] float NULL;
-IF COL_LENGTH('dbo.hoghogh_vam','tedad_ghest') IS NULL ALTER TABLE dbo.[hoghogh_vam] ADD [tedad_ghest] int NULL;
+-- add the columns an older hoghogh_vam lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_ashkhas', N'int NULL'),
+    (N'tarikh_vam', N'nvarchar(10) NULL'),
+    (N'ril_vam', N'float NULL'),
+    (N'tedad_ghest', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_vam] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_vam', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_vam', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_zarib_bimeh', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_zarib_bimeh') IS NULL
 CREATE TABLE dbo.[hoghogh_zarib_bimeh] (
@@ -729,8 +879,14 @@ CREATE TABLE dbo.[hoghogh_zarib_bimeh] (
     [kod_hesab_bimeh] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_zarib_bimeh','sharh_noe_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_zarib_bimeh] ADD [sharh_noe_bimeh] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.hoghogh_zarib_bimeh','kod_hesab_bimeh') IS NULL ALTER TABLE dbo.[hoghogh_zarib_bimeh] ADD [kod_hesab_bimeh] int NULL;
+-- add the columns an older hoghogh_zarib_bimeh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'sharh_noe_bimeh', N'nvarchar(250) NULL'),
+    (N'kod_hesab_bimeh', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_zarib_bimeh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_zarib_bimeh', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_zarib_bimeh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_zarib_maliat', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_zarib_maliat') IS NULL
 CREATE TABLE dbo.[hoghogh_zarib_maliat] (
@@ -739,8 +895,14 @@ CREATE TABLE dbo.[hoghogh_zarib_maliat] (
     [kod_hesab_darari] int NULL
 );
 GO
-IF COL_LENGTH('dbo.hoghogh_zarib_maliat','name_noe_maliat') IS NULL ALTER TABLE dbo.[hoghogh_zarib_maliat] ADD [name_noe_maliat] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.hoghogh_zarib_maliat','kod_hesab_darari') IS NULL ALTER TABLE dbo.[hoghogh_zarib_maliat] ADD [kod_hesab_darari] int NULL;
+-- add the columns an older hoghogh_zarib_maliat lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name_noe_maliat', N'nvarchar(250) NULL'),
+    (N'kod_hesab_darari', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[hoghogh_zarib_maliat] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_zarib_maliat', n) IS NULL;
+IF OBJECT_ID(N'dbo.hoghogh_zarib_maliat', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.javaher', N'U') IS NULL AND OBJECT_ID(N'dbo.javaher') IS NULL
 CREATE TABLE dbo.[javaher] (
@@ -771,30 +933,36 @@ CREATE TABLE dbo.[javaher] (
     [id_kharid] int NULL
 );
 GO
-IF COL_LENGTH('dbo.javaher','tarikh') IS NULL ALTER TABLE dbo.[javaher] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.javaher','shomareh_factor') IS NULL ALTER TABLE dbo.[javaher] ADD [shomareh_factor] int NULL;
-IF COL_LENGTH('dbo.javaher','shomareh_factor_froshandeh') IS NULL ALTER TABLE dbo.[javaher] ADD [shomareh_factor_froshandeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.javaher','barcode_froshandeh') IS NULL ALTER TABLE dbo.[javaher] ADD [barcode_froshandeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.javaher','kod_noe_kharid') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_noe_kharid] int NULL;
-IF COL_LENGTH('dbo.javaher','kod_javaher') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_javaher] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.javaher','kod_anbar') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.javaher','kod_payeh_ojrat') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_payeh_ojrat] int NULL;
-IF COL_LENGTH('dbo.javaher','vazn') IS NULL ALTER TABLE dbo.[javaher] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.javaher','ayar_tala') IS NULL ALTER TABLE dbo.[javaher] ADD [ayar_tala] float NULL;
-IF COL_LENGTH('dbo.javaher','standard_vazn') IS NULL ALTER TABLE dbo.[javaher] ADD [standard_vazn] float NULL;
-IF COL_LENGTH('dbo.javaher','ojrat_ril') IS NULL ALTER TABLE dbo.[javaher] ADD [ojrat_ril] float NULL;
-IF COL_LENGTH('dbo.javaher','ojrat_darsad_tala') IS NULL ALTER TABLE dbo.[javaher] ADD [ojrat_darsad_tala] float NULL;
-IF COL_LENGTH('dbo.javaher','ril') IS NULL ALTER TABLE dbo.[javaher] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.javaher','tedad') IS NULL ALTER TABLE dbo.[javaher] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.javaher','kod_mekhrajkar') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_mekhrajkar] int NULL;
-IF COL_LENGTH('dbo.javaher','kharid_ba_tala') IS NULL ALTER TABLE dbo.[javaher] ADD [kharid_ba_tala] bit NULL;
-IF COL_LENGTH('dbo.javaher','arzesh_roz_tala') IS NULL ALTER TABLE dbo.[javaher] ADD [arzesh_roz_tala] float NULL;
-IF COL_LENGTH('dbo.javaher','kod_anbardar') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_anbardar] int NULL;
-IF COL_LENGTH('dbo.javaher','kod_sandoghdar') IS NULL ALTER TABLE dbo.[javaher] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.javaher','sabt') IS NULL ALTER TABLE dbo.[javaher] ADD [sabt] bit NULL;
-IF COL_LENGTH('dbo.javaher','mojodi_aval_doreh') IS NULL ALTER TABLE dbo.[javaher] ADD [mojodi_aval_doreh] bit NULL;
-IF COL_LENGTH('dbo.javaher','bayegani') IS NULL ALTER TABLE dbo.[javaher] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.javaher','id_kharid') IS NULL ALTER TABLE dbo.[javaher] ADD [id_kharid] int NULL;
+-- add the columns an older javaher lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'shomareh_factor', N'int NULL'),
+    (N'shomareh_factor_froshandeh', N'nvarchar(50) NULL'),
+    (N'barcode_froshandeh', N'nvarchar(50) NULL'),
+    (N'kod_noe_kharid', N'int NULL'),
+    (N'kod_javaher', N'nvarchar(16) NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'kod_payeh_ojrat', N'int NULL'),
+    (N'vazn', N'float NULL'),
+    (N'ayar_tala', N'float NULL'),
+    (N'standard_vazn', N'float NULL'),
+    (N'ojrat_ril', N'float NULL'),
+    (N'ojrat_darsad_tala', N'float NULL'),
+    (N'ril', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'kod_mekhrajkar', N'int NULL'),
+    (N'kharid_ba_tala', N'bit NULL'),
+    (N'arzesh_roz_tala', N'float NULL'),
+    (N'kod_anbardar', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'sabt', N'bit NULL'),
+    (N'mojodi_aval_doreh', N'bit NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'id_kharid', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[javaher] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.javaher', n) IS NULL;
+IF OBJECT_ID(N'dbo.javaher', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.javaher_sang', N'U') IS NULL AND OBJECT_ID(N'dbo.javaher_sang') IS NULL
 CREATE TABLE dbo.[javaher_sang] (
@@ -808,13 +976,19 @@ CREATE TABLE dbo.[javaher_sang] (
     [id_kharid] int NULL
 );
 GO
-IF COL_LENGTH('dbo.javaher_sang','id_javaher') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [id_javaher] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.javaher_sang','name_sang') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [name_sang] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.javaher_sang','vazn') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.javaher_sang','tedad') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.javaher_sang','ril') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.javaher_sang','noe') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.javaher_sang','id_kharid') IS NULL ALTER TABLE dbo.[javaher_sang] ADD [id_kharid] int NULL;
+-- add the columns an older javaher_sang lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_javaher', N'nvarchar(16) NULL'),
+    (N'name_sang', N'nvarchar(100) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'ril', N'float NULL'),
+    (N'noe', N'int NULL'),
+    (N'id_kharid', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[javaher_sang] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.javaher_sang', n) IS NULL;
+IF OBJECT_ID(N'dbo.javaher_sang', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kala', N'U') IS NULL AND OBJECT_ID(N'dbo.kala') IS NULL
 CREATE TABLE dbo.[kala] (
@@ -839,24 +1013,30 @@ CREATE TABLE dbo.[kala] (
     [darsad_standard] float NULL
 );
 GO
-IF COL_LENGTH('dbo.kala','groh_kala_id') IS NULL ALTER TABLE dbo.[kala] ADD [groh_kala_id] int NULL;
-IF COL_LENGTH('dbo.kala','dasteh_kala_id') IS NULL ALTER TABLE dbo.[kala] ADD [dasteh_kala_id] int NULL;
-IF COL_LENGTH('dbo.kala','kala_id') IS NULL ALTER TABLE dbo.[kala] ADD [kala_id] int NULL;
-IF COL_LENGTH('dbo.kala','full_kod') IS NULL ALTER TABLE dbo.[kala] ADD [full_kod] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kala','barcode') IS NULL ALTER TABLE dbo.[kala] ADD [barcode] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.kala','name') IS NULL ALTER TABLE dbo.[kala] ADD [name] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.kala','moshakhasat') IS NULL ALTER TABLE dbo.[kala] ADD [moshakhasat] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.kala','sharh') IS NULL ALTER TABLE dbo.[kala] ADD [sharh] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.kala','image_kod') IS NULL ALTER TABLE dbo.[kala] ADD [image_kod] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.kala','vahed_meghdari') IS NULL ALTER TABLE dbo.[kala] ADD [vahed_meghdari] int NULL;
-IF COL_LENGTH('dbo.kala','maliat') IS NULL ALTER TABLE dbo.[kala] ADD [maliat] float NULL;
-IF COL_LENGTH('dbo.kala','kala_active') IS NULL ALTER TABLE dbo.[kala] ADD [kala_active] bit NULL;
-IF COL_LENGTH('dbo.kala','darsad_sood') IS NULL ALTER TABLE dbo.[kala] ADD [darsad_sood] float NULL;
-IF COL_LENGTH('dbo.kala','ril') IS NULL ALTER TABLE dbo.[kala] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.kala','fi_hamkar') IS NULL ALTER TABLE dbo.[kala] ADD [fi_hamkar] float NULL;
-IF COL_LENGTH('dbo.kala','fi_karkhaneh') IS NULL ALTER TABLE dbo.[kala] ADD [fi_karkhaneh] float NULL;
-IF COL_LENGTH('dbo.kala','fi_standard') IS NULL ALTER TABLE dbo.[kala] ADD [fi_standard] float NULL;
-IF COL_LENGTH('dbo.kala','darsad_standard') IS NULL ALTER TABLE dbo.[kala] ADD [darsad_standard] float NULL;
+-- add the columns an older kala lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'groh_kala_id', N'int NULL'),
+    (N'dasteh_kala_id', N'int NULL'),
+    (N'kala_id', N'int NULL'),
+    (N'full_kod', N'nvarchar(16) NULL'),
+    (N'barcode', N'nvarchar(50) NULL'),
+    (N'name', N'nvarchar(250) NULL'),
+    (N'moshakhasat', N'nvarchar(500) NULL'),
+    (N'sharh', N'nvarchar(500) NULL'),
+    (N'image_kod', N'nvarchar(100) NULL'),
+    (N'vahed_meghdari', N'int NULL'),
+    (N'maliat', N'float NULL'),
+    (N'kala_active', N'bit NULL'),
+    (N'darsad_sood', N'float NULL'),
+    (N'ril', N'float NULL'),
+    (N'fi_hamkar', N'float NULL'),
+    (N'fi_karkhaneh', N'float NULL'),
+    (N'fi_standard', N'float NULL'),
+    (N'darsad_standard', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[kala] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kala', n) IS NULL;
+IF OBJECT_ID(N'dbo.kala', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kala_fehrest', N'U') IS NULL AND OBJECT_ID(N'dbo.kala_fehrest') IS NULL
 CREATE TABLE dbo.[kala_fehrest] (
@@ -867,10 +1047,16 @@ CREATE TABLE dbo.[kala_fehrest] (
     [kod_kala] nvarchar(16) NULL
 );
 GO
-IF COL_LENGTH('dbo.kala_fehrest','radif') IS NULL ALTER TABLE dbo.[kala_fehrest] ADD [radif] int NULL;
-IF COL_LENGTH('dbo.kala_fehrest','tab') IS NULL ALTER TABLE dbo.[kala_fehrest] ADD [tab] int NULL;
-IF COL_LENGTH('dbo.kala_fehrest','name_tab') IS NULL ALTER TABLE dbo.[kala_fehrest] ADD [name_tab] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.kala_fehrest','kod_kala') IS NULL ALTER TABLE dbo.[kala_fehrest] ADD [kod_kala] nvarchar(16) NULL;
+-- add the columns an older kala_fehrest lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'radif', N'int NULL'),
+    (N'tab', N'int NULL'),
+    (N'name_tab', N'nvarchar(100) NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL');
+SELECT @s += N'ALTER TABLE dbo.[kala_fehrest] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kala_fehrest', n) IS NULL;
+IF OBJECT_ID(N'dbo.kala_fehrest', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kala_new_barcode', N'U') IS NULL AND OBJECT_ID(N'dbo.kala_new_barcode') IS NULL
 CREATE TABLE dbo.[kala_new_barcode] (
@@ -882,11 +1068,17 @@ CREATE TABLE dbo.[kala_new_barcode] (
     [fi_karkhaneh] float NULL
 );
 GO
-IF COL_LENGTH('dbo.kala_new_barcode','full_kod') IS NULL ALTER TABLE dbo.[kala_new_barcode] ADD [full_kod] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kala_new_barcode','barcode') IS NULL ALTER TABLE dbo.[kala_new_barcode] ADD [barcode] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.kala_new_barcode','ril') IS NULL ALTER TABLE dbo.[kala_new_barcode] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.kala_new_barcode','fi_hamkar') IS NULL ALTER TABLE dbo.[kala_new_barcode] ADD [fi_hamkar] float NULL;
-IF COL_LENGTH('dbo.kala_new_barcode','fi_karkhaneh') IS NULL ALTER TABLE dbo.[kala_new_barcode] ADD [fi_karkhaneh] float NULL;
+-- add the columns an older kala_new_barcode lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'full_kod', N'nvarchar(16) NULL'),
+    (N'barcode', N'nvarchar(50) NULL'),
+    (N'ril', N'float NULL'),
+    (N'fi_hamkar', N'float NULL'),
+    (N'fi_karkhaneh', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[kala_new_barcode] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kala_new_barcode', n) IS NULL;
+IF OBJECT_ID(N'dbo.kala_new_barcode', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kala_sayer', N'U') IS NULL AND OBJECT_ID(N'dbo.kala_sayer') IS NULL
 CREATE TABLE dbo.[kala_sayer] (
@@ -894,8 +1086,14 @@ CREATE TABLE dbo.[kala_sayer] (
     [vahed_meghdari] int NULL
 );
 GO
-IF COL_LENGTH('dbo.kala_sayer','full_kod') IS NULL ALTER TABLE dbo.[kala_sayer] ADD [full_kod] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kala_sayer','vahed_meghdari') IS NULL ALTER TABLE dbo.[kala_sayer] ADD [vahed_meghdari] int NULL;
+-- add the columns an older kala_sayer lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'full_kod', N'nvarchar(16) NULL'),
+    (N'vahed_meghdari', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[kala_sayer] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kala_sayer', n) IS NULL;
+IF OBJECT_ID(N'dbo.kala_sayer', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kharid', N'U') IS NULL AND OBJECT_ID(N'dbo.kharid') IS NULL
 CREATE TABLE dbo.[kharid] (
@@ -945,49 +1143,55 @@ CREATE TABLE dbo.[kharid] (
     [fild_baz] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.kharid','kod_noe_kharid') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_noe_kharid] int NULL;
-IF COL_LENGTH('dbo.kharid','tarikh') IS NULL ALTER TABLE dbo.[kharid] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.kharid','shomareh_factor') IS NULL ALTER TABLE dbo.[kharid] ADD [shomareh_factor] int NULL;
-IF COL_LENGTH('dbo.kharid','kod_froshandeh') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_froshandeh] int NULL;
-IF COL_LENGTH('dbo.kharid','shomareh_factor_froshandeh') IS NULL ALTER TABLE dbo.[kharid] ADD [shomareh_factor_froshandeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.kharid','nahveh_tasvieh') IS NULL ALTER TABLE dbo.[kharid] ADD [nahveh_tasvieh] int NULL;
-IF COL_LENGTH('dbo.kharid','shomareh_sanad') IS NULL ALTER TABLE dbo.[kharid] ADD [shomareh_sanad] int NULL;
-IF COL_LENGTH('dbo.kharid','sabt_hesabdari') IS NULL ALTER TABLE dbo.[kharid] ADD [sabt_hesabdari] bit NULL;
-IF COL_LENGTH('dbo.kharid','bayegani') IS NULL ALTER TABLE dbo.[kharid] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.kharid','barcode_froshandeh') IS NULL ALTER TABLE dbo.[kharid] ADD [barcode_froshandeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.kharid','barcode_kala') IS NULL ALTER TABLE dbo.[kharid] ADD [barcode_kala] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.kharid','mojodi_aval_doreh') IS NULL ALTER TABLE dbo.[kharid] ADD [mojodi_aval_doreh] bit NULL;
-IF COL_LENGTH('dbo.kharid','maliat') IS NULL ALTER TABLE dbo.[kharid] ADD [maliat] float NULL;
-IF COL_LENGTH('dbo.kharid','kod_anbardar') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_anbardar] int NULL;
-IF COL_LENGTH('dbo.kharid','kod_sandoghdar') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.kharid','kod_hesabdar') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_hesabdar] int NULL;
-IF COL_LENGTH('dbo.kharid','tarikh_eslah') IS NULL ALTER TABLE dbo.[kharid] ADD [tarikh_eslah] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.kharid','kod_eslah_konandeh') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_eslah_konandeh] int NULL;
-IF COL_LENGTH('dbo.kharid','kod_anbar') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.kharid','kod_kala') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kharid','sharh_kala_dar_in_kharid') IS NULL ALTER TABLE dbo.[kharid] ADD [sharh_kala_dar_in_kharid] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.kharid','vazn') IS NULL ALTER TABLE dbo.[kharid] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.kharid','tedad') IS NULL ALTER TABLE dbo.[kharid] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.kharid','ayar_tala') IS NULL ALTER TABLE dbo.[kharid] ADD [ayar_tala] float NULL;
-IF COL_LENGTH('dbo.kharid','standard_vazn') IS NULL ALTER TABLE dbo.[kharid] ADD [standard_vazn] float NULL;
-IF COL_LENGTH('dbo.kharid','ojrat_ril') IS NULL ALTER TABLE dbo.[kharid] ADD [ojrat_ril] float NULL;
-IF COL_LENGTH('dbo.kharid','ojrat_darsad_tala') IS NULL ALTER TABLE dbo.[kharid] ADD [ojrat_darsad_tala] float NULL;
-IF COL_LENGTH('dbo.kharid','arzesh_roz_tala') IS NULL ALTER TABLE dbo.[kharid] ADD [arzesh_roz_tala] float NULL;
-IF COL_LENGTH('dbo.kharid','arzesh_kol') IS NULL ALTER TABLE dbo.[kharid] ADD [arzesh_kol] float NULL;
-IF COL_LENGTH('dbo.kharid','kod_javaher') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_javaher] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kharid','darsad_sood') IS NULL ALTER TABLE dbo.[kharid] ADD [darsad_sood] float NULL;
-IF COL_LENGTH('dbo.kharid','pish_farz_1_frosh') IS NULL ALTER TABLE dbo.[kharid] ADD [pish_farz_1_frosh] float NULL;
-IF COL_LENGTH('dbo.kharid','kharid_ba_tala') IS NULL ALTER TABLE dbo.[kharid] ADD [kharid_ba_tala] bit NULL;
-IF COL_LENGTH('dbo.kharid','tarikh_bargasht') IS NULL ALTER TABLE dbo.[kharid] ADD [tarikh_bargasht] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.kharid','darsad_arzesh_amani') IS NULL ALTER TABLE dbo.[kharid] ADD [darsad_arzesh_amani] float NULL;
-IF COL_LENGTH('dbo.kharid','arzesh_bargashti') IS NULL ALTER TABLE dbo.[kharid] ADD [arzesh_bargashti] float NULL;
-IF COL_LENGTH('dbo.kharid','sahm_digaran') IS NULL ALTER TABLE dbo.[kharid] ADD [sahm_digaran] float NULL;
-IF COL_LENGTH('dbo.kharid','tolidi') IS NULL ALTER TABLE dbo.[kharid] ADD [tolidi] bit NULL;
-IF COL_LENGTH('dbo.kharid','kodjavaher') IS NULL ALTER TABLE dbo.[kharid] ADD [kodjavaher] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kharid','darsad_takhfif') IS NULL ALTER TABLE dbo.[kharid] ADD [darsad_takhfif] float NULL;
-IF COL_LENGTH('dbo.kharid','kod_bed_bes_va_raygan') IS NULL ALTER TABLE dbo.[kharid] ADD [kod_bed_bes_va_raygan] int NULL;
-IF COL_LENGTH('dbo.kharid','noe_ashkhas') IS NULL ALTER TABLE dbo.[kharid] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.kharid','fild_baz') IS NULL ALTER TABLE dbo.[kharid] ADD [fild_baz] nvarchar(100) NULL;
+-- add the columns an older kharid lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_noe_kharid', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'shomareh_factor', N'int NULL'),
+    (N'kod_froshandeh', N'int NULL'),
+    (N'shomareh_factor_froshandeh', N'nvarchar(50) NULL'),
+    (N'nahveh_tasvieh', N'int NULL'),
+    (N'shomareh_sanad', N'int NULL'),
+    (N'sabt_hesabdari', N'bit NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'barcode_froshandeh', N'nvarchar(50) NULL'),
+    (N'barcode_kala', N'nvarchar(50) NULL'),
+    (N'mojodi_aval_doreh', N'bit NULL'),
+    (N'maliat', N'float NULL'),
+    (N'kod_anbardar', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'kod_hesabdar', N'int NULL'),
+    (N'tarikh_eslah', N'nvarchar(10) NULL'),
+    (N'kod_eslah_konandeh', N'int NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'sharh_kala_dar_in_kharid', N'nvarchar(500) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'ayar_tala', N'float NULL'),
+    (N'standard_vazn', N'float NULL'),
+    (N'ojrat_ril', N'float NULL'),
+    (N'ojrat_darsad_tala', N'float NULL'),
+    (N'arzesh_roz_tala', N'float NULL'),
+    (N'arzesh_kol', N'float NULL'),
+    (N'kod_javaher', N'nvarchar(16) NULL'),
+    (N'darsad_sood', N'float NULL'),
+    (N'pish_farz_1_frosh', N'float NULL'),
+    (N'kharid_ba_tala', N'bit NULL'),
+    (N'tarikh_bargasht', N'nvarchar(10) NULL'),
+    (N'darsad_arzesh_amani', N'float NULL'),
+    (N'arzesh_bargashti', N'float NULL'),
+    (N'sahm_digaran', N'float NULL'),
+    (N'tolidi', N'bit NULL'),
+    (N'kodjavaher', N'nvarchar(16) NULL'),
+    (N'darsad_takhfif', N'float NULL'),
+    (N'kod_bed_bes_va_raygan', N'int NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'fild_baz', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[kharid] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kharid', n) IS NULL;
+IF OBJECT_ID(N'dbo.kharid', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.koding_jadid', N'U') IS NULL AND OBJECT_ID(N'dbo.koding_jadid') IS NULL
 CREATE TABLE dbo.[koding_jadid] (
@@ -997,9 +1201,15 @@ CREATE TABLE dbo.[koding_jadid] (
     [sdesc] nvarchar(500) NULL
 );
 GO
-IF COL_LENGTH('dbo.koding_jadid','mcode') IS NULL ALTER TABLE dbo.[koding_jadid] ADD [mcode] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.koding_jadid','scode') IS NULL ALTER TABLE dbo.[koding_jadid] ADD [scode] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.koding_jadid','sdesc') IS NULL ALTER TABLE dbo.[koding_jadid] ADD [sdesc] nvarchar(500) NULL;
+-- add the columns an older koding_jadid lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'mcode', N'nvarchar(50) NULL'),
+    (N'scode', N'nvarchar(50) NULL'),
+    (N'sdesc', N'nvarchar(500) NULL');
+SELECT @s += N'ALTER TABLE dbo.[koding_jadid] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.koding_jadid', n) IS NULL;
+IF OBJECT_ID(N'dbo.koding_jadid', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.kontrol_projeh', N'U') IS NULL AND OBJECT_ID(N'dbo.kontrol_projeh') IS NULL
 CREATE TABLE dbo.[kontrol_projeh] (
@@ -1009,9 +1219,15 @@ CREATE TABLE dbo.[kontrol_projeh] (
     [tedad_standard] float NULL
 );
 GO
-IF COL_LENGTH('dbo.kontrol_projeh','kod_projeh') IS NULL ALTER TABLE dbo.[kontrol_projeh] ADD [kod_projeh] int NULL;
-IF COL_LENGTH('dbo.kontrol_projeh','kod_kala') IS NULL ALTER TABLE dbo.[kontrol_projeh] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.kontrol_projeh','tedad_standard') IS NULL ALTER TABLE dbo.[kontrol_projeh] ADD [tedad_standard] float NULL;
+-- add the columns an older kontrol_projeh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_projeh', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'tedad_standard', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[kontrol_projeh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.kontrol_projeh', n) IS NULL;
+IF OBJECT_ID(N'dbo.kontrol_projeh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.namayandehgi_update', N'U') IS NULL AND OBJECT_ID(N'dbo.namayandehgi_update') IS NULL
 CREATE TABLE dbo.[namayandehgi_update] (
@@ -1019,7 +1235,13 @@ CREATE TABLE dbo.[namayandehgi_update] (
     [dastor] nvarchar(max) NULL
 );
 GO
-IF COL_LENGTH('dbo.namayandehgi_update','dastor') IS NULL ALTER TABLE dbo.[namayandehgi_update] ADD [dastor] nvarchar(max) NULL;
+-- add the columns an older namayandehgi_update lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'dastor', N'nvarchar(max) NULL');
+SELECT @s += N'ALTER TABLE dbo.[namayandehgi_update] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.namayandehgi_update', n) IS NULL;
+IF OBJECT_ID(N'dbo.namayandehgi_update', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.options', N'U') IS NULL AND OBJECT_ID(N'dbo.options') IS NULL
 CREATE TABLE dbo.[options] (
@@ -1079,59 +1301,65 @@ CREATE TABLE dbo.[options] (
     [pish_farz_frosh_bishtarin_sal] bit NULL
 );
 GO
-IF COL_LENGTH('dbo.options','virayesh') IS NULL ALTER TABLE dbo.[options] ADD [virayesh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','name_sherkat') IS NULL ALTER TABLE dbo.[options] ADD [name_sherkat] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.options','adres') IS NULL ALTER TABLE dbo.[options] ADD [adres] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.options','tel') IS NULL ALTER TABLE dbo.[options] ADD [tel] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','hamrah') IS NULL ALTER TABLE dbo.[options] ADD [hamrah] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','email_address') IS NULL ALTER TABLE dbo.[options] ADD [email_address] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.options','email_password') IS NULL ALTER TABLE dbo.[options] ADD [email_password] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.options','kod_meli') IS NULL ALTER TABLE dbo.[options] ADD [kod_meli] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','kod_eghtesadi') IS NULL ALTER TABLE dbo.[options] ADD [kod_eghtesadi] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','kod_posti') IS NULL ALTER TABLE dbo.[options] ADD [kod_posti] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','kod_adres_shahr') IS NULL ALTER TABLE dbo.[options] ADD [kod_adres_shahr] int NULL;
-IF COL_LENGTH('dbo.options','sh_sabt') IS NULL ALTER TABLE dbo.[options] ADD [sh_sabt] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','sh_froshgah') IS NULL ALTER TABLE dbo.[options] ADD [sh_froshgah] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','sh_namayandeh') IS NULL ALTER TABLE dbo.[options] ADD [sh_namayandeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','noe_faaliat') IS NULL ALTER TABLE dbo.[options] ADD [noe_faaliat] int NULL;
-IF COL_LENGTH('dbo.options','sharh_faaliat') IS NULL ALTER TABLE dbo.[options] ADD [sharh_faaliat] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.options','item') IS NULL ALTER TABLE dbo.[options] ADD [item] int NULL;
-IF COL_LENGTH('dbo.options','kod_sayer1') IS NULL ALTER TABLE dbo.[options] ADD [kod_sayer1] int NULL;
-IF COL_LENGTH('dbo.options','noe_frosh') IS NULL ALTER TABLE dbo.[options] ADD [noe_frosh] int NULL;
-IF COL_LENGTH('dbo.options','noe_print') IS NULL ALTER TABLE dbo.[options] ADD [noe_print] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','noe_format_vazn_tala') IS NULL ALTER TABLE dbo.[options] ADD [noe_format_vazn_tala] int NULL;
-IF COL_LENGTH('dbo.options','sal_shoroe') IS NULL ALTER TABLE dbo.[options] ADD [sal_shoroe] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','sal_payan') IS NULL ALTER TABLE dbo.[options] ADD [sal_payan] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','ghofl_tarikh') IS NULL ALTER TABLE dbo.[options] ADD [ghofl_tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.options','backup_tarikh') IS NULL ALTER TABLE dbo.[options] ADD [backup_tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.options','backup_auto_roz') IS NULL ALTER TABLE dbo.[options] ADD [backup_auto_roz] int NULL;
-IF COL_LENGTH('dbo.options','font_famili') IS NULL ALTER TABLE dbo.[options] ADD [font_famili] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.options','font_size') IS NULL ALTER TABLE dbo.[options] ADD [font_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.options','nerkh_tala18') IS NULL ALTER TABLE dbo.[options] ADD [nerkh_tala18] float NULL;
-IF COL_LENGTH('dbo.options','nerkh_mazaneh') IS NULL ALTER TABLE dbo.[options] ADD [nerkh_mazaneh] float NULL;
-IF COL_LENGTH('dbo.options','darsad_sood_omomi') IS NULL ALTER TABLE dbo.[options] ADD [darsad_sood_omomi] float NULL;
-IF COL_LENGTH('dbo.options','daraei_maliat') IS NULL ALTER TABLE dbo.[options] ADD [daraei_maliat] float NULL;
-IF COL_LENGTH('dbo.options','daraei_avarez') IS NULL ALTER TABLE dbo.[options] ADD [daraei_avarez] float NULL;
-IF COL_LENGTH('dbo.options','daraei_had_nesab') IS NULL ALTER TABLE dbo.[options] ADD [daraei_had_nesab] float NULL;
-IF COL_LENGTH('dbo.options','kod_bes_bed_tala') IS NULL ALTER TABLE dbo.[options] ADD [kod_bes_bed_tala] int NULL;
-IF COL_LENGTH('dbo.options','projeh_hazineh') IS NULL ALTER TABLE dbo.[options] ADD [projeh_hazineh] int NULL;
-IF COL_LENGTH('dbo.options','sahm_darsadi_roz_shemar') IS NULL ALTER TABLE dbo.[options] ADD [sahm_darsadi_roz_shemar] float NULL;
-IF COL_LENGTH('dbo.options','shomareh_jadval_1') IS NULL ALTER TABLE dbo.[options] ADD [shomareh_jadval_1] int NULL;
-IF COL_LENGTH('dbo.options','sahm_sod_jadval_1') IS NULL ALTER TABLE dbo.[options] ADD [sahm_sod_jadval_1] float NULL;
-IF COL_LENGTH('dbo.options','shomareh_jadval_2') IS NULL ALTER TABLE dbo.[options] ADD [shomareh_jadval_2] int NULL;
-IF COL_LENGTH('dbo.options','sahm_sod_jadval_2') IS NULL ALTER TABLE dbo.[options] ADD [sahm_sod_jadval_2] float NULL;
-IF COL_LENGTH('dbo.options','frosh_bish_az_mojodi') IS NULL ALTER TABLE dbo.[options] ADD [frosh_bish_az_mojodi] bit NULL;
-IF COL_LENGTH('dbo.options','alarm_chek') IS NULL ALTER TABLE dbo.[options] ADD [alarm_chek] bit NULL;
-IF COL_LENGTH('dbo.options','chap_factor_auto') IS NULL ALTER TABLE dbo.[options] ADD [chap_factor_auto] bit NULL;
-IF COL_LENGTH('dbo.options','klid_play') IS NULL ALTER TABLE dbo.[options] ADD [klid_play] bit NULL;
-IF COL_LENGTH('dbo.options','msgbox_sabt') IS NULL ALTER TABLE dbo.[options] ADD [msgbox_sabt] bit NULL;
-IF COL_LENGTH('dbo.options','vahed_dovom') IS NULL ALTER TABLE dbo.[options] ADD [vahed_dovom] bit NULL;
-IF COL_LENGTH('dbo.options','barcode_dovom') IS NULL ALTER TABLE dbo.[options] ADD [barcode_dovom] bit NULL;
-IF COL_LENGTH('dbo.options','group_frosh') IS NULL ALTER TABLE dbo.[options] ADD [group_frosh] bit NULL;
-IF COL_LENGTH('dbo.options','namayesh_groh_dasteh') IS NULL ALTER TABLE dbo.[options] ADD [namayesh_groh_dasteh] bit NULL;
-IF COL_LENGTH('dbo.options','hesabha_panj_sathi') IS NULL ALTER TABLE dbo.[options] ADD [hesabha_panj_sathi] bit NULL;
-IF COL_LENGTH('dbo.options','afzodani_active') IS NULL ALTER TABLE dbo.[options] ADD [afzodani_active] bit NULL;
-IF COL_LENGTH('dbo.options','pish_farz_frosh_bishtarin_sal') IS NULL ALTER TABLE dbo.[options] ADD [pish_farz_frosh_bishtarin_sal] bit NULL;
+-- add the columns an older options lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'virayesh', N'nvarchar(50) NULL'),
+    (N'name_sherkat', N'nvarchar(250) NULL'),
+    (N'adres', N'nvarchar(500) NULL'),
+    (N'tel', N'nvarchar(50) NULL'),
+    (N'hamrah', N'nvarchar(50) NULL'),
+    (N'email_address', N'nvarchar(100) NULL'),
+    (N'email_password', N'nvarchar(500) NULL'),
+    (N'kod_meli', N'nvarchar(50) NULL'),
+    (N'kod_eghtesadi', N'nvarchar(50) NULL'),
+    (N'kod_posti', N'nvarchar(50) NULL'),
+    (N'kod_adres_shahr', N'int NULL'),
+    (N'sh_sabt', N'nvarchar(50) NULL'),
+    (N'sh_froshgah', N'nvarchar(50) NULL'),
+    (N'sh_namayandeh', N'nvarchar(50) NULL'),
+    (N'noe_faaliat', N'int NULL'),
+    (N'sharh_faaliat', N'nvarchar(500) NULL'),
+    (N'item', N'int NULL'),
+    (N'kod_sayer1', N'int NULL'),
+    (N'noe_frosh', N'int NULL'),
+    (N'noe_print', N'nvarchar(50) NULL'),
+    (N'noe_format_vazn_tala', N'int NULL'),
+    (N'sal_shoroe', N'nvarchar(50) NULL'),
+    (N'sal_payan', N'nvarchar(50) NULL'),
+    (N'ghofl_tarikh', N'nvarchar(10) NULL'),
+    (N'backup_tarikh', N'nvarchar(10) NULL'),
+    (N'backup_auto_roz', N'int NULL'),
+    (N'font_famili', N'nvarchar(100) NULL'),
+    (N'font_size', N'nvarchar(50) NULL'),
+    (N'nerkh_tala18', N'float NULL'),
+    (N'nerkh_mazaneh', N'float NULL'),
+    (N'darsad_sood_omomi', N'float NULL'),
+    (N'daraei_maliat', N'float NULL'),
+    (N'daraei_avarez', N'float NULL'),
+    (N'daraei_had_nesab', N'float NULL'),
+    (N'kod_bes_bed_tala', N'int NULL'),
+    (N'projeh_hazineh', N'int NULL'),
+    (N'sahm_darsadi_roz_shemar', N'float NULL'),
+    (N'shomareh_jadval_1', N'int NULL'),
+    (N'sahm_sod_jadval_1', N'float NULL'),
+    (N'shomareh_jadval_2', N'int NULL'),
+    (N'sahm_sod_jadval_2', N'float NULL'),
+    (N'frosh_bish_az_mojodi', N'bit NULL'),
+    (N'alarm_chek', N'bit NULL'),
+    (N'chap_factor_auto', N'bit NULL'),
+    (N'klid_play', N'bit NULL'),
+    (N'msgbox_sabt', N'bit NULL'),
+    (N'vahed_dovom', N'bit NULL'),
+    (N'barcode_dovom', N'bit NULL'),
+    (N'group_frosh', N'bit NULL'),
+    (N'namayesh_groh_dasteh', N'bit NULL'),
+    (N'hesabha_panj_sathi', N'bit NULL'),
+    (N'afzodani_active', N'bit NULL'),
+    (N'pish_farz_frosh_bishtarin_sal', N'bit NULL');
+SELECT @s += N'ALTER TABLE dbo.[options] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.options', n) IS NULL;
+IF OBJECT_ID(N'dbo.options', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.pardakht', N'U') IS NULL AND OBJECT_ID(N'dbo.pardakht') IS NULL
 CREATE TABLE dbo.[pardakht] (
@@ -1157,25 +1385,31 @@ CREATE TABLE dbo.[pardakht] (
     [kod_daryaf_konandeh] int NULL
 );
 GO
-IF COL_LENGTH('dbo.pardakht','shomareh') IS NULL ALTER TABLE dbo.[pardakht] ADD [shomareh] int NULL;
-IF COL_LENGTH('dbo.pardakht','tarikh') IS NULL ALTER TABLE dbo.[pardakht] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.pardakht','kod_daryaft_konandeh') IS NULL ALTER TABLE dbo.[pardakht] ADD [kod_daryaft_konandeh] int NULL;
-IF COL_LENGTH('dbo.pardakht','noe_pardakht') IS NULL ALTER TABLE dbo.[pardakht] ADD [noe_pardakht] int NULL;
-IF COL_LENGTH('dbo.pardakht','pardakht_date') IS NULL ALTER TABLE dbo.[pardakht] ADD [pardakht_date] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.pardakht','sharh') IS NULL ALTER TABLE dbo.[pardakht] ADD [sharh] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.pardakht','sabt') IS NULL ALTER TABLE dbo.[pardakht] ADD [sabt] bit NULL;
-IF COL_LENGTH('dbo.pardakht','mablagh') IS NULL ALTER TABLE dbo.[pardakht] ADD [mablagh] float NULL;
-IF COL_LENGTH('dbo.pardakht','shomareh_chek') IS NULL ALTER TABLE dbo.[pardakht] ADD [shomareh_chek] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.pardakht','shomareh_jari') IS NULL ALTER TABLE dbo.[pardakht] ADD [shomareh_jari] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.pardakht','tarikh_chek') IS NULL ALTER TABLE dbo.[pardakht] ADD [tarikh_chek] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.pardakht','namebank') IS NULL ALTER TABLE dbo.[pardakht] ADD [namebank] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.pardakht','kod_pardakht_konandeh') IS NULL ALTER TABLE dbo.[pardakht] ADD [kod_pardakht_konandeh] int NULL;
-IF COL_LENGTH('dbo.pardakht','kod_sandoghdar') IS NULL ALTER TABLE dbo.[pardakht] ADD [kod_sandoghdar] int NULL;
-IF COL_LENGTH('dbo.pardakht','tarikh_pass_chek') IS NULL ALTER TABLE dbo.[pardakht] ADD [tarikh_pass_chek] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.pardakht','vajhe_bargashti') IS NULL ALTER TABLE dbo.[pardakht] ADD [vajhe_bargashti] float NULL;
-IF COL_LENGTH('dbo.pardakht','noe_ashkhas') IS NULL ALTER TABLE dbo.[pardakht] ADD [noe_ashkhas] int NULL;
-IF COL_LENGTH('dbo.pardakht','bayegani') IS NULL ALTER TABLE dbo.[pardakht] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.pardakht','kod_daryaf_konandeh') IS NULL ALTER TABLE dbo.[pardakht] ADD [kod_daryaf_konandeh] int NULL;
+-- add the columns an older pardakht lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'shomareh', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'kod_daryaft_konandeh', N'int NULL'),
+    (N'noe_pardakht', N'int NULL'),
+    (N'pardakht_date', N'nvarchar(10) NULL'),
+    (N'sharh', N'nvarchar(500) NULL'),
+    (N'sabt', N'bit NULL'),
+    (N'mablagh', N'float NULL'),
+    (N'shomareh_chek', N'nvarchar(50) NULL'),
+    (N'shomareh_jari', N'nvarchar(50) NULL'),
+    (N'tarikh_chek', N'nvarchar(10) NULL'),
+    (N'namebank', N'nvarchar(100) NULL'),
+    (N'kod_pardakht_konandeh', N'int NULL'),
+    (N'kod_sandoghdar', N'int NULL'),
+    (N'tarikh_pass_chek', N'nvarchar(10) NULL'),
+    (N'vajhe_bargashti', N'float NULL'),
+    (N'noe_ashkhas', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'kod_daryaf_konandeh', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[pardakht] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.pardakht', n) IS NULL;
+IF OBJECT_ID(N'dbo.pardakht', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.person', N'U') IS NULL AND OBJECT_ID(N'dbo.person') IS NULL
 CREATE TABLE dbo.[person] (
@@ -1183,8 +1417,14 @@ CREATE TABLE dbo.[person] (
     [pro_address] nvarchar(500) NULL
 );
 GO
-IF COL_LENGTH('dbo.person','person_id') IS NULL ALTER TABLE dbo.[person] ADD [person_id] int NULL;
-IF COL_LENGTH('dbo.person','pro_address') IS NULL ALTER TABLE dbo.[person] ADD [pro_address] nvarchar(500) NULL;
+-- add the columns an older person lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'person_id', N'int NULL'),
+    (N'pro_address', N'nvarchar(500) NULL');
+SELECT @s += N'ALTER TABLE dbo.[person] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.person', n) IS NULL;
+IF OBJECT_ID(N'dbo.person', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.province', N'U') IS NULL AND OBJECT_ID(N'dbo.province') IS NULL
 CREATE TABLE dbo.[province] (
@@ -1192,7 +1432,13 @@ CREATE TABLE dbo.[province] (
     [provincename] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.province','provincename') IS NULL ALTER TABLE dbo.[province] ADD [provincename] nvarchar(100) NULL;
+-- add the columns an older province lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'provincename', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[province] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.province', n) IS NULL;
+IF OBJECT_ID(N'dbo.province', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.report_chek', N'U') IS NULL AND OBJECT_ID(N'dbo.report_chek') IS NULL
 CREATE TABLE dbo.[report_chek] (
@@ -1235,42 +1481,48 @@ CREATE TABLE dbo.[report_chek] (
     [active] bit NULL
 );
 GO
-IF COL_LENGTH('dbo.report_chek','noe_report_chek') IS NULL ALTER TABLE dbo.[report_chek] ADD [noe_report_chek] int NULL;
-IF COL_LENGTH('dbo.report_chek','name_report_chek') IS NULL ALTER TABLE dbo.[report_chek] ADD [name_report_chek] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','name_image') IS NULL ALTER TABLE dbo.[report_chek] ADD [name_image] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','image_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [image_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box1_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box1_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box2_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box2_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box3_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box3_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box4_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box4_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box5_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box5_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box6_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box6_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box7_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box7_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box8_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box8_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box9_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box9_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box10_size') IS NULL ALTER TABLE dbo.[report_chek] ADD [box10_size] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.report_chek','box1_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box1_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box2_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box2_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box3_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box3_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box4_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box4_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box5_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box5_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box6_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box6_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box7_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box7_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box8_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box8_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box9_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box9_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box10_text') IS NULL ALTER TABLE dbo.[report_chek] ADD [box10_text] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.report_chek','box1_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box1_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box2_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box2_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box3_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box3_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box4_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box4_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box5_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box5_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box6_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box6_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box7_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box7_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box8_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box8_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box9_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box9_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','box10_font') IS NULL ALTER TABLE dbo.[report_chek] ADD [box10_font] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.report_chek','chap_ba_item') IS NULL ALTER TABLE dbo.[report_chek] ADD [chap_ba_item] bit NULL;
-IF COL_LENGTH('dbo.report_chek','active') IS NULL ALTER TABLE dbo.[report_chek] ADD [active] bit NULL;
+-- add the columns an older report_chek lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'noe_report_chek', N'int NULL'),
+    (N'name_report_chek', N'nvarchar(100) NULL'),
+    (N'name_image', N'nvarchar(500) NULL'),
+    (N'image_size', N'nvarchar(50) NULL'),
+    (N'box1_size', N'nvarchar(50) NULL'),
+    (N'box2_size', N'nvarchar(50) NULL'),
+    (N'box3_size', N'nvarchar(50) NULL'),
+    (N'box4_size', N'nvarchar(50) NULL'),
+    (N'box5_size', N'nvarchar(50) NULL'),
+    (N'box6_size', N'nvarchar(50) NULL'),
+    (N'box7_size', N'nvarchar(50) NULL'),
+    (N'box8_size', N'nvarchar(50) NULL'),
+    (N'box9_size', N'nvarchar(50) NULL'),
+    (N'box10_size', N'nvarchar(50) NULL'),
+    (N'box1_text', N'nvarchar(500) NULL'),
+    (N'box2_text', N'nvarchar(500) NULL'),
+    (N'box3_text', N'nvarchar(500) NULL'),
+    (N'box4_text', N'nvarchar(500) NULL'),
+    (N'box5_text', N'nvarchar(500) NULL'),
+    (N'box6_text', N'nvarchar(500) NULL'),
+    (N'box7_text', N'nvarchar(500) NULL'),
+    (N'box8_text', N'nvarchar(500) NULL'),
+    (N'box9_text', N'nvarchar(500) NULL'),
+    (N'box10_text', N'nvarchar(500) NULL'),
+    (N'box1_font', N'nvarchar(100) NULL'),
+    (N'box2_font', N'nvarchar(100) NULL'),
+    (N'box3_font', N'nvarchar(100) NULL'),
+    (N'box4_font', N'nvarchar(100) NULL'),
+    (N'box5_font', N'nvarchar(100) NULL'),
+    (N'box6_font', N'nvarchar(100) NULL'),
+    (N'box7_font', N'nvarchar(100) NULL'),
+    (N'box8_font', N'nvarchar(100) NULL'),
+    (N'box9_font', N'nvarchar(100) NULL'),
+    (N'box10_font', N'nvarchar(100) NULL'),
+    (N'chap_ba_item', N'bit NULL'),
+    (N'active', N'bit NULL');
+SELECT @s += N'ALTER TABLE dbo.[report_chek] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.report_chek', n) IS NULL;
+IF OBJECT_ID(N'dbo.report_chek', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sard_gharardad', N'U') IS NULL AND OBJECT_ID(N'dbo.sard_gharardad') IS NULL
 CREATE TABLE dbo.[sard_gharardad] (
@@ -1285,9 +1537,15 @@ CREATE TABLE dbo.[sard_in_out] (
     [vazn] float NULL
 );
 GO
-IF COL_LENGTH('dbo.sard_in_out','kod_kala') IS NULL ALTER TABLE dbo.[sard_in_out] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.sard_in_out','in_out') IS NULL ALTER TABLE dbo.[sard_in_out] ADD [in_out] int NULL;
-IF COL_LENGTH('dbo.sard_in_out','vazn') IS NULL ALTER TABLE dbo.[sard_in_out] ADD [vazn] float NULL;
+-- add the columns an older sard_in_out lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'in_out', N'int NULL'),
+    (N'vazn', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[sard_in_out] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sard_in_out', n) IS NULL;
+IF OBJECT_ID(N'dbo.sard_in_out', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sard_salon', N'U') IS NULL AND OBJECT_ID(N'dbo.sard_salon') IS NULL
 CREATE TABLE dbo.[sard_salon] (
@@ -1295,7 +1553,13 @@ CREATE TABLE dbo.[sard_salon] (
     [name_salon] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.sard_salon','name_salon') IS NULL ALTER TABLE dbo.[sard_salon] ADD [name_salon] nvarchar(100) NULL;
+-- add the columns an older sard_salon lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name_salon', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[sard_salon] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sard_salon', n) IS NULL;
+IF OBJECT_ID(N'dbo.sard_salon', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sefaresh', N'U') IS NULL AND OBJECT_ID(N'dbo.sefaresh') IS NULL
 CREATE TABLE dbo.[sefaresh] (
@@ -1320,24 +1584,30 @@ CREATE TABLE dbo.[sefaresh] (
     [shomareh_frosh] int NULL
 );
 GO
-IF COL_LENGTH('dbo.sefaresh','noe_sefaresh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [noe_sefaresh] int NULL;
-IF COL_LENGTH('dbo.sefaresh','tarikh_sefaresh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [tarikh_sefaresh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.sefaresh','tarikh_tahvil') IS NULL ALTER TABLE dbo.[sefaresh] ADD [tarikh_tahvil] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.sefaresh','kod_sefareshdahandeh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [kod_sefareshdahandeh] int NULL;
-IF COL_LENGTH('dbo.sefaresh','sefaresh_shomareh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [sefaresh_shomareh] int NULL;
-IF COL_LENGTH('dbo.sefaresh','bayegani') IS NULL ALTER TABLE dbo.[sefaresh] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.sefaresh','kod_anbardar') IS NULL ALTER TABLE dbo.[sefaresh] ADD [kod_anbardar] int NULL;
-IF COL_LENGTH('dbo.sefaresh','kod_kala') IS NULL ALTER TABLE dbo.[sefaresh] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.sefaresh','kod_anbar') IS NULL ALTER TABLE dbo.[sefaresh] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.sefaresh','sharh_kala_dar_in_kharid') IS NULL ALTER TABLE dbo.[sefaresh] ADD [sharh_kala_dar_in_kharid] nvarchar(500) NULL;
-IF COL_LENGTH('dbo.sefaresh','vazn') IS NULL ALTER TABLE dbo.[sefaresh] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.sefaresh','tedad') IS NULL ALTER TABLE dbo.[sefaresh] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.sefaresh','arzesh_kol') IS NULL ALTER TABLE dbo.[sefaresh] ADD [arzesh_kol] float NULL;
-IF COL_LENGTH('dbo.sefaresh','sefaresh_time') IS NULL ALTER TABLE dbo.[sefaresh] ADD [sefaresh_time] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.sefaresh','kod_tamirkar') IS NULL ALTER TABLE dbo.[sefaresh] ADD [kod_tamirkar] int NULL;
-IF COL_LENGTH('dbo.sefaresh','tahvil') IS NULL ALTER TABLE dbo.[sefaresh] ADD [tahvil] bit NULL;
-IF COL_LENGTH('dbo.sefaresh','tarikh_frosh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [tarikh_frosh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.sefaresh','shomareh_frosh') IS NULL ALTER TABLE dbo.[sefaresh] ADD [shomareh_frosh] int NULL;
+-- add the columns an older sefaresh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'noe_sefaresh', N'int NULL'),
+    (N'tarikh_sefaresh', N'nvarchar(10) NULL'),
+    (N'tarikh_tahvil', N'nvarchar(10) NULL'),
+    (N'kod_sefareshdahandeh', N'int NULL'),
+    (N'sefaresh_shomareh', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'kod_anbardar', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'sharh_kala_dar_in_kharid', N'nvarchar(500) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'arzesh_kol', N'float NULL'),
+    (N'sefaresh_time', N'nvarchar(50) NULL'),
+    (N'kod_tamirkar', N'int NULL'),
+    (N'tahvil', N'bit NULL'),
+    (N'tarikh_frosh', N'nvarchar(10) NULL'),
+    (N'shomareh_frosh', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[sefaresh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sefaresh', n) IS NULL;
+IF OBJECT_ID(N'dbo.sefaresh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sharh_pishfarz', N'U') IS NULL AND OBJECT_ID(N'dbo.sharh_pishfarz') IS NULL
 CREATE TABLE dbo.[sharh_pishfarz] (
@@ -1345,7 +1615,13 @@ CREATE TABLE dbo.[sharh_pishfarz] (
     [name] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.sharh_pishfarz','name') IS NULL ALTER TABLE dbo.[sharh_pishfarz] ADD [name] nvarchar(100) NULL;
+-- add the columns an older sharh_pishfarz lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[sharh_pishfarz] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sharh_pishfarz', n) IS NULL;
+IF OBJECT_ID(N'dbo.sharh_pishfarz', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sharh_pishfarz_bank', N'U') IS NULL AND OBJECT_ID(N'dbo.sharh_pishfarz_bank') IS NULL
 CREATE TABLE dbo.[sharh_pishfarz_bank] (
@@ -1353,7 +1629,13 @@ CREATE TABLE dbo.[sharh_pishfarz_bank] (
     [name] nvarchar(100) NULL
 );
 GO
-IF COL_LENGTH('dbo.sharh_pishfarz_bank','name') IS NULL ALTER TABLE dbo.[sharh_pishfarz_bank] ADD [name] nvarchar(100) NULL;
+-- add the columns an older sharh_pishfarz_bank lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(100) NULL');
+SELECT @s += N'ALTER TABLE dbo.[sharh_pishfarz_bank] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sharh_pishfarz_bank', n) IS NULL;
+IF OBJECT_ID(N'dbo.sharh_pishfarz_bank', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sharik_jadval', N'U') IS NULL AND OBJECT_ID(N'dbo.sharik_jadval') IS NULL
 CREATE TABLE dbo.[sharik_jadval] (
@@ -1364,10 +1646,16 @@ CREATE TABLE dbo.[sharik_jadval] (
     [sahm_sahamdar] float NULL
 );
 GO
-IF COL_LENGTH('dbo.sharik_jadval','sharh_jadval') IS NULL ALTER TABLE dbo.[sharik_jadval] ADD [sharh_jadval] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.sharik_jadval','shomareh') IS NULL ALTER TABLE dbo.[sharik_jadval] ADD [shomareh] int NULL;
-IF COL_LENGTH('dbo.sharik_jadval','kod_sahamdar') IS NULL ALTER TABLE dbo.[sharik_jadval] ADD [kod_sahamdar] int NULL;
-IF COL_LENGTH('dbo.sharik_jadval','sahm_sahamdar') IS NULL ALTER TABLE dbo.[sharik_jadval] ADD [sahm_sahamdar] float NULL;
+-- add the columns an older sharik_jadval lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'sharh_jadval', N'nvarchar(250) NULL'),
+    (N'shomareh', N'int NULL'),
+    (N'kod_sahamdar', N'int NULL'),
+    (N'sahm_sahamdar', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[sharik_jadval] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sharik_jadval', n) IS NULL;
+IF OBJECT_ID(N'dbo.sharik_jadval', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.sharik_sood_bar_asas_kod_kala', N'U') IS NULL AND OBJECT_ID(N'dbo.sharik_sood_bar_asas_kod_kala') IS NULL
 CREATE TABLE dbo.[sharik_sood_bar_asas_kod_kala] (
@@ -1381,13 +1669,19 @@ CREATE TABLE dbo.[sharik_sood_bar_asas_kod_kala] (
     [kod_groh] int NULL
 );
 GO
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','shomareh_gharadad') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [shomareh_gharadad] int NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','kod_anbar') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','az_tarikh') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [az_tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','to_tarikh') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [to_tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','darsah_sahm') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [darsah_sahm] float NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','shomareh_jadval') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [shomareh_jadval] int NULL;
-IF COL_LENGTH('dbo.sharik_sood_bar_asas_kod_kala','kod_groh') IS NULL ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [kod_groh] int NULL;
+-- add the columns an older sharik_sood_bar_asas_kod_kala lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'shomareh_gharadad', N'int NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'az_tarikh', N'nvarchar(10) NULL'),
+    (N'to_tarikh', N'nvarchar(10) NULL'),
+    (N'darsah_sahm', N'float NULL'),
+    (N'shomareh_jadval', N'int NULL'),
+    (N'kod_groh', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[sharik_sood_bar_asas_kod_kala] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sharik_sood_bar_asas_kod_kala', n) IS NULL;
+IF OBJECT_ID(N'dbo.sharik_sood_bar_asas_kod_kala', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tabdili', N'U') IS NULL AND OBJECT_ID(N'dbo.tabdili') IS NULL
 CREATE TABLE dbo.[tabdili] (
@@ -1401,13 +1695,19 @@ CREATE TABLE dbo.[tabdili] (
     [sahm_ril] float NULL
 );
 GO
-IF COL_LENGTH('dbo.tabdili','kod_tabdili') IS NULL ALTER TABLE dbo.[tabdili] ADD [kod_tabdili] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tabdili','kod_kala') IS NULL ALTER TABLE dbo.[tabdili] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tabdili','kod_anbar') IS NULL ALTER TABLE dbo.[tabdili] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.tabdili','tedad_tabdil') IS NULL ALTER TABLE dbo.[tabdili] ADD [tedad_tabdil] float NULL;
-IF COL_LENGTH('dbo.tabdili','tedad') IS NULL ALTER TABLE dbo.[tabdili] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.tabdili','bayegani') IS NULL ALTER TABLE dbo.[tabdili] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.tabdili','sahm_ril') IS NULL ALTER TABLE dbo.[tabdili] ADD [sahm_ril] float NULL;
+-- add the columns an older tabdili lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_tabdili', N'nvarchar(16) NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'tedad_tabdil', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'sahm_ril', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[tabdili] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tabdili', n) IS NULL;
+IF OBJECT_ID(N'dbo.tabdili', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tabdili_tolid', N'U') IS NULL AND OBJECT_ID(N'dbo.tabdili_tolid') IS NULL
 CREATE TABLE dbo.[tabdili_tolid] (
@@ -1423,15 +1723,21 @@ CREATE TABLE dbo.[tabdili_tolid] (
     [sarbar] float NULL
 );
 GO
-IF COL_LENGTH('dbo.tabdili_tolid','kod_tabdili') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [kod_tabdili] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','kod_kala') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','kod_anbar') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [kod_anbar] int NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','tedad_tabdil') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [tedad_tabdil] float NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','tedad') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [tedad] float NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','bayegani') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','sahm_ril') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [sahm_ril] float NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','kar') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [kar] float NULL;
-IF COL_LENGTH('dbo.tabdili_tolid','sarbar') IS NULL ALTER TABLE dbo.[tabdili_tolid] ADD [sarbar] float NULL;
+-- add the columns an older tabdili_tolid lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_tabdili', N'nvarchar(16) NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'kod_anbar', N'int NULL'),
+    (N'tedad_tabdil', N'float NULL'),
+    (N'tedad', N'float NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'sahm_ril', N'float NULL'),
+    (N'kar', N'float NULL'),
+    (N'sarbar', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[tabdili_tolid] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tabdili_tolid', n) IS NULL;
+IF OBJECT_ID(N'dbo.tabdili_tolid', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tafzil', N'U') IS NULL AND OBJECT_ID(N'dbo.tafzil') IS NULL
 CREATE TABLE dbo.[tafzil] (
@@ -1441,9 +1747,15 @@ CREATE TABLE dbo.[tafzil] (
     [noe_tala] int NULL
 );
 GO
-IF COL_LENGTH('dbo.tafzil','name') IS NULL ALTER TABLE dbo.[tafzil] ADD [name] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.tafzil','tepe') IS NULL ALTER TABLE dbo.[tafzil] ADD [tepe] int NULL;
-IF COL_LENGTH('dbo.tafzil','noe_tala') IS NULL ALTER TABLE dbo.[tafzil] ADD [noe_tala] int NULL;
+-- add the columns an older tafzil lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(250) NULL'),
+    (N'tepe', N'int NULL'),
+    (N'noe_tala', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[tafzil] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tafzil', n) IS NULL;
+IF OBJECT_ID(N'dbo.tafzil', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tafzil_tafkik', N'U') IS NULL AND OBJECT_ID(N'dbo.tafzil_tafkik') IS NULL
 CREATE TABLE dbo.[tafzil_tafkik] (
@@ -1453,9 +1765,15 @@ CREATE TABLE dbo.[tafzil_tafkik] (
     [tafzil] int NULL
 );
 GO
-IF COL_LENGTH('dbo.tafzil_tafkik','kol') IS NULL ALTER TABLE dbo.[tafzil_tafkik] ADD [kol] int NULL;
-IF COL_LENGTH('dbo.tafzil_tafkik','moi') IS NULL ALTER TABLE dbo.[tafzil_tafkik] ADD [moi] int NULL;
-IF COL_LENGTH('dbo.tafzil_tafkik','tafzil') IS NULL ALTER TABLE dbo.[tafzil_tafkik] ADD [tafzil] int NULL;
+-- add the columns an older tafzil_tafkik lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kol', N'int NULL'),
+    (N'moi', N'int NULL'),
+    (N'tafzil', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[tafzil_tafkik] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tafzil_tafkik', n) IS NULL;
+IF OBJECT_ID(N'dbo.tafzil_tafkik', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tasfieh_factor', N'U') IS NULL AND OBJECT_ID(N'dbo.tasfieh_factor') IS NULL
 CREATE TABLE dbo.[tasfieh_factor] (
@@ -1466,10 +1784,16 @@ CREATE TABLE dbo.[tasfieh_factor] (
     [ril] float NULL
 );
 GO
-IF COL_LENGTH('dbo.tasfieh_factor','noe') IS NULL ALTER TABLE dbo.[tasfieh_factor] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.tasfieh_factor','tarikh') IS NULL ALTER TABLE dbo.[tasfieh_factor] ADD [tarikh] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.tasfieh_factor','shomareh') IS NULL ALTER TABLE dbo.[tasfieh_factor] ADD [shomareh] int NULL;
-IF COL_LENGTH('dbo.tasfieh_factor','ril') IS NULL ALTER TABLE dbo.[tasfieh_factor] ADD [ril] float NULL;
+-- add the columns an older tasfieh_factor lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'noe', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'shomareh', N'int NULL'),
+    (N'ril', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[tasfieh_factor] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tasfieh_factor', n) IS NULL;
+IF OBJECT_ID(N'dbo.tasfieh_factor', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tasvihe', N'U') IS NULL AND OBJECT_ID(N'dbo.tasvihe') IS NULL
 CREATE TABLE dbo.[tasvihe] (
@@ -1480,10 +1804,16 @@ CREATE TABLE dbo.[tasvihe] (
     [ril] float NULL
 );
 GO
-IF COL_LENGTH('dbo.tasvihe','id_pardakht') IS NULL ALTER TABLE dbo.[tasvihe] ADD [id_pardakht] int NULL;
-IF COL_LENGTH('dbo.tasvihe','bayegani') IS NULL ALTER TABLE dbo.[tasvihe] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.tasvihe','shomareh_froshandeh') IS NULL ALTER TABLE dbo.[tasvihe] ADD [shomareh_froshandeh] int NULL;
-IF COL_LENGTH('dbo.tasvihe','ril') IS NULL ALTER TABLE dbo.[tasvihe] ADD [ril] float NULL;
+-- add the columns an older tasvihe lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_pardakht', N'int NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'shomareh_froshandeh', N'int NULL'),
+    (N'ril', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[tasvihe] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tasvihe', n) IS NULL;
+IF OBJECT_ID(N'dbo.tasvihe', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tolid_hazineh', N'U') IS NULL AND OBJECT_ID(N'dbo.tolid_hazineh') IS NULL
 CREATE TABLE dbo.[tolid_hazineh] (
@@ -1500,16 +1830,22 @@ CREATE TABLE dbo.[tolid_hazineh] (
     [bayegani] nvarchar(4) NULL
 );
 GO
-IF COL_LENGTH('dbo.tolid_hazineh','id_tolid') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [id_tolid] int NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','kod_kala') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','party') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [party] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','kod_hazineh') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [kod_hazineh] int NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','kod_tafzil') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [kod_tafzil] int NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','noe') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [noe] int NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','ril_hazineh') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [ril_hazineh] float NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','shomareh_sanad') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [shomareh_sanad] int NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','tarikh_sanad') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [tarikh_sanad] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.tolid_hazineh','bayegani') IS NULL ALTER TABLE dbo.[tolid_hazineh] ADD [bayegani] nvarchar(4) NULL;
+-- add the columns an older tolid_hazineh lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'id_tolid', N'int NULL'),
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'party', N'nvarchar(100) NULL'),
+    (N'kod_hazineh', N'int NULL'),
+    (N'kod_tafzil', N'int NULL'),
+    (N'noe', N'int NULL'),
+    (N'ril_hazineh', N'float NULL'),
+    (N'shomareh_sanad', N'int NULL'),
+    (N'tarikh_sanad', N'nvarchar(10) NULL'),
+    (N'bayegani', N'nvarchar(4) NULL');
+SELECT @s += N'ALTER TABLE dbo.[tolid_hazineh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tolid_hazineh', n) IS NULL;
+IF OBJECT_ID(N'dbo.tolid_hazineh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.tolid_part', N'U') IS NULL AND OBJECT_ID(N'dbo.tolid_part') IS NULL
 CREATE TABLE dbo.[tolid_part] (
@@ -1530,20 +1866,26 @@ CREATE TABLE dbo.[tolid_part] (
     [hazineh_sarbar] float NULL
 );
 GO
-IF COL_LENGTH('dbo.tolid_part','kod_kala_tolidi') IS NULL ALTER TABLE dbo.[tolid_part] ADD [kod_kala_tolidi] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.tolid_part','tedad_tolid') IS NULL ALTER TABLE dbo.[tolid_part] ADD [tedad_tolid] float NULL;
-IF COL_LENGTH('dbo.tolid_part','tarikh_az') IS NULL ALTER TABLE dbo.[tolid_part] ADD [tarikh_az] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.tolid_part','tarikh_ta') IS NULL ALTER TABLE dbo.[tolid_part] ADD [tarikh_ta] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.tolid_part','name_party') IS NULL ALTER TABLE dbo.[tolid_part] ADD [name_party] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.tolid_part','bayegani') IS NULL ALTER TABLE dbo.[tolid_part] ADD [bayegani] nvarchar(4) NULL;
-IF COL_LENGTH('dbo.tolid_part','tarikh_tolid') IS NULL ALTER TABLE dbo.[tolid_part] ADD [tarikh_tolid] nvarchar(10) NULL;
-IF COL_LENGTH('dbo.tolid_part','baravord_kar') IS NULL ALTER TABLE dbo.[tolid_part] ADD [baravord_kar] float NULL;
-IF COL_LENGTH('dbo.tolid_part','baravord_sarbar') IS NULL ALTER TABLE dbo.[tolid_part] ADD [baravord_sarbar] float NULL;
-IF COL_LENGTH('dbo.tolid_part','noe_standard') IS NULL ALTER TABLE dbo.[tolid_part] ADD [noe_standard] int NULL;
-IF COL_LENGTH('dbo.tolid_part','serial_tolid') IS NULL ALTER TABLE dbo.[tolid_part] ADD [serial_tolid] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.tolid_part','tolid_id') IS NULL ALTER TABLE dbo.[tolid_part] ADD [tolid_id] int NULL;
-IF COL_LENGTH('dbo.tolid_part','hazineh_kar') IS NULL ALTER TABLE dbo.[tolid_part] ADD [hazineh_kar] float NULL;
-IF COL_LENGTH('dbo.tolid_part','hazineh_sarbar') IS NULL ALTER TABLE dbo.[tolid_part] ADD [hazineh_sarbar] float NULL;
+-- add the columns an older tolid_part lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_kala_tolidi', N'nvarchar(16) NULL'),
+    (N'tedad_tolid', N'float NULL'),
+    (N'tarikh_az', N'nvarchar(10) NULL'),
+    (N'tarikh_ta', N'nvarchar(10) NULL'),
+    (N'name_party', N'nvarchar(100) NULL'),
+    (N'bayegani', N'nvarchar(4) NULL'),
+    (N'tarikh_tolid', N'nvarchar(10) NULL'),
+    (N'baravord_kar', N'float NULL'),
+    (N'baravord_sarbar', N'float NULL'),
+    (N'noe_standard', N'int NULL'),
+    (N'serial_tolid', N'nvarchar(50) NULL'),
+    (N'tolid_id', N'int NULL'),
+    (N'hazineh_kar', N'float NULL'),
+    (N'hazineh_sarbar', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[tolid_part] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.tolid_part', n) IS NULL;
+IF OBJECT_ID(N'dbo.tolid_part', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.trazo', N'U') IS NULL AND OBJECT_ID(N'dbo.trazo') IS NULL
 CREATE TABLE dbo.[trazo] (
@@ -1561,17 +1903,23 @@ CREATE TABLE dbo.[trazo] (
     [id_frosh] int NULL
 );
 GO
-IF COL_LENGTH('dbo.trazo','trazo') IS NULL ALTER TABLE dbo.[trazo] ADD [trazo] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.trazo','ghorfeh') IS NULL ALTER TABLE dbo.[trazo] ADD [ghorfeh] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.trazo','code') IS NULL ALTER TABLE dbo.[trazo] ADD [code] nvarchar(50) NULL;
-IF COL_LENGTH('dbo.trazo','name') IS NULL ALTER TABLE dbo.[trazo] ADD [name] nvarchar(250) NULL;
-IF COL_LENGTH('dbo.trazo','vazn') IS NULL ALTER TABLE dbo.[trazo] ADD [vazn] float NULL;
-IF COL_LENGTH('dbo.trazo','fi') IS NULL ALTER TABLE dbo.[trazo] ADD [fi] float NULL;
-IF COL_LENGTH('dbo.trazo','ril') IS NULL ALTER TABLE dbo.[trazo] ADD [ril] float NULL;
-IF COL_LENGTH('dbo.trazo','jam') IS NULL ALTER TABLE dbo.[trazo] ADD [jam] float NULL;
-IF COL_LENGTH('dbo.trazo','time') IS NULL ALTER TABLE dbo.[trazo] ADD [time] datetime NULL CONSTRAINT DF_trazo_time DEFAULT (getdate());
-IF COL_LENGTH('dbo.trazo','factor') IS NULL ALTER TABLE dbo.[trazo] ADD [factor] int NULL;
-IF COL_LENGTH('dbo.trazo','id_frosh') IS NULL ALTER TABLE dbo.[trazo] ADD [id_frosh] int NULL;
+-- add the columns an older trazo lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'trazo', N'nvarchar(50) NULL'),
+    (N'ghorfeh', N'nvarchar(50) NULL'),
+    (N'code', N'nvarchar(50) NULL'),
+    (N'name', N'nvarchar(250) NULL'),
+    (N'vazn', N'float NULL'),
+    (N'fi', N'float NULL'),
+    (N'ril', N'float NULL'),
+    (N'jam', N'float NULL'),
+    (N'time', N'datetime NULL CONSTRAINT DF_trazo_time DEFAULT (getdate())'),
+    (N'factor', N'int NULL'),
+    (N'id_frosh', N'int NULL');
+SELECT @s += N'ALTER TABLE dbo.[trazo] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.trazo', n) IS NULL;
+IF OBJECT_ID(N'dbo.trazo', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.vahed_meghdari', N'U') IS NULL AND OBJECT_ID(N'dbo.vahed_meghdari') IS NULL
 CREATE TABLE dbo.[vahed_meghdari] (
@@ -1582,10 +1930,16 @@ CREATE TABLE dbo.[vahed_meghdari] (
     [tedad_kol] float NULL
 );
 GO
-IF COL_LENGTH('dbo.vahed_meghdari','name') IS NULL ALTER TABLE dbo.[vahed_meghdari] ADD [name] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.vahed_meghdari','zarib_tabdil_vazn_to_garam') IS NULL ALTER TABLE dbo.[vahed_meghdari] ADD [zarib_tabdil_vazn_to_garam] float NULL;
-IF COL_LENGTH('dbo.vahed_meghdari','name_kol') IS NULL ALTER TABLE dbo.[vahed_meghdari] ADD [name_kol] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.vahed_meghdari','tedad_kol') IS NULL ALTER TABLE dbo.[vahed_meghdari] ADD [tedad_kol] float NULL;
+-- add the columns an older vahed_meghdari lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(100) NULL'),
+    (N'zarib_tabdil_vazn_to_garam', N'float NULL'),
+    (N'name_kol', N'nvarchar(100) NULL'),
+    (N'tedad_kol', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[vahed_meghdari] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.vahed_meghdari', n) IS NULL;
+IF OBJECT_ID(N'dbo.vahed_meghdari', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.yaddasht', N'U') IS NULL AND OBJECT_ID(N'dbo.yaddasht') IS NULL
 CREATE TABLE dbo.[yaddasht] (
@@ -1595,9 +1949,15 @@ CREATE TABLE dbo.[yaddasht] (
     [tarikh] nvarchar(10) NULL
 );
 GO
-IF COL_LENGTH('dbo.yaddasht','kod') IS NULL ALTER TABLE dbo.[yaddasht] ADD [kod] int NULL;
-IF COL_LENGTH('dbo.yaddasht','text') IS NULL ALTER TABLE dbo.[yaddasht] ADD [text] nvarchar(4000) NULL;
-IF COL_LENGTH('dbo.yaddasht','tarikh') IS NULL ALTER TABLE dbo.[yaddasht] ADD [tarikh] nvarchar(10) NULL;
+-- add the columns an older yaddasht lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod', N'int NULL'),
+    (N'text', N'nvarchar(4000) NULL'),
+    (N'tarikh', N'nvarchar(10) NULL');
+SELECT @s += N'ALTER TABLE dbo.[yaddasht] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.yaddasht', n) IS NULL;
+IF OBJECT_ID(N'dbo.yaddasht', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.zarib_hazineh_in_kala', N'U') IS NULL AND OBJECT_ID(N'dbo.zarib_hazineh_in_kala') IS NULL
 CREATE TABLE dbo.[zarib_hazineh_in_kala] (
@@ -1608,9 +1968,33 @@ CREATE TABLE dbo.[zarib_hazineh_in_kala] (
     [bayegani] nvarchar(4) NULL
 );
 GO
-IF COL_LENGTH('dbo.zarib_hazineh_in_kala','kod_kala') IS NULL ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [kod_kala] nvarchar(16) NULL;
-IF COL_LENGTH('dbo.zarib_hazineh_in_kala','party') IS NULL ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [party] nvarchar(100) NULL;
-IF COL_LENGTH('dbo.zarib_hazineh_in_kala','kod_hazineh') IS NULL ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [kod_hazineh] int NULL;
-IF COL_LENGTH('dbo.zarib_hazineh_in_kala','zarib_hazineh') IS NULL ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [zarib_hazineh] float NULL;
-IF COL_LENGTH('dbo.zarib_hazineh_in_kala','bayegani') IS NULL ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [bayegani] nvarchar(4) NULL;
+-- add the columns an older zarib_hazineh_in_kala lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_kala', N'nvarchar(16) NULL'),
+    (N'party', N'nvarchar(100) NULL'),
+    (N'kod_hazineh', N'int NULL'),
+    (N'zarib_hazineh', N'float NULL'),
+    (N'bayegani', N'nvarchar(4) NULL');
+SELECT @s += N'ALTER TABLE dbo.[zarib_hazineh_in_kala] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.zarib_hazineh_in_kala', n) IS NULL;
+IF OBJECT_ID(N'dbo.zarib_hazineh_in_kala', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+GO
+IF OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer', N'U') IS NULL AND OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer') IS NULL
+CREATE TABLE dbo.[_avaldoreh_ashkhas_and_sayer] (
+    [id] int NOT NULL CONSTRAINT PK__avaldoreh_ashkhas_and_sayer PRIMARY KEY,
+    [name] nvarchar(250) NULL,
+    [bed_bes] float NULL,
+    [bed_bes_tala_soot] float NULL
+);
+GO
+-- add the columns an older _avaldoreh_ashkhas_and_sayer lacks
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'name', N'nvarchar(250) NULL'),
+    (N'bed_bes', N'float NULL'),
+    (N'bed_bes_tala_soot', N'float NULL');
+SELECT @s += N'ALTER TABLE dbo.[_avaldoreh_ashkhas_and_sayer] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo._avaldoreh_ashkhas_and_sayer', n) IS NULL;
+IF OBJECT_ID(N'dbo._avaldoreh_ashkhas_and_sayer', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
