@@ -269,13 +269,16 @@ Namespace DevExpress.XtraPrinting
 
         Public Shared Sub ApplyPageSettings(pageSettings As XtraPageSettingsBase, paperKind As PaperKind, customPaperSize As Size, margins As Margins, minMargins As Margins, landscape As Boolean)
             If pageSettings Is Nothing Then Throw New ArgumentNullException(NameOf(pageSettings))
-            pageSettings._paperKind = paperKind
             ' customPaperSize is given as the page is seen (already turned for landscape).
-            pageSettings._customSize = If(landscape, New Size(customPaperSize.Height, customPaperSize.Width), customPaperSize)
+            Dim size = If(landscape, New Size(customPaperSize.Height, customPaperSize.Width), customPaperSize)
+            Dim differs = pageSettings._paperKind <> paperKind OrElse pageSettings._customSize <> size OrElse
+                pageSettings._landscape <> landscape OrElse (margins IsNot Nothing AndAlso Not margins.Equals(pageSettings._margins))
+            pageSettings._paperKind = paperKind
+            pageSettings._customSize = size
             pageSettings._landscape = landscape
             If margins IsNot Nothing Then pageSettings._margins = margins
             If minMargins IsNot Nothing Then pageSettings._minMargins = minMargins
-            pageSettings.Changed()
+            If differs Then pageSettings.Changed()
         End Sub
     End Class
 
