@@ -77,17 +77,6 @@ Namespace DevExpress.XtraReports.UI
         BackSlant
     End Enum
 
-    Public Enum PageInfo
-        None
-        Number
-        NumberOfTotal
-        RomLowNumber
-        RomHiNumber
-        DateTime
-        UserName
-        Total
-    End Enum
-
     ''' <summary>Which of a control's own values win over its style (True = the control's own value).</summary>
     Public Class StylePriority
         Public Property UseBackColor As Boolean = True

@@ -85,6 +85,17 @@ Namespace DevExpress.XtraPrinting
         [Double] = 5
     End Enum
 
+    Public Enum PageInfo
+        None
+        Number
+        NumberOfTotal
+        RomLowNumber
+        RomHiNumber
+        DateTime
+        UserName
+        Total
+    End Enum
+
     Public Enum ImageSizeMode
         Normal = 0
         StretchImage = 1
