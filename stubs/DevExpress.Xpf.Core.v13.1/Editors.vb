@@ -949,6 +949,13 @@ Namespace DevExpress.Xpf.Editors
             End Get
         End Property
 
+        ''' The selected entry of the list itself (for a DataView source, its DataRowView).
+        Public ReadOnly Property SelectedItemValue As Object
+            Get
+                Return SelectedItem
+            End Get
+        End Property
+
         ''' The rows the editor offers: ItemsSource when set, else Items.
         Public Function GetItemList() As IList
             Dim src As Object = ItemsSource

@@ -22,8 +22,9 @@ Namespace DevExpress.Xpf.WindowsUI
         End Function
     End Class
 
+    ''' Shows one content at a time; each new content is remembered so that GoBack can return to the one before.
     Public Class NavigationFrame
-        Inherits Frame
+        Inherits ContentControl
         Public Shared ReadOnly AnimationTypeProperty As DependencyProperty = DependencyProperty.Register("AnimationType", GetType(AnimationType), GetType(NavigationFrame), New FrameworkPropertyMetadata(CType(Nothing, AnimationType)))
         Public Property AnimationType As AnimationType
             Get
@@ -33,8 +34,31 @@ Namespace DevExpress.Xpf.WindowsUI
                 SetValue(AnimationTypeProperty, value)
             End Set
         End Property
-        Public Sub New()
-            NavigationUIVisibility = System.Windows.Navigation.NavigationUIVisibility.Hidden
+        Private ReadOnly _back As New Stack(Of Object)
+        Private _goingBack As Boolean
+        Public ReadOnly Property CanGoBack As Boolean
+            Get
+                Return _back.Count > 0
+            End Get
+        End Property
+        Public Sub Navigate(content As Object)
+            Me.Content = content
+        End Sub
+        Public Sub GoBack()
+            If _back.Count = 0 Then Return
+            _goingBack = True
+            Try
+                Content = _back.Pop()
+            Finally
+                _goingBack = False
+            End Try
+        End Sub
+        Public Sub ClearNavigationHistory()
+            _back.Clear()
+        End Sub
+        Protected Overrides Sub OnContentChanged(oldContent As Object, newContent As Object)
+            MyBase.OnContentChanged(oldContent, newContent)
+            If Not _goingBack AndAlso oldContent IsNot Nothing Then _back.Push(oldContent)
         End Sub
     End Class
 
@@ -46,26 +70,10 @@ Namespace DevExpress.Xpf.Controls
         RightPage
     End Enum
 
+    ''' The look of a page, with the most pages it may fill.
     Public Class PageTemplate
-        Inherits DependencyObject
-        Public Shared ReadOnly MaxPagesProperty As DependencyProperty = DependencyProperty.Register("MaxPages", GetType(Integer), GetType(PageTemplate), New FrameworkPropertyMetadata(CType(Nothing, Integer)))
+        Inherits DataTemplate
         Public Property MaxPages As Integer
-            Get
-                Return CType(GetValue(MaxPagesProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(MaxPagesProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly TemplateProperty As DependencyProperty = DependencyProperty.Register("Template", GetType(DataTemplate), GetType(PageTemplate), New FrameworkPropertyMetadata(Nothing))
-        Public Property Template As DataTemplate
-            Get
-                Return CType(GetValue(TemplateProperty), DataTemplate)
-            End Get
-            Set(value As DataTemplate)
-                SetValue(TemplateProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class Book

@@ -176,9 +176,27 @@ Namespace DevExpress.Xpf.Gauges
         End Property
     End Class
 
+    ''' The look of a gauge.
+    Public MustInherit Class GaugeModelBase
+        Inherits DependencyObject
+    End Class
+
+    Public Class CircularGaugeModel
+        Inherits GaugeModelBase
+    End Class
+
     <ContentProperty("Scales")>
     Public Class CircularGaugeControl
         Inherits Control
+        Public Shared ReadOnly ModelProperty As DependencyProperty = DependencyProperty.Register("Model", GetType(GaugeModelBase), GetType(CircularGaugeControl), New FrameworkPropertyMetadata(CType(Nothing, GaugeModelBase)))
+        Public Property Model As GaugeModelBase
+            Get
+                Return CType(GetValue(ModelProperty), GaugeModelBase)
+            End Get
+            Set(value As GaugeModelBase)
+                SetValue(ModelProperty, value)
+            End Set
+        End Property
         Private ReadOnly _scales As New ObservableCollection(Of ArcScale)
         Public ReadOnly Property Scales As ObservableCollection(Of ArcScale)
             Get

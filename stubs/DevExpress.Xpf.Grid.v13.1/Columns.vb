@@ -301,6 +301,24 @@ Namespace DevExpress.Xpf.Grid
         ''' A binding that gives the cell value instead of FieldName.
         Public Property Binding As BindingBase
 
+        ''' The type of the column's values, read from the source table or the row's property.
+        Public ReadOnly Property FieldType As Type
+            Get
+                If OwnerControl Is Nothing OrElse String.IsNullOrEmpty(FieldName) Then Return GetType(Object)
+                Dim src As IList = OwnerControl.GetSourceList()
+                If TypeOf src Is DataView Then
+                    Dim t As DataTable = CType(src, DataView).Table
+                    If t IsNot Nothing AndAlso t.Columns.Contains(FieldName) Then Return t.Columns(FieldName).DataType
+                    Return GetType(Object)
+                End If
+                If src.Count > 0 AndAlso src(0) IsNot Nothing Then
+                    Dim pd As PropertyDescriptor = TypeDescriptor.GetProperties(src(0)).Find(FieldName, True)
+                    If pd IsNot Nothing Then Return pd.PropertyType
+                End If
+                Return GetType(Object)
+            End Get
+        End Property
+
         Protected Overridable Sub OnSortOrderChanged(e As DependencyPropertyChangedEventArgs)
             If OwnerControl IsNot Nothing Then OwnerControl.InvalidateRows()
         End Sub

@@ -2,7 +2,7 @@
 
 Namespace DevExpress.Xpf.Grid
     Partial Public Class GridControl
-        Friend Property Presenter As GridPresenter
+        Public Property Presenter As GridPresenter
 
         Protected Overrides Sub OnRowsInvalidated()
             If Presenter IsNot Nothing Then Presenter.Dispatcher.BeginInvoke(New Action(AddressOf Presenter.ShowRows), Windows.Threading.DispatcherPriority.DataBind)

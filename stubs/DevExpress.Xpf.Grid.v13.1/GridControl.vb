@@ -532,7 +532,7 @@ Namespace DevExpress.Xpf.Grid
         End Sub
     End Class
 
-    <ContentProperty("Columns")>
+    <ContentProperty("View")>
     Partial Public Class GridControl
         Inherits DataControlBase
         Public Shared ReadOnly AutoExpandAllGroupsProperty As DependencyProperty = DependencyProperty.Register("AutoExpandAllGroups", GetType(Boolean), GetType(GridControl), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
@@ -584,10 +584,12 @@ Namespace DevExpress.Xpf.Grid
             Return _columns
         End Function
 
-        ''' The grid itself stands for its data controller.
-        Public ReadOnly Property DataController As GridControl
+        Private _controller As GridDataController
+        ''' The grid's rows as its data controller counts them.
+        Public ReadOnly Property DataController As GridDataController
             Get
-                Return Me
+                If _controller Is Nothing Then _controller = New GridDataController(Me)
+                Return _controller
             End Get
         End Property
 
@@ -651,6 +653,31 @@ Namespace DevExpress.Xpf.Grid
         Public Overloads Sub UpdateTotalSummary()
             InvalidateRows()
         End Sub
+    End Class
+
+    Public Class GridDataController
+        Private ReadOnly _grid As GridControl
+        Public Sub New(grid As GridControl)
+            _grid = grid
+        End Sub
+        ''' Rows left after filtering.
+        Public ReadOnly Property VisibleListSourceRowCount As Integer
+            Get
+                Return _grid.VisibleRowCount
+            End Get
+        End Property
+        ''' All rows of the source list.
+        Public ReadOnly Property ListSourceRowCount As Integer
+            Get
+                Return _grid.GetSourceList().Count
+            End Get
+        End Property
+        Public Function GetListSourceRowValue(listSourceRowIndex As Integer, fieldName As String) As Object
+            Return _grid.GetListSourceRowCellValue(listSourceRowIndex, fieldName)
+        End Function
+        Public Function GetRow(rowHandle As Integer) As Object
+            Return _grid.GetRow(rowHandle)
+        End Function
     End Class
 
 End Namespace

@@ -193,13 +193,10 @@ Namespace DevExpress.Xpf.Grid
     End Class
 
     Public Class SelectedItemChangedEventArgs
-        Inherits RoutedEventArgs
+        Inherits CurrentItemChangedEventArgs
         Public Sub New(oldItem As Object, newItem As Object)
-            Me.OldItem = oldItem
-            Me.NewItem = newItem
+            MyBase.New(oldItem, newItem)
         End Sub
-        Public ReadOnly Property OldItem As Object
-        Public ReadOnly Property NewItem As Object
     End Class
 
     Public Class CurrentColumnChangedEventArgs

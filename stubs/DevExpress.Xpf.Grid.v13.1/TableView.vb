@@ -348,6 +348,34 @@ Namespace DevExpress.Xpf.Grid
             If _grid IsNot Nothing AndAlso _grid.VisibleRowCount > 0 Then FocusedRowHandle = _grid.VisibleRowCount - 1
         End Sub
 
+        ''' Rows that one screen of the grid shows.
+        Private Function PageRowCount() As Integer
+            If _grid IsNot Nothing AndAlso _grid.Presenter IsNot Nothing Then
+                Dim sv As ScrollViewer = FindScrollViewer(_grid.Presenter)
+                If sv IsNot Nothing AndAlso sv.ViewportHeight >= 1 Then Return CInt(Math.Floor(sv.ViewportHeight))
+            End If
+            Return 1
+        End Function
+
+        Private Shared Function FindScrollViewer(d As DependencyObject) As ScrollViewer
+            If TypeOf d Is ScrollViewer Then Return CType(d, ScrollViewer)
+            For i As Integer = 0 To VisualTreeHelper.GetChildrenCount(d) - 1
+                Dim r As ScrollViewer = FindScrollViewer(VisualTreeHelper.GetChild(d, i))
+                If r IsNot Nothing Then Return r
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub MoveNextPage()
+            If _grid Is Nothing OrElse _grid.VisibleRowCount = 0 Then Return
+            FocusedRowHandle = Math.Min(_grid.VisibleRowCount - 1, Math.Max(0, FocusedRowHandle) + PageRowCount())
+        End Sub
+
+        Public Sub MovePrevPage()
+            If _grid Is Nothing OrElse _grid.VisibleRowCount = 0 Then Return
+            FocusedRowHandle = Math.Max(0, FocusedRowHandle - PageRowCount())
+        End Sub
+
         Public Sub MoveNextRow()
             If _grid IsNot Nothing AndAlso FocusedRowHandle + 1 < _grid.VisibleRowCount Then FocusedRowHandle += 1
         End Sub
