@@ -1,5 +1,4 @@
 Imports System.Windows.Controls
-Imports System.Windows
 Imports System.Data.SqlClient
 Imports DevExpress.XtraReports
 Partial Public Class form_kharid_tala

@@ -2,7 +2,6 @@ Imports System.Windows.Forms
 Imports System.Windows.Input
 Imports System.Windows.Controls
 Imports DevExpress.Xpf.Grid
-Imports System.Windows
 
 Public Class aghsati_tala
     Private ReadOnly _kod_ashkhas As String

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Input
 Imports DevExpress.Xpf.Grid
 Imports System.Windows.Controls

@@ -1,7 +1,6 @@
 Imports System
 Imports System.Linq
 Imports System.Linq.Expressions
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Controls.Primitives
 Imports System.Windows.Ink

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Input
 Imports DevExpress.Xpf.Bars
 Public Class form_frosh_kharid_sayer

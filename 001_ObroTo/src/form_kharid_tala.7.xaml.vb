@@ -1,5 +1,4 @@
 Imports System.Windows.Controls
-Imports System.Windows
 Imports sharik_sql
 Imports System.Linq
 Imports System.Windows.Input

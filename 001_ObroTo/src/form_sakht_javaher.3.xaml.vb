@@ -3,7 +3,6 @@ Imports System.Data
 Imports DevExpress.Xpf.Bars
 Imports System.Math
 Imports DevExpress.Xpf.Editors
-Imports System.Windows
 Imports System.Windows.Input
 
 Partial Public Class form_sakht_javaher

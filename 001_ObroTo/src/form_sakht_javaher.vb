@@ -8,7 +8,6 @@ Imports DevExpress.Xpf.Printing
 Imports DevExpress.Xpf.Core
 Imports DevExpress.Xpf.Editors
 Imports ObroTo.StoredProcedures
-Imports System.Windows
 
 Partial Public Class form_sakht_javaher
     Inherits System.Windows.Controls.UserControl

@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System
 Imports System.Data
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Controls.Primitives
 Imports System.Windows.Threading

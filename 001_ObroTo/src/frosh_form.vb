@@ -7,7 +7,6 @@ Imports System.Data
 Imports ObroTo.Module_dadeha
 Imports ObroTo.DatabaseConnection
 Imports ObroTo.StoredProcedures
-Imports System.Windows
 Imports System.Windows.Input
 Imports System.Windows.Media
 

@@ -5,7 +5,6 @@ Imports System.Windows.Threading
 Imports DevExpress.Xpf.Grid
 Imports DevExpress.Xpf.PivotGrid
 Imports System.Data.SqlClient
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports System.Data

@@ -1,7 +1,6 @@
 Imports System.Linq
 Imports DevExpress.Xpf.Grid
 Imports System.IO
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Documents
 Imports System.Windows.Input

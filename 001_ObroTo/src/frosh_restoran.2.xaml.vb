@@ -1,6 +1,5 @@
 Imports DevExpress.Xpf.Grid, Sharik
 Imports System.Data
-Imports System.Windows
 
 Partial Public Class frosh_restoran
     Inherits System.Windows.Controls.UserControl

@@ -1,6 +1,5 @@
 Imports System.Data
 Imports System.Data.SqlClient
-Imports System.Windows
 Imports System.Windows.Input
 
 Class ghatei_tala

@@ -3,7 +3,6 @@ Imports DevExpress.XtraPdfViewer
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraReports.UI
 Imports System.Windows.Markup
-Imports System.Windows
 Imports System.Drawing.Printing
 Imports DevExpress.Xpf.Docking
 Imports System.Data.SqlClient

@@ -1,5 +1,4 @@
 Imports DevExpress.Xpf.Grid
-Imports System.Windows
 Imports System.Windows.Input
 
 Partial Public Class itemhaye_ezafehkar

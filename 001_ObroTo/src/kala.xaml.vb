@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports DevExpress.Xpf.Grid
 Imports DevExpress.Xpf
-Imports System.Windows
 Imports System.Windows.Input
 Imports System.Windows.Media.Effects
 Public Class kala

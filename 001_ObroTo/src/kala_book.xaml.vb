@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Globalization
-Imports System.Windows
 Imports System.Windows.Input
 Imports DevExpress.Xpf.Core
 Imports System.Runtime.InteropServices

@@ -1,7 +1,6 @@
 Imports System
 Imports System.ComponentModel
 Imports System.Linq
-Imports System.Windows
 Imports System.Windows.Automation
 Imports System.Windows.Controls
 Imports System.Windows.Input

@@ -3,7 +3,6 @@ Imports System.Data.SqlClient
 Imports DevExpress.Xpf.Printing
 Imports DevExpress.Xpf.Core
 Imports System.Data
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 

@@ -1,7 +1,6 @@
 Imports DevExpress.Xpf.Grid
 Imports System.Windows.Controls.Primitives
 Imports DevExpress.Xpf.Editors
-Imports System.Windows
 Imports System.Data
 Imports System.Runtime.InteropServices
 Imports System.Windows.Input

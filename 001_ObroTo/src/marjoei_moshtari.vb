@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Input
 
 Partial Public Class marjoei_moshtari

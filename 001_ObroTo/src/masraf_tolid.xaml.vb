@@ -7,7 +7,6 @@ Imports System.Data.SqlClient
 Imports System.Windows.Media.Animation
 Imports System.Data
 Imports Microsoft.Win32
-Imports System.Windows
 Imports System.Windows.Controls
 Imports DevExpress.Xpf.Grid
 Imports DevExpress.Xpf.Editors.Settings

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Controls
 Imports DevExpress.Xpf.Editors
 Imports System.Data.SqlClient

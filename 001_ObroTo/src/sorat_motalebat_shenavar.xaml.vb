@@ -2,7 +2,6 @@ Imports DevExpress.Xpf.Grid.TableView
 Imports DevExpress.Xpf.Grid
 Imports System.Windows.Input
 Imports DevExpress.Xpf.Controls
-Imports System.Windows
 Imports System.Windows.Controls
 Imports DevExpress.Printing.Core
 Imports DevExpress.Xpf.Core

@@ -1,6 +1,5 @@
 Imports DevExpress.Utils.Drawing.Helpers
 Imports System
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports System.Windows.Media

@@ -1,6 +1,5 @@
 Imports System.Windows.Controls
 Imports System.ComponentModel
-Imports System.Windows
 Imports System.Windows.Input
 Imports System.Windows.Media.Animation
 

@@ -8,7 +8,6 @@ Imports DevExpress.Data
 Imports DevExpress.Xpf.Charts
 Imports DevExpress.Xpf.Printing
 Imports DevExpress.Xpf.Editors
-Imports System.Windows
 Imports DevExpress.Data.Filtering
 Imports DevExpress.Utils
 

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Input
 Imports System.Windows.Controls
 Imports sharik_sql.takdata_execute_table

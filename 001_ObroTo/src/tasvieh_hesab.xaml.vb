@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Controls
 Imports takdata_execute_table
 Imports DevExpress.Xpf.Grid

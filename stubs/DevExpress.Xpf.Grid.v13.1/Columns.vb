@@ -144,6 +144,21 @@ Namespace DevExpress.Xpf.Grid
         Protected Overridable Sub OnVisibleChanged(e As DependencyPropertyChangedEventArgs)
         End Sub
         Public Property ActualWidth As Double
+        ''' The caption drawn in the column header: the Header, else the field name.
+        Public ReadOnly Property HeaderCaption As Object
+            Get
+                If Header IsNot Nothing Then Return Header
+                Dim c As ColumnBase = TryCast(Me, ColumnBase)
+                Return If(c Is Nothing, Nothing, c.FieldName)
+            End Get
+        End Property
+        ''' The header's width as laid out: the actual width once drawn, else the set width.
+        Public ReadOnly Property ActualHeaderWidth As Double
+            Get
+                If ActualWidth > 0 Then Return ActualWidth
+                Return If(Double.IsNaN(Width), MinWidth, Width)
+            End Get
+        End Property
     End Class
 
     Public MustInherit Class ColumnBase
