@@ -502,7 +502,7 @@ Partial Public Class MainViewPage
             Exit Sub
         End Try
     End Sub
-    Private Sub menuasli_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles menuasli.MouseDown
+    Private Sub menuasli_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles menuasli.MouseDown, image_color.MouseDown
         Try
             Dim o = New System.Windows.Forms.ColorDialog
             o.AllowFullOpen = True
