@@ -19,10 +19,8 @@ Imports System.IO
 Imports PcPosLibrary
 Imports Welrarel_sql
 
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated>
 Partial Public Class frosh_form
     Inherits System.Windows.Controls.UserControl
-    Implements System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
 
 
 #Region "DEFINE"
@@ -105,9 +103,6 @@ Partial Public Class frosh_form
     ''' IComponentConnector. Assigning one in VB moves any Handles handlers from the old object to
     ''' the new one, so reassigning a field also moves its event wiring.
     ''' </summary>
-    Friend WithEvents فروش As frosh_form
-    Friend WithEvents LayoutControl_tasvieh_nashodeh As DevExpress.Xpf.LayoutControl.FlowLayoutControl
-    Friend WithEvents stack_kol As System.Windows.Controls.StackPanel
     Friend WithEvents path_titl As System.Windows.Shapes.Path
     Friend WithEvents titl_bala_frosh As System.Windows.Controls.TextBlock
     Friend WithEvents image_no_tasvieh As System.Windows.Controls.Image
@@ -115,7 +110,6 @@ Partial Public Class frosh_form
     Friend WithEvents image_search As System.Windows.Controls.Image
     Friend WithEvents label_arzesh_roz As System.Windows.Controls.Label
     Friend WithEvents ghimat_roz_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents label_payam As System.Windows.Controls.Label
     Friend WithEvents image_chart As System.Windows.Controls.Image
     Friend WithEvents daryaft_rozaneh As System.Windows.Controls.Image
     Friend WithEvents image_karbar_exit As System.Windows.Controls.Image
@@ -130,13 +124,10 @@ Partial Public Class frosh_form
     Friend WithEvents combo_sandoghdar As combobox_dravirix
     Friend WithEvents button_tahvil_sandogh As System.Windows.Controls.Button
     Friend WithEvents button_cancel_sandogh As System.Windows.Controls.Button
-    Friend WithEvents image_exit As System.Windows.Controls.Image
     Friend WithEvents stackPanel_ask As System.Windows.Controls.StackPanel
     Friend WithEvents combo_shomareh As System.Windows.Controls.TextBox
     Friend WithEvents label_shomareh As System.Windows.Controls.Label
-    Friend WithEvents shomareh As System.Windows.Controls.TextBox
     Friend WithEvents label_tarikh As System.Windows.Controls.Label
-    Friend WithEvents tarikh_persianDatePicker As taghvim_dravirix
     Friend WithEvents stac_badi_ghabli As System.Windows.Controls.StackPanel
     Friend WithEvents list_factor As System.Windows.Controls.Image
     Friend WithEvents factor_jadid As System.Windows.Controls.Image
@@ -157,33 +148,24 @@ Partial Public Class frosh_form
     Friend WithEvents image_print As System.Windows.Controls.Image
     Friend WithEvents image_imail As System.Windows.Controls.Image
     Friend WithEvents image_telegram As System.Windows.Controls.Image
-    Friend WithEvents group_aks_kharidar As DevExpress.Xpf.Core.GroupFrame
     Friend WithEvents TextBox_ask As System.Windows.Controls.TextBox
     Friend WithEvents stack_bala As System.Windows.Controls.StackPanel
     Friend WithEvents group_vorod_1 As DevExpress.Xpf.Core.GroupFrame
     Friend WithEvents image_yaddasht As System.Windows.Controls.Image
     Friend WithEvents label_kharidar As System.Windows.Controls.Label
     Friend WithEvents stack_ashkhas As System.Windows.Controls.StackPanel
-    Friend WithEvents comboashkhas As combobox_dravirix
     Friend WithEvents TextBox_daraei As System.Windows.Controls.TextBox
     Friend WithEvents sabt_ashkhas As System.Windows.Controls.Image
     Friend WithEvents labeladdress As System.Windows.Controls.Label
     Friend WithEvents labelmobile As System.Windows.Controls.Label
     Friend WithEvents label_name_anbar As System.Windows.Controls.Label
-    Friend WithEvents combo_noe_anbar As System.Windows.Controls.ComboBox
     Friend WithEvents stac_barcod As System.Windows.Controls.StackPanel
-    Friend WithEvents chekbox_tak_vahed As System.Windows.Controls.CheckBox
-    Friend WithEvents text_barcode As System.Windows.Controls.TextBox
-    Friend WithEvents label_sharh_frosh As System.Windows.Controls.Label
-    Friend WithEvents sharh_kala_dar_in_kharid As DevExpress.Xpf.Editors.TextEdit
     Friend WithEvents group_vorod As DevExpress.Xpf.Core.GroupFrame
     Friend WithEvents vrod_etelaat As System.Windows.Controls.StackPanel
     Friend WithEvents stack_vorod_data As System.Windows.Controls.StackPanel
     Friend WithEvents group_lookup_kala As System.Windows.Controls.Label
     Friend WithEvents stack_lookup_kala As System.Windows.Controls.StackPanel
-    Friend WithEvents combokala As combobox_dravirix
     Friend WithEvents group_tedad As System.Windows.Controls.Label
-    Friend WithEvents tedad As karton_adad
     Friend WithEvents mandeh_mojodi As ProgressBarEdit_dravirix
     Friend WithEvents tedad_farei As karton_adad
     Friend WithEvents stak_fi_frosh As System.Windows.Controls.StackPanel
@@ -212,24 +194,18 @@ Partial Public Class frosh_form
     Friend WithEvents eslah_grid As System.Windows.Controls.Button
     Friend WithEvents exit_popup As System.Windows.Controls.Button
     Friend WithEvents grid0 As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
     Friend WithEvents fild_id As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents ezafeh_kasr As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_groh_kala_name As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_dasteh_kala_name As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_name_kala As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_sharh_kala_dar_in_kharid As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_raygan As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_tedad2 As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_fi As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_ghimat_ghabl_takhfif As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_darsad_takhfif As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_arzesh_kol As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_mojodi As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_arz As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_fi_arz As DevExpress.Xpf.Grid.GridColumn
     Friend WithEvents fild_arzesh_arz As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
     Friend WithEvents mandeh_jam As DevExpress.Xpf.Editors.TextEdit
     Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
     Friend WithEvents del_record As System.Windows.Controls.ContentPresenter
@@ -267,7 +243,6 @@ Partial Public Class frosh_form
     Friend WithEvents Tile2 As DevExpress.Xpf.LayoutControl.Tile
     Friend WithEvents stack_poz As System.Windows.Controls.StackPanel
 
-    Private _contentLoaded As Boolean
 
 
 #End Region
