@@ -140,14 +140,13 @@ Public _font_famili As String = "B Zar"
 Public _font_size As String = "18"
 Public payam_welrarel As String = ""
 Public payam_welrarel_noe As Integer = 0
+''' <summary>
+''' Milliseconds between two digit keys below which frosh_form takes the keys for a barcode scanner.
+''' </summary>
+Public modat_sanieh As Integer = 50
 Public sorat_hesab_tasvihe As Boolean = False
 
 Public ersal_payamak As Boolean
-''' <summary>
-''' This WPF TextBox is built when the module is first touched. That first access must therefore
-''' happen on an STA thread, or the constructor throws.
-''' </summary>
-Public wind_nemoneh_box As TextBox = New TextBox
 Public vahed_andazeh_giri_dovom As Boolean
 Public new_ril_in_barcode_dovom As Boolean
 Public shomareh_poz_tasvieh As String

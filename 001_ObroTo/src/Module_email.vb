@@ -32,7 +32,7 @@ Module Module_email
                 Return False
             End If
 
-            Dim obj_Str_javaDaba As New elrivel("abcd")
+            Dim obj_Str_javaDaba As New elrivel("ENCRYPTION_KEY")
             ' The password is stored encrypted in options and is only decrypted after the blank
             ' check, so an empty value never reaches DecryptData.
             pass = obj_Str_javaDaba.DecryptData(pass)

@@ -288,7 +288,7 @@ Partial Public Class Sharik_MainWindows
 
         ' A non-empty message opens the banner to width 650 and plays the error sound. An empty or
         ' Nothing message collapses it to width 0.
-        If payam_sharik > "" Then
+        If payam_welrarel > "" Then
 
             payam.Width = "650"
         Else
@@ -296,13 +296,13 @@ Partial Public Class Sharik_MainWindows
         End If
 
 
-        If payam_sharik > "" Then
+        If payam_welrarel > "" Then
             play_error()
         End If
 
 
         ' Type 1 shows red. Every other value shows green.
-        If payam_sharik_noe = 1 Then
+        If payam_welrarel_noe = 1 Then
 
             Dim xx = New System.Windows.Media.SolidColorBrush
             xx.Color = Colors.Red
@@ -314,7 +314,7 @@ Partial Public Class Sharik_MainWindows
             payam.Background = xx
         End If
 
-        payam.Content = payam_sharik
+        payam.Content = payam_welrarel
 
     End Sub
 

@@ -78,6 +78,20 @@ Public Class cheksabt
         End Set
     End Property
 
+    ''' <summary>
+    ''' Scales the whole control (pardakht_form sets 1.3); 1 is the normal size.
+    ''' </summary>
+    Public Property StackScale As Double
+        Get
+            Return _stack_scale
+        End Get
+        Set(ByVal value As Double)
+            _stack_scale = value
+            Me.LayoutTransform = New ScaleTransform(value, value)
+        End Set
+    End Property
+    Private _stack_scale As Double = 1
+
     Private Sub label_sabt_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_sabt.MouseDown
         checbax1.IsChecked = Not checbax1.IsChecked
 

@@ -65,16 +65,8 @@ Partial Public Class lookup_ashkhas
         ' قسمتی که لازم است بعد از فراخوانی مقداردهی اول انجام شود.
         lookUpEdit1.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.View_ashkhas").DefaultView
     End Sub
-    Public Class Product
-        Public Property ID() As Integer
-        Public Property name() As String
-    End Class
 End Class
 Partial Public Class lookup_vahed
-    Public Class Product
-        Public Property ID() As Integer
-        Public Property name() As String
-    End Class
     Private control As Control
 
     Private Sub lookUpEdit1_ProcessNewValue(ByVal sender As Windows.DependencyObject, ByVal e As DevExpress.Xpf.Editors.ProcessNewValueEventArgs)
@@ -101,8 +93,12 @@ Partial Public Class lookup_vahed
         lookUpEdit1.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.vahed_meghdari")
     End Sub
 End Class
+''' <summary>
+''' A new record typed into lookup_ashkhas or lookup_vahed (name), and the rows of ProductList.
+''' </summary>
 Public Class Product
     Public Property ID() As Integer
+    Public Property name() As String
     Public Property نام() As String
 End Class
 Public Class ProductList

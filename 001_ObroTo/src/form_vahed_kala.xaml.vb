@@ -30,7 +30,7 @@ Public Class form_vahed_kala
     Private Sub page_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
 
 
-        grid.ItemsSource = takDataExecute_Table.DataBasetable("select * from dbo.View_vahed_andazegiri")
+        grid.ItemsSource = takdata_execute_table.DataBasetable("select * from dbo.View_vahed_andazegiri")
 
 
     End Sub
@@ -140,7 +140,7 @@ a:
         Dim _qword As String
         _qword = "update vahed_meghdari set " + col_chang_name + "='" + new_value.Replace("'", "''") + "' where id = " + _id
         Try
-            takDataExecute_Table.sqlExecute(_qword)
+            takdata_execute_table.sqlExecute(_qword)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)
@@ -174,11 +174,11 @@ a:
 
         Dim Insert_Query As String
         new_record = False
-        Dim id_sath As String = takDataExecute_Table.tak_Data("  select isnull(id,0)+1 from (select top(1) max(convert(int,id)) as id from vahed_meghdari) h ")
+        Dim id_sath As String = takdata_execute_table.tak_Data("  select isnull(id,0)+1 from (select top(1) max(convert(int,id)) as id from vahed_meghdari) h ")
         Try
             Insert_Query = "INSERT INTO vahed_meghdari   (id,name,zarib_tabdil_vazn_to_garam)   VALUES('" + id_sath + "',N'" + textbox_sharh.Text.Replace("'", "''") + "','" + textbox_zarib.Text.Replace("'", "''") + "')"
 
-            takDataExecute_Table.sqlExecute(Insert_Query)
+            takdata_execute_table.sqlExecute(Insert_Query)
             save_insert = True
 
         Catch ex As Exception
@@ -187,7 +187,7 @@ a:
             save_insert = False
             Exit Function
         End Try
-        grid.ItemsSource = takDataExecute_Table.DataBasetable("select * from dbo.View_vahed_andazegiri")
+        grid.ItemsSource = takdata_execute_table.DataBasetable("select * from dbo.View_vahed_andazegiri")
         For index = 0 To grid.VisibleRowCount - 1
             view.MoveFocusedRow(index + 1)
             Try
@@ -211,9 +211,9 @@ a:
             Try
                 Dim radif As Integer
                 Query = "delete  vahed_meghdari  where id = " + DirectCast(grid.CurrentItem, DataRowView)("id").ToString
-                takDataExecute_Table.sqlExecute(Query)
+                takdata_execute_table.sqlExecute(Query)
                 radif = view.FocusedRowHandle
-                grid.ItemsSource = takDataExecute_Table.DataBasetable("select * from dbo.View_vahed_andazegiri")
+                grid.ItemsSource = takdata_execute_table.DataBasetable("select * from dbo.View_vahed_andazegiri")
                 grid.SelectedItem = Nothing
                 view.MoveFocusedRow(radif - 1)
                 grid.SelectItem(view.FocusedRowHandle)

@@ -387,7 +387,7 @@ Partial Public Class frosh_form
     End Sub
 
     Private Sub sabt_ashkhas_MouseDown(sender As Object, e As MouseButtonEventArgs)
-        Module_dadeha.wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
+        wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
     End Sub
 
     Private Sub ashkhas_grid_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs)

@@ -44,7 +44,7 @@ Module module_payamha
     ''' Always returns True. An error while building the window is swallowed, so the result says
     ''' nothing about whether it showed.
     ''' </summary>
-    Function msgbox1(ByVal payam_msg As String, ByVal header_msg As String, ByVal rang As Integer) As Boolean
+    Function msgbox1(ByVal payam_msg As String, Optional ByVal header_msg As String = "", Optional ByVal rang As Integer = 0) As Boolean
 
         Try
             Dim x As New msgbox_wait(payam_msg, 100, header_msg)

@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 Module module_ramz
 
-    Public setup_barnameh As Boolean
     Public Function chek_system_ok() As Boolean
         Try
             If chek_system_ghofl() Then

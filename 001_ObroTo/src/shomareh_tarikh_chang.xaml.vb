@@ -5,8 +5,8 @@ Class shomareh_tarikh_chang
 
     Private _shomareh As Integer
     Private _tarikh As String
-    Private ReadOnly shomareh_aval As Integer
-    Private ReadOnly tarikh_aval As String
+    Private shomareh_aval As Integer
+    Private tarikh_aval As String
     Private ReadOnly _noe As Integer
 
     Public Property shomareh As Integer
@@ -31,6 +31,10 @@ Class shomareh_tarikh_chang
 
 
     Private Sub ghimat_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+        ' The values shown on opening are the ones Cancel restores (set by the constructor or,
+        ' with the parameterless one, by the caller before ShowDialog).
+        shomareh_aval = shomareh
+        tarikh_aval = tarikh
         Try
             text_shomareh.Focus()
             text_shomareh.SelectAll()
@@ -83,6 +87,13 @@ Class shomareh_tarikh_chang
 
     End Sub
 
+
+    ''' <summary>
+    ''' For callers that set shomareh and tarikh themselves and then call ShowDialog.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 
     Public Sub ok_Event()
         RaiseEvent okEvent()

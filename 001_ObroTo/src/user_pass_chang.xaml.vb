@@ -29,8 +29,8 @@ Public Class user_pass_chang
                 takdata_execute_table.sqlExecute("ALTER LOGIN [" & Replace(id_user.ToString, "]", "]]") & "] WITH  CHECK_EXPIRATION=OFF, CHECK_POLICY=OFF ,PASSWORD='" & Replace(PasswordBox2.Password, "'", "''") & "'")
                 ConnectionString = Replace(Replace(My.Computer.FileSystem.ReadAllText(ObroTo.serverdir.server_dir & "\DataModel\server.txt"), "userpass", "<SERVICE_ACCOUNT_PASSWORD>"), "username", "<SERVICE_ACCOUNT_USER>")
                 conent_user_to_data(id_user.ToString, PasswordBox2.Password)
-                Dim p1 = "<ENCRYPTION_KEY>"
-                Dim first_pws As New javadlanvatro(p1)
+                Dim p1 = "YOUR_ENCRYPTION_KEY"
+                Dim first_pws As New elrivel(p1)
                 Dim Passwordenc As String = first_pws.EncryptData(PasswordBox2.Password)
                 takdata_execute_table.sqlExecute("update Acc_User set acc_user_pass='" & Replace(Passwordenc, "'", "''") & "'   where  id ='" & Replace(id_user.ToString, "'", "''") & "'")
                 MessageBox.Show("رمز شما با موفقیت  تغییر یافت")

@@ -1,0 +1,18 @@
+''' <summary>
+''' Re-saving the year's sales after new purchases (form_khadamat, frosh_sabt_mojadad,
+''' amval_ghabz, masraf_tolid F6).
+''' </summary>
+Module sabt_mojadad
+    ''' <summary>
+    ''' Recomputes the cost price of every sale of the fiscal year from the purchases now on file
+    ''' (dbo.ghimat_update, as the sale screens run it), then posts again: sabt_automat_faktorha
+    ''' posts the unposted purchases, receipts and payments, re-posts the year's sale vouchers with
+    ''' the new costs, numbers the vouchers and updates the ledger balances.
+    ''' </summary>
+    Public Sub sabt_mojadad_gh_t_sh_frosh_ba_kharid_jadid_va_update_sanad()
+        Dim pmb As New msgbox_wait("درحال ثبت مجدد قیمت تمام شده فروش و صدور اسناد ...", 2, "")
+        takdata_execute_table.sqlExecute_time("exec dbo.ghimat_update " & sal_mali)
+        sabt_automat_faktorha(0)
+        msgbox1("قیمت تمام شده فاکتورهای فروش سال مالی با خریدهای جدید مجددا ثبت شد و اسناد بروز شد", , 0)
+    End Sub
+End Module
