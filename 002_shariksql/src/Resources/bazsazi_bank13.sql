@@ -1,5 +1,5 @@
 -- bazsazi_bank13: ledgers and statements, trial balances, debtors, cheques, dashboard charts,
--- partners' profit, production cost. Uses dbo.sal_jari() from bazsazi_hoghogh.
+-- partners' profit, production cost. Uses dbo.sal_jari_user() from bazsazi_bank11.
 
 -- Movements of persons' accounts, read from the documents themselves (so that invoices not yet
 -- posted to hesab_asnad_auto show) plus the manual and opening vouchers of hesab_asnad_auto.
@@ -147,7 +147,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -170,7 +170,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -233,7 +233,7 @@ BEGIN
            bedehi_talaei, talab_talaei,
            SUM(bedehi_talaei - talab_talaei) OVER (ORDER BY tarikh, noe, shomareh, tartib ROWS UNBOUNDED PRECEDING),
            mazaneh
-    FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
     WHERE noe IN (6, 7, 11)
     RETURN
 END
@@ -249,7 +249,7 @@ RETURNS @t TABLE (
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
 BEGIN
-    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari() END
+    DECLARE @sal nvarchar(10) = CASE WHEN @noe >= 10 THEN NULL ELSE dbo.sal_jari_user() END
     INSERT INTO @t
     SELECT ROW_NUMBER() OVER (ORDER BY tarikh, noe, shomareh, tartib), noe, tarikh, shomareh, sharhsorat,
            bedehi_ril, talab_ril,
@@ -269,7 +269,7 @@ CREATE FUNCTION dbo.mandeh_sorat_hesab_new(@kod nvarchar(50))
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0))
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0))
 END
 GO
 
@@ -280,7 +280,7 @@ CREATE FUNCTION dbo.motalebat_ril_ashkhas(@kod nvarchar(50), @tarikh nvarchar(10
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
             WHERE tarikh < @tarikh)
 END
 GO
@@ -292,7 +292,7 @@ CREATE FUNCTION dbo.motalebat_ril_ashkhas_ta_emroz(@kod nvarchar(50), @tarikh nv
 RETURNS float
 AS
 BEGIN
-    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari(), 0, 0)
+    RETURN (SELECT ISNULL(SUM(bedehi_ril - talab_ril), 0) FROM dbo.harekat_ashkhas(@kod, dbo.sal_jari_user(), 0, 0)
             WHERE tarikh <= @tarikh)
 END
 GO
@@ -308,7 +308,7 @@ BEGIN
     SELECT m.kod, a.name, CASE WHEN @noe = 1 THEN -m.mandeh ELSE m.mandeh END,
            RTRIM(ISNULL(a.address, N'')) + N' (M ' + ISNULL(a.mobile_1, N'') + N') (T ' + ISNULL(a.tel, N'') + N')'
     FROM (SELECT kod, SUM(bedehi_ril - talab_ril) AS mandeh
-          FROM dbo.harekat_ashkhas(NULLIF(@kod, N''), dbo.sal_jari(), 0, 0)
+          FROM dbo.harekat_ashkhas(NULLIF(@kod, N''), dbo.sal_jari_user(), 0, 0)
           GROUP BY kod) m
     INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
     WHERE (@noe = 1 AND m.mandeh < 0) OR (ISNULL(@noe, 0) <> 1 AND m.mandeh > 0)
@@ -326,7 +326,7 @@ BEGIN
     INSERT INTO @t
     SELECT m.kod, a.name, m.debit, m.credit
     FROM (SELECT kod, SUM(bedehi_talaei) AS debit, SUM(talab_talaei) AS credit
-          FROM dbo.harekat_ashkhas(CASE WHEN ISNULL(@kod, N'') IN (N'', N'0') THEN NULL ELSE @kod END, dbo.sal_jari(), 0, 0)
+          FROM dbo.harekat_ashkhas(CASE WHEN ISNULL(@kod, N'') IN (N'', N'0') THEN NULL ELSE @kod END, dbo.sal_jari_user(), 0, 0)
           GROUP BY kod) m
     INNER JOIN dbo.ashkhas a ON CONVERT(nvarchar(50), a.id) = m.kod
     WHERE m.debit <> 0 OR m.credit <> 0
@@ -369,7 +369,7 @@ RETURNS TABLE
 AS
 RETURN
 SELECT v.*
-FROM dbo.vouch_filter_for_asnad(@shomareh, dbo.sal_jari()) v
+FROM dbo.vouch_filter_for_asnad(@shomareh, dbo.sal_jari_user()) v
 WHERE v.tarikh = @tarikh OR ISNULL(@tarikh, N'') = N''
 GO
 
@@ -384,7 +384,7 @@ RETURN
 SELECT h.shomareh_update AS shomareh, MIN(h.tarikh) AS tarikh,
        SUM(ISNULL(h.debit, 0)) AS debit, SUM(ISNULL(h.credit, 0)) AS credit
 FROM dbo.hesab_asnad_auto h
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND (@auto = 1 OR h.noe = 0 OR h.noe > 1000)
   AND h.shomareh_update IS NOT NULL
 GROUP BY h.shomareh_update
@@ -410,7 +410,7 @@ LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = h.tafzil_2
 LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = h.tafzil_2
 LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = h.tafzil_3
 LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
 GO
 
 -- Account book of a moein account in the current year. @tafzili 0 = every detail account;
@@ -429,7 +429,7 @@ FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
 LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
 LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND CONVERT(nvarchar(20), h.moi_id) = @moein
   AND (ISNULL(@tafzili, 0) <= 0 OR h.tafzil_1 = @tafzili)
   AND (ISNULL(@sath5, 0) = 0 OR (@sath5 = -1 AND ISNULL(h.tafzil_2, 0) = 0) OR h.tafzil_2 = @sath5)
@@ -480,7 +480,7 @@ RETURN
 SELECT m.id AS moi_id, m.moi_title
 FROM dbo.hesab_moi m
 WHERE m.id IN (SELECT h.moi_id FROM dbo.hesab_asnad_auto h
-               WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+               WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
                  AND (h.tafzil_1 IN (SELECT id FROM dbo.ashkhas WHERE name = @name)
                       OR h.tafzil_1 IN (SELECT id FROM dbo.tafzil WHERE name = @name)))
 GO
@@ -499,7 +499,7 @@ SELECT LEFT(h.moi_id, 4) AS kod_kol, MAX(k.kol_title) AS kol_title,
        CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_kol k ON k.id = LEFT(h.moi_id, 4)
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND h.tarikh BETWEEN @az AND @ta
   AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
 GROUP BY LEFT(h.moi_id, 4)
@@ -518,7 +518,7 @@ SELECT h.moi_id, MAX(m.moi_title) AS moi_title, LEFT(h.moi_id, 4) AS kod_kol,
        CASE WHEN SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) < 0 THEN -SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) ELSE 0 END AS mandeh_bestankar
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
-WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND h.tarikh BETWEEN @az AND @ta
   AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
   AND (ISNULL(@kol, N'0') = N'0' OR LEFT(h.moi_id, 4) = @kol)
@@ -539,7 +539,7 @@ SELECT s.moi_id, m.moi_title, s.kod_tafzili, COALESCE(a.name, t.name) AS tafzil_
 FROM (SELECT h.moi_id, ISNULL(h.tafzil_1, 0) AS kod_tafzili,
              SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar
       FROM dbo.hesab_asnad_auto h
-      WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari()
+      WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
         AND h.tarikh BETWEEN @az AND @ta
         AND (ISNULL(@gardesh, 0) = 0 OR ISNULL(h.noe, 0) <> 10)
         AND (ISNULL(@moein, N'0') = N'0' OR CONVERT(nvarchar(20), h.moi_id) = @moein)
@@ -562,14 +562,14 @@ SELECT d.tarikh, d.shomareh_update AS shomareh, d.sharh, ISNULL(d.debit, 0) AS j
        d.moi_id AS moi_id_bed, mb.moi_title AS moi_title_bed, d.tafzil_1 AS tafzil_bed, COALESCE(ab.name, tb.name) AS name_bed,
        c.moi_id AS moi_id_bes, ms.moi_title AS moi_title_bes, c.tafzil_1 AS tafzil_bes, COALESCE(as1.name, ts.name) AS name_bes
 FROM dbo.hesab_asnad_auto d
-LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = 6313999
+LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = N'6313999'
 LEFT OUTER JOIN dbo.hesab_moi mb ON mb.id = d.moi_id
 LEFT OUTER JOIN dbo.hesab_moi ms ON ms.id = c.moi_id
 LEFT OUTER JOIN dbo.ashkhas ab ON ab.id = d.tafzil_1
 LEFT OUTER JOIN dbo.tafzil tb ON tb.id = d.tafzil_1
 LEFT OUTER JOIN dbo.ashkhas as1 ON as1.id = c.tafzil_1
 LEFT OUTER JOIN dbo.tafzil ts ON ts.id = c.tafzil_1
-WHERE d.atf = 6313999 AND ISNULL(d.debit, 0) > 0
+WHERE d.atf = N'6313999' AND ISNULL(d.debit, 0) > 0
   AND CONVERT(nvarchar(10), d.bayegani) = @sal
   AND (ISNULL(@tarikh, N'') = N'' OR d.tarikh = @tarikh)
 GO
@@ -604,7 +604,7 @@ FROM dbo.pardakht p
 LEFT OUTER JOIN dbo.ashkhas a ON a.id = p.kod_daryaft_konandeh
 LEFT OUTER JOIN dbo.tafzil t ON t.id = p.kod_daryaft_konandeh
 WHERE p.noe_pardakht = 2 AND ISNULL(p.tarikh_pass_chek, N'') > N''
-  AND (CONVERT(nvarchar(10), p.bayegani) = dbo.sal_jari() OR LEFT(p.tarikh_pass_chek, 4) = dbo.sal_jari())
+  AND (CONVERT(nvarchar(10), p.bayegani) = dbo.sal_jari_user() OR LEFT(p.tarikh_pass_chek, 4) = dbo.sal_jari_user())
 GO
 
 -- Received cheques still in the cash box: neither deposited at a bank nor passed on (every year).
@@ -736,7 +736,7 @@ SELECT
   (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.frosh WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333)) AS ojrat_daryafti_vazn,
   (SELECT ISNULL(SUM(ojrat_ril), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_ril,
   (SELECT ISNULL(SUM(vazn * ISNULL(ojrat_darsad_tala, 0) / 100.0), 0) FROM dbo.kharid WHERE CONVERT(nvarchar(10), bayegani) = s.sal AND ISNULL(mojodi_aval_doreh, 0) = 0) AS ojrat_pardakhti_vazn
-FROM (SELECT dbo.sal_jari() AS sal) s
+FROM (SELECT dbo.sal_jari_user() AS sal) s
 GO
 
 -- Dashboard charts, current year: column 0 the value (adad), column 1 the name.
@@ -748,7 +748,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.tedad, 0)) DESC
 GO
@@ -761,7 +761,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
 GO
@@ -774,7 +774,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(a.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.ashkhas a ON a.id = f.kod_kharidar
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kharidar
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
 GO
@@ -787,7 +787,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) DESC
 GO
@@ -800,7 +800,7 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.tedad, 0))
 GO
@@ -813,7 +813,153 @@ AS
 RETURN
 SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
 FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
 GROUP BY f.kod_kala
 ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0))
+GO
+
+-- Seasonal sales list for the tax office: net sales per buyer and item between two dates of a
+-- year (returned lines left out), with the value-added tax of the invoice (lines of the items
+-- named "ارزش افزوده") shared over its other lines by value.
+IF OBJECT_ID(N'dbo.gozaresh_daraei') IS NOT NULL DROP FUNCTION dbo.gozaresh_daraei
+GO
+CREATE FUNCTION dbo.gozaresh_daraei(@sal nvarchar(10), @az nvarchar(10), @ta nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH satr AS (
+    SELECT f.frosh_shomareh_factor, f.tarikh_frosh, f.kod_kharidar, f.kod_kala, ISNULL(f.arzesh_kol, 0) AS ril,
+           CASE WHEN k.name LIKE N'%ارزش%افزوده%' THEN 1 ELSE 0 END AS maliat
+    FROM dbo.frosh f LEFT OUTER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    WHERE CONVERT(nvarchar(10), f.bayegani) = @sal AND f.tarikh_frosh BETWEEN @az AND @ta
+      AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(f.tarikh_bargasht, N'') = N''
+), faktor AS (
+    SELECT frosh_shomareh_factor, tarikh_frosh,
+           SUM(CASE WHEN maliat = 0 THEN ril ELSE 0 END) AS jam, SUM(CASE WHEN maliat = 1 THEN ril ELSE 0 END) AS jam_maliat
+    FROM satr GROUP BY frosh_shomareh_factor, tarikh_frosh
+)
+SELECT s.kod_kharidar, a.name AS kharidar, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti,
+       MAX(k.name) AS Name, s.kod_kala AS full_kod,
+       SUM(s.ril) AS frosh_khales,
+       SUM(CASE WHEN f.jam <> 0 THEN s.ril * f.jam_maliat / f.jam ELSE 0 END) AS afzodeh
+FROM satr s
+INNER JOIN faktor f ON f.frosh_shomareh_factor = s.frosh_shomareh_factor AND f.tarikh_frosh = s.tarikh_frosh
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = s.kod_kharidar
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = s.kod_kala
+WHERE s.maliat = 0
+GROUP BY s.kod_kharidar, a.name, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti, s.kod_kala
+GO
+
+-- Seasonal purchase list for the tax office: net purchases of goods (types 0-3, not opening
+-- stock nor customer returns) per supplier and item, with the invoice's value-added tax shared
+-- the same way.
+IF OBJECT_ID(N'dbo.gozaresh_daraei_kharid') IS NOT NULL DROP FUNCTION dbo.gozaresh_daraei_kharid
+GO
+CREATE FUNCTION dbo.gozaresh_daraei_kharid(@sal nvarchar(10), @az nvarchar(10), @ta nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH satr AS (
+    SELECT b.shomareh_factor, b.tarikh, b.kod_froshandeh, b.kod_kala, ISNULL(b.arzesh_kol, 0) AS ril,
+           CASE WHEN k.name LIKE N'%ارزش%افزوده%' THEN 1 ELSE 0 END AS maliat
+    FROM dbo.kharid b LEFT OUTER JOIN dbo.kala k ON k.full_kod = b.kod_kala
+    WHERE CONVERT(nvarchar(10), b.bayegani) = @sal AND b.tarikh BETWEEN @az AND @ta
+      AND ISNULL(b.kod_noe_kharid, 0) IN (0, 1, 2, 3, 9) AND ISNULL(b.mojodi_aval_doreh, 0) = 0
+      AND ISNULL(b.nahveh_tasvieh, 0) <> 13 AND ISNULL(b.tarikh_bargasht, N'') = N''
+), faktor AS (
+    SELECT shomareh_factor, tarikh,
+           SUM(CASE WHEN maliat = 0 THEN ril ELSE 0 END) AS jam, SUM(CASE WHEN maliat = 1 THEN ril ELSE 0 END) AS jam_maliat
+    FROM satr GROUP BY shomareh_factor, tarikh
+)
+SELECT s.kod_froshandeh, a.name AS froshandeh, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti,
+       MAX(k.name) AS Name, s.kod_kala AS full_kod,
+       SUM(s.ril) AS kharid_khales,
+       SUM(CASE WHEN f.jam <> 0 THEN s.ril * f.jam_maliat / f.jam ELSE 0 END) AS afzodeh
+FROM satr s
+INNER JOIN faktor f ON f.shomareh_factor = s.shomareh_factor AND f.tarikh = s.tarikh
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = s.kod_froshandeh
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = s.kod_kala
+WHERE s.maliat = 0
+GROUP BY s.kod_froshandeh, a.name, a.sh_sabt_meli, a.adress_shahr, a.address, a.tel, a.kod_posti, s.kod_kala
+GO
+
+-- Jewels handed to a setter (javaher.kod_mekhrajkar) in a year and whether they came back:
+-- back once the made piece has its purchase row (id_kharid), sold once that piece was sold.
+IF OBJECT_ID(N'dbo.vazeiat_javaher_nazd_mekhrajkar') IS NOT NULL DROP FUNCTION dbo.vazeiat_javaher_nazd_mekhrajkar
+GO
+CREATE FUNCTION dbo.vazeiat_javaher_nazd_mekhrajkar(@sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+SELECT j.id, j.shomareh_factor, j.tarikh, j.kod_javaher, j.kod_mekhrajkar, COALESCE(a.name, t.name) AS name,
+       k.name AS name_javaher, j.vazn, j.tedad, j.ril,
+       CASE WHEN EXISTS (SELECT 1 FROM dbo.frosh f WHERE f.kod_kala = j.kod_javaher AND ISNULL(f.tarikh_bargasht, N'') = N''
+                                                     AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)) THEN N'فروخته شده'
+            WHEN ISNULL(j.id_kharid, 0) > 0 THEN N'ساخته و تحویل گرفته شده'
+            ELSE N'نزد مخراج کار' END AS vazeiat
+FROM dbo.javaher j
+LEFT OUTER JOIN dbo.ashkhas a ON a.id = j.kod_mekhrajkar
+LEFT OUTER JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
+LEFT OUTER JOIN dbo.kala k ON k.full_kod = j.kod_javaher
+WHERE CONVERT(nvarchar(10), j.bayegani) = @sal AND ISNULL(j.kod_mekhrajkar, 0) > 0
+GO
+
+-- Production overhead lines of a year shared to the production batches. A line is on the
+-- production-cost moein (sanad_auto 700) with the cost code in tafzil_1 and the target in
+-- tafzil_2: one product (code > '777777', noe 2), a product group (tafzil tepe 6, noe 3) or every
+-- batch ('3', noe 4). A line reaches the batches whose date range holds its date and whose share
+-- factor for that cost (zarib_hazineh_in_kala, 99999 = none) is not zero, pro rata to the factors.
+-- One row per voucher line and batch; id_tolid is the batch's tolid_id (0 while in progress).
+IF OBJECT_ID(N'dbo.sahm_hazineh_tolid') IS NOT NULL DROP FUNCTION dbo.sahm_hazineh_tolid
+GO
+CREATE FUNCTION dbo.sahm_hazineh_tolid(@sal nvarchar(10))
+RETURNS TABLE
+AS
+RETURN
+WITH khat AS (
+    SELECT h.id, h.tarikh, h.tafzil_1, h.tafzil_2, CONVERT(nvarchar(50), h.tafzil_2) AS hadaf, h.sharh,
+           ISNULL(h.debit, 0) AS debit, ISNULL(h.debit, 0) - ISNULL(h.credit, 0) AS ril,
+           CASE WHEN CONVERT(nvarchar(50), h.tafzil_2) = N'3' THEN 4
+                WHEN h.tafzil_2 IN (SELECT id FROM dbo.tafzil WHERE tepe = 6) THEN 3 ELSE 2 END AS noe
+    FROM dbo.hesab_asnad_auto h
+    WHERE CONVERT(nvarchar(10), h.bayegani) = @sal AND ISNULL(h.noe, 0) <> 10
+      AND h.moi_id = (SELECT TOP (1) id FROM dbo.hesab_moi WHERE sanad_auto = 700)
+      AND ISNULL(h.tafzil_1, 0) <> 3
+      AND (CONVERT(nvarchar(50), h.tafzil_2) > N'777777' OR CONVERT(nvarchar(50), h.tafzil_2) = N'3'
+           OR h.tafzil_2 IN (SELECT id FROM dbo.tafzil WHERE tepe = 6))
+), part AS (
+    SELECT z.kod_kala, z.party, z.kod_hazineh, p.tarikh_az, p.tarikh_ta, ISNULL(p.tolid_id, 0) AS tolid_id,
+           CASE WHEN ISNULL(z.zarib_hazineh, 0) = 99999 THEN 0 ELSE ISNULL(z.zarib_hazineh, 0) END AS zarib
+    FROM dbo.zarib_hazineh_in_kala z
+    INNER JOIN dbo.tolid_part p ON p.kod_kala_tolidi = z.kod_kala AND ISNULL(p.name_party, N'') = ISNULL(z.party, N'')
+                               AND CONVERT(nvarchar(10), p.bayegani) = @sal
+    WHERE CONVERT(nvarchar(10), z.bayegani) = @sal
+), jor AS (
+    SELECT k.id AS id_khat, k.tarikh, k.tafzil_1, k.tafzil_2, k.sharh, k.debit, k.ril, k.noe,
+           p.kod_kala, p.party, p.tolid_id, p.zarib,
+           SUM(p.zarib) OVER (PARTITION BY k.id) AS jam_zarib
+    FROM khat k
+    INNER JOIN part p ON p.kod_hazineh = k.tafzil_1
+                     AND k.tarikh BETWEEN ISNULL(p.tarikh_az, N'') AND ISNULL(NULLIF(p.tarikh_ta, N''), N'9999/99/99')
+                     AND (k.noe = 4 OR (k.noe = 2 AND k.hadaf = p.kod_kala) OR (k.noe = 3 AND LEFT(p.kod_kala, 3) = k.hadaf))
+)
+SELECT tolid_id AS id_tolid, tafzil_1 AS kod_hazineh, kod_kala, party, tafzil_2 AS kod_tafzil, noe,
+       CASE WHEN jam_zarib <> 0 THEN ril * zarib / jam_zarib ELSE 0 END AS ril_hazineh,
+       id_khat AS shomareh_sanad, tarikh AS tarikh_sanad, @sal AS bayegani, sharh, debit, zarib
+FROM jor
+WHERE zarib <> 0
+GO
+
+-- Cost shares of one batch still in production (product @kod_kala, batch @party), one row per
+-- voucher line, in the columns of tolid_hazineh; id_tolid is 1 for "in progress".
+IF OBJECT_ID(N'dbo.sahm_hazineh_kalay_tolidi_dar_jarian') IS NOT NULL DROP FUNCTION dbo.sahm_hazineh_kalay_tolidi_dar_jarian
+GO
+CREATE FUNCTION dbo.sahm_hazineh_kalay_tolidi_dar_jarian(@sal nvarchar(10), @kod_kala nvarchar(50), @party nvarchar(100))
+RETURNS TABLE
+AS
+RETURN
+SELECT 1 AS id_tolid, s.kod_hazineh, s.kod_kala, s.party, s.kod_tafzil, s.noe, s.ril_hazineh,
+       s.shomareh_sanad, s.tarikh_sanad, s.bayegani, s.sharh, s.debit
+FROM dbo.sahm_hazineh_tolid(@sal) s
+WHERE s.kod_kala = @kod_kala AND ISNULL(s.party, N'') = ISNULL(@party, N'') AND s.id_tolid = 0
 GO
