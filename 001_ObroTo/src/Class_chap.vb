@@ -181,7 +181,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
             End With
         ElseIf Module_dadeha.user_noe_chap_frosh = 2 Then
-            Dim report As New print_factor_a5_ofoghi
+            Dim report As New print_faktor_a5_ofoghi_trol
             report.DataSource = takdata_execute_table.databasetable(sel)
             With report
                 .name_sherkat.Text = takdata_execute_table.tak_Data("select top(1) name_sherkat  from options")

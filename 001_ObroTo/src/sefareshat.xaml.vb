@@ -398,7 +398,7 @@ Public Class sefareshat
             Dim query As Object = "SELECT    ROW_NUMBER() OVER (ORDER BY arzesh_kol desc) AS row,sefaresh_shomareh as frosh_shomareh_factor,tarikh_sefaresh as tarikh_frosh,name_kala as kala_name ,vahed as weight_name ,fi as fi_frosh,*  FROM   dbo.sefareshat('" & sal_mali & "',0)  where  kod_sefareshdahandeh  ='" & matn_sql(grid.CurrentItem("kod_sefareshdahandeh")) & "' "
 
 
-            Dim rp As New print_factor_a5_ofoghi()
+            Dim rp As New print_faktor_a5_ofoghi_trol()
             rp.DataSource = takdata_execute_table.databasetable(query)
 
             With rp
