@@ -25,14 +25,14 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif2
         Dim px As Integer
         ' A screen-based Graphics is used only to measure text, so the width follows screen font
         ' metrics. It is disposed after the label width is set.
-        Dim g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(IntPtr.Zero)
         ' px turns measured units into report units. For example, 1.25 inches becomes 125
         ' hundredths, and 12.3 mm becomes 123 tenths of a millimetre.
         If ReportUnit = DevExpress.XtraReports.UI.ReportUnit.HundredthsOfAnInch Then
-            g.PageUnit = GraphicsUnit.Inch
+            g.PageUnit = System.Drawing.GraphicsUnit.Inch
             px = 100
         Else
-            g.PageUnit = GraphicsUnit.Millimeter
+            g.PageUnit = System.Drawing.GraphicsUnit.Millimeter
             px = 10
         End If
         Dim MySize = g.MeasureString(CType(sender, DevExpress.XtraReports.UI.XRLabel).Text, CType(sender, DevExpress.XtraReports.UI.XRLabel).Font)

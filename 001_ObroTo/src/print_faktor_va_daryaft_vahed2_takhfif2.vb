@@ -57,12 +57,12 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif2
     ''' These are private to this report. As Strings they start as Nothing rather than empty, so any
     ''' text built from them must allow for that.
     ''' </summary>
-    Dim kharidar1, adress, titr, tozih As String
+    Dim _kharidar1, adress, _titr, tozih As String
     ''' <summary>
     ''' This starts False on every new instance, so a report that is created again never inherits
     ''' the previous state.
     ''' </summary>
-    Dim update_text As Boolean = False
+    Dim _update_text As Boolean = False
 
     ''' <summary>
     ''' InitializeComponent has to run first. Until it does, every control and style field above is

@@ -1,0 +1,39 @@
+''' <summary>
+''' Payroll list of one work group (hoghogh): each person's pay, deductions and net pay of the year
+''' from _hoghogh_sal, with the group's totals.
+''' </summary>
+Public Class print_list
+
+    Public Sub New(kod_groh As Integer)
+        InitializeComponent()
+        Dim sel As String = "SELECT ROW_NUMBER() OVER (ORDER BY s.id_ashkhas, s.mah) AS radif, s.id_ashkhas, a.name, s.mah, s.tedad_roz, " &
+            "s.jam_hoghogh, s.jam_kosorat, s.jam_pardakht " &
+            "FROM dbo._hoghogh_sal s LEFT OUTER JOIN dbo.ashkhas a ON s.id_ashkhas = a.id " &
+            "WHERE s.kod_groh = " & kod_groh.ToString & " ORDER BY s.id_ashkhas, s.mah"
+        name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
+        name_groh.Text = tak_Data("select top(1) name_groh from hoghogh_groh where id_groh = " & kod_groh.ToString)
+        por_kardan(databasetable(sel))
+        Using tool As New DevExpress.XtraReports.UI.ReportPrintTool(Me)
+            tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
+            tool.ShowRibbonPreviewDialog()
+        End Using
+    End Sub
+
+    ' Takes the rows as the data source and writes the group's totals under them.
+    Public Sub por_kardan(dt As DataTable)
+        DataSource = dt
+        jam_hoghogh_kol.Text = String.Format("{0:N0}", jam(dt, "jam_hoghogh"))
+        jam_kosorat_kol.Text = String.Format("{0:N0}", jam(dt, "jam_kosorat"))
+        jam_pardakht_kol.Text = String.Format("{0:N0}", jam(dt, "jam_pardakht"))
+    End Sub
+
+    ' Sum of a column of the rows (0 when there are none).
+    Public Shared Function jam(dt As DataTable, sotoon As String) As Double
+        Dim s As Double = 0
+        For Each row As DataRow In dt.Rows
+            If Not IsDBNull(row(sotoon)) Then s += Convert.ToDouble(row(sotoon))
+        Next
+        Return s
+    End Function
+
+End Class
