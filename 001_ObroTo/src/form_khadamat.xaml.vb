@@ -373,7 +373,7 @@ Class form_khadamat
     End Sub
 
     Private Sub button_taghir_shomareh_Click(sender As Object, e As System.EventArgs) Handles button_taghir_shomareh.Click
-        Dim x As New shomareh_tarikh_change
+        Dim x As New shomareh_tarikh_chang
     End Sub
 
     Private Sub button_bank_to_bank_Click(sender As Object, e As System.EventArgs) Handles button_bank_to_bank.Click

@@ -578,7 +578,7 @@ Partial Public Class print_model_chek
     ''' <summary>
     ''' Host form for this control; printing closes it.
     ''' </summary>
-    Dim ww As New Form1
+    Dim ww As New Form_win
     Private Sub button_print_Click(sender As Object, e As EventArgs) Handles button_print.Click
 
         ' Overwrites the date, payee and amount labels with the constructor values, so text typed

@@ -1529,6 +1529,18 @@ CREATE TABLE dbo.[sard_gharardad] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_sard_gharardad PRIMARY KEY
 );
 GO
+-- add the columns the cold-store screen (sardkhaneh) uses
+DECLARE @c TABLE (n sysname, t nvarchar(200));
+DECLARE @s nvarchar(max) = N'';
+INSERT INTO @c (n, t) VALUES
+    (N'kod_moshtari', N'nvarchar(20) NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'ril_kilo_roz', N'float NULL'),
+    (N'sharh', N'nvarchar(300) NULL'),
+    (N'bayegani', N'nvarchar(4) NULL');
+SELECT @s += N'ALTER TABLE dbo.[sard_gharardad] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sard_gharardad', n) IS NULL;
+IF OBJECT_ID(N'dbo.sard_gharardad', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+GO
 IF OBJECT_ID(N'dbo.sard_in_out', N'U') IS NULL AND OBJECT_ID(N'dbo.sard_in_out') IS NULL
 CREATE TABLE dbo.[sard_in_out] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_sard_in_out PRIMARY KEY,
@@ -1543,7 +1555,11 @@ DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
     (N'kod_kala', N'nvarchar(16) NULL'),
     (N'in_out', N'int NULL'),
-    (N'vazn', N'float NULL');
+    (N'vazn', N'float NULL'),
+    (N'id_gharardad', N'int NULL'),
+    (N'tarikh', N'nvarchar(10) NULL'),
+    (N'noe_box', N'int NULL'),
+    (N'sharh', N'nvarchar(300) NULL');
 SELECT @s += N'ALTER TABLE dbo.[sard_in_out] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.sard_in_out', n) IS NULL;
 IF OBJECT_ID(N'dbo.sard_in_out', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
