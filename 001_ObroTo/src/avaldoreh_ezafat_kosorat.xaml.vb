@@ -135,7 +135,7 @@ Public Class avaldoreh_ezafat_kosorat
     ''' On-screen keypad input: "C" clears the box, selected text is replaced, and anything else is
     ''' appended to the box that last had focus.
     ''' </summary>
-    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs)
+    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs) Handles customToolTip.UserKeyPressed
 
         If KeyboardId = "" Then Exit Sub
 

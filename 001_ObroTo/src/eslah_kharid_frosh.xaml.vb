@@ -97,7 +97,7 @@ Public Class eslah_kharid_frosh
     Private KeyboardId As String
     Private Const VK_TAB As Byte = 9
 
-    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs)
+    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs) Handles customToolTip.UserKeyPressed
         If KeyboardId <> "" Then
             Dim b As DevExpress.Xpf.Editors.TextEdit = Me.FindName(KeyboardId)
             If e.KeyboardKeyPressed = "C" Then

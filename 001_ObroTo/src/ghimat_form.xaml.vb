@@ -123,7 +123,7 @@ Public Class ghimat_form
         Me.Close()
     End Sub
 
-    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs)
+    Private Sub customToolTip_UserKeyPressed(sender As Object, e As mashin_h.KeyboardEventArgs) Handles customToolTip.UserKeyPressed
         Dim txt As DevExpress.Xpf.Editors.TextEdit
 
         If KeyboardId <> "" Then
