@@ -7,7 +7,6 @@ Imports System.Data
 Imports ObroTo.Module_dadeha
 Imports ObroTo.DatabaseConnection
 Imports ObroTo.StoredProcedures
-Imports System.Windows
 Imports System.Windows.Input
 Imports System.Windows.Media
 
@@ -387,7 +386,7 @@ Partial Public Class frosh_form
     End Sub
 
     Private Sub sabt_ashkhas_MouseDown(sender As Object, e As MouseButtonEventArgs)
-        Module_dadeha.wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
+        wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
     End Sub
 
     Private Sub ashkhas_grid_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs)

@@ -34,8 +34,19 @@ Namespace DevExpress.Xpf.Editors.Settings
 
     Public Delegate Sub GetIsActivatingKeyEventHandler(sender As Object, e As GetIsActivatingKeyEventArgs)
     Public Delegate Sub ProcessActivatingKeyEventHandler(sender As Object, e As ProcessActivatingKeyEventArgs)
+    <RuntimeNameProperty("Name")>
     Public MustInherit Class BaseEditSettings
         Inherits DependencyObject
+        ' The settings' name (x:Name in XAML sets it).
+        Public Shared ReadOnly NameProperty As DependencyProperty = DependencyProperty.Register("Name", GetType(String), GetType(BaseEditSettings), New FrameworkPropertyMetadata(""))
+        Public Property Name As String
+            Get
+                Return CType(GetValue(NameProperty), String)
+            End Get
+            Set(value As String)
+                SetValue(NameProperty, value)
+            End Set
+        End Property
         Public Shared ReadOnly DisplayFormatProperty As DependencyProperty = DependencyProperty.Register("DisplayFormat", GetType(String), GetType(BaseEditSettings), New FrameworkPropertyMetadata(Nothing))
         Public Property DisplayFormat As String
             Get
