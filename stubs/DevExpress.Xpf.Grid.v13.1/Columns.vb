@@ -316,6 +316,23 @@ Namespace DevExpress.Xpf.Grid
         ''' A binding that gives the cell value instead of FieldName.
         Public Property Binding As BindingBase
 
+        ''' The text of the grid's total summaries shown under this column (by FieldName, or by
+        ''' ShowInColumn naming the column's field or name), formatted with DisplayFormat; "" when none.
+        Public ReadOnly Property TotalSummaryText As String
+            Get
+                If OwnerControl Is Nothing Then Return ""
+                Dim parts As New List(Of String)
+                For Each item As GridSummaryItem In OwnerControl.TotalSummary
+                    Dim shownIn As String = If(String.IsNullOrEmpty(item.ShowInColumn), item.FieldName, item.ShowInColumn)
+                    If Not (String.Equals(shownIn, FieldName, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(shownIn, Name, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                    Dim v As Object = OwnerControl.GetTotalSummaryValue(item)
+                    If v Is Nothing Then Continue For
+                    parts.Add(If(String.IsNullOrEmpty(item.DisplayFormat), Convert.ToString(v), String.Format(item.DisplayFormat, v)))
+                Next
+                Return String.Join(" ", parts)
+            End Get
+        End Property
+
         ''' The type of the column's values, read from the source table or the row's property.
         Public ReadOnly Property FieldType As Type
             Get
