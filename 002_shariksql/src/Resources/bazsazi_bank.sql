@@ -914,7 +914,7 @@ CREATE TABLE dbo.[javaher] (
     [kod_noe_kharid] int NULL,
     [kod_javaher] nvarchar(16) NULL,
     [kod_anbar] int NULL,
-    [kod_payeh_ojrat] int NULL,
+    [kod_payeh_ojrat] nvarchar(16) NULL,
     [vazn] float NULL,
     [ayar_tala] float NULL,
     [standard_vazn] float NULL,
@@ -930,7 +930,8 @@ CREATE TABLE dbo.[javaher] (
     [sabt] bit NULL,
     [mojodi_aval_doreh] bit NULL,
     [bayegani] nvarchar(4) NULL,
-    [id_kharid] int NULL
+    [id_kharid] int NULL,
+    [darsad_arzesh_amani] float NULL
 );
 GO
 -- add the columns an older javaher lacks
@@ -944,7 +945,8 @@ INSERT INTO @c (n, t) VALUES
     (N'kod_noe_kharid', N'int NULL'),
     (N'kod_javaher', N'nvarchar(16) NULL'),
     (N'kod_anbar', N'int NULL'),
-    (N'kod_payeh_ojrat', N'int NULL'),
+    (N'darsad_arzesh_amani', N'float NULL'),
+    (N'kod_payeh_ojrat', N'nvarchar(16) NULL'),
     (N'vazn', N'float NULL'),
     (N'ayar_tala', N'float NULL'),
     (N'standard_vazn', N'float NULL'),
@@ -963,6 +965,9 @@ INSERT INTO @c (n, t) VALUES
     (N'id_kharid', N'int NULL');
 SELECT @s += N'ALTER TABLE dbo.[javaher] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.javaher', n) IS NULL;
 IF OBJECT_ID(N'dbo.javaher', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+-- kod_payeh_ojrat holds 16-digit item codes
+IF EXISTS (SELECT 1 FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.javaher') AND name = N'kod_payeh_ojrat' AND system_type_id = TYPE_ID(N'int'))
+    ALTER TABLE dbo.javaher ALTER COLUMN kod_payeh_ojrat nvarchar(16) NULL;
 GO
 IF OBJECT_ID(N'dbo.javaher_sang', N'U') IS NULL AND OBJECT_ID(N'dbo.javaher_sang') IS NULL
 CREATE TABLE dbo.[javaher_sang] (

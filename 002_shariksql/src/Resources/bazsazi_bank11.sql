@@ -1220,3 +1220,24 @@ RETURN
     WHERE j.shomareh_factor = @shomareh AND j.tarikh = @tarikh AND j.kod_noe_kharid IN (31, 32, 33, 35)
     GROUP BY j.kod_javaher, j.tarikh, j.shomareh_factor
 GO
+-- The parts of one piece on a jewellery-making invoice (31 gold, 32/35 stones, 33 labour), as the
+-- parts grid of form_sakht_javaher reads them.
+IF OBJECT_ID(N'dbo.javaher_sakht', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht
+GO
+CREATE FUNCTION dbo.javaher_sakht (@shomareh bigint, @tarikh nvarchar(10), @kod_javaher nvarchar(16))
+RETURNS TABLE
+AS
+RETURN
+    SELECT j.id, j.tarikh, j.shomareh_factor, j.kod_noe_kharid, j.kod_javaher, k.name AS name_javaher,
+           j.barcode_froshandeh, j.shomareh_factor_froshandeh, j.kod_anbar, j.vazn, j.standard_vazn, j.ayar_tala,
+           j.tedad, j.ril, j.ojrat_ril, j.ojrat_darsad_tala, j.arzesh_roz_tala, j.kod_mekhrajkar,
+           COALESCE(p.name, t.name) AS name_froshandeh, j.kod_payeh_ojrat, kp.name AS name_payeh_sang_ojrat,
+           j.kharid_ba_tala, j.sabt, j.id_kharid
+    FROM dbo.javaher j
+    LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
+    LEFT JOIN dbo.kala kp ON kp.full_kod = j.kod_payeh_ojrat
+    LEFT JOIN dbo.ashkhas p ON p.id = j.kod_mekhrajkar
+    LEFT JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
+    WHERE j.shomareh_factor = @shomareh AND j.tarikh = @tarikh AND j.kod_javaher = @kod_javaher
+      AND j.kod_noe_kharid IN (31, 32, 33, 35)
+GO

@@ -806,6 +806,32 @@ BEGIN
     WHERE id = @id_javaher AND ISNULL(ril, 0) = 0
 END
 GO
+-- Cost of a sold gold row (ghatei_tala): the quantity times the item's average purchase cost up to
+-- the date, the same average update_arzesh_kalay_cikl_tolid takes, kept in ghimat_tamam_shodeh_frosh.
+IF OBJECT_ID(N'dbo.update_arzesh_kalay_frosh_rafteh_new', N'P') IS NOT NULL DROP PROCEDURE dbo.update_arzesh_kalay_frosh_rafteh_new
+GO
+CREATE PROCEDURE dbo.update_arzesh_kalay_frosh_rafteh_new @kod_kala nvarchar(50), @kod_anbar nvarchar(20), @tarikh nvarchar(10), @meghdar float, @id_frosh int
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh), @fi money, @i int = 0
+    WHILE @i < 2 AND @fi IS NULL
+    BEGIN
+        SELECT @fi = CONVERT(money, SUM(CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
+                                             ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0)) * ISNULL(arzesh_roz_tala, 0) END)
+                                    / NULLIF(SUM(CASE WHEN ISNULL(standard_vazn, 0) > 0 THEN standard_vazn
+                                                      WHEN ISNULL(vazn, 0) > 0 THEN vazn ELSE ISNULL(tedad, 0) END), 0))
+        FROM dbo.kharid
+        WHERE kod_kala = @kod_kala AND bayegani = @sal AND tarikh <= @tarikh AND ISNULL(tarikh_bargasht, N'') = N''
+          AND ISNULL(kod_noe_kharid, 0) NOT IN (30, 333)
+          AND (@i = 1 OR ISNULL(@kod_anbar, N'') IN (N'', N'0') OR CONVERT(nvarchar(20), kod_anbar) = @kod_anbar)
+        SET @i = @i + 1
+    END
+    IF @fi IS NULL SET @fi = dbo.fi_vahed_kharid(@kod_kala)
+    UPDATE dbo.frosh SET ghimat_tamam_shodeh_frosh = ROUND(ISNULL(@meghdar, 0) * ISNULL(@fi, 0), 0)
+    WHERE id = @id_frosh
+END
+GO
 -- Default sale price of a piece made on a jewellery-making invoice: its purchase row (type 30)
 -- gets pish_farz_1_frosh = cost x (1 + the item's margin, else options.darsad_sood_omomi).
 IF OBJECT_ID(N'dbo.update_arzesh_frosh_javaher_sakhteh_shodeh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_arzesh_frosh_javaher_sakhteh_shodeh

@@ -238,7 +238,7 @@ AS RETURN
 SELECT j.id, j.tarikh, j.shomareh_factor, j.shomareh_factor_froshandeh, j.barcode_froshandeh, j.kod_noe_kharid,
        j.kod_javaher, j.kod_anbar, j.kod_payeh_ojrat, j.vazn, j.ayar_tala, j.standard_vazn, j.ojrat_ril,
        j.ojrat_darsad_tala, j.ril, j.tedad, j.kod_mekhrajkar, j.kharid_ba_tala, j.arzesh_roz_tala,
-       j.kod_anbardar, j.kod_sandoghdar, j.sabt, j.mojodi_aval_doreh, j.bayegani, j.id_kharid,
+       j.kod_anbardar, j.kod_sandoghdar, j.sabt, j.mojodi_aval_doreh, j.bayegani, j.id_kharid, j.darsad_arzesh_amani,
        k.name AS name_javaher, COALESCE(t.name, p.name) AS mekhrajkar_name
 FROM dbo.javaher j
 LEFT OUTER JOIN dbo.kala k ON j.kod_javaher = k.full_kod
