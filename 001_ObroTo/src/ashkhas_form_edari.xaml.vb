@@ -257,7 +257,7 @@ Public Class ashkhas_form_edari
             End If
 
             filename = server_dir() & filename
-            print.pic.Image = New Drawing.Bitmap(filename)
+            print.pic.Image = New System.Drawing.Bitmap(filename)
 
             print.name1.Text = CType(grid.CurrentItem, Data.DataRowView)("name").ToString
             print.farzand.Text = CType(grid.CurrentItem, Data.DataRowView)("email").ToString

@@ -101,11 +101,11 @@ Partial Public Class form_sanad
 
 
     End Sub
-    Private Sub TextEditSettings_ProcessActivatingKey(sender As Object, e As Settings.ProcessActivatingKeyEventArgs)
+    Private Sub TextEditSettings_ProcessActivatingKey(sender As Object, e As DevExpress.Xpf.Editors.Settings.ProcessActivatingKeyEventArgs)
         Dim command As RoutedCommand = GetCommand(e)
         If command IsNot Nothing Then command.Execute(Nothing, e.EditCore)
     End Sub
-    Private Sub TextEditSettings_GetIsActivatingKey(sender As Object, e As Settings.GetIsActivatingKeyEventArgs)
+    Private Sub TextEditSettings_GetIsActivatingKey(sender As Object, e As DevExpress.Xpf.Editors.Settings.GetIsActivatingKeyEventArgs)
         Select Case e.Key
             Case Key.Add, Key.Subtract, Key.OemPlus, Key.OemMinus
                 ' Only no modifier or Ctrl alone makes these keys activating. Other keys leave
@@ -116,11 +116,11 @@ Partial Public Class form_sanad
                 Return
         End Select
     End Sub
-    Private Sub TextEditSettings_ProcessActivatingKey2(sender As Object, e As Settings.ProcessActivatingKeyEventArgs)
+    Private Sub TextEditSettings_ProcessActivatingKey2(sender As Object, e As DevExpress.Xpf.Editors.Settings.ProcessActivatingKeyEventArgs)
         Dim command As RoutedCommand = GetCommand(e)
         If command IsNot Nothing Then command.Execute(Nothing, e.EditCore)
     End Sub
-    Private Sub TextEditSettings_GetIsActivatingKey2(sender As Object, e As Settings.GetIsActivatingKeyEventArgs)
+    Private Sub TextEditSettings_GetIsActivatingKey2(sender As Object, e As DevExpress.Xpf.Editors.Settings.GetIsActivatingKeyEventArgs)
         Select Case e.Key
             Case Key.Add, Key.Subtract, Key.OemPlus, Key.OemMinus
                 e.IsActivatingKey = e.Modifiers = ModifierKeys.None OrElse e.Modifiers = ModifierKeys.Control
@@ -129,7 +129,7 @@ Partial Public Class form_sanad
                 Return
         End Select
     End Sub
-    Private Function GetCommand(ByVal e As Settings.ProcessActivatingKeyEventArgs) As RoutedCommand
+    Private Function GetCommand(ByVal e As DevExpress.Xpf.Editors.Settings.ProcessActivatingKeyEventArgs) As RoutedCommand
         Select Case e.Key
             Case Key.Add, Key.OemPlus
                 ' Ctrl selects the large step, and no modifier selects the small one.

@@ -379,7 +379,7 @@ Public Class form_tarikh_mizan_tolid_part
     Private Sub insert_record_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles insert_record.Click
         Dim text_mosbat = combokala.Text
         Dim ix = tarikh_tolid.text
-        If msgbox_hazf("آیا مایلید تولیدات " & text_mosbat & " را بصورت روزانه تکمیل کنید ؟  ", , "ورود اطلاعات تولید") = MessageBoxResult.Yes Then
+        If msgbox_hazf("آیا مایلید تولیدات " & text_mosbat & " را بصورت روزانه تکمیل کنید ؟  ", 4, "ورود اطلاعات تولید") = MessageBoxResult.Yes Then
             Try
 
                 Dim asc As New datagrid_public("insert_tolid", "ورود اطلاعات تولید " + text_mosbat, "select N'تولید ' + Replace(dbo.fardate(DATEADD(day,a.Rcount,dbo.ENGDATE ('" & shoroe_sal & "'))),'/','') as [تاریخ], 0 as [مقدار] " _

@@ -480,24 +480,24 @@ Public Class sefareshat
                     Dim noe_tanzim As Integer
                     noe_tanzim = takdata_execute_table.tak_Data("select top(1) isnull(noe_print,3) from options")
                     If noe_tanzim = 1 Then
-                        rp.PaperKind = Drawing.Printing.PaperKind.A4
+                        rp.PaperKind = System.Drawing.Printing.PaperKind.A4
 
                         rp.Landscape = True
 
                     End If
                     If noe_tanzim = 2 Then
-                        rp.PaperKind = Drawing.Printing.PaperKind.A4
+                        rp.PaperKind = System.Drawing.Printing.PaperKind.A4
                         rp.Landscape = False
                     End If
                     If noe_tanzim = 3 Then
 
-                        rp.PaperKind = Drawing.Printing.PaperKind.A5
+                        rp.PaperKind = System.Drawing.Printing.PaperKind.A5
 
                         rp.Landscape = True
 
                     End If
                     If noe_tanzim = 4 Then
-                        rp.PaperKind = Drawing.Printing.PaperKind.A5
+                        rp.PaperKind = System.Drawing.Printing.PaperKind.A5
 
                         rp.Landscape = False
                     End If
@@ -523,7 +523,7 @@ Public Class sefareshat
 
         Try
 
-            If (DirectCast(sender, DevExpress.XtraPrinting.PrintingSystemBase)).PageSettings.PaperKind = Drawing.Printing.PaperKind.A4 Then
+            If (DirectCast(sender, DevExpress.XtraPrinting.PrintingSystemBase)).PageSettings.PaperKind = System.Drawing.Printing.PaperKind.A4 Then
 
                 If (DirectCast(sender, DevExpress.XtraPrinting.PrintingSystemBase)).PageSettings.Landscape Then noe_tanzim = 1
                 If Not (DirectCast(sender, DevExpress.XtraPrinting.PrintingSystemBase)).PageSettings.Landscape Then noe_tanzim = 2

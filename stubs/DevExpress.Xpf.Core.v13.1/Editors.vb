@@ -242,6 +242,15 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(TextWrappingProperty, value)
             End Set
         End Property
+        Public Shared ReadOnly AcceptsTabProperty As DependencyProperty = DependencyProperty.Register("AcceptsTab", GetType(Boolean), GetType(TextEditBase), New FrameworkPropertyMetadata(False))
+        Public Property AcceptsTab As Boolean
+            Get
+                Return CType(GetValue(AcceptsTabProperty), Boolean)
+            End Get
+            Set(value As Boolean)
+                SetValue(AcceptsTabProperty, value)
+            End Set
+        End Property
         Public Shared ReadOnly AcceptsReturnProperty As DependencyProperty = DependencyProperty.Register("AcceptsReturn", GetType(Boolean), GetType(TextEditBase), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
         Public Property AcceptsReturn As Boolean
             Get
