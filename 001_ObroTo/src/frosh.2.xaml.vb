@@ -11,6 +11,7 @@ Partial Public Class frosh_form
     Inherits System.Windows.Controls.UserControl
 
     Private Sub darsad_amani_LostFocus(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles darsad_amani.LostFocus
+        If old_text_darsad = darsad_amani.Text Then Exit Sub
 
         Dim rowhandle As Integer
 

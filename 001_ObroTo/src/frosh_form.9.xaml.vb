@@ -203,4 +203,55 @@ Partial Public Class frosh_form
         akharin_faktor()
     End Sub
 
+#Region "toolbar and joined events"
+
+    Private Sub factor_jadid_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        factorjadid()
+    End Sub
+
+    Private Sub avalin_factor_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        avalin_faktor()
+    End Sub
+
+    Private Sub ghbli_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        faktor_ghabli()
+    End Sub
+
+    Private Sub badi_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        faktor_badi()
+    End Sub
+
+    Private Sub sabt_kol_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        sabt_kol_factor()
+    End Sub
+
+    Private Sub image_print_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        chap_faktor()
+    End Sub
+
+    ' The print layouts of the sale invoice, chosen in the main window as frosh_restoran does.
+    Private Sub image_noe_chap_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_noe_chap.MouseDown
+        wind_nemoneh_box.Text = "مدل های چاپ فاکتور فروش"
+    End Sub
+
+    ' Kept for darsad_amani_LostFocus: an unchanged value asks nothing.
+    Private Sub darsad_amani_GotFocus(sender As Object, e As RoutedEventArgs) Handles darsad_amani.GotFocus
+        old_text_darsad = darsad_amani.Text
+    End Sub
+
+    ' Enter on the receipt choice takes the receipt, as the button does.
+    Private Sub combo_daryaft_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles combo_daryaft.PreviewKeyDown
+        If e.Key = Key.Enter Then button_daryaft_Click(Nothing, Nothing)
+    End Sub
+
+    ' Releasing Ctrl ends the Ctrl+arrow/Home/End/P shortcuts of frosh_form_PreviewKeyDown.
+    Private Sub frosh_form_PreviewKeyUp(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyUp
+        If e.Key = Key.LeftCtrl Or e.Key = Key.RightCtrl Then
+            old_key = Key.None
+            mLeftCtrlDown = False
+        End If
+    End Sub
+
+#End Region
+
 End Class
