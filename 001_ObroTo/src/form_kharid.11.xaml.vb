@@ -1,4 +1,4 @@
-Imports System.Data.SqlClient
+﻿Imports System.Data.SqlClient
 Imports DevExpress.Xpf.Grid
 Imports DevExpress.Xpf.Docking
 
@@ -66,12 +66,6 @@ Partial Public Class form_kharid
 
     End Sub
 
-    ''' <summary>
-    ''' Doubles single quotes so the value stays inside a SQL literal, e.g. ab'c becomes ab''c.
-    ''' </summary>
-    Private Shared Function sql_matn(ByVal matn As Object) As String
-        Return Replace(CStr(matn), "'", "''")
-    End Function
 
 
 #End Region

@@ -260,7 +260,7 @@ Partial Public Class form_kharid
                 ' line. Items with no kala row get NULL.
                 sqltext = "update kharid set pish_farz_1_frosh =kala.ril FROM  kharid LEFT OUTER JOIN  kala ON kharid.kod_kala = kala.full_kod WHERE (kharid.bayegani = N'" & sql_matn(sal_mali) & "') AND (kharid.kod_kala = N'" & sql_matn(txt_kod_kala) & "')"
                 sqlExecute(sqltext)
-                faktor_insert = True
+                factor_insert = True
                 grid_update()
                 Return True
             Else

@@ -248,6 +248,7 @@ Partial Public Class form_kharid
             Dim tarikh_factor = CType(grid.CurrentItem, DataRowView)("tarikh")
             Dim shomareh_factor = CType(grid.CurrentItem, DataRowView)("shomareh_factor")
             Dim pnl = New shomareh_tarikh_chang(CInt(shomareh_factor), CStr(tarikh_factor), 2)
+            pnl_tarikh_chang = pnl
             AddHandler pnl.okEvent, AddressOf tarikh_chang_kharid
 
 

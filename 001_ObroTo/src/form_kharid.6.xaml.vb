@@ -79,7 +79,7 @@ Partial Public Class form_kharid
 		tedad_farei.EditValue = 0
 	End Sub
 
-	Private Sub combokala_ProcessNewValue()
+	Private Sub combokala_ProcessNewValue() Handles combokala.ProcessNewValue
 
         Dim ak As New kala_new(" این کالا { " & combokala.Text & " } قبلا تعریف نشده است ", combokala.Text, "")
         combokala.Text = public_name_kala

@@ -10,7 +10,7 @@ Class kala_new_add
             ' the first character; otherwise the whole name plus a space is used.
             Dim i = InStr(_namekala, "(") - 1
             If i > 0 Then
-                lab_name.Content = Left(_namekala, i)
+                lab_name.Content = Strings.Left(_namekala, i)
             Else
                 lab_name.Content = _namekala + " "
             End If
@@ -84,7 +84,7 @@ Class kala_new_add
                 Dim j = InStr(namekala, "(") - 1
                 Dim kala As String
                 If j > 0 Then
-                    kala = Left(namekala, j)
+                    kala = Strings.Left(namekala, j)
                 Else
                     kala = namekala + " "
                 End If
@@ -97,8 +97,8 @@ Class kala_new_add
                     ' 999999000 or more; 1 when none exist. Group is kodkala characters 1-3,
                     ' category 4-6.
                     Dim sql As String = "insert into kala ( groh_kala_id,dasteh_kala_id,kala_id,vahed_meghdari,name) " + _
-                        " VALUES ('" + Replace(Left(kodkala, 3), "'", "''") + "','" + Replace(Right(Left(kodkala, 6), 3), "'", "''") + "',(select isnull((select max(convert(int,kala_id))+1 from kala where kala_id<999999000 " + _
-                        " and  groh_kala_id ='" + Replace(Left(kodkala, 3), "'", "''") + "' and  dasteh_kala_id ='" + Replace(Right(Left(kodkala, 6), 3), "'", "''") + "' ),1))" + _
+                        " VALUES ('" + Replace(Strings.Left(kodkala, 3), "'", "''") + "','" + Replace(Right(Strings.Left(kodkala, 6), 3), "'", "''") + "',(select isnull((select max(convert(int,kala_id))+1 from kala where kala_id<999999000 " + _
+                        " and  groh_kala_id ='" + Replace(Strings.Left(kodkala, 3), "'", "''") + "' and  dasteh_kala_id ='" + Replace(Right(Strings.Left(kodkala, 6), 3), "'", "''") + "' ),1))" + _
                         " ,'" + Replace(rvmg, "'", "''") + "',N'" + Replace(kala, "'", "''") + "'+'('+N'" + Replace(pasvand, "'", "''") + "'+N'" + Replace(rpesh, "'", "''") + "'+')')"
                     sqlExecute(sql)
                 End If
