@@ -4,7 +4,6 @@ Partial Public Class daryaft_form
     Inherits System.Windows.Controls.UserControl
 
     '*****************************************************متغیرها ****************************************
-    Public Property ashkhas As String
 
     '*********************************************پر کردن لیست ها و شماره فاکتور اتوماتیک ******************************
 

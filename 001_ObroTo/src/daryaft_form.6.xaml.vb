@@ -143,7 +143,7 @@ Partial Public Class daryaft_form
             Dim shomare As Integer = (shomareh.Text)
 
             Dim win As New shomareh_tarikh_chang(shomare, tarikh, 2)
-            AddHandler win.okEvent, AddressOf ok_tayid
+            AddHandler win.okEvent, Sub() ok_tayid(win)
             Exit Sub
         Catch ex As Exception
 

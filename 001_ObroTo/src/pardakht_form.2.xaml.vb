@@ -9,12 +9,6 @@ Imports remoteappcall
 Partial Public Class pardakht_form
     Inherits System.Windows.Controls.UserControl
 
-    Public Property ril_factor As Double
-
-    Public Property tarikh_ezafeh_bargashti As String
-
-    Public Property shomareh_ezafeh_bargashti As String
-
     ''' <summary>
     ''' Runs the checks for the chosen payment type, saves the payment and refreshes the grids. It
     ''' returns False whenever a check rejects the input or the user declines a prompt.

@@ -12,7 +12,6 @@ Imports sharik_sql
 Partial Public Class pardakht_form
     Inherits System.Windows.Controls.UserControl
 
-    Public Property kod_daryaft_konandeh As String
     Private Sub _delete()
         Try
             ' Permission depends on the current row's date and cashier. Any exception, including

@@ -201,8 +201,8 @@ Partial Public Class pardakht_form
             qp = Me.view.FocusedRowHandle
 
             Dim eslah_formet = New eslah_kharid_frosh(CStr(ddsharh), name, CStr(ddf), ddt, 5, CDbl(ddp), text)
-            AddHandler eslah_formet.okEvent, Sub(be As Integer, sh As String, meq As String)
-                                                 text2 = sh
+            AddHandler eslah_formet.okEvent, Sub()
+                                                 text2 = name
                                                  faktor_moshakhas()
                                                  Me.view.FocusedRowHandle = qp
                                              End Sub
@@ -235,8 +235,8 @@ Partial Public Class pardakht_form
 
             Dim tr = New shomareh_tarikh_chang(CInt(shomareh_j), CStr(tarikh_j), 2)
 
-            AddHandler tr.okEvent, Sub(p As String, q2 As String)
-                                       Call update_shomareh_factor(p, tarikh_j, shomareh_j, q2)
+            AddHandler tr.okEvent, Sub()
+                                       Call update_shomareh_factor(tr.shomareh, tarikh_j, shomareh_j, tr.tarikh)
                                    End Sub
         Catch ex As Exception
         End Try

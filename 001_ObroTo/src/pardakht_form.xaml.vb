@@ -3,33 +3,6 @@ Imports System.Data.SqlClient
 Partial Public Class pardakht_form
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents group_vorod_1 As DevExpress.Xpf.Docking.DocumentGroup
-
-    Friend WithEvents combo_daryaftkonandeh1 As combobox_dravirix
-
-    Friend WithEvents ril1 As DevExpress.Xpf.Editors.PopupCalcEdit
-
-    Friend WithEvents noe_poup1 As noe_popup
-
-    Friend WithEvents combo_pardakhtkonandeh2 As System.Windows.Controls.ComboBox
-
-    Friend WithEvents tarikhchek As taghvim_dravirix
-
-    Friend WithEvents sh_chek As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents ril2 As DevExpress.Xpf.Editors.PopupCalcEdit
-
-    Friend WithEvents combo_pardakhtkonandeh3 As System.Windows.Controls.ComboBox
-
-    Friend WithEvents sh_chek3 As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents ril3 As DevExpress.Xpf.Editors.PopupCalcEdit
-
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
-
-    Friend WithEvents sabt As cheksabt
-
-
     Private Sub grid_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         ' Selection can change while the XAML is still loading, before the editors are ready.
         If Not Me.IsInitialized Then Exit Sub

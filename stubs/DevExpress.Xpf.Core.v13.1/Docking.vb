@@ -17,6 +17,12 @@ End Namespace
 Namespace DevExpress.Xpf.Docking
     Public Class BaseLayoutItem
         Inherits ContentControl
+        ''' <summary>The caption as text, as the item shows it.</summary>
+        Public ReadOnly Property ActualCaption As String
+            Get
+                Return If(Caption Is Nothing, "", Caption.ToString())
+            End Get
+        End Property
         Public Shared ReadOnly CaptionProperty As DependencyProperty = DependencyProperty.Register("Caption", GetType(Object), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(Nothing))
         Public Property Caption As Object
             Get

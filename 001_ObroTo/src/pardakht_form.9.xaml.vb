@@ -1,0 +1,120 @@
+Imports System.Data.SqlClient
+Imports System.Windows
+Imports System.Windows.Controls
+
+Partial Public Class pardakht_form
+    Inherits System.Windows.Controls.UserControl
+
+    ''' <summary>
+    ''' The grid field last changed through the edit window (eslah_kharid_frosh).
+    ''' </summary>
+    Private text2 As String
+
+    ''' <summary>
+    ''' The payee list's selection changed: the description list follows the payee.
+    ''' </summary>
+    Private Sub kx(sender As Object, e As RoutedEventArgs)
+        combo_daryaftkonandeh1_SelectedIndexChanged()
+    End Sub
+
+    ''' <summary>
+    ''' A payment was chosen in the list of payments (shomareh_kharid_frosh, noe 4): it has set
+    ''' shomareh_factor_pardakht and tarikh_factor_pardakht, and the screen shows that payment.
+    ''' </summary>
+    Private Sub ky()
+        faktor_moshakhas()
+    End Sub
+
+    ''' <summary>
+    ''' A payee name typed in the list matches no row: the new-person form is offered.
+    ''' </summary>
+    Private Sub combo_daryaftkonandeh1_NewValue(sender As DependencyObject, e As DevExpress.Xpf.Editors.ProcessNewValueEventArgs) Handles combo_daryaftkonandeh1.ProcessNewValue
+        combo_daryaftkonandeh1_ProcessNewValue()
+    End Sub
+
+    ''' <summary>
+    ''' The payment type column is never edited, and a posted payment is not edited at all.
+    ''' </summary>
+    Private Sub grid_CurrentColumnChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs)
+        If Not Me.IsInitialized Then Exit Sub
+        If e.NewColumn IsNot Nothing AndAlso e.NewColumn.FieldName = "noe_pardakht" Then
+            view.AllowEditing = False
+        Else
+            view.AllowEditing = Not sabt.ischecked
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The text box in focus is shown in white with its text selected, ready to be typed over.
+    ''' </summary>
+    Private Sub Tb1_GotFocus(sender As Object, e As RoutedEventArgs)
+        Dim tb As TextBox = CType(sender, TextBox)
+        tb.Background = System.Windows.Media.Brushes.White
+        tb.SelectAll()
+    End Sub
+
+    ''' <summary>
+    ''' Leaving the text box gives it back its own background.
+    ''' </summary>
+    Private Sub Tb1_LostFocus(sender As Object, e As RoutedEventArgs)
+        CType(sender, TextBox).ClearValue(TextBox.BackgroundProperty)
+    End Sub
+
+    ''' <summary>
+    ''' The number and date dialog (shomareh_tarikh_chang) was confirmed for the payment with
+    ''' number shomareh_old and date tarikh_old: its rows move to shomareh_jadid and tarikh_jadid.
+    ''' Nothing happens when both are unchanged, when the new date lies outside the fiscal year,
+    ''' or when the user does not want to join a payment that already has the new number and date.
+    ''' </summary>
+    Private Sub update_shomareh_factor(shomareh_jadid As Object, tarikh_old As Object, shomareh_old As Object, tarikh_jadid As Object)
+        Dim sh_jadid As Integer = CInt(num(shomareh_jadid))
+        Dim sh_old As Integer = CInt(num(shomareh_old))
+        Dim tar_jadid As String = Convert.ToString(tarikh_jadid)
+        Dim tar_old As String = Convert.ToString(tarikh_old)
+        If sh_jadid = sh_old And tar_jadid = tar_old Then Exit Sub
+        If sh_jadid <= 0 Then Exit Sub
+
+        If kontrol_tarikh_salmali(tar_jadid) = False Then
+            msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 1)
+            Exit Sub
+        End If
+
+        Dim sal As String = CStr(sal_mali)
+        Dim tedad_ghabli As Object = ejra_ba_parameter(
+            "select count(id) from pardakht where bayegani=@sal and tarikh=@tarikh and shomareh=@shomareh",
+            True, New SqlParameter("@sal", sal), New SqlParameter("@tarikh", tar_jadid), New SqlParameter("@shomareh", sh_jadid))
+        If CInt(num(tedad_ghabli)) > 0 Then
+            If msgbox_hazf("با این شماره و تاریخ قبلا قبض پرداخت صادر شده است . آیا مایلید این قبض هم به قبض قبلی اضافه شود؟", 4, "کنترل قبض ها") <> 6 Then
+                Exit Sub
+            End If
+        End If
+
+        ejra_ba_parameter(
+            "update pardakht set tarikh=@tarikh_jadid, shomareh=@shomareh_jadid where bayegani=@sal and tarikh=@tarikh_old and shomareh=@shomareh_old",
+            False, New SqlParameter("@tarikh_jadid", tar_jadid), New SqlParameter("@shomareh_jadid", sh_jadid),
+            New SqlParameter("@sal", sal), New SqlParameter("@tarikh_old", tar_old), New SqlParameter("@shomareh_old", sh_old))
+
+        shomareh.Text = sh_jadid.ToString
+        tarikh_persianDatePicker.text = tar_jadid
+        tarikh_shomareh_old = ""
+        namayesh_factor()
+        msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
+    End Sub
+
+    ''' <summary>
+    ''' Runs one statement with its values as parameters; with scalar it returns the first column
+    ''' of the first row (Nothing when there is none).
+    ''' </summary>
+    Private Shared Function ejra_ba_parameter(sql As String, scalar As Boolean, ParamArray parameters As SqlParameter()) As Object
+        Using conecto As New SqlConnection(Module_conection.ConnectionString)
+            Using command As New SqlCommand(sql, conecto)
+                command.Parameters.AddRange(parameters)
+                conecto.Open()
+                If scalar Then Return command.ExecuteScalar()
+                command.ExecuteNonQuery()
+                Return Nothing
+            End Using
+        End Using
+    End Function
+
+End Class
