@@ -9,9 +9,6 @@ Partial Public Class frosh_restoran
 
     Dim groh_entekhbi_kol_item As Boolean
     Dim groh_asli_item As Boolean
-    Friend WithEvents text_barcode As System.Windows.Controls.TextBox
-    Friend WithEvents stackkol As System.Windows.Controls.StackPanel
-    Friend WithEvents stack_joze As System.Windows.Controls.StackPanel
 
     ''' <summary>
     ''' The same steps run in the handlers below. They show the full item panel, hide the sub-panel

@@ -17,7 +17,6 @@ Partial Public Class frosh_restoran
     Dim combokalaEditValue As String
 #End Region
 
-    Friend WithEvents chek_hazf_kala As Global.System.Windows.Controls.CheckBox
 
 
 #Region "save"

@@ -18,21 +18,6 @@ Partial Public Class frosh_restoran
     Private shomareh_ghabz_daryaft As String
     Private print_fish_shodeh As Boolean
 
-    Friend WithEvents avalin_factor As System.Windows.Controls.Image
-    Friend WithEvents ghbli As System.Windows.Controls.Image
-    Friend WithEvents badi As System.Windows.Controls.Image
-    Friend WithEvents akharin_factor As System.Windows.Controls.Image
-    Friend WithEvents delete_factor As System.Windows.Controls.Image
-    Friend WithEvents lab_shomareh_rozaneh As System.Windows.Controls.Label
-    Friend WithEvents labeladdress As System.Windows.Controls.Label
-    Friend WithEvents labelmobile As System.Windows.Controls.Label
-    Friend WithEvents label_sharh_frosh As System.Windows.Controls.Label
-    Friend WithEvents image_grid As System.Windows.Controls.Grid
-    Friend WithEvents mandeh_jam As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents stac_daryaft As System.Windows.Controls.StackPanel
-    Friend WithEvents mandeh_pardakht_nashodeh As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combo_daryaft As combobox_dravirix
-    Friend WithEvents button_daryaft As System.Windows.Controls.Button
 
     Private Shared Function matn_sql(ByVal matn As String) As String
         ' Doubles single quotes so the text can sit inside a SQL string literal. Nothing becomes

@@ -11,31 +11,18 @@ Imports System.Drawing.Printing
 Partial Public Class frosh_restoran
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents combokala_add As Global.ObroTo.combobox_dravirix
 
-    Friend WithEvents LayoutControl_1 As DevExpress.Xpf.LayoutControl.FlowLayoutControl
 
-    Friend WithEvents tab_1 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_2 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_3 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_4 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_5 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_6 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_12 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_13 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_9 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents tab_10 As Global.ObroTo.frosh_restoran_item_tab
 
-    Friend WithEvents color_groh As System.Windows.Controls.Label
 
 #Region "Dim"
     Dim list_box_data_ok As Boolean

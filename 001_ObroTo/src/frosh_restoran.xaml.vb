@@ -14,27 +14,6 @@ Partial Public Class frosh_restoran
     Dim insert_rec As Boolean, factor_insert As Boolean, fi_change As Boolean
     Private combokalatext As String
 
-    Friend WithEvents shomareh As System.Windows.Controls.TextBox
-    Friend WithEvents tarikh_persianDatePicker As taghvim_dravirix
-    Friend WithEvents image_exit As System.Windows.Controls.Image
-    Friend WithEvents comboashkhas As combobox_dravirix
-    Friend WithEvents combo_noe_anbar As System.Windows.Controls.ComboBox
-    Friend WithEvents sharh_kala_dar_in_kharid As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents tedad As DevExpress.Xpf.Editors.PopupCalcEdit
-    Friend WithEvents fi As DevExpress.Xpf.Editors.PopupCalcEdit
-    Friend WithEvents arzesh As DevExpress.Xpf.Editors.PopupCalcEdit
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents ezafeh_kasr As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_name_kala As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_ghimat_ghabl_takhfif As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents fild_mojodi As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents name_froshandeh As System.Windows.Controls.Label
-    Friend WithEvents sabt As cheksabt
-    Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
-    Friend WithEvents darsad_amani As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combo_pik As combobox_dravirix
-    Friend WithEvents daryaft_shod As System.Windows.Controls.CheckBox
 
     Private Sub grid_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
         Try

@@ -356,8 +356,11 @@ Namespace DevExpress.Xpf.Grid
         End Sub
     End Class
 
+    ' Child columns written inside a column (a header over several columns) are kept in Columns.
+    <System.Windows.Markup.ContentProperty("Columns")>
     Public Class GridColumn
         Inherits ColumnBase
+        Public ReadOnly Property Columns As New GridColumnCollection
         Public Shared ReadOnly GroupIndexProperty As DependencyProperty = DependencyProperty.Register("GroupIndex", GetType(Integer), GetType(GridColumn), New FrameworkPropertyMetadata(-1, AddressOf GroupIndexChangedCallback))
         Public Property GroupIndex As Integer
             Get
