@@ -1,6 +1,7 @@
 Imports DevExpress.XtraReports.UI
 Imports DevExpress.Xpf.Core
 Imports DevExpress.XtraPrinting
+Imports Drawing = System.Drawing
 Partial Public Class frosh_form_tala
     Inherits System.Windows.Controls.UserControl
 
@@ -717,12 +718,5 @@ payan:
 
     End Sub
 
-    ''' <summary>
-    ''' Doubles every single quote so the value stays inside one SQL string literal. Example: a'b
-    ''' becomes a''b. Convert.ToString turns Nothing into an empty string.
-    ''' </summary>
-    Private Shared Function matn_sql(ByVal meghdar As Object) As String
-        Return Convert.ToString(meghdar).Replace("'", "''")
-    End Function
 
 End Class

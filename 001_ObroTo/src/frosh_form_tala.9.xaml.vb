@@ -22,10 +22,6 @@ Partial Public Class frosh_form_tala
     Inherits System.Windows.Controls.UserControl
 #Region "Callrow javaher"
 
-    Private Shared Function matn_sql(ByVal meghdar As Object) As String
-        Return Replace(Convert.ToString(meghdar), "'", "''")
-    End Function
-
     Private Sub namayesh_javaher_old()
 
         chang_tekrar = False

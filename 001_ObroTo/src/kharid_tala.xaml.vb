@@ -325,29 +325,5 @@ ad:
 
     Public tarikh As String
 
-    Friend WithEvents ghimat_roz_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents shomareh As System.Windows.Controls.TextBox
-    Friend WithEvents tarikh_persianDatePicker As taghvim_dravirix
-    Friend WithEvents comboashkhas As combobox_dravirix
-    Friend WithEvents combo_noe_anbar As System.Windows.Controls.ComboBox
-    Friend WithEvents tab_control As DevExpress.Xpf.Core.DXTabControl
-    Friend WithEvents list_box_noe As System.Windows.Controls.ListBox
-    Friend WithEvents combokala As combobox_dravirix
-    Friend WithEvents tedad As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents vazn As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents ayar As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents mazaneh As mazanehgaram
-    Friend WithEvents ang As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents fi As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents ojrat As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents ojrat_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents arzesh As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents afzodan As System.Windows.Controls.Button
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
-    Friend WithEvents check_aval_doreh As System.Windows.Controls.CheckBox
-    Friend WithEvents sabt As cheksabt
-    Friend WithEvents grid_javaher As System.Windows.Controls.Grid
 
 End Class
