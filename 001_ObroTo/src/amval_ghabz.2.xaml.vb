@@ -13,7 +13,6 @@ Imports DevExpress.Xpf.Core
 
 Partial Public Class amval_ghabz
     Inherits System.Windows.Controls.UserControl
-    Implements System.Windows.Markup.IComponentConnector
 
     Private Sub view_CellValueChanged(sender As Object, e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view.CellValueChanged
         If sabt.ischecked Then

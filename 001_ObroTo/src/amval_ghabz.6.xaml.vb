@@ -281,7 +281,7 @@ Partial Public Class amval_ghabz
 
     End Sub
     Private Sub sabt_ashkhas_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sabt_ashkhas.MouseDown
-        module_dadeha.wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
+        wind_nemoneh_box.Text = "اطلاعات اولیه اشخاص و شرکتها"
     End Sub
     Private Sub ashkhas_grid_SelectedItemChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs)
 

@@ -8,7 +8,6 @@ Imports System.Windows
 Imports System.Windows.Automation.Peers
 Imports System.Windows.Automation.Provider
 Imports System.IO
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class amval_ghabz
     Inherits UserControl
     Public Property noe_daraei() As Integer = 0
@@ -122,10 +121,10 @@ Partial Public Class amval_ghabz
             AddHandler CType(sabt.checbax1, System.Windows.Controls.CheckBox).Unchecked, AddressOf sabt_Checked
             AddHandler CType(sabt.checbax1, System.Windows.Controls.CheckBox).Checked, AddressOf sabt_Checked
             AddHandler CType(sabt.checbax1, System.Windows.Controls.CheckBox).Click, AddressOf sabt_Click
-            AddHandler CType(sabt.label_sabt, TextBlock).MouseDown, AddressOf sabt_Click
+            AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
             chekbox_tak_vahed.IsChecked = True
             ' The month box shares the year box's KeyDown handler.
-            AddHandler DirectCast(tarikh_persianDatePicker.t_mah, TextBox).KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
+            AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
             tarikh_persianDatePicker.mah_roz = True
             ' Newest lines, by id, are listed first.
             CType(fild_id, DevExpress.Xpf.Grid.ColumnBase).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
@@ -266,185 +265,5 @@ Partial Public Class amval_ghabz
     Private taein_nerkh As Boolean = False
     Private noe_tel As Integer
     Private is_sharh_faktor As Boolean = False
-
-    Friend WithEvents فروش As amval_ghabz
-
-    Friend WithEvents path_titl As System.Windows.Shapes.Path
-
-    Friend WithEvents titl_bala_frosh As System.Windows.Controls.TextBlock
-
-    Friend WithEvents image_no_tasvieh As System.Windows.Controls.Image
-
-    Friend WithEvents image_search As System.Windows.Controls.Image
-
-    Friend WithEvents label_arzesh_roz As System.Windows.Controls.Label
-
-    Friend WithEvents ghimat_roz_tala As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents label_payam As System.Windows.Controls.Label
-
-    Friend WithEvents image_exit As System.Windows.Controls.Image
-
-    Friend WithEvents stackPanel_ask As System.Windows.Controls.StackPanel
-
-    Friend WithEvents combo_shomareh As System.Windows.Controls.TextBox
-
-    Friend WithEvents shomareh As System.Windows.Controls.TextBox
-
-    Friend WithEvents tarikh_persianDatePicker As taghvim_dravirix
-
-    Friend WithEvents stac_badi_ghabli As System.Windows.Controls.StackPanel
-
-    Friend WithEvents factor_jadid As System.Windows.Controls.Image
-
-    Friend WithEvents avalin_factor As System.Windows.Controls.Image
-
-    Friend WithEvents ghbli As System.Windows.Controls.Image
-
-    Friend WithEvents badi As System.Windows.Controls.Image
-
-    Friend WithEvents akharin_factor As System.Windows.Controls.Image
-
-    Friend WithEvents sabt_kol As System.Windows.Controls.Image
-
-    Friend WithEvents delete_factor As System.Windows.Controls.Image
-
-    Friend WithEvents bargasht_frosh As System.Windows.Controls.Image
-
-    Friend WithEvents image_excel As System.Windows.Controls.Image
-
-    Friend WithEvents image_print As System.Windows.Controls.Image
-
-    Friend WithEvents group_aks_kharidar As DevExpress.Xpf.Core.GroupFrame
-
-    Friend WithEvents TextBox_ask As System.Windows.Controls.TextBox
-
-    Friend WithEvents stack_bala As System.Windows.Controls.StackPanel
-
-    Friend WithEvents group_vorod_1 As DevExpress.Xpf.Core.GroupFrame
-
-    Friend WithEvents image_yaddasht As System.Windows.Controls.Image
-
-    Friend WithEvents label_kharidar As System.Windows.Controls.Label
-
-    Friend WithEvents stack_ashkhas As System.Windows.Controls.StackPanel
-
-    Friend WithEvents comboashkhas As combobox_dravirix
-
-    Friend WithEvents TextBox_daraei As System.Windows.Controls.TextBox
-
-    Friend WithEvents sabt_ashkhas As System.Windows.Controls.Image
-
-    Friend WithEvents labeladdress As System.Windows.Controls.Label
-
-    Friend WithEvents labelmobile As System.Windows.Controls.Label
-
-    Friend WithEvents combo_noe_anbar As System.Windows.Controls.ComboBox
-
-    Friend WithEvents label_sharh_frosh As System.Windows.Controls.Label
-
-    Friend WithEvents sharh_kala_dar_in_kharid As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents group_vorod As DevExpress.Xpf.Core.GroupFrame
-
-    Friend WithEvents vrod_etelaat As System.Windows.Controls.StackPanel
-
-    Friend WithEvents stack_vorod_data As System.Windows.Controls.StackPanel
-
-    Friend WithEvents group_lookup_kala As System.Windows.Controls.Label
-
-    Friend WithEvents stack_lookup_kala As System.Windows.Controls.StackPanel
-
-    Friend WithEvents combokala As combobox_dravirix
-
-    Friend WithEvents group_tedad As System.Windows.Controls.Label
-
-    Friend WithEvents tedad As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents mandeh_mojodi As ProgressBarEdit_dravirix
-
-    Friend WithEvents label_vahed As System.Windows.Controls.Label
-
-    Friend WithEvents group_fi As System.Windows.Controls.Label
-
-    Friend WithEvents fi As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents group_arzesh As System.Windows.Controls.Label
-
-    Friend WithEvents arzesh As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents chek_ba_tala As System.Windows.Controls.CheckBox
-
-    Friend WithEvents afzodan As System.Windows.Controls.Button
-
-    Friend WithEvents chekbox_tak_vahed As System.Windows.Controls.CheckBox
-
-    Friend WithEvents tedad_barkod_khan As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents image__kala As System.Windows.Controls.GroupBox
-
-    Friend WithEvents tab_control_1 As DevExpress.Xpf.Core.DXTabControl
-
-    Friend WithEvents tab_1 As DevExpress.Xpf.Core.DXTabItem
-
-    Friend WithEvents group_grid As DevExpress.Xpf.Core.GroupFrame
-
-    Friend WithEvents grid0 As DevExpress.Xpf.Grid.GridControl
-
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
-
-    Friend WithEvents fild_id As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents fild_noe_frosh As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents fild_raygan As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents fild_fi As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents fild_ghimat_ghabl_takhfif As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents fild_darsad_takhfif As DevExpress.Xpf.Grid.GridColumn
-
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
-
-    Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
-
-    Friend WithEvents del_record As System.Windows.Controls.ContentPresenter
-
-    Friend WithEvents ghofl As System.Windows.Controls.Border
-
-    Friend WithEvents label_darsad_amani As System.Windows.Controls.Label
-
-    Friend WithEvents darsad_amani As DevExpress.Xpf.Editors.TextEdit
-
-    Friend WithEvents image_afzodani As System.Windows.Controls.Image
-
-    Friend WithEvents sabt As cheksabt
-
-    Friend WithEvents stac_daryaft1 As System.Windows.Controls.StackPanel
-
-    Friend WithEvents stac_daryaft As System.Windows.Controls.StackPanel
-
-    Friend WithEvents combo_daryaft As System.Windows.Controls.ComboBox
-
-    Friend WithEvents stac_dar_entezar As System.Windows.Controls.StackPanel
-
-    Friend WithEvents button_daryaft As System.Windows.Controls.Button
-
-    Friend WithEvents factor_jadid1 As System.Windows.Controls.Image
-
-    Friend WithEvents tab_2 As DevExpress.Xpf.Core.DXTabItem
-
-    Friend WithEvents tab_3 As DevExpress.Xpf.Core.DXTabItem
-
-    Friend WithEvents image_kharid As System.Windows.Controls.Image
-
-    Friend WithEvents image_marjoe As System.Windows.Controls.Image
-
-    Friend WithEvents image_takhfif As System.Windows.Controls.Image
-
-    Friend WithEvents image_noe_chap As System.Windows.Controls.Image
-
-    Private _contentLoaded As Boolean
 
 End Class

@@ -22,22 +22,6 @@ Imports DevExpress.Xpf.Docking
 Partial Public Class marjoei_moshtari
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents image_exit As System.Windows.Controls.Image
-    Friend WithEvents factor_jadid As System.Windows.Controls.Image
-    Friend WithEvents avalin_factor As System.Windows.Controls.Image
-    Friend WithEvents ghbli As System.Windows.Controls.Image
-    Friend WithEvents badi As System.Windows.Controls.Image
-    Friend WithEvents akharin_factor As System.Windows.Controls.Image
-    Friend WithEvents delete_factor As System.Windows.Controls.Image
-    Friend WithEvents image_refresh As System.Windows.Controls.Image
-    Friend WithEvents group_vorod As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents afzodan As System.Windows.Controls.Button
-    Friend WithEvents tab_control_1 As DevExpress.Xpf.Core.DXTabControl
-    Friend WithEvents fild_id As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents del_record As System.Windows.Controls.Button
-    Friend WithEvents darsad_amani As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents image_frosh As System.Windows.Controls.Image
-
 #Region "namayeshe takvim"
     Private Sub Image_MouseDown_1(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
         CType(e.Source, Image).Effect = Nothing

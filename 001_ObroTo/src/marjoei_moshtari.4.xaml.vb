@@ -8,63 +8,6 @@ Imports System.Windows.Media
 Partial Public Class marjoei_moshtari
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents titl_bala_kharid As System.Windows.Controls.TextBlock
-
-    Friend WithEvents image_search As System.Windows.Controls.Image
-
-    Friend WithEvents label_arzesh_roz As System.Windows.Controls.Label
-
-    Friend WithEvents stackPanel As System.Windows.Controls.StackPanel
-
-    Friend WithEvents list_factor As System.Windows.Controls.Image
-
-    Friend WithEvents bargasht_kharid As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_motalebat As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_motalebat_tala As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_sorat_hesab As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_sanad As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_daryaft As System.Windows.Controls.Image
-
-    Friend WithEvents namayesh_pardakht As System.Windows.Controls.Image
-
-    Friend WithEvents image_print As System.Windows.Controls.Image
-
-    Friend WithEvents image_excel As System.Windows.Controls.Image
-
-    Friend WithEvents image_imail As System.Windows.Controls.Image
-
-    Friend WithEvents TextBox_ask As System.Windows.Controls.TextBox
-
-    Friend WithEvents group_vorod_1 As DevExpress.Xpf.Core.GroupFrame
-
-    Friend WithEvents label_name_froshandeh As System.Windows.Controls.Label
-
-    Friend WithEvents stack_ashkhas As System.Windows.Controls.StackPanel
-
-    Friend WithEvents TextBox_daraei As System.Windows.Controls.TextBox
-
-    Friend WithEvents sabt_ashkhas As System.Windows.Controls.Image
-
-    Friend WithEvents label_mob As System.Windows.Controls.Label
-
-    Friend WithEvents vrod_etelaat As System.Windows.Controls.StackPanel
-
-    Friend WithEvents stack_vorod_data As System.Windows.Controls.StackPanel
-
-    Friend WithEvents group_lookup_kala As System.Windows.Controls.Label
-
-    Friend WithEvents group_tedad As System.Windows.Controls.Label
-
-    Friend WithEvents group_fi As System.Windows.Controls.Label
-
-    Friend WithEvents group_arzesh As System.Windows.Controls.Label
-
-
     Private Sub lab_hesab_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
         Dim frm As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
     End Sub
@@ -103,7 +46,7 @@ Partial Public Class marjoei_moshtari
 
             ' Landscape is a Boolean, so exactly one of each pair of checks below sets x and the
             ' starting value of 1 is always replaced.
-            If CType(sender, PrintingSystemBase).PageSettings.PaperKind = Drawing.Printing.PaperKind.A4 Then
+            If CType(sender, PrintingSystemBase).PageSettings.PaperKind = System.Drawing.Printing.PaperKind.A4 Then
                 If CType(sender, PrintingSystemBase).PageSettings.Landscape = True Then
                     x = 1
                 End If

@@ -23,6 +23,35 @@ Partial Public Class marjoei_moshtari
     Private Sub combokala_NewValue(sender As System.Windows.DependencyObject, e As DevExpress.Xpf.Editors.ProcessNewValueEventArgs) Handles combokala.ProcessNewValue
         combokala_ProcessNewValue()
     End Sub
+
+    ' The seller box's selection changed: show that party's details.
+    Private Sub kr(sender As Object, e As System.Windows.RoutedEventArgs)
+        ashkhas_SelectedIndexChanged()
+    End Sub
+
+    ' The item card opened by a double click on the grid is closed: this invoice comes back.
+    Private Sub ks(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        namayesh_menu_asli()
+    End Sub
+
+    ' An invoice was picked in the list of return invoices: it is shown at once.
+    Private Sub kv()
+        faktor_moshakhas()
+    End Sub
+
+    ' The small arrows beside the purchase image: the previous and the next return invoice.
+    Private Sub marjoei_btn_factor_MouseDown_1(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        faktor_ghabli()
+    End Sub
+
+    Private Sub marjoei_btn_factor_MouseDown_2(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        faktor_badi()
+    End Sub
+
+    ' The purchase image: the cursor goes to the item box, to enter the returned item.
+    Private Sub marjoei_btn_kala_MouseDown_1(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        combokala.Focus()
+    End Sub
 End Class
 
 Partial Public Class klid_mashin

@@ -6,23 +6,6 @@ Imports System.Data.SqlClient
 Imports DevExpress.Xpf.Grid
 Partial Public Class marjoei_moshtari
     Inherits System.Windows.Controls.UserControl
-    Friend WithEvents ghimat_roz_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents shomareh As System.Windows.Controls.TextBox
-    Friend WithEvents tarikh_persianDatePicker As taghvim_dravirix
-    Friend WithEvents comboashkhas As combobox_dravirix
-    Friend WithEvents atf_textBox As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combo_noe_anbar As System.Windows.Controls.ComboBox
-    Friend WithEvents sharh_kala_dar_in_kharid As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combokala As combobox_dravirix
-    Friend WithEvents tedad As karton_adad
-    Friend WithEvents tedad_farei As karton_adad
-    Friend WithEvents fi As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents arzesh As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents grid As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
-    Friend WithEvents check_aval_doreh As System.Windows.Controls.CheckBox
-    Friend WithEvents sabt As ObroTo.cheksabt
 
     ''' <summary>
     ''' The flag is True only while this handler copies the selected row into the editors, and it is
