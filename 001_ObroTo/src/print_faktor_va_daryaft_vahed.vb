@@ -68,4 +68,25 @@ Partial Public Class print_faktor_va_daryaft_vahed
 
     End Sub
 
+    ''' <summary>
+    ''' Double-clicking the discount on the preview: the user writes a new discount; the amount due
+    ''' becomes the lines' total before discount less it, and is spelled again.
+    ''' </summary>
+    Private Sub takhfif1_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles takhfif1.PreviewDoubleClick
+        Dim matn As String = InputBox("مبلغ تخفیف را وارد کنید", "تخفیف فاکتور", takhfif1.Text)
+        If matn = "" Then Return
+        Dim takhfif As Double = Val(Replace(matn, ",", ""))
+        Dim jam As Double = 0
+        Dim dt As DataTable = TryCast(DataSource, DataTable)
+        If dt IsNot Nothing AndAlso dt.Columns.Contains("arzesh_kol") Then
+            For Each row As DataRow In dt.Rows
+                If Not IsDBNull(row("arzesh_kol")) Then jam += Convert.ToDouble(row("arzesh_kol"))
+            Next
+        End If
+        takhfif1.Text = format_ril(takhfif)
+        mandeh1.Text = format_ril(jam - takhfif)
+        mandeh_hrof()
+        CreateDocument()
+    End Sub
+
 End Class

@@ -3,12 +3,12 @@ Imports System.Drawing.Printing
 Partial Public Class print_model_chek
 
     Dim start As Boolean
-    Dim Off As Point
+    Dim Off As System.Drawing.Point
     ''' <summary>
     ''' The label pressed last. It is Nothing until a label has been pressed, and the resize, font
     ''' and text actions all act on it.
     ''' </summary>
-    Dim lab As Label
+    Dim lab As System.Windows.Forms.Label
 
     ''' <summary>
     ''' Used here only to send WM_PRINT to the panel.
@@ -45,11 +45,11 @@ Partial Public Class print_model_chek
 
             name_image = serverdir.server_dir() & Open_Files_pic_chek()
 
-            Dim bmp As Bitmap = New Bitmap(name_image)
+            Dim bmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(name_image)
             Panel1.BackgroundImage = bmp
             ' Sizing the panel to the bitmap keeps the captured and printed area equal to the
             ' scanned cheque.
-            Panel1.ClientSize = New Size(bmp.Width, bmp.Height)
+            Panel1.ClientSize = New System.Drawing.Size(bmp.Width, bmp.Height)
             Panel1.Height = bmp.Height
             Panel1.Width = bmp.Width
 
@@ -83,25 +83,25 @@ Partial Public Class print_model_chek
     ''' <summary>
     ''' noe 0 grows the label by one pixel; any other value shrinks it by one.
     ''' </summary>
-    Private Sub size_lab_Width(lab As Label, noe As Integer)
+    Private Sub size_lab_Width(lab As System.Windows.Forms.Label, noe As Integer)
 
         If noe = 0 Then
             noe = 1
         Else
             noe = -1
         End If
-        lab.ClientSize = New Size(lab.Width + noe, lab.Height)
+        lab.ClientSize = New System.Drawing.Size(lab.Width + noe, lab.Height)
 
     End Sub
 
-    Private Sub size_lab_Height(lab As Label, noe As Integer)
+    Private Sub size_lab_Height(lab As System.Windows.Forms.Label, noe As Integer)
 
         If noe = 0 Then
             noe = 1
         Else
             noe = -1
         End If
-        lab.ClientSize = New Size(lab.Width, lab.Height + noe)
+        lab.ClientSize = New System.Drawing.Size(lab.Width, lab.Height + noe)
 
     End Sub
 
@@ -110,7 +110,7 @@ Partial Public Class print_model_chek
     ''' again so the grab point stays under the cursor. Both handlers use MousePosition, so the
     ''' difference between screen and parent coordinates cancels out.
     ''' </summary>
-    Private Sub obj1_MouseDown(sender As Object, e As MouseEventArgs) _
+    Private Sub obj1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) _
         Handles Label_ril_harf_toman.MouseDown, Label_ril.MouseDown, Label_ril_harf_ril.MouseDown, Label_dar_vajeh.MouseDown, Label_faghed_khat_khordegi.MouseDown, Label_poshtiban_darad.MouseDown, Label_tarikh_h.MouseDown, Label_tarikh_adad.MouseDown, Label_sayer2.MouseDown, Label_sayer1.MouseDown
 
         Off.X = MousePosition.X - sender.Left
@@ -119,7 +119,7 @@ Partial Public Class print_model_chek
 
     End Sub
 
-    Private Sub obj1_MouseMove(sender As Object, e As MouseEventArgs) _
+    Private Sub obj1_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) _
         Handles Label_ril_harf_toman.MouseMove, Label_ril.MouseMove, Label_ril_harf_ril.MouseMove, Label_dar_vajeh.MouseMove, Label_faghed_khat_khordegi.MouseMove, Label_poshtiban_darad.MouseMove, Label_tarikh_h.MouseMove, Label_tarikh_adad.MouseMove, Label_sayer2.MouseMove, Label_sayer1.MouseMove
 
         ' Only a left-button drag moves the label.
@@ -138,80 +138,80 @@ Partial Public Class print_model_chek
     ''' as the target for resize, font and text edits. The double-click handlers rely on the
     ''' MouseDown before each double click having set lab.
     ''' </summary>
-    Private Sub Label1_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_tarikh_adad.MouseDown
+    Private Sub Label1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDown
         lab = Label_tarikh_adad
     End Sub
-    Private Sub Label2_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_tarikh_h.MouseDown
+    Private Sub Label2_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDown
         lab = Label_tarikh_h
     End Sub
-    Private Sub Label3_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_ril_harf_ril.MouseDown
+    Private Sub Label3_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_harf_ril.MouseDown
         lab = Label_ril_harf_ril
     End Sub
-    Private Sub Label4_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_dar_vajeh.MouseDown
+    Private Sub Label4_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_dar_vajeh.MouseDown
         lab = Label_dar_vajeh
     End Sub
-    Private Sub Label5_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_ril_harf_toman.MouseDown
+    Private Sub Label5_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_harf_toman.MouseDown
         lab = Label_ril_harf_toman
     End Sub
-    Private Sub Label6_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_ril.MouseDown
+    Private Sub Label6_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDown
         lab = Label_ril
     End Sub
 
-    Private Sub Label7_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_faghed_khat_khordegi.MouseDown
+    Private Sub Label7_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_faghed_khat_khordegi.MouseDown
         lab = Label_faghed_khat_khordegi
     End Sub
-    Private Sub Label8_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_poshtiban_darad.MouseDown
+    Private Sub Label8_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_poshtiban_darad.MouseDown
         lab = Label_poshtiban_darad
     End Sub
-    Private Sub Label9_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_sayer1.MouseDown
+    Private Sub Label9_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_sayer1.MouseDown
         lab = Label_sayer1
     End Sub
-    Private Sub Label10_MouseDown(sender As Object, e As MouseEventArgs) Handles Label_sayer2.MouseDown
+    Private Sub Label10_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_sayer2.MouseDown
         lab = Label_sayer2
     End Sub
 
-    Private Sub Label1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_tarikh_adad.MouseDoubleClick
+    Private Sub Label1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDoubleClick
         text_input(lab)
 
     End Sub
 
-    Private Sub Label2_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_tarikh_h.MouseDoubleClick
+    Private Sub Label2_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label3_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_ril_harf_ril.MouseDoubleClick
+    Private Sub Label3_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_harf_ril.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label4_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_dar_vajeh.MouseDoubleClick
+    Private Sub Label4_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_dar_vajeh.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label5_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_ril_harf_toman.MouseDoubleClick
+    Private Sub Label5_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_harf_toman.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label6_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_ril.MouseDoubleClick
+    Private Sub Label6_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label7_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_faghed_khat_khordegi.MouseDoubleClick
+    Private Sub Label7_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_faghed_khat_khordegi.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label8_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_poshtiban_darad.MouseDoubleClick
+    Private Sub Label8_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_poshtiban_darad.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label9_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_sayer1.MouseDoubleClick
+    Private Sub Label9_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_sayer1.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label10_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label_sayer2.MouseDoubleClick
+    Private Sub Label10_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_sayer2.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub text_input(lab As Label)
+    Private Sub text_input(lab As System.Windows.Forms.Label)
 
 
         lab.Text = inputbox_payam("تغییر تیتر ", "تیتر جدید را وارد کنید", lab.Text)
@@ -237,7 +237,7 @@ Partial Public Class print_model_chek
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button_font.Click
 
 
-        If FontDialog1.ShowDialog() = DialogResult.OK Then
+        If FontDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The chosen font replaces the whole font of the last pressed label.
             lab.Font = FontDialog1.Font
         End If
@@ -370,10 +370,10 @@ Partial Public Class print_model_chek
                 ' still applied.
                 If IO.File.Exists(name_image) Then
 
-                    Dim bmp As Bitmap = New Bitmap(name_image)
+                    Dim bmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(name_image)
 
                     Panel1.BackgroundImage = bmp
-                    Panel1.ClientSize = New Size(bmp.Width, bmp.Height)
+                    Panel1.ClientSize = New System.Drawing.Size(bmp.Width, bmp.Height)
                     Panel1.Height = bmp.Height
                     Panel1.Width = bmp.Width
                 End If
@@ -418,41 +418,41 @@ Partial Public Class print_model_chek
             Label_sayer1.Height = (tabtid_kod_be_adad(box9_size, 2))
             Label_sayer2.Height = (tabtid_kod_be_adad(box10_size, 2))
 
-            Label_tarikh_adad.Size = New Size(tabtid_kod_be_adad(box1_size, 1), tabtid_kod_be_adad(box1_size, 2))
-            Label_tarikh_h.Size = New Size(tabtid_kod_be_adad(box2_size, 1), tabtid_kod_be_adad(box2_size, 2))
-            Label_ril_harf_ril.Size = New Size(tabtid_kod_be_adad(box3_size, 1), tabtid_kod_be_adad(box3_size, 2))
-            Label_dar_vajeh.Size = New Size(tabtid_kod_be_adad(box4_size, 1), tabtid_kod_be_adad(box4_size, 2))
-            Label_ril_harf_toman.Size = New Size(tabtid_kod_be_adad(box5_size, 1), tabtid_kod_be_adad(box5_size, 2))
-            Label_ril.Size = New Size(tabtid_kod_be_adad(box6_size, 1), tabtid_kod_be_adad(box6_size, 2))
-            Label_faghed_khat_khordegi.Size = New Size(tabtid_kod_be_adad(box7_size, 1), tabtid_kod_be_adad(box7_size, 2))
-            Label_poshtiban_darad.Size = New Size(tabtid_kod_be_adad(box8_size, 1), tabtid_kod_be_adad(box8_size, 2))
-            Label_sayer1.Size = New Size(tabtid_kod_be_adad(box9_size, 1), tabtid_kod_be_adad(box9_size, 2))
-            Label_sayer2.Size = New Size(tabtid_kod_be_adad(box10_size, 1), tabtid_kod_be_adad(box10_size, 2))
+            Label_tarikh_adad.Size = New System.Drawing.Size(tabtid_kod_be_adad(box1_size, 1), tabtid_kod_be_adad(box1_size, 2))
+            Label_tarikh_h.Size = New System.Drawing.Size(tabtid_kod_be_adad(box2_size, 1), tabtid_kod_be_adad(box2_size, 2))
+            Label_ril_harf_ril.Size = New System.Drawing.Size(tabtid_kod_be_adad(box3_size, 1), tabtid_kod_be_adad(box3_size, 2))
+            Label_dar_vajeh.Size = New System.Drawing.Size(tabtid_kod_be_adad(box4_size, 1), tabtid_kod_be_adad(box4_size, 2))
+            Label_ril_harf_toman.Size = New System.Drawing.Size(tabtid_kod_be_adad(box5_size, 1), tabtid_kod_be_adad(box5_size, 2))
+            Label_ril.Size = New System.Drawing.Size(tabtid_kod_be_adad(box6_size, 1), tabtid_kod_be_adad(box6_size, 2))
+            Label_faghed_khat_khordegi.Size = New System.Drawing.Size(tabtid_kod_be_adad(box7_size, 1), tabtid_kod_be_adad(box7_size, 2))
+            Label_poshtiban_darad.Size = New System.Drawing.Size(tabtid_kod_be_adad(box8_size, 1), tabtid_kod_be_adad(box8_size, 2))
+            Label_sayer1.Size = New System.Drawing.Size(tabtid_kod_be_adad(box9_size, 1), tabtid_kod_be_adad(box9_size, 2))
+            Label_sayer2.Size = New System.Drawing.Size(tabtid_kod_be_adad(box10_size, 1), tabtid_kod_be_adad(box10_size, 2))
 
-            Label_tarikh_adad.Location = New Point(tabtid_kod_be_adad(box1_size, 3), tabtid_kod_be_adad(box1_size, 4))
-            Label_tarikh_h.Location = New Point(tabtid_kod_be_adad(box2_size, 3), tabtid_kod_be_adad(box2_size, 4))
-            Label_ril_harf_ril.Location = New Point(tabtid_kod_be_adad(box3_size, 3), tabtid_kod_be_adad(box3_size, 4))
-            Label_dar_vajeh.Location = New Point(tabtid_kod_be_adad(box4_size, 3), tabtid_kod_be_adad(box4_size, 4))
-            Label_ril_harf_toman.Location = New Point(tabtid_kod_be_adad(box5_size, 3), tabtid_kod_be_adad(box5_size, 4))
-            Label_ril.Location = New Point(tabtid_kod_be_adad(box6_size, 3), tabtid_kod_be_adad(box6_size, 4))
-            Label_faghed_khat_khordegi.Location = New Point(tabtid_kod_be_adad(box7_size, 3), tabtid_kod_be_adad(box7_size, 4))
-            Label_poshtiban_darad.Location = New Point(tabtid_kod_be_adad(box8_size, 3), tabtid_kod_be_adad(box8_size, 4))
-            Label_sayer1.Location = New Point(tabtid_kod_be_adad(box9_size, 3), tabtid_kod_be_adad(box9_size, 4))
-            Label_sayer2.Location = New Point(tabtid_kod_be_adad(box10_size, 3), tabtid_kod_be_adad(box10_size, 4))
+            Label_tarikh_adad.Location = New System.Drawing.Point(tabtid_kod_be_adad(box1_size, 3), tabtid_kod_be_adad(box1_size, 4))
+            Label_tarikh_h.Location = New System.Drawing.Point(tabtid_kod_be_adad(box2_size, 3), tabtid_kod_be_adad(box2_size, 4))
+            Label_ril_harf_ril.Location = New System.Drawing.Point(tabtid_kod_be_adad(box3_size, 3), tabtid_kod_be_adad(box3_size, 4))
+            Label_dar_vajeh.Location = New System.Drawing.Point(tabtid_kod_be_adad(box4_size, 3), tabtid_kod_be_adad(box4_size, 4))
+            Label_ril_harf_toman.Location = New System.Drawing.Point(tabtid_kod_be_adad(box5_size, 3), tabtid_kod_be_adad(box5_size, 4))
+            Label_ril.Location = New System.Drawing.Point(tabtid_kod_be_adad(box6_size, 3), tabtid_kod_be_adad(box6_size, 4))
+            Label_faghed_khat_khordegi.Location = New System.Drawing.Point(tabtid_kod_be_adad(box7_size, 3), tabtid_kod_be_adad(box7_size, 4))
+            Label_poshtiban_darad.Location = New System.Drawing.Point(tabtid_kod_be_adad(box8_size, 3), tabtid_kod_be_adad(box8_size, 4))
+            Label_sayer1.Location = New System.Drawing.Point(tabtid_kod_be_adad(box9_size, 3), tabtid_kod_be_adad(box9_size, 4))
+            Label_sayer2.Location = New System.Drawing.Point(tabtid_kod_be_adad(box10_size, 3), tabtid_kod_be_adad(box10_size, 4))
 
 
             ' Only the family name and the size are stored, so bold and other styles come back
             ' regular. Convert.ToInt32 rounds the size to a whole point.
-            Label_tarikh_adad.Font = New Font(box1_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)))
-            Label_tarikh_h.Font = New Font(box2_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)))
-            Label_ril_harf_ril.Font = New Font(box3_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)))
-            Label_dar_vajeh.Font = New Font(box4_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)))
-            Label_ril_harf_toman.Font = New Font(box5_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)))
-            Label_ril.Font = New Font(box6_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)))
-            Label_faghed_khat_khordegi.Font = New Font(box7_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)))
-            Label_poshtiban_darad.Font = New Font(box8_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)))
-            Label_sayer1.Font = New Font(box9_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)))
-            Label_sayer2.Font = New Font(box10_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)))
+            Label_tarikh_adad.Font = New System.Drawing.Font(box1_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)))
+            Label_tarikh_h.Font = New System.Drawing.Font(box2_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)))
+            Label_ril_harf_ril.Font = New System.Drawing.Font(box3_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)))
+            Label_dar_vajeh.Font = New System.Drawing.Font(box4_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)))
+            Label_ril_harf_toman.Font = New System.Drawing.Font(box5_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)))
+            Label_ril.Font = New System.Drawing.Font(box6_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)))
+            Label_faghed_khat_khordegi.Font = New System.Drawing.Font(box7_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)))
+            Label_poshtiban_darad.Font = New System.Drawing.Font(box8_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)))
+            Label_sayer1.Font = New System.Drawing.Font(box9_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)))
+            Label_sayer2.Font = New System.Drawing.Font(box10_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)))
 
         Catch ex As Exception
 
@@ -546,7 +546,7 @@ Partial Public Class print_model_chek
     ''' Concatenates the codes for width, height, X, Y and font size. moshakhasat_cheh reads them
     ''' back by position 1 to 5, so this order must not change.
     ''' </summary>
-    Public Function tarkib_kod_2(ByVal box As Label) As String
+    Public Function tarkib_kod_2(ByVal box As System.Windows.Forms.Label) As String
         Return tabdil_adad_be_kod(box.Width) & tabdil_adad_be_kod(box.Height) & tabdil_adad_be_kod(box.Location.X) & tabdil_adad_be_kod(box.Location.Y) & tabdil_adad_be_kod(box.Font.Size)
 
     End Function
@@ -574,7 +574,7 @@ Partial Public Class print_model_chek
 
     Private WithEvents printDocument1 As New PrintDocument
 
-    Dim myBmp As Bitmap
+    Dim myBmp As System.Drawing.Bitmap
     ''' <summary>
     ''' Host form for this control; printing closes it.
     ''' </summary>
@@ -585,7 +585,7 @@ Partial Public Class print_model_chek
         ' into those six fields is not what prints. The other four labels keep their text.
         titr_label()
 
-        Dim Bak_ground As Image = Panel1.BackgroundImage
+        Dim Bak_ground As System.Drawing.Image = Panel1.BackgroundImage
         ' The panel is sized to the image first, so the captured bitmap and the centring width
         ' used in PrintPage both match the cheque.
         Panel1.Width = Panel1.BackgroundImage.Width
@@ -630,11 +630,11 @@ Partial Public Class print_model_chek
 
     Private Sub PrintPanel()
 
-        myBmp = New Drawing.Bitmap(Panel1.DisplayRectangle.Width, Panel1.DisplayRectangle.Height)
+        myBmp = New System.Drawing.Bitmap(Panel1.DisplayRectangle.Width, Panel1.DisplayRectangle.Height)
         Const WM_PRINT As Integer = &H317
         Const DrawingOptions As Integer = EDrawingOptions.PRF_CLIENT Or EDrawingOptions.PRF_NONCLIENT Or EDrawingOptions.PRF_CHILDREN Or EDrawingOptions.PRF_OWNED
-        Dim OriginGraphics As Graphics = Graphics.FromImage(myBmp)
-        OriginGraphics.DrawRectangle(Pens.White, New Rectangle(0, 0, Panel1.DisplayRectangle.Width, Panel1.DisplayRectangle.Height))
+        Dim OriginGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(myBmp)
+        OriginGraphics.DrawRectangle(System.Drawing.Pens.White, New System.Drawing.Rectangle(0, 0, Panel1.DisplayRectangle.Width, Panel1.DisplayRectangle.Height))
         Dim DeviceContext As IntPtr = OriginGraphics.GetHdc()
 
         ' WM_PRINT asks the panel to paint itself, its frame and its child labels into the

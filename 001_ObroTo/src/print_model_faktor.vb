@@ -11,12 +11,12 @@ Public Class print_model_faktor
     ''' and clears it before DisplayMember, ValueMember and SelectedValue fire the handler.
     ''' </summary>
     Dim data_chang As Boolean = True
-    Private Off As Point
+    Private Off As System.Drawing.Point
     ''' <summary>
     ''' This is the label pressed last; resize, font and double-click edits act on it. It stays
     ''' Nothing until one of the ten labels is pressed.
     ''' </summary>
-    Dim lab As Label
+    Dim lab As System.Windows.Forms.Label
     Dim noe_report_chek As Integer
     Dim name_report_chek As String
     Dim name_image As String
@@ -61,7 +61,7 @@ Public Class print_model_faktor
     Dim CHANG_ITEM As Boolean
     Dim _chang As Boolean
     Private WithEvents printDocument1 As New System.Drawing.Printing.PrintDocument
-    Dim myBmp As Bitmap
+    Dim myBmp As System.Drawing.Bitmap
     Private ReadOnly _tarikh As String
     Private ReadOnly _shomareh As String
     Private ReadOnly _nam_kharidar As String
@@ -107,9 +107,9 @@ Public Class print_model_faktor
     Private Sub Button_aks_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_aks.Click
         Try
             name_image = server_dir() & Open_Files_pic_faktor()
-            Dim bmp As New Bitmap(name_image)
+            Dim bmp As New System.Drawing.Bitmap(name_image)
             Panel1.BackgroundImage = bmp
-            Panel1.ClientSize = New Size(bmp.Width, bmp.Height)
+            Panel1.ClientSize = New System.Drawing.Size(bmp.Width, bmp.Height)
             Panel1.Height = bmp.Height
             Panel1.Width = bmp.Width
 
@@ -138,16 +138,16 @@ Public Class print_model_faktor
         Call sizelabHeight(lab, 1)
     End Sub
 
-    Private Sub size_lab_Width(ByVal lab As Label, ByVal noe As Integer)
+    Private Sub size_lab_Width(ByVal lab As System.Windows.Forms.Label, ByVal noe As Integer)
         ' 0 grows the label by one pixel and any other value shrinks it by one, for example 188 to
         ' 189.
         If noe = 0 Then noe = 1 Else noe = -1
-        lab.ClientSize = New Size(lab.Width + noe, lab.Height)
+        lab.ClientSize = New System.Drawing.Size(lab.Width + noe, lab.Height)
     End Sub
 
-    Private Sub sizelabHeight(ByVal lab As Label, ByVal noe As Integer)
+    Private Sub sizelabHeight(ByVal lab As System.Windows.Forms.Label, ByVal noe As Integer)
         If noe = 0 Then noe = 1 Else noe = -1
-        lab.ClientSize = New Size(lab.Width, lab.Height + noe)
+        lab.ClientSize = New System.Drawing.Size(lab.Width, lab.Height + noe)
     End Sub
 
     ''' <summary>
@@ -155,12 +155,12 @@ Public Class print_model_faktor
     ''' MouseMove uses the same mix, so the label follows the mouse delta. For example, mouse 500
     ''' and Left 76 give Off.X 424; when the mouse moves to 510, Left becomes 86.
     ''' </summary>
-    Private Sub obj1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_tarikh.MouseDown, Label_ril.MouseDown, Label_nam_kala.MouseDown, Label_nerkh_roz.MouseDown, Label_kod_jens.MouseDown, label_sang.MouseDown, Label_nam_famil.MouseDown, Label_ril_nakhales.MouseDown, Label_shomareh.MouseDown, Label_pic_kala.MouseDown
+    Private Sub obj1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown, Label_ril.MouseDown, Label_nam_kala.MouseDown, Label_nerkh_roz.MouseDown, Label_kod_jens.MouseDown, label_sang.MouseDown, Label_nam_famil.MouseDown, Label_ril_nakhales.MouseDown, Label_shomareh.MouseDown, Label_pic_kala.MouseDown
         Off.X = MousePosition.X - sender.Left
         Off.Y = MousePosition.Y - sender.Top
     End Sub
 
-    Private Sub obj1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_tarikh.MouseMove, Label_ril.MouseMove, Label_nam_kala.MouseMove, Label_nerkh_roz.MouseMove, Label_kod_jens.MouseMove, label_sang.MouseMove, Label_nam_famil.MouseMove, Label_ril_nakhales.MouseMove, Label_shomareh.MouseMove, Label_pic_kala.MouseMove
+    Private Sub obj1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseMove, Label_ril.MouseMove, Label_nam_kala.MouseMove, Label_nerkh_roz.MouseMove, Label_kod_jens.MouseMove, label_sang.MouseMove, Label_nam_famil.MouseMove, Label_ril_nakhales.MouseMove, Label_shomareh.MouseMove, Label_pic_kala.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             sender.Left = MousePosition.X - Off.X
             sender.Top = MousePosition.Y - Off.Y
@@ -191,43 +191,43 @@ Public Class print_model_faktor
         End If
     End Sub
 
-    Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_tarikh.MouseDown
+    Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown
         lab = Label_tarikh
     End Sub
 
-    Private Sub Label2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_ril.MouseDown
+    Private Sub Label2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDown
         lab = Label_ril
     End Sub
 
-    Private Sub Label3_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nam_kala.MouseDown
+    Private Sub Label3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nam_kala.MouseDown
         lab = Label_nam_kala
     End Sub
 
-    Private Sub Label4_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nerkh_roz.MouseDown
+    Private Sub Label4_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nerkh_roz.MouseDown
         lab = Label_nerkh_roz
     End Sub
 
-    Private Sub Label5_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_kod_jens.MouseDown
+    Private Sub Label5_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_kod_jens.MouseDown
         lab = Label_kod_jens
     End Sub
 
-    Private Sub Label6_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles label_sang.MouseDown
+    Private Sub Label6_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles label_sang.MouseDown
         lab = label_sang
     End Sub
 
-    Private Sub Label7_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nam_famil.MouseDown
+    Private Sub Label7_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nam_famil.MouseDown
         lab = Label_nam_famil
     End Sub
 
-    Private Sub Label8_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_ril_nakhales.MouseDown
+    Private Sub Label8_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_nakhales.MouseDown
         lab = Label_ril_nakhales
     End Sub
 
-    Private Sub Label9_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_shomareh.MouseDown
+    Private Sub Label9_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_shomareh.MouseDown
         lab = Label_shomareh
     End Sub
 
-    Private Sub Label10_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_pic_kala.MouseDown
+    Private Sub Label10_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_pic_kala.MouseDown
         lab = Label_pic_kala
     End Sub
 
@@ -235,43 +235,43 @@ Public Class print_model_faktor
     ''' The MouseDown of the same click has already set lab, so the edit applies to the label that
     ''' was double-clicked.
     ''' </summary>
-    Private Sub Label1_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_tarikh.MouseDoubleClick
+    Private Sub Label1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label2_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_ril.MouseDoubleClick
+    Private Sub Label2_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label3_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nam_kala.MouseDoubleClick
+    Private Sub Label3_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nam_kala.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label4_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nerkh_roz.MouseDoubleClick
+    Private Sub Label4_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nerkh_roz.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label5_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_kod_jens.MouseDoubleClick
+    Private Sub Label5_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_kod_jens.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label6_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles label_sang.MouseDoubleClick
+    Private Sub Label6_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles label_sang.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label7_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_nam_famil.MouseDoubleClick
+    Private Sub Label7_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nam_famil.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label8_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_ril_nakhales.MouseDoubleClick
+    Private Sub Label8_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_nakhales.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label9_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_shomareh.MouseDoubleClick
+    Private Sub Label9_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_shomareh.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label10_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Label_pic_kala.MouseDoubleClick
+    Private Sub Label10_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_pic_kala.MouseDoubleClick
         text_input(lab)
     End Sub
 
@@ -279,7 +279,7 @@ Public Class print_model_faktor
     ''' titr_label rewrites most labels, so typed text lasts until the next refresh unless it is
     ''' saved.
     ''' </summary>
-    Private Sub text_input(ByVal lab As Label)
+    Private Sub text_input(ByVal lab As System.Windows.Forms.Label)
         lab.Text = inputbox_payam("تغییر تیتر ", "تیتر جدید را وارد کنید", lab.Text)
     End Sub
 
@@ -362,10 +362,10 @@ Public Class print_model_faktor
             ' If the image fails, a message is shown and positions, sizes and fonts are still
             ' applied.
             Try
-                Dim bmp As New Bitmap(name_image)
+                Dim bmp As New System.Drawing.Bitmap(name_image)
                 If Mid(name_image, 1, 1) = "\" Then name_image = server_dir() & name_image
                 Panel1.BackgroundImage = bmp
-                Panel1.ClientSize = New Size(bmp.Width, bmp.Height)
+                Panel1.ClientSize = New System.Drawing.Size(bmp.Width, bmp.Height)
                 Panel1.Height = bmp.Height
                 Panel1.Width = bmp.Width
             Catch ex As Exception
@@ -404,40 +404,40 @@ Public Class print_model_faktor
             Label_ril_nakhales.Height = Convert.ToInt32(tabtid_kod_be_adad(box8_size, 2))
             Label_shomareh.Height = Convert.ToInt32(tabtid_kod_be_adad(box9_size, 2))
             Label_pic_kala.Height = Convert.ToInt32(tabtid_kod_be_adad(box10_size, 2))
-            Label_tarikh.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box1_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 2)))
-            Label_ril.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box2_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 2)))
-            Label_nam_kala.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box3_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 2)))
-            Label_nerkh_roz.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box4_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 2)))
-            Label_kod_jens.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box5_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 2)))
-            label_sang.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box6_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 2)))
-            Label_nam_famil.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box7_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 2)))
-            Label_ril_nakhales.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box8_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 2)))
-            Label_shomareh.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box9_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 2)))
-            Label_pic_kala.Size = New Size(Convert.ToInt32(tabtid_kod_be_adad(box10_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 2)))
+            Label_tarikh.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box1_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 2)))
+            Label_ril.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box2_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 2)))
+            Label_nam_kala.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box3_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 2)))
+            Label_nerkh_roz.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box4_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 2)))
+            Label_kod_jens.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box5_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 2)))
+            label_sang.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box6_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 2)))
+            Label_nam_famil.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box7_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 2)))
+            Label_ril_nakhales.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box8_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 2)))
+            Label_shomareh.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box9_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 2)))
+            Label_pic_kala.Size = New System.Drawing.Size(Convert.ToInt32(tabtid_kod_be_adad(box10_size, 1)), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 2)))
 
-            Label_tarikh.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box1_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 4)))
-            Label_ril.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box2_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 4)))
-            Label_nam_kala.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box3_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 4)))
-            Label_nerkh_roz.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box4_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 4)))
-            Label_kod_jens.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box5_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 4)))
-            label_sang.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box6_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 4)))
-            Label_nam_famil.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box7_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 4)))
-            Label_ril_nakhales.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box8_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 4)))
-            Label_shomareh.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box9_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 4)))
-            Label_pic_kala.Location = New Point(Convert.ToInt32(tabtid_kod_be_adad(box10_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 4)))
+            Label_tarikh.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box1_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 4)))
+            Label_ril.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box2_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 4)))
+            Label_nam_kala.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box3_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 4)))
+            Label_nerkh_roz.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box4_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 4)))
+            Label_kod_jens.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box5_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 4)))
+            label_sang.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box6_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 4)))
+            Label_nam_famil.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box7_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 4)))
+            Label_ril_nakhales.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box8_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 4)))
+            Label_shomareh.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box9_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 4)))
+            Label_pic_kala.Location = New System.Drawing.Point(Convert.ToInt32(tabtid_kod_be_adad(box10_size, 3)), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 4)))
 
             ' Fonts are rebuilt from the family name and the integer size, always Bold. label_sang
             ' also gets Underline to keep its header look.
-            Label_tarikh.Font = New Font(box1_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)), FontStyle.Bold)
-            Label_ril.Font = New Font(box2_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)), FontStyle.Bold)
-            Label_nam_kala.Font = New Font(box3_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)), FontStyle.Bold)
-            Label_nerkh_roz.Font = New Font(box4_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)), FontStyle.Bold)
-            Label_kod_jens.Font = New Font(box5_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)), FontStyle.Bold)
-            label_sang.Font = New Font(box6_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)), FontStyle.Bold Or FontStyle.Underline)
-            Label_nam_famil.Font = New Font(box7_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)), FontStyle.Bold)
-            Label_ril_nakhales.Font = New Font(box8_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)), FontStyle.Bold)
-            Label_shomareh.Font = New Font(box9_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)), FontStyle.Bold)
-            Label_pic_kala.Font = New Font(box10_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)), FontStyle.Bold)
+            Label_tarikh.Font = New System.Drawing.Font(box1_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)), FontStyle.Bold)
+            Label_ril.Font = New System.Drawing.Font(box2_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)), FontStyle.Bold)
+            Label_nam_kala.Font = New System.Drawing.Font(box3_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)), FontStyle.Bold)
+            Label_nerkh_roz.Font = New System.Drawing.Font(box4_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)), FontStyle.Bold)
+            Label_kod_jens.Font = New System.Drawing.Font(box5_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)), FontStyle.Bold)
+            label_sang.Font = New System.Drawing.Font(box6_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)), FontStyle.Bold Or FontStyle.Underline)
+            Label_nam_famil.Font = New System.Drawing.Font(box7_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)), FontStyle.Bold)
+            Label_ril_nakhales.Font = New System.Drawing.Font(box8_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)), FontStyle.Bold)
+            Label_shomareh.Font = New System.Drawing.Font(box9_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)), FontStyle.Bold)
+            Label_pic_kala.Font = New System.Drawing.Font(box10_font.ToString(), Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)), FontStyle.Bold)
 
         Catch ex As Exception
 
@@ -448,7 +448,7 @@ Public Class print_model_faktor
 
     Private Sub Button_save_Click1(ByVal sender As Object, ByVal e As EventArgs) Handles Button_save.Click
         If ok_no = True Then
-            If msgbox_hazf(" آیا مایلید فرمت جدید ایجاد شود؟", 4, "ذخیره فرمت چاپ فاکتور") <> DialogResult.Yes Then Exit Sub
+            If msgbox_hazf(" آیا مایلید فرمت جدید ایجاد شود؟", 4, "ذخیره فرمت چاپ فاکتور") <> System.Windows.Forms.DialogResult.Yes Then Exit Sub
             name_report_chek = inputbox_payam("نام فرمت جدید", "نام فرمت جدید را تعیین کنید", Combo_chek.Text)
         End If
 
@@ -528,7 +528,7 @@ Public Class print_model_faktor
     ''' order. The order must match parts 1 to 5 read back by tabtid_kod_be_adad when a template is
     ''' loaded. str starts as Nothing, which &amp; treats as empty.
     ''' </summary>
-    Function tarkib_kod_2(ByVal box As Label) As String
+    Function tarkib_kod_2(ByVal box As System.Windows.Forms.Label) As String
         Dim str As String
         Dim len As String() = New String(4) {}
         len(0) = tabdil_adad_be_kod(box.Width)
@@ -552,7 +552,7 @@ Public Class print_model_faktor
                 Exit Sub
             End If
 
-            If msgbox_hazf(" آیا مایلید فرمت جدید حذف شود؟", 4, "حذف فرمت چاپ فاکتور") <> DialogResult.Yes Then Exit Sub
+            If msgbox_hazf(" آیا مایلید فرمت جدید حذف شود؟", 4, "حذف فرمت چاپ فاکتور") <> System.Windows.Forms.DialogResult.Yes Then Exit Sub
         End If
 
         Dim sq = "delete  dbo.report_chek  where id ='" & Combo_chek.SelectedValue & "'"
@@ -668,9 +668,9 @@ Public Class print_model_faktor
 
     Private Sub PrintPanel()
 
-        myBmp = New Bitmap(Panel1.Width, Panel1.Height)
-        Dim gr As Graphics = Graphics.FromImage(myBmp)
-        gr.DrawRectangle(Pens.White, New Rectangle(0, 0, Panel1.Width, Panel1.Height))
+        myBmp = New System.Drawing.Bitmap(Panel1.Width, Panel1.Height)
+        Dim gr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(myBmp)
+        gr.DrawRectangle(System.Drawing.Pens.White, New System.Drawing.Rectangle(0, 0, Panel1.Width, Panel1.Height))
 
         Dim hdc As IntPtr
         hdc = gr.GetHdc
@@ -790,20 +790,20 @@ Public Class print_model_faktor
             Label_pic_kala.Text = ""
             If _kod_aks > "" Then
                 ' The item picture is scaled to the label's current size.
-                Dim bit As New Bitmap(server_dir() & _kod_aks)
+                Dim bit As New System.Drawing.Bitmap(server_dir() & _kod_aks)
 
                 Dim newDestSize As System.Drawing.Size = New System.Drawing.Size(Label_pic_kala.Width, Label_pic_kala.Height)
-                Dim newBmp As Bitmap = New Bitmap(bit, newDestSize)
+                Dim newBmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(bit, newDestSize)
                 Label_pic_kala.Image = newBmp
             Else
                 ' The ini value is checked with File.Exists; if no file is found, the picture
                 ' label is hidden and nothing here shows it again.
                 Dim dirR As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If System.IO.File.Exists(dirR) Then
-                    Dim bit0 As New Bitmap(dirR)
+                    Dim bit0 As New System.Drawing.Bitmap(dirR)
 
                     Dim newDestSize As System.Drawing.Size = New System.Drawing.Size(Label_pic_kala.Width, Label_pic_kala.Height)
-                    Dim newBmp As Bitmap = New Bitmap(bit0, newDestSize)
+                    Dim newBmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(bit0, newDestSize)
                     Label_pic_kala.Image = newBmp
                 Else
                     Label_pic_kala.Visible = False

@@ -26,8 +26,8 @@ Public Class print_model_vagozai_chek
         PRF_OWNED = 32
     End Enum
     '--------------------------------------------------------------------------------------------------print jabejai
-    Dim Off As Drawing.Point
-    Dim lab As Label
+    Dim Off As System.Drawing.Point
+    Dim lab As System.Windows.Forms.Label
     Dim noe_report_chek As Integer ' 1 report chek 2 vagozari
     Dim name_report_chek As String
     Dim name_image As String
@@ -87,9 +87,9 @@ Public Class print_model_vagozai_chek
             ' A Bitmap built from a path keeps that file open for the bitmap's lifetime. If the
             ' file cannot be opened, the exception is thrown before anything is assigned, so the
             ' panel stays as it was.
-            Dim bon As New Bitmap(name_image)
+            Dim bon As New System.Drawing.Bitmap(name_image)
             Panel1.BackgroundImage = bon
-            Panel1.ClientSize = New Size(bon.Width, bon.Height)
+            Panel1.ClientSize = New System.Drawing.Size(bon.Width, bon.Height)
             Panel1.Height = bon.Height
             Panel1.Width = bon.Width
         Catch ex As Exception
@@ -118,7 +118,7 @@ Public Class print_model_vagozai_chek
     ''' noe 0 grows the label by one pixel, and any other value shrinks it by one. Button1/Button2
     ''' change width; Button3/Button4 change height.
     ''' </summary>
-    Private Sub size_lab_Width(ByVal lab As Label, ByVal noe As Int32)
+    Private Sub size_lab_Width(ByVal lab As System.Windows.Forms.Label, ByVal noe As Int32)
         If noe = 0 Then
             noe = 1
         Else
@@ -126,9 +126,9 @@ Public Class print_model_vagozai_chek
             noe = -1
         End If
 
-        lab.ClientSize = New Size(lab.Width + noe, lab.Height)
+        lab.ClientSize = New System.Drawing.Size(lab.Width + noe, lab.Height)
     End Sub
-    Private Sub size_lab_Height(ByVal lab As Label, ByVal noe As Int32)
+    Private Sub size_lab_Height(ByVal lab As System.Windows.Forms.Label, ByVal noe As Int32)
         If noe = 0 Then
             noe = 1
         Else
@@ -136,7 +136,7 @@ Public Class print_model_vagozai_chek
             noe = -1
         End If
 
-        lab.ClientSize = New Size(lab.Width, lab.Height + noe)
+        lab.ClientSize = New System.Drawing.Size(lab.Width, lab.Height + noe)
     End Sub
 
     ''' <summary>
@@ -149,13 +149,13 @@ Public Class print_model_vagozai_chek
         ' screen coordinates, while Left/Top are relative to the parent, but their difference
         ' stays constant during a drag. For example, with Left 100 and mouse X 500, Off.X is 400;
         ' when the mouse moves to 520, Left becomes 120.
-        Off.X = Control.MousePosition.X - sender.Left
-        Off.Y = Control.MousePosition.Y - sender.Top
+        Off.X = System.Windows.Forms.Control.MousePosition.X - sender.Left
+        Off.Y = System.Windows.Forms.Control.MousePosition.Y - sender.Top
     End Sub
     Private Sub obj1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_chek.MouseMove, Label_tel.MouseMove, Label_shomareh_hesab.MouseMove, Label_shomareh_hesab_ma.MouseMove, Label_shomareh_chek.MouseMove, Label_nam_saheb_hesab.MouseMove, Label_nam_bank_va_shobeh.MouseMove, label_adress.MouseMove, Label_tarikh.MouseMove, Label_ril.MouseMove
-        If e.Button = MouseButtons.Left Then
-            sender.Left = Control.MousePosition.X - Off.X
-            sender.Top = Control.MousePosition.Y - Off.Y
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+            sender.Left = System.Windows.Forms.Control.MousePosition.X - Off.X
+            sender.Top = System.Windows.Forms.Control.MousePosition.Y - Off.Y
         End If
     End Sub
     ''' <summary>
@@ -196,7 +196,7 @@ Public Class print_model_vagozai_chek
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_font.Click
 
-        If FontDialog1.ShowDialog = DialogResult.OK Then
+        If FontDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             lab.Font = FontDialog1.Font
         End If
 
@@ -274,13 +274,13 @@ Public Class print_model_vagozai_chek
             Next
             ' The current image is kept so the panel can fall back to it when the saved file
             ' cannot be opened.
-            Dim backimag As Drawing.Image
+            Dim backimag As System.Drawing.Image
             backimag = Panel1.BackgroundImage
             Try
 
-                Dim bon As New Bitmap(name_image)
+                Dim bon As New System.Drawing.Bitmap(name_image)
                 Panel1.BackgroundImage = bon
-                Panel1.ClientSize = New Size(bon.Width, bon.Height)
+                Panel1.ClientSize = New System.Drawing.Size(bon.Width, bon.Height)
                 Panel1.Height = bon.Height
                 Panel1.Width = bon.Width
             Catch ex As Exception
@@ -324,39 +324,39 @@ Public Class print_model_vagozai_chek
             ' Part numbers 1 to 5 follow the order tarkib_kod_2 packs them: width, height, X, Y,
             ' font size. Changing the packing order means changing every read here, and the other
             ' way round.
-            Label_tarikh.Size = New Size(tabtid_kod_be_adad(box1_size, 1), tabtid_kod_be_adad(box1_size, 2))
-            Label_shomareh_hesab_ma.Size = New Size(tabtid_kod_be_adad(box2_size, 1), tabtid_kod_be_adad(box2_size, 2))
-            Label_nam_saheb_hesab.Size = New Size(tabtid_kod_be_adad(box3_size, 1), tabtid_kod_be_adad(box3_size, 2))
-            label_adress.Size = New Size(tabtid_kod_be_adad(box4_size, 1), tabtid_kod_be_adad(box4_size, 2))
-            Label_tarikh_chek.Size = New Size(tabtid_kod_be_adad(box5_size, 1), tabtid_kod_be_adad(box5_size, 2))
-            Label_ril.Size = New Size(tabtid_kod_be_adad(box6_size, 1), tabtid_kod_be_adad(box6_size, 2))
-            Label_nam_bank_va_shobeh.Size = New Size(tabtid_kod_be_adad(box7_size, 1), tabtid_kod_be_adad(box7_size, 2))
-            Label_tel.Size = New Size(tabtid_kod_be_adad(box8_size, 1), tabtid_kod_be_adad(box8_size, 2))
-            Label_shomareh_chek.Size = New Size(tabtid_kod_be_adad(box9_size, 1), tabtid_kod_be_adad(box9_size, 2))
-            Label_shomareh_hesab.Size = New Size(tabtid_kod_be_adad(box10_size, 1), tabtid_kod_be_adad(box10_size, 2))
+            Label_tarikh.Size = New System.Drawing.Size(tabtid_kod_be_adad(box1_size, 1), tabtid_kod_be_adad(box1_size, 2))
+            Label_shomareh_hesab_ma.Size = New System.Drawing.Size(tabtid_kod_be_adad(box2_size, 1), tabtid_kod_be_adad(box2_size, 2))
+            Label_nam_saheb_hesab.Size = New System.Drawing.Size(tabtid_kod_be_adad(box3_size, 1), tabtid_kod_be_adad(box3_size, 2))
+            label_adress.Size = New System.Drawing.Size(tabtid_kod_be_adad(box4_size, 1), tabtid_kod_be_adad(box4_size, 2))
+            Label_tarikh_chek.Size = New System.Drawing.Size(tabtid_kod_be_adad(box5_size, 1), tabtid_kod_be_adad(box5_size, 2))
+            Label_ril.Size = New System.Drawing.Size(tabtid_kod_be_adad(box6_size, 1), tabtid_kod_be_adad(box6_size, 2))
+            Label_nam_bank_va_shobeh.Size = New System.Drawing.Size(tabtid_kod_be_adad(box7_size, 1), tabtid_kod_be_adad(box7_size, 2))
+            Label_tel.Size = New System.Drawing.Size(tabtid_kod_be_adad(box8_size, 1), tabtid_kod_be_adad(box8_size, 2))
+            Label_shomareh_chek.Size = New System.Drawing.Size(tabtid_kod_be_adad(box9_size, 1), tabtid_kod_be_adad(box9_size, 2))
+            Label_shomareh_hesab.Size = New System.Drawing.Size(tabtid_kod_be_adad(box10_size, 1), tabtid_kod_be_adad(box10_size, 2))
 
-            Label_tarikh.Location = New Point(tabtid_kod_be_adad(box1_size, 3), tabtid_kod_be_adad(box1_size, 4))
-            Label_shomareh_hesab_ma.Location = New Point(tabtid_kod_be_adad(box2_size, 3), tabtid_kod_be_adad(box2_size, 4))
-            Label_nam_saheb_hesab.Location = New Point(tabtid_kod_be_adad(box3_size, 3), tabtid_kod_be_adad(box3_size, 4))
-            label_adress.Location = New Point(tabtid_kod_be_adad(box4_size, 3), tabtid_kod_be_adad(box4_size, 4))
-            Label_tarikh_chek.Location = New Point(tabtid_kod_be_adad(box5_size, 3), tabtid_kod_be_adad(box5_size, 4))
-            Label_ril.Location = New Point(tabtid_kod_be_adad(box6_size, 3), tabtid_kod_be_adad(box6_size, 4))
-            Label_nam_bank_va_shobeh.Location = New Point(tabtid_kod_be_adad(box7_size, 3), tabtid_kod_be_adad(box7_size, 4))
-            Label_tel.Location = New Point(tabtid_kod_be_adad(box8_size, 3), tabtid_kod_be_adad(box8_size, 4))
-            Label_shomareh_chek.Location = New Point(tabtid_kod_be_adad(box9_size, 3), tabtid_kod_be_adad(box9_size, 4))
-            Label_shomareh_hesab.Location = New Point(tabtid_kod_be_adad(box10_size, 3), tabtid_kod_be_adad(box10_size, 4))
+            Label_tarikh.Location = New System.Drawing.Point(tabtid_kod_be_adad(box1_size, 3), tabtid_kod_be_adad(box1_size, 4))
+            Label_shomareh_hesab_ma.Location = New System.Drawing.Point(tabtid_kod_be_adad(box2_size, 3), tabtid_kod_be_adad(box2_size, 4))
+            Label_nam_saheb_hesab.Location = New System.Drawing.Point(tabtid_kod_be_adad(box3_size, 3), tabtid_kod_be_adad(box3_size, 4))
+            label_adress.Location = New System.Drawing.Point(tabtid_kod_be_adad(box4_size, 3), tabtid_kod_be_adad(box4_size, 4))
+            Label_tarikh_chek.Location = New System.Drawing.Point(tabtid_kod_be_adad(box5_size, 3), tabtid_kod_be_adad(box5_size, 4))
+            Label_ril.Location = New System.Drawing.Point(tabtid_kod_be_adad(box6_size, 3), tabtid_kod_be_adad(box6_size, 4))
+            Label_nam_bank_va_shobeh.Location = New System.Drawing.Point(tabtid_kod_be_adad(box7_size, 3), tabtid_kod_be_adad(box7_size, 4))
+            Label_tel.Location = New System.Drawing.Point(tabtid_kod_be_adad(box8_size, 3), tabtid_kod_be_adad(box8_size, 4))
+            Label_shomareh_chek.Location = New System.Drawing.Point(tabtid_kod_be_adad(box9_size, 3), tabtid_kod_be_adad(box9_size, 4))
+            Label_shomareh_hesab.Location = New System.Drawing.Point(tabtid_kod_be_adad(box10_size, 3), tabtid_kod_be_adad(box10_size, 4))
 
             '----------------------------------------------------------------------------------
-            Label_tarikh.Font = New Font(box1_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)))
-            Label_shomareh_hesab_ma.Font = New Font(box2_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)))
-            Label_nam_saheb_hesab.Font = New Font(box3_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)))
-            label_adress.Font = New Font(box4_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)))
-            Label_tarikh_chek.Font = New Font(box5_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)))
-            Label_ril.Font = New Font(box6_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)))
-            Label_nam_bank_va_shobeh.Font = New Font(box7_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)))
-            Label_tel.Font = New Font(box8_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)))
-            Label_shomareh_chek.Font = New Font(box9_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)))
-            Label_shomareh_hesab.Font = New Font(box10_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)))
+            Label_tarikh.Font = New System.Drawing.Font(box1_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box1_size, 5)))
+            Label_shomareh_hesab_ma.Font = New System.Drawing.Font(box2_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box2_size, 5)))
+            Label_nam_saheb_hesab.Font = New System.Drawing.Font(box3_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box3_size, 5)))
+            label_adress.Font = New System.Drawing.Font(box4_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box4_size, 5)))
+            Label_tarikh_chek.Font = New System.Drawing.Font(box5_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box5_size, 5)))
+            Label_ril.Font = New System.Drawing.Font(box6_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box6_size, 5)))
+            Label_nam_bank_va_shobeh.Font = New System.Drawing.Font(box7_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box7_size, 5)))
+            Label_tel.Font = New System.Drawing.Font(box8_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box8_size, 5)))
+            Label_shomareh_chek.Font = New System.Drawing.Font(box9_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box9_size, 5)))
+            Label_shomareh_hesab.Font = New System.Drawing.Font(box10_font.ToString, Convert.ToInt32(tabtid_kod_be_adad(box10_size, 5)))
 
 
         Catch ex As Exception
@@ -539,7 +539,7 @@ Public Class print_model_vagozai_chek
     ''' Packs one label into a single string: width, height, X, Y and font size, in that order. The
     ''' load code reads the parts back by position 1 to 5.
     ''' </summary>
-    Public Function tarkib_kod_2(ByVal box As Label) As String
+    Public Function tarkib_kod_2(ByVal box As System.Windows.Forms.Label) As String
         Return tabdil_adad_be_kod(box.Width) & _
                 tabdil_adad_be_kod(box.Height) & _
                 tabdil_adad_be_kod(box.Location.X) & _
@@ -556,7 +556,7 @@ Public Class print_model_vagozai_chek
         titr_label()
         ' The background image is kept aside and put back after printing, so the editor still
         ' shows the scanned cheque.
-        Dim backimag As Drawing.Image
+        Dim backimag As System.Drawing.Image
         backimag = Panel1.BackgroundImage
 
         Panel1.BackgroundImage = Nothing
@@ -569,9 +569,9 @@ Public Class print_model_vagozai_chek
         Panel1.BackgroundImage = backimag
     End Sub
     '----------------------------Print jabejai
-    Dim myBmp As Bitmap
+    Dim myBmp As System.Drawing.Bitmap
     WithEvents printDocument1 As New System.Drawing.Printing.PrintDocument()
-    ReadOnly PPD As New PrintPreviewDialog()
+    ReadOnly PPD As New System.Windows.Forms.PrintPreviewDialog()
     ''' <summary>
     ''' Only one page is printed, since HasMorePages is left False. DrawImage places the bitmap at
     ''' the page origin.
@@ -590,9 +590,9 @@ Public Class print_model_vagozai_chek
     Private Sub PrintPanel()
         ' The bitmap size comes from Panel11. The 400x200 white outline drawn next is painted over
         ' by the WM_PRINT output wherever the panel paints.
-        myBmp = New Bitmap(Panel11.DisplayRectangle.Width, Panel11.DisplayRectangle.Height)
-        Dim gg As Graphics = Graphics.FromImage(myBmp)
-        gg.DrawRectangle(Pens.White, New Rectangle(0, 0, 400, 200))
+        myBmp = New System.Drawing.Bitmap(Panel11.DisplayRectangle.Width, Panel11.DisplayRectangle.Height)
+        Dim gg As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(myBmp)
+        gg.DrawRectangle(System.Drawing.Pens.White, New System.Drawing.Rectangle(0, 0, 400, 200))
         ' While the HDC is held, the Graphics object must not be used for drawing. ReleaseHdc has
         ' to come before Dispose, which is why the order below matters.
         Dim hdc As IntPtr = gg.GetHdc()
