@@ -1438,7 +1438,7 @@ Partial Class print_faktor_a5_ofoghi_trol
     Friend WithEvents name_sherkat As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents XrLabel12 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents arm As DevExpress.XtraReports.UI.XRPictureBox
-    Private WithEvents XrLabel1 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrLabel1 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents XrPanel2 As DevExpress.XtraReports.UI.XRPanel
     Friend WithEvents XrLabel22 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents tozihat As DevExpress.XtraReports.UI.XRLabel

@@ -32,12 +32,6 @@ Namespace DevExpress.Xpf.Docking
                 SetValue(CaptionProperty, value)
             End Set
         End Property
-        ' The caption as shown: its text.
-        Public ReadOnly Property ActualCaption As String
-            Get
-                Return If(Caption Is Nothing, "", Caption.ToString())
-            End Get
-        End Property
         Public Shared ReadOnly ShowCaptionProperty As DependencyProperty = DependencyProperty.Register("ShowCaption", GetType(Boolean), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(True))
         Public Property ShowCaption As Boolean
             Get
