@@ -30,106 +30,6 @@ Partial Public Class form_sakht_javaher
     Private vazn_tala As Double
     Private edit_name_javaher As Boolean = False
 
-    Friend WithEvents group_kol As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents ghimat_roz_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents payambox As System.Windows.Controls.Label
-    Friend WithEvents image_exit As System.Windows.Controls.Image
-    Friend WithEvents stackPanel As System.Windows.Controls.StackPanel
-    Friend WithEvents combo_shomareh As System.Windows.Controls.ComboBox
-    Friend WithEvents sabt_kol As System.Windows.Controls.Image
-    Friend WithEvents image_list_javaher As System.Windows.Controls.Image
-    Friend WithEvents image_search As System.Windows.Controls.Image
-    Friend WithEvents namayesh_sorat_hesab As System.Windows.Controls.Image
-    Friend WithEvents namayesh_sanad As System.Windows.Controls.Image
-    Friend WithEvents namayesh_daryaft As System.Windows.Controls.Image
-    Friend WithEvents namayesh_pardakht As System.Windows.Controls.Image
-    Friend WithEvents image_print As System.Windows.Controls.Image
-    Friend WithEvents image_excel As System.Windows.Controls.Image
-    Friend WithEvents image_imail As System.Windows.Controls.Image
-    Friend WithEvents image_refresh As System.Windows.Controls.Image
-    Friend WithEvents group_vorod_1 As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents StackPanel_new_kala As System.Windows.Controls.StackPanel
-    Friend WithEvents label_new_kala As System.Windows.Controls.Label
-    Friend WithEvents TextBox_new_kala As System.Windows.Controls.TextBox
-    Friend WithEvents combo_ashkhas As combobox_dravirix
-    Friend WithEvents combo_mob As System.Windows.Controls.ComboBox
-    Friend WithEvents combo_ask As System.Windows.Controls.ComboBox
-    Friend WithEvents tab_control As DevExpress.Xpf.Core.DXTabControl
-    Friend WithEvents tab1 As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents grid1 As System.Windows.Controls.Grid
-    Friend WithEvents vrod_etelaat As System.Windows.Controls.StackPanel
-    Friend WithEvents group_lookup_payeh As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents group_ayar As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents ayar As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents afzodan As System.Windows.Controls.Button
-    Friend WithEvents tab2 As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents grid2 As System.Windows.Controls.Grid
-    Friend WithEvents vrod_etelaat1 As System.Windows.Controls.StackPanel
-    Friend WithEvents group_lookup_sang As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents chek_kharid_sang As System.Windows.Controls.CheckBox
-    Friend WithEvents group_fi As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents group_jam_kol As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents group_sang As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents combo_ashkhas2 As combobox_dravirix
-    Friend WithEvents afzodan1 As System.Windows.Controls.Button
-    Friend WithEvents tab3 As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents grid3 As System.Windows.Controls.Grid
-    Friend WithEvents vrod_etelaat2 As System.Windows.Controls.StackPanel
-    Friend WithEvents group_lookup_ojrat As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents combobox_kala3 As combobox_dravirix
-    Friend WithEvents combo_ashkhas3 As combobox_dravirix
-    Friend WithEvents afzodan2 As System.Windows.Controls.Button
-    Friend WithEvents tab4 As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents jam_tala As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents jam_arzesh_sang_anbar As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents jam_arzesh_sang_sayer As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents jam_ojrat_ril As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents jam_talab As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents jam_kol_faktor As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents tab5 As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents fild_name_kala As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents view1 As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents group_grid As System.Windows.Controls.StackPanel
-    Friend WithEvents grid_joz As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents col_image_kod As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents view As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents checbox_eslah As System.Windows.Controls.CheckBox
-    Friend WithEvents del_record As System.Windows.Controls.Button
-    Friend WithEvents j_vazn_sang_ghirat As System.Windows.Controls.Label
-    Friend WithEvents j_vazn_sang_garam As System.Windows.Controls.Label
-    Friend WithEvents j_vazn_ghabli As System.Windows.Controls.Label
-    Friend WithEvents j_vazn_jam_ghabli As System.Windows.Controls.Label
-    Friend WithEvents j_vazn_feli As System.Windows.Controls.Label
-    Friend WithEvents group_kasri As System.Windows.Controls.GroupBox
-    Friend WithEvents j_vazn_kasri As System.Windows.Controls.Label
-    Friend WithEvents j_vazn_tala As System.Windows.Controls.Label
-    Friend WithEvents lab_name_javaher As System.Windows.Controls.Label
-    Friend WithEvents textbox_sharh_javaher As System.Windows.Controls.TextBox
-    Friend WithEvents image_exit_javaher As System.Windows.Controls.Image
-    Friend WithEvents group_kaghaz_bad As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents group_javaher As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents grid_sang As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents jam_ril_sang As DevExpress.Xpf.Grid.GridSummaryItem
-    Friend WithEvents name_sang_fild As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents combo_sang As DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings
-    Friend WithEvents view_sang As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents grid_ojrat As DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents jam_ril_ojrat As DevExpress.Xpf.Grid.GridSummaryItem
-    Friend WithEvents name_ojrat_fild As DevExpress.Xpf.Grid.GridColumn
-    Friend WithEvents combo_ojrat As DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings
-    Friend WithEvents view_ojrat As DevExpress.Xpf.Grid.TableView
-    Friend WithEvents group_garam_s_o As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents ght_shodeh_vahed As System.Windows.Controls.Label
-    Friend WithEvents group_j_s_o As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents jam_sang_ojrat As System.Windows.Controls.Label
-    Friend WithEvents group_m_s_o As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents mandeh_sang_ojrat As System.Windows.Controls.Label
-    Friend WithEvents group_n_f_v As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents TextBox_nerkh_frosh As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents group_n_f_k As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents TextBox_nerkh_frosh_kol As DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents group_n_f_tala As DevExpress.Xpf.Core.GroupFrame
-    Friend WithEvents TextBox_nerkh_frosh_ba_tala As DevExpress.Xpf.Editors.TextEdit
 
     Sub New()
         ' This call is required by the designer.
@@ -284,5 +184,17 @@ Partial Public Class form_sakht_javaher
     ''' </summary>
     Private Sub namayesh_menu_asli()
         Me.Content = my_Content
+    End Sub
+    ''' <summary>
+    ''' image_exit of the stock card opened from grid_joz: this screen comes back.
+    ''' </summary>
+    Private Sub kc(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        namayesh_menu_asli()
+    End Sub
+    ''' <summary>
+    ''' image_exit of the stock card opened from grid_kol: this screen comes back.
+    ''' </summary>
+    Private Sub kd(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        namayesh_menu_asli()
     End Sub
 End Class

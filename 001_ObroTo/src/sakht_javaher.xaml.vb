@@ -18,31 +18,6 @@ Partial Public Class form_sakht_javaher
     Dim updat_row As Boolean
     Public tarikh As String
 
-    Friend WithEvents shomareh As Global.System.Windows.Controls.TextBox
-    Friend WithEvents tarikh_persianDatePicker As Global.ObroTo.taghvim_dravirix
-    Friend WithEvents factor_jadid As Global.System.Windows.Controls.Image
-    Friend WithEvents avalin_factor As Global.System.Windows.Controls.Image
-    Friend WithEvents ghbli As Global.System.Windows.Controls.Image
-    Friend WithEvents badi As Global.System.Windows.Controls.Image
-    Friend WithEvents akharin_factor As Global.System.Windows.Controls.Image
-    Friend WithEvents delete_factor As Global.System.Windows.Controls.Image
-    Friend WithEvents combobox_kala As Global.ObroTo.combobox_dravirix
-    Friend WithEvents vazn_tahvili As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combo_noe_anbar As Global.System.Windows.Controls.ComboBox
-    Friend WithEvents atf_textBox As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combobox_kala1 As Global.ObroTo.combobox_dravirix
-    Friend WithEvents tedad As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents vazn As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents combobox_kala2 As Global.ObroTo.combobox_dravirix
-    Friend WithEvents tedad1 As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents vazn1 As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents fi_sang As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents arzesh_sang As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents arzesh2 As Global.DevExpress.Xpf.Editors.TextEdit
-    Friend WithEvents grid_kol As Global.DevExpress.Xpf.Grid.GridControl
-    Friend WithEvents sabt As Global.ObroTo.cheksabt
-    Friend WithEvents arzesh_gozari_frosh As Global.System.Windows.Controls.Image
-    Friend WithEvents grid_javaher As Global.System.Windows.Controls.Grid
 
     ''' <summary>
     ''' Any toolbar button except delete and arzesh_gozari_frosh first posts the current invoice if
