@@ -388,6 +388,32 @@ BEGIN
                    ORDER BY tarikh DESC, id DESC), 0)
 END
 GO
+-- Average purchase cost of an item up to a date in its fiscal year: in the warehouse given, else in
+-- any warehouse, else the last purchase price (fi_vahed_kharid). Gold rows without a value count at
+-- weight x the day's gold rate.
+IF OBJECT_ID(N'dbo.fi_miangin_kharid', N'FN') IS NOT NULL DROP FUNCTION dbo.fi_miangin_kharid
+GO
+CREATE FUNCTION dbo.fi_miangin_kharid (@kod_kala nvarchar(50), @kod_anbar nvarchar(20), @tarikh nvarchar(10))
+RETURNS money
+AS
+BEGIN
+    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh), @fi money, @i int = 0
+    WHILE @i < 2 AND @fi IS NULL
+    BEGIN
+        SELECT @fi = CONVERT(money, SUM(CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
+                                             ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0)) * ISNULL(arzesh_roz_tala, 0) END)
+                                    / NULLIF(SUM(CASE WHEN ISNULL(standard_vazn, 0) > 0 THEN standard_vazn
+                                                      WHEN ISNULL(vazn, 0) > 0 THEN vazn ELSE ISNULL(tedad, 0) END), 0))
+        FROM dbo.kharid
+        WHERE kod_kala = @kod_kala AND bayegani = @sal AND tarikh <= @tarikh AND ISNULL(tarikh_bargasht, N'') = N''
+          AND ISNULL(kod_noe_kharid, 0) NOT IN (30, 333)
+          AND (@i = 1 OR ISNULL(@kod_anbar, N'') IN (N'', N'0') OR CONVERT(nvarchar(20), kod_anbar) = @kod_anbar)
+        SET @i = @i + 1
+    END
+    IF @fi IS NULL SET @fi = dbo.fi_vahed_kharid(@kod_kala)
+    RETURN @fi
+END
+GO
 -- Sale unit price: the item's list price, else the default sale price of its last
 -- purchase, else the last purchase price plus the item's (or general) margin.
 IF OBJECT_ID(N'dbo.fi_vahed_frosh_new', N'FN') IS NOT NULL DROP FUNCTION dbo.fi_vahed_frosh_new

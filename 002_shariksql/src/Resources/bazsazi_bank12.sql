@@ -788,20 +788,7 @@ CREATE PROCEDURE dbo.update_arzesh_kalay_cikl_tolid @kod_kala nvarchar(50), @kod
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh), @fi money, @i int = 0
-    WHILE @i < 2 AND @fi IS NULL
-    BEGIN
-        SELECT @fi = CONVERT(money, SUM(CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
-                                             ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0)) * ISNULL(arzesh_roz_tala, 0) END)
-                                    / NULLIF(SUM(CASE WHEN ISNULL(standard_vazn, 0) > 0 THEN standard_vazn
-                                                      WHEN ISNULL(vazn, 0) > 0 THEN vazn ELSE ISNULL(tedad, 0) END), 0))
-        FROM dbo.kharid
-        WHERE kod_kala = @kod_kala AND bayegani = @sal AND tarikh <= @tarikh AND ISNULL(tarikh_bargasht, N'') = N''
-          AND ISNULL(kod_noe_kharid, 0) NOT IN (30, 333)
-          AND (@i = 1 OR ISNULL(@kod_anbar, N'') IN (N'', N'0') OR CONVERT(nvarchar(20), kod_anbar) = @kod_anbar)
-        SET @i = @i + 1
-    END
-    IF @fi IS NULL SET @fi = dbo.fi_vahed_kharid(@kod_kala)
+    DECLARE @fi money = dbo.fi_miangin_kharid(@kod_kala, @kod_anbar, @tarikh)
     UPDATE dbo.javaher SET ril = ROUND(ISNULL(@meghdar, 0) * ISNULL(@fi, 0), 0)
     WHERE id = @id_javaher AND ISNULL(ril, 0) = 0
 END
@@ -814,20 +801,7 @@ CREATE PROCEDURE dbo.update_arzesh_kalay_frosh_rafteh_new @kod_kala nvarchar(50)
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @sal nvarchar(4) = dbo.sal_mali(@tarikh), @fi money, @i int = 0
-    WHILE @i < 2 AND @fi IS NULL
-    BEGIN
-        SELECT @fi = CONVERT(money, SUM(CASE WHEN ISNULL(arzesh_kol, 0) <> 0 THEN arzesh_kol
-                                             ELSE ISNULL(NULLIF(standard_vazn, 0), ISNULL(vazn, 0)) * ISNULL(arzesh_roz_tala, 0) END)
-                                    / NULLIF(SUM(CASE WHEN ISNULL(standard_vazn, 0) > 0 THEN standard_vazn
-                                                      WHEN ISNULL(vazn, 0) > 0 THEN vazn ELSE ISNULL(tedad, 0) END), 0))
-        FROM dbo.kharid
-        WHERE kod_kala = @kod_kala AND bayegani = @sal AND tarikh <= @tarikh AND ISNULL(tarikh_bargasht, N'') = N''
-          AND ISNULL(kod_noe_kharid, 0) NOT IN (30, 333)
-          AND (@i = 1 OR ISNULL(@kod_anbar, N'') IN (N'', N'0') OR CONVERT(nvarchar(20), kod_anbar) = @kod_anbar)
-        SET @i = @i + 1
-    END
-    IF @fi IS NULL SET @fi = dbo.fi_vahed_kharid(@kod_kala)
+    DECLARE @fi money = dbo.fi_miangin_kharid(@kod_kala, @kod_anbar, @tarikh)
     UPDATE dbo.frosh SET ghimat_tamam_shodeh_frosh = ROUND(ISNULL(@meghdar, 0) * ISNULL(@fi, 0), 0)
     WHERE id = @id_frosh
 END
