@@ -218,8 +218,8 @@ Public Class aghsati_tala
 
                 takdata_execute_table.sqlExecute("exe ")
 
-                takdata_execute_table.tak_Data(" select  dbo.sanad_tabdilat_tala('" & shomareh_update_asnad_tala + 1 & "','" & shomareh_update_asnad_tala + 1 & "','" & tarikh_roz & "','" & _
-                     sal_mali.ToString & "','" & Replace(_kod_ashkhas, "'", "''") & "','" & CType(text_jarimeh.EditValue, Double) & "','" & 750 & "','" & mablaghe_jarimeh_24_ayar & "','" & kod_ashkhas & "','" & id_user.ToString & "',0)")
+                takdata_execute_table.tak_Data(" exec dbo.sanad_tabdilat_tala '" & shomareh_update_asnad_tala + 1 & "','" & shomareh_update_asnad_tala + 1 & "','" & tarikh_roz & "','" & _
+                     sal_mali.ToString & "','" & Replace(_kod_ashkhas, "'", "''") & "','" & CType(text_jarimeh.EditValue, Double) & "','" & 750 & "','" & mablaghe_jarimeh_24_ayar & "','" & kod_ashkhas & "','" & id_user.ToString & "',0")
 
                 payam_msgbox("سند حسابداری صادر شد . شما میتوانید سند را در بخش تبادلات  طلا و ریال   طی سند شماره  " & CType(shomareh_update_asnad_tala + 1, String) & " مشاهده کنید ")
             End If
@@ -230,8 +230,8 @@ Public Class aghsati_tala
                 ' direction comes from the chosen branch.
                 mablaghe_jarimeh_24_ayar = CType(text_jarimeh.EditValue, Double) * -1 * 750 / 750 * (mazaneh_tala / 4.331519999999999)
 
-                takdata_execute_table.tak_Data(" select  dbo.sanad_tabdilat_tala('" & shomareh_update_asnad_tala + 1 & "','" & shomareh_update_asnad_tala + 1 & "','" & tarikh_roz & "','" & _
-                                    sal_mali.ToString & "','" & Replace(_kod_ashkhas, "'", "''") & "','" & CType(text_jarimeh.EditValue, Double) * -1 & "','" & 750 & "','" & mablaghe_jarimeh_24_ayar & "','" & kod_ashkhas & "','" & id_user.ToString & "',0)")
+                takdata_execute_table.tak_Data(" exec dbo.sanad_tabdilat_tala '" & shomareh_update_asnad_tala + 1 & "','" & shomareh_update_asnad_tala + 1 & "','" & tarikh_roz & "','" & _
+                                    sal_mali.ToString & "','" & Replace(_kod_ashkhas, "'", "''") & "','" & CType(text_jarimeh.EditValue, Double) * -1 & "','" & 750 & "','" & mablaghe_jarimeh_24_ayar & "','" & kod_ashkhas & "','" & id_user.ToString & "',0")
                 payam_msgbox("سند حسابداری صادر شد . شما میتوانید سند را در بخش تبادلات  طلا و ریال   طی سند شماره  " & CType(shomareh_update_asnad_tala + 1, String) & " مشاهده کنید ")
 
             End If

@@ -150,7 +150,7 @@ Partial Public Class frosh_form_tala
 
     Private Sub frosh_hazf_eslah_shodehha()
         Content = my_Content
-        If tak_Data("select count(*) from  dbo.view_frosh_del()") > 0 Then
+        If tak_Data("select count(*) from  dbo.view_frosh_del") > 0 Then
             If msgbox_hazf("آيا مايليد اطلاعات مربوط به فروش های پاک و اصلاح شده حذف شود ", 4, "حذف رکوردهای پاک و اصلاح شده فروش") = 6 Then
                 sqlExecute("delete frosh_del")
             End If
