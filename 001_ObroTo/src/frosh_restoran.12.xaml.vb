@@ -39,6 +39,7 @@ Partial Public Class frosh_restoran
         End Select
         image_wifa_on.Visibility = If(wifi, Visibility.Visible, Visibility.Collapsed)
         image_wifa_off.Visibility = If(wifi, Visibility.Collapsed, Visibility.Visible)
+        namayesh_barkod_tedad()
 
         Try
             AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
@@ -355,6 +356,352 @@ Partial Public Class frosh_restoran
     Private Sub button_tahvil_sandogh_Click(sender As Object, e As RoutedEventArgs)
         popup_exit_karbar.IsOpen = False
         RaiseEvent exit_karbar_Event()
+    End Sub
+#End Region
+
+#Region "list_factor"
+    ''' <summary>
+    ''' The invoices of the date shown, in this fiscal year, each as a tile with its number,
+    ''' customer and total; a tap opens that invoice (factor_item_data.factor_item_MouseDown).
+    ''' </summary>
+    Private Sub list_factor_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
+        Dim tarikh As String = tarikh_persianDatePicker.text
+        If tarikh < "1300/01/01" Then tarikh = tarikh_roz
+        Dim rows As DataRowCollection
+        Try
+            rows = databasetable("SELECT f.frosh_shomareh_factor, MAX(ISNULL(a.name, N'')), SUM(ISNULL(f.arzesh_kol, 0)) FROM frosh f LEFT OUTER JOIN ashkhas a ON f.kod_kharidar = a.id " _
+                                 & " WHERE f.bayegani='" & sal_mali & "' AND f.tarikh_frosh='" & Replace(tarikh, "'", "''") & "' AND NOT f.noe_frosh IN (7,8,333) AND NOT ISNULL(f.noe_ashkhas,0) = 71 " _
+                                 & " GROUP BY f.frosh_shomareh_factor ORDER BY f.frosh_shomareh_factor").Rows
+        Catch ex As Exception
+            payam(ex.Message, "", 1)
+            Exit Sub
+        End Try
+        If rows.Count = 0 Then
+            payam("در تاریخ " & tarikh & " فاکتوری ثبت نشده است", "", 1)
+            text_barcode.Focus()
+            Exit Sub
+        End If
+
+        Dim data As New entekhab_factor_data With {.form_frosh = Me}
+        Dim panel As New WrapPanel With {.Margin = New Thickness(4)}
+        For Each row As DataRow In rows
+            Dim item As New entekhab_factor_data.factor_item_data With {.shomareh = row(0).ToString, .tarikh = tarikh, .parent_data = data}
+            Dim tile As New Label With {
+                .Content = "فاکتور " & item.shomareh & vbCrLf & row(1).ToString & vbCrLf & format_number(num(row(2))),
+                .Width = 160, .Height = 80, .Margin = New Thickness(3),
+                .BorderBrush = Brushes.Gray, .BorderThickness = New Thickness(1),
+                .Background = If(item.shomareh = shomareh.Text, Brushes.LightPink, Brushes.White),
+                .Cursor = Cursors.Hand}
+            AddHandler tile.MouseDown, AddressOf item.factor_item_MouseDown
+            panel.Children.Add(tile)
+        Next
+        data.panjereh = New Window With {
+            .Title = "فاکتورهای فروش " & tarikh,
+            .Content = New ScrollViewer With {.Content = panel, .VerticalScrollBarVisibility = ScrollBarVisibility.Auto},
+            .Width = 720, .Height = 520,
+            .FlowDirection = FlowDirection.RightToLeft,
+            .WindowStartupLocation = WindowStartupLocation.CenterScreen}
+        data.panjereh.ShowDialog()
+        text_barcode.Focus()
+    End Sub
+#End Region
+
+#Region "shomareh va tarikh"
+    ''' <summary>
+    ''' Moves the invoice shown to another number and date: shomareh_tarikh_chang asks for them and
+    ''' its okEvent runs tarikh_shomareh_data.taghir_tarikh_shomareh once (the dialog raises it
+    ''' again when it unloads).
+    ''' </summary>
+    Private Sub label_shomareh_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles label_shomareh.MouseDoubleClick, label_tarikh.MouseDoubleClick
+        Try
+            If grid.VisibleRowCount = 0 Then Exit Sub
+            If sabt.ischecked Then
+                msgbox1("برای تغییر شماره و تاریخ فاکتور بایستی از ثبت خارج شود", "", 0)
+                Exit Sub
+            End If
+            Dim satr As DataRowView = CType(grid.CurrentItem, DataRowView)
+            If Not dasrasi_user.dasrasi_sabt_eslah(Uid, satr("tarikh_frosh").ToString, satr("kod_anbardar").ToString) Then
+                payam_msgbox("امکان اصلاح در این تاریخ برای شما تعریف نشده")
+                Exit Sub
+            End If
+            If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") <> 6 Then Exit Sub
+
+            Dim data As New tarikh_shomareh_data With {.form_frosh = Me, .shomareh_old = shomareh.Text, .tarikh_old = tarikh_persianDatePicker.text}
+            Dim win As New shomareh_tarikh_chang
+            win.shomareh = CInt(num(shomareh.Text))
+            win.tarikh = tarikh_persianDatePicker.text
+            data.form_tagheer = win
+            Dim ok As shomareh_tarikh_chang.okEventEventHandler = Nothing
+            ok = Sub()
+                     RemoveHandler win.okEvent, ok
+                     data.taghir_tarikh_shomareh()
+                 End Sub
+            AddHandler win.okEvent, ok
+            win.ShowDialog()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>The number box selects its text, so a typed number replaces it (Enter then opens it).</summary>
+    Private Sub shomareh_GotFocus(sender As Object, e As RoutedEventArgs) Handles shomareh.GotFocus
+        shomareh.SelectAll()
+    End Sub
+#End Region
+
+#Region "tasvieh nashodeh"
+    Dim menu_tasvieh_nashodeh As Boolean
+
+    ''' <summary>
+    ''' Shows or hides, in the side panel, the sales invoices of this fiscal year not fully
+    ''' received, with their customer, items and balance; as frosh_form does.
+    ''' </summary>
+    Private Sub image_tasvieh_nashodeh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_tasvieh_nashodeh.MouseDown
+        menu_tasvieh_nashodeh = Not menu_tasvieh_nashodeh
+        LayoutControl_tasvieh_nashodeh.Children.Clear()
+        If Not menu_tasvieh_nashodeh Then
+            LayoutControl_tasvieh_nashodeh.Visibility = Visibility.Hidden
+            tasvieh.IsActive = False
+            text_barcode.Focus()
+            Exit Sub
+        End If
+        Try
+            Dim table As DataRowCollection = databasetable("SELECT dbo.frosh.tarikh_frosh AS tarikh, dbo.frosh.frosh_shomareh_factor AS shomareh, dbo.ashkhas.name, SUM(dbo.frosh.arzesh_kol) - ISNULL(MAX(daryaft.ril), 0) AS mandeh  " _
+                                                            + "FROM  dbo.frosh LEFT OUTER JOIN  dbo.ashkhas ON dbo.frosh.kod_kharidar = dbo.ashkhas.id " _
+                                                            + "LEFT OUTER JOIN (SELECT        tarikh, shomareh_frosh, bayegani, SUM(ISNULL(ril, 0)) AS ril " _
+                                                            + " FROM            dbo.daryaft AS daryaft_1 " _
+                                                            + " GROUP BY tarikh, shomareh_frosh, bayegani " _
+                                                            + " HAVING (bayegani = N'" & sal_mali & "')) AS daryaft " _
+                                                            + "ON dbo.frosh.frosh_shomareh_factor = daryaft.shomareh_frosh AND dbo.frosh.tarikh_frosh = daryaft.tarikh " _
+                                                            + "GROUP BY dbo.frosh.tarikh_frosh, dbo.frosh.kod_kharidar, dbo.frosh.bayegani, dbo.frosh.frosh_shomareh_factor, dbo.ashkhas.name " _
+                                                            + "HAVING (MIN(dbo.ashkhas.noe) = 0) AND (dbo.frosh.bayegani = N'" & sal_mali & "')  AND (SUM(dbo.frosh.arzesh_kol) - ISNULL(MAX(daryaft.ril), 0) <> 0) " _
+                                                            + "ORDER BY tarikh DESC, shomareh DESC").Rows
+            For Each row As DataRow In table
+                Dim tarikh_t As String = row(0).ToString
+                Dim shomareh_t As String = row(1).ToString
+                Dim text_kol As String = ""
+                For Each kala As DataRow In databasetable("SELECT dbo.kala.name as kala , dbo.frosh.tedad AS tedad  " _
+                                   + "FROM  dbo.frosh LEFT OUTER JOIN  dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod  " _
+                                   + "WHERE (dbo.frosh.tarikh_frosh = N'" & Replace(tarikh_t, "'", "''") & "') AND (dbo.frosh.bayegani = N'" & sal_mali & "') " _
+                                   + "AND (dbo.frosh.frosh_shomareh_factor = '" & Replace(shomareh_t, "'", "''") & "')").Rows
+                    text_kol += kala(0).ToString & "[" & format_number(num(kala(1))) & "]"
+                Next
+                Dim factor As New frosh_tasvieh_nashodeh(tarikh_t, shomareh_t, row(2).ToString, text_kol, row(3).ToString)
+                AddHandler factor.PreviewMouseDown, AddressOf tasvieh_nashodeh_PreviewMouseDown
+                LayoutControl_tasvieh_nashodeh.Children.Add(factor)
+            Next
+        Catch ex As Exception
+            payam(ex.Message, "", 1)
+        End Try
+        LayoutControl_tasvieh_nashodeh.Visibility = Visibility.Visible
+        tasvieh.IsActive = True
+    End Sub
+
+    ''' <summary>An unsettled invoice tapped in the list: the list closes and that invoice is shown.</summary>
+    Private Sub tasvieh_nashodeh_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs)
+        Try
+            Dim factor As frosh_tasvieh_nashodeh = CType(sender, frosh_tasvieh_nashodeh)
+            menu_tasvieh_nashodeh = False
+            shomareh_factor_frosh = factor.shomareh
+            tarikh_factor_frosh = factor.tarikh
+            LayoutControl_tasvieh_nashodeh.Children.Clear()
+            LayoutControl_tasvieh_nashodeh.Visibility = Visibility.Hidden
+            tasvieh.IsActive = False
+            faktor_moshakhas()
+        Catch ex As Exception
+        End Try
+    End Sub
+#End Region
+
+#Region "top bar"
+    ''' <summary>The customer's notes (yaddasht) open for the customer of this invoice.</summary>
+    Private Sub image_yaddasht_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_yaddasht.MouseDown
+        name_hesab_daftar = comboashkhas.Text
+        Dim yad As New yaddasht
+    End Sub
+
+    ''' <summary>This user's cash box summary for the invoice date (dbo.gozaresh_sandogh).</summary>
+    Private Sub image_sandogh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_sandogh.MouseDown
+        payam_msgbox("    " & tak_Data("select dbo.gozaresh_sandogh('" & sal_mali & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "','" & Replace(CStr(id_user), "'", "''") & "',0)").ToString)
+    End Sub
+
+    ''' <summary>Returns the invoice: frosh_bargashti records the goods back and pays the customer.</summary>
+    Private Sub image_bargasht_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_bargasht.MouseDown
+        If grid.VisibleRowCount = 0 Then Exit Sub
+        If msgbox_hazf(" آیا مایلید که این فاکتور برگشت داده شود و وجه مربوطه به خریدار نقدا پرداخت شود ؟ ", 4, "برگشت کالا") = 6 Then
+            Dim bargasht As New frosh_bargashti
+            bargasht.shomareh = shomareh.Text
+            bargasht.tarikh = tarikh_persianDatePicker.text
+            bargasht.Show()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Other costs and notes of this sale (form_frosh_kharid_sayer): its popup gets the invoice
+    ''' total, computed as update_poz_ril does.
+    ''' </summary>
+    Private Sub form_frosh_kharid_sayer1_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles form_frosh_kharid_sayer1.MouseDown
+        If grid.VisibleRowCount < 1 Or form_frosh_kharid_sayer1.popup_open = True Then Exit Sub
+        Dim mandeh As Double = num(tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and noe_frosh in (3,9) and  tarikh_frosh ='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "'  and frosh_shomareh_factor ='" + Replace(shomareh.Text, "'", "''") + "'"))
+        form_frosh_kharid_sayer1.ril_sanad = mandeh
+        form_frosh_kharid_sayer1.shomareh_sanad = shomareh.Text
+        form_frosh_kharid_sayer1.popup_open = True
+    End Sub
+
+    ''' <summary>
+    ''' The title reloads the screen: tab names, the items of the tab and the invoice shown, so
+    ''' changes made at another till appear.
+    ''' </summary>
+    Private Sub titl_bala_frosh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles titl_bala_frosh.MouseDown
+        fehrest_name()
+        fehrest_kala()
+        tarikh_shomareh_old = ""
+        namayesh_factor()
+    End Sub
+
+    ''' <summary>
+    ''' A tap on the message line clears it; the message that offers to make an ordinary customer
+    ''' a special one does that first, as in frosh_form.
+    ''' </summary>
+    Private Sub label_payam2_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_payam2.MouseDown
+        Try
+            If Convert.ToString(label_payam2.Content) = "کلیک جهت تغییر مشتری عادی به مشتری ویژه " Then
+                If InStr(comboashkhas.Text, "متفرقه") > 0 Then
+                    payam_msgbox("امکان تغییر برای مشتریان متفرقه  نمی باشد")
+                ElseIf msgbox_eslah(" آیا مایلید این خریدار  از مشتریان عادی به مشتریان ویژه تغییر داده شود ؟    ", 4, "تغییر نوع خریدار") = 6 Then
+                    sqlExecute("update ashkhas set noe=1 where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
+                End If
+            End If
+        Catch ex As Exception
+        End Try
+        label_payam2.Content = ""
+        text_barcode.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The till hand-over popup: this user's cash balance today (cash receipts less cash payments,
+    ''' as dbo.gozaresh_sandogh counts them) and the users who can take the till.
+    ''' </summary>
+    Private Sub popup_exit_karbar_Opened(sender As Object, e As EventArgs) Handles popup_exit_karbar.Opened
+        Try
+            Dim karbar As String = Replace(CStr(id_user), "'", "''")
+            Dim tarikh As String = Replace(tarikh_roz, "'", "''")
+            Dim mojodi As Double = num(tak_Data("select isnull((select sum(isnull(ril,0)) from daryaft where convert(nvarchar(10),bayegani)='" & sal_mali & "' and isnull(nullif(tarikh_ghabz_daryaft,N''),tarikh)='" & tarikh & "' and noe_daryaft in (1,4) and convert(nvarchar(50),kod_sandoghdar)='" & karbar & "'),0)" _
+                                                & " - isnull((select sum(isnull(mablagh,0)) from pardakht where convert(nvarchar(10),bayegani)='" & sal_mali & "' and tarikh='" & tarikh & "' and isnull(noe_pardakht,0)<>2 and convert(nvarchar(50),kod_sandoghdar)='" & karbar & "'),0)"))
+            text_mojodi_sandogh.EditValue = format_number(mojodi)
+            combo_sandoghdar.name_combo = "sandogh"
+        Catch ex As Exception
+            payam(ex.Message, "", 1)
+        End Try
+    End Sub
+#End Region
+
+#Region "kharidar"
+    Dim kharidar_dar_taghir As Boolean
+
+    ''' <summary>The customer box selects its text, so a typed name replaces the one shown.</summary>
+    Private Sub comboashkhas_GotFocus(sender As Object, e As RoutedEventArgs) Handles comboashkhas.GotFocus
+        comboashkhas.SelectAll()
+    End Sub
+
+    ''' <summary>
+    ''' Leaving the customer box shows the customer's address and mobile; when the invoice on screen
+    ''' has another customer, the change is asked and applied to the whole invoice as save_insert
+    ''' does (not when money was already received or the invoice is registered).
+    ''' </summary>
+    Private Sub comboashkhas_LostFocus(sender As Object, e As RoutedEventArgs) Handles comboashkhas.LostFocus
+        If comboashkhas.IsKeyboardFocusWithin Or kharidar_dar_taghir Then Exit Sub
+        If comboashkhas.value_combo = "0" Then Exit Sub
+        kharidar_dar_taghir = True
+        Try
+            Dim kod As String = Replace(comboashkhas.value_combo, "'", "''")
+            labeladdress.Content = tak_Data("select address from ashkhas where id='" & kod & "'")
+            labelmobile.Content = tak_Data("select mobile_1 from ashkhas where id='" & kod & "'")
+
+            Dim satr As DataRowView = TryCast(grid.CurrentItem, DataRowView)
+            If grid.VisibleRowCount = 0 Or satr Is Nothing Then Exit Sub
+            If comboashkhas.value_combo = satr("kod_kharidar").ToString Then Exit Sub
+            If sabt.ischecked Then
+                payam_msgbox("این فاکتور ثبت شده است  و امکان افزودن و یا اصلاح  , وجود ندارد")
+                comboashkhas.Text = satr("kharidar_name").ToString
+                Exit Sub
+            End If
+            If msgbox_eslah(" آیا مایلید نام خریدار  از   " & satr("kharidar_name").ToString & " به نام " & comboashkhas.Text & "  تغییر داده شود ؟  ", 4, "تغییر نام خریدار") <> 6 Then
+                comboashkhas.Text = satr("kharidar_name").ToString
+                Exit Sub
+            End If
+            If num(tak_Data("select isnull(sum(1),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_frosh ='" & Replace(shomareh.Text, "'", "''") & "'")) > 0 Then
+                payam_msgbox("از این مشتری  وجه دریافت شده است , برای تغییر نام بایستی  ابتدا  وجوه  دریافتی  برگشت شود")
+                comboashkhas.Text = satr("kharidar_name").ToString
+                Exit Sub
+            End If
+            sqlExecute("update frosh set kod_kharidar ='" & kod & "' where bayegani='" & sal_mali & "' and tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    ")
+            payam_msgbox("  نام خریدار  از   " & satr("kharidar_name").ToString & " به نام " & comboashkhas.Text & "  تغییر داده شد  ")
+            name_hesab_daftar = comboashkhas.Text
+            kode_hesab_daftar = comboashkhas.value_combo
+            grid_update()
+        Catch ex As Exception
+        Finally
+            kharidar_dar_taghir = False
+        End Try
+    End Sub
+#End Region
+
+#Region "barcode box"
+    ''' <summary>The barcode image puts the cursor back in the barcode box, ready for a scan.</summary>
+    Private Sub image_barkod_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_barkod.MouseDown
+        text_barcode_not_Focus = False
+        text_barcode.Focus()
+    End Sub
+
+    ''' <summary>A double click empties the barcode box and brings the item tiles back.</summary>
+    Private Sub text_barcode_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles text_barcode.MouseDoubleClick
+        text_barcode.Text = ""
+        old_string = ""
+        namayesh_stackkol()
+    End Sub
+
+    ''' <summary>label_barkod_tedad follows the text: the quantity the next scan will take.</summary>
+    Private Sub text_barcode_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles text_barcode.SelectionChanged
+        namayesh_barkod_tedad()
+    End Sub
+
+    ''' <summary>
+    ''' Switches barkod_tedad_vazn: when on, "3/1234" adds three (or 3 kg) of barcode 1234 and a
+    ''' number is not searched by name; when off, every scan adds one.
+    ''' </summary>
+    Private Sub label_barkod_tedad_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles label_barkod_tedad.MouseDoubleClick
+        barkod_tedad_vazn = Not barkod_tedad_vazn
+        namayesh_barkod_tedad()
+        text_barcode.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the quantity barcode_KeyDown will use: 1 unless barkod_tedad_vazn is on and the box
+    ''' starts with "n/".
+    ''' </summary>
+    Private Sub namayesh_barkod_tedad()
+        If Not barkod_tedad_vazn Then
+            label_barkod_tedad.Content = "تعداد : 1"
+            Exit Sub
+        End If
+        Dim matn As String = Trim(text_barcode.Text)
+        Dim tedad_matn As String = "1"
+        If InStr(matn, "/") > 1 AndAlso IsNumeric(Mid(matn, 1, InStr(matn, "/") - 1)) Then tedad_matn = Mid(matn, 1, InStr(matn, "/") - 1)
+        label_barkod_tedad.Content = "تعداد/وزن : " & tedad_matn
+    End Sub
+
+    ''' <summary>
+    ''' The item label opens the new-item form (kala_new) for the text in the barcode box: a number
+    ''' as the barcode, other text as the name; the item defined becomes the current item.
+    ''' </summary>
+    Private Sub group_lookup_kala_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles group_lookup_kala.MouseDoubleClick
+        Dim matn As String = Trim(text_barcode.Text)
+        public_name_kala = ""
+        Dim kala As New kala_new(" کالای جدید را اضافه کنید ", If(IsNumeric(matn), "", matn), If(IsNumeric(matn), matn, ""))
+        If public_name_kala > "" Then combokalatext = public_name_kala
+        text_barcode.Text = ""
+        old_string = ""
+        text_barcode.Focus()
     End Sub
 #End Region
 
