@@ -579,13 +579,14 @@ Partial Public Class frosh_restoran
 
     ''' <summary>
     ''' The till hand-over popup: this user's cash balance today (cash receipts less cash payments,
-    ''' as dbo.gozaresh_sandogh counts them) and the users who can take the till.
+    ''' as dbo.gozaresh_sandogh counts them; a receipt without kod_sandoghdar counts for its
+    ''' receiver, as daryaftshod records cash) and the users who can take the till.
     ''' </summary>
     Private Sub popup_exit_karbar_Opened(sender As Object, e As EventArgs) Handles popup_exit_karbar.Opened
         Try
             Dim karbar As String = Replace(CStr(id_user), "'", "''")
             Dim tarikh As String = Replace(tarikh_roz, "'", "''")
-            Dim mojodi As Double = num(tak_Data("select isnull((select sum(isnull(ril,0)) from daryaft where convert(nvarchar(10),bayegani)='" & sal_mali & "' and isnull(nullif(tarikh_ghabz_daryaft,N''),tarikh)='" & tarikh & "' and noe_daryaft in (1,4) and convert(nvarchar(50),kod_sandoghdar)='" & karbar & "'),0)" _
+            Dim mojodi As Double = num(tak_Data("select isnull((select sum(isnull(ril,0)) from daryaft where convert(nvarchar(10),bayegani)='" & sal_mali & "' and isnull(nullif(tarikh_ghabz_daryaft,N''),tarikh)='" & tarikh & "' and noe_daryaft in (1,4) and convert(nvarchar(50),isnull(kod_sandoghdar,kod_daryaf_konandeh))='" & karbar & "'),0)" _
                                                 & " - isnull((select sum(isnull(mablagh,0)) from pardakht where convert(nvarchar(10),bayegani)='" & sal_mali & "' and tarikh='" & tarikh & "' and isnull(noe_pardakht,0)<>2 and convert(nvarchar(50),kod_sandoghdar)='" & karbar & "'),0)"))
             text_mojodi_sandogh.EditValue = format_number(mojodi)
             combo_sandoghdar.name_combo = "sandogh"
