@@ -252,6 +252,15 @@ Partial Public Class frosh_form
         End If
     End Sub
 
+    ' The groups tile ends the name search of text_barcode_KeyUp: its tiles leave stack_groh_riz
+    ' and stack_joze is hidden, so text_barcode_KeyDown reads the next entry as a code again
+    ' instead of a quantity for the first tile.
+    Private Sub Tile2_MouseEnter(sender As Object, e As MouseEventArgs) Handles Tile2.MouseEnter
+        If stack_joze.Visibility <> Visibility.Visible Then Exit Sub
+        stack_groh_riz.Children.Clear()
+        stack_joze.Visibility = Visibility.Collapsed
+    End Sub
+
 #End Region
 
 End Class
