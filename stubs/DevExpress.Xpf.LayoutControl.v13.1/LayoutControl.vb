@@ -109,6 +109,11 @@ Namespace DevExpress.Xpf.LayoutControl
             Margin = New Thickness(4)
             ApplySize(TileSize.Large)
         End Sub
+        ''' A tap is a Click and still reaches the tile's MouseDown handlers (a Button would mark it handled).
+        Protected Overrides Sub OnMouseLeftButtonDown(e As System.Windows.Input.MouseButtonEventArgs)
+            MyBase.OnMouseLeftButtonDown(e)
+            e.Handled = False
+        End Sub
         Protected Overridable Sub OnSizeChanged(e As DependencyPropertyChangedEventArgs)
             ApplySize(CType(e.NewValue, TileSize))
         End Sub
