@@ -33,7 +33,7 @@ Public Class tabdili_tolid
         update_data()
 
         If grid.VisibleRowCount = 0 Then
-            takdata_execute_table.sqlExecute("insert tabdili_tolid  SELECT kod_tabdili, kod_kala, kod_anbar, tedad_tabdil, tedad, bayegani + 1 AS bayegani,sahm_ril  FROM dbo.tabdili_tolid WHERE (bayegani +1= N'" & sal_mali & "')")
+            takdata_execute_table.sqlExecute("insert tabdili_tolid (kod_tabdili, kod_kala, kod_anbar, tedad_tabdil, tedad, bayegani, sahm_ril) SELECT kod_tabdili, kod_kala, kod_anbar, tedad_tabdil, tedad, bayegani + 1 AS bayegani,sahm_ril  FROM dbo.tabdili_tolid WHERE (bayegani +1= N'" & sal_mali & "')")
             update_data()
         End If
 
