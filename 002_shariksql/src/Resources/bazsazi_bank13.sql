@@ -740,17 +740,32 @@ FROM (SELECT dbo.sal_jari_user() AS sal) s
 GO
 
 -- Dashboard charts, current year: column 0 the value (adad), column 1 the name.
+-- Sales of the working year per item (returns and non-sales, noe_frosh 7, 8, 333, left out):
+-- quantity, value and profit over the cost of goods sold; the item charts take their top ten.
+IF OBJECT_ID(N'dbo.frosh_kala_sal_jari') IS NOT NULL DROP FUNCTION dbo.frosh_kala_sal_jari
+GO
+CREATE FUNCTION dbo.frosh_kala_sal_jari()
+RETURNS TABLE
+AS
+RETURN
+SELECT f.kod_kala, MAX(k.name) AS name,
+       SUM(ISNULL(f.tedad, 0)) AS tedad,
+       SUM(ISNULL(f.arzesh_kol, 0)) AS ril,
+       SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS sood
+FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
+WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
+GROUP BY f.kod_kala
+GO
+
 IF OBJECT_ID(N'dbo.bishtarin_kala_tedad') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_tedad
 GO
 CREATE FUNCTION dbo.bishtarin_kala_tedad()
 RETURNS TABLE
 AS
 RETURN
-SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
-FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
-GROUP BY f.kod_kala
-ORDER BY SUM(ISNULL(f.tedad, 0)) DESC
+SELECT TOP (10) tedad AS adad, name
+FROM dbo.frosh_kala_sal_jari()
+ORDER BY tedad DESC
 GO
 
 IF OBJECT_ID(N'dbo.bishtarin_kala_ril') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_ril
@@ -759,11 +774,9 @@ CREATE FUNCTION dbo.bishtarin_kala_ril()
 RETURNS TABLE
 AS
 RETURN
-SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0)) AS adad, MAX(k.name) AS name
-FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
-GROUP BY f.kod_kala
-ORDER BY SUM(ISNULL(f.arzesh_kol, 0)) DESC
+SELECT TOP (10) ril AS adad, name
+FROM dbo.frosh_kala_sal_jari()
+ORDER BY ril DESC
 GO
 
 IF OBJECT_ID(N'dbo.bishtarin_kala_kharidar') IS NOT NULL DROP FUNCTION dbo.bishtarin_kala_kharidar
@@ -785,11 +798,9 @@ CREATE FUNCTION dbo.bishtarin_kala_sood()
 RETURNS TABLE
 AS
 RETURN
-SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
-FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
-GROUP BY f.kod_kala
-ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) DESC
+SELECT TOP (10) sood AS adad, name
+FROM dbo.frosh_kala_sal_jari()
+ORDER BY sood DESC
 GO
 
 IF OBJECT_ID(N'dbo.kamtarin_kala_tedad') IS NOT NULL DROP FUNCTION dbo.kamtarin_kala_tedad
@@ -798,11 +809,9 @@ CREATE FUNCTION dbo.kamtarin_kala_tedad()
 RETURNS TABLE
 AS
 RETURN
-SELECT TOP (10) SUM(ISNULL(f.tedad, 0)) AS adad, MAX(k.name) AS name
-FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
-GROUP BY f.kod_kala
-ORDER BY SUM(ISNULL(f.tedad, 0))
+SELECT TOP (10) tedad AS adad, name
+FROM dbo.frosh_kala_sal_jari()
+ORDER BY tedad
 GO
 
 IF OBJECT_ID(N'dbo.kamtarin_kala_sood') IS NOT NULL DROP FUNCTION dbo.kamtarin_kala_sood
@@ -811,11 +820,9 @@ CREATE FUNCTION dbo.kamtarin_kala_sood()
 RETURNS TABLE
 AS
 RETURN
-SELECT TOP (10) SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0)) AS adad, MAX(k.name) AS name
-FROM dbo.frosh f INNER JOIN dbo.kala k ON k.full_kod = f.kod_kala
-WHERE CONVERT(nvarchar(10), f.bayegani) = dbo.sal_jari_user() AND ISNULL(f.noe_frosh, 0) NOT IN (7, 8, 333)
-GROUP BY f.kod_kala
-ORDER BY SUM(ISNULL(f.arzesh_kol, 0) - ISNULL(f.ghimat_tamam_shodeh_frosh, 0))
+SELECT TOP (10) sood AS adad, name
+FROM dbo.frosh_kala_sal_jari()
+ORDER BY sood
 GO
 
 -- Seasonal sales list for the tax office: net sales per buyer and item between two dates of a
