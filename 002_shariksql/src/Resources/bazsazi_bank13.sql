@@ -894,6 +894,8 @@ GO
 -- one row per purchase invoice (noe 1), sale invoice (noe 2) or voucher (noe 3) that has an amount;
 -- tarikh is the full date, shomareh the invoice or voucher number.
 -- Amount columns: kharid, maliat_kharid, hazineh, daraei, frosh, maliat_frosh.
+-- SUM may not hold a subquery, so each row's VAT-item and cost-of-sales tests are taken first
+-- in a CROSS APPLY and the sums read those flags.
 IF OBJECT_ID(N'dbo.daraei_daftar_satrha') IS NOT NULL DROP FUNCTION dbo.daraei_daftar_satrha
 GO
 CREATE FUNCTION dbo.daraei_daftar_satrha(@sal nvarchar(10))
@@ -911,14 +913,15 @@ rows_daftar AS (
            CONVERT(nvarchar(20), k.shomareh_factor) AS shomareh,
            MAX(ISNULL(s.name, N'')) AS name,
            N'خرید' AS sharh,
-           SUM(CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 0 ELSE ISNULL(k.arzesh_kol, 0) END) AS kharid,
-           SUM(CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN ISNULL(k.arzesh_kol, 0) ELSE 0 END) AS maliat_kharid,
+           SUM(CASE WHEN km.maliat = 1 THEN 0 ELSE ISNULL(k.arzesh_kol, 0) END) AS kharid,
+           SUM(CASE WHEN km.maliat = 1 THEN ISNULL(k.arzesh_kol, 0) ELSE 0 END) AS maliat_kharid,
            CONVERT(money, 0) AS hazineh,
            CONVERT(money, 0) AS daraei,
            CONVERT(money, 0) AS frosh,
            CONVERT(money, 0) AS maliat_frosh
     FROM dbo.kharid AS k
          LEFT OUTER JOIN dbo.ashkhas AS s ON s.id = k.kod_froshandeh
+         CROSS APPLY (SELECT CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 1 ELSE 0 END AS maliat) AS km
     WHERE k.bayegani = @sal
       AND ISNULL(k.mojodi_aval_doreh, 'False') = 'False'
       AND k.kod_noe_kharid IN (0, 1, 2, 3)
@@ -928,10 +931,11 @@ rows_daftar AS (
     -- customer returns: negative sales
     SELECT 1, k.tarikh, CONVERT(nvarchar(20), k.shomareh_factor), MAX(ISNULL(s.name, N'')), N'برگشت از فروش',
            0, 0, 0, 0,
-           -SUM(CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 0 ELSE ISNULL(k.arzesh_kol, 0) END),
-           -SUM(CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN ISNULL(k.arzesh_kol, 0) ELSE 0 END)
+           -SUM(CASE WHEN km.maliat = 1 THEN 0 ELSE ISNULL(k.arzesh_kol, 0) END),
+           -SUM(CASE WHEN km.maliat = 1 THEN ISNULL(k.arzesh_kol, 0) ELSE 0 END)
     FROM dbo.kharid AS k
          LEFT OUTER JOIN dbo.ashkhas AS s ON s.id = k.kod_froshandeh
+         CROSS APPLY (SELECT CASE WHEN k.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 1 ELSE 0 END AS maliat) AS km
     WHERE k.bayegani = @sal
       AND ISNULL(k.mojodi_aval_doreh, 'False') = 'False'
       AND ISNULL(k.nahveh_tasvieh, 0) = 13
@@ -940,10 +944,11 @@ rows_daftar AS (
     -- sale invoices
     SELECT 2, f.tarikh_frosh, CONVERT(nvarchar(20), f.frosh_shomareh_factor), MAX(ISNULL(s.name, N'')), N'فروش',
            0, 0, 0, 0,
-           SUM(CASE WHEN f.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 0 ELSE ISNULL(f.arzesh_kol, 0) END),
-           SUM(CASE WHEN f.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN ISNULL(f.arzesh_kol, 0) ELSE 0 END)
+           SUM(CASE WHEN km.maliat = 1 THEN 0 ELSE ISNULL(f.arzesh_kol, 0) END),
+           SUM(CASE WHEN km.maliat = 1 THEN ISNULL(f.arzesh_kol, 0) ELSE 0 END)
     FROM dbo.frosh AS f
          LEFT OUTER JOIN dbo.ashkhas AS s ON s.id = f.kod_kharidar
+         CROSS APPLY (SELECT CASE WHEN f.kod_kala IN (SELECT full_kod FROM kala_maliat) THEN 1 ELSE 0 END AS maliat) AS km
     WHERE f.bayegani = @sal
       AND ISNULL(f.noe_frosh, 0) <> 8
     GROUP BY f.tarikh_frosh, f.frosh_shomareh_factor
@@ -953,12 +958,13 @@ rows_daftar AS (
     SELECT 3, h.tarikh, CONVERT(nvarchar(20), h.shomareh_update), N'', MAX(ISNULL(h.sharh, N'')),
            0, 0,
            SUM(CASE WHEN LEFT(CONVERT(nvarchar(20), h.moi_id), 1) IN (N'6', N'7', N'8')
-                     AND h.moi_id NOT IN (SELECT id FROM dbo.hesab_moi WHERE sanad_auto = 711)
+                     AND hm.gheir_711 = 1
                     THEN ISNULL(h.debit, 0) - ISNULL(h.credit, 0) ELSE 0 END),
            SUM(CASE WHEN LEFT(CONVERT(nvarchar(20), h.moi_id), 1) = N'1' AND LEFT(CONVERT(nvarchar(20), h.moi_id), 2) <> N'11'
                     THEN ISNULL(h.debit, 0) ELSE 0 END),
            0, 0
     FROM dbo.hesab_asnad_auto AS h
+         CROSS APPLY (SELECT CASE WHEN h.moi_id NOT IN (SELECT id FROM dbo.hesab_moi WHERE sanad_auto = 711) THEN 1 ELSE 0 END AS gheir_711) AS hm
     WHERE h.bayegani = @sal
       AND ISNULL(h.noe, 0) <> 10
       AND (LEFT(CONVERT(nvarchar(20), h.moi_id), 1) IN (N'6', N'7', N'8')
