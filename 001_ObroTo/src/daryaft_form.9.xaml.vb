@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Windows
 
 Partial Public Class daryaft_form
@@ -27,32 +26,10 @@ Partial Public Class daryaft_form
     ''' not want to join a receipt that already has the new number and date.
     ''' </summary>
     Private Sub ok_tayid(chang As shomareh_tarikh_chang)
-        Dim shomareh_old As Integer = CInt(num(shomareh.Text))
-        Dim tarikh_old As String = tarikh_persianDatePicker.text
         Dim shomareh_jadid As Integer = chang.shomareh
         Dim tarikh_jadid As String = chang.tarikh
-        If shomareh_jadid = shomareh_old And tarikh_jadid = tarikh_old Then Exit Sub
-        If shomareh_jadid <= 0 Then Exit Sub
-
-        If kontrol_tarikh_salmali(tarikh_jadid) = False Then
-            msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 1)
-            Exit Sub
-        End If
-
-        Dim sal As String = CStr(sal_mali)
-        Dim tedad_ghabli As Object = ejra_ba_parameter(
-            "select count(id) from daryaft where bayegani=@sal and tarikh_ghabz_daryaft=@tarikh and shomareh_ghabz_daryaft=@shomareh",
-            True, New SqlParameter("@sal", sal), New SqlParameter("@tarikh", tarikh_jadid), New SqlParameter("@shomareh", shomareh_jadid))
-        If CInt(num(tedad_ghabli)) > 0 Then
-            If msgbox_hazf("با این شماره و تاریخ قبلا قبض دریافت صادر شده است . آیا مایلید این قبض هم به قبض قبلی اضافه شود؟", 4, "کنترل قبض ها") <> 6 Then
-                Exit Sub
-            End If
-        End If
-
-        ejra_ba_parameter(
-            "update daryaft set tarikh_ghabz_daryaft=@tarikh_jadid, shomareh_ghabz_daryaft=@shomareh_jadid where bayegani=@sal and tarikh_ghabz_daryaft=@tarikh_old and shomareh_ghabz_daryaft=@shomareh_old",
-            False, New SqlParameter("@tarikh_jadid", tarikh_jadid), New SqlParameter("@shomareh_jadid", shomareh_jadid),
-            New SqlParameter("@sal", sal), New SqlParameter("@tarikh_old", tarikh_old), New SqlParameter("@shomareh_old", shomareh_old))
+        If Not taghir_shomareh_tarikh_ghabz("daryaft", "tarikh_ghabz_daryaft", "shomareh_ghabz_daryaft", "دریافت",
+                                            CInt(num(shomareh.Text)), tarikh_persianDatePicker.text, shomareh_jadid, tarikh_jadid) Then Exit Sub
 
         shomareh.Text = shomareh_jadid.ToString
         tarikh_persianDatePicker.text = tarikh_jadid
@@ -60,22 +37,6 @@ Partial Public Class daryaft_form
         namayesh_factor()
         msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
     End Sub
-
-    ''' <summary>
-    ''' Runs one statement with its values as parameters; with scalar it returns the first column
-    ''' of the first row (Nothing when there is none).
-    ''' </summary>
-    Private Shared Function ejra_ba_parameter(sql As String, scalar As Boolean, ParamArray parameters As SqlParameter()) As Object
-        Using conecto As New SqlConnection(Module_conection.ConnectionString)
-            Using command As New SqlCommand(sql, conecto)
-                command.Parameters.AddRange(parameters)
-                conecto.Open()
-                If scalar Then Return command.ExecuteScalar()
-                command.ExecuteNonQuery()
-                Return Nothing
-            End Using
-        End Using
-    End Function
 
     ''' <summary>
     ''' The edit window of one grid cell (eslah_kharid_frosh) for the receipt shown: when it

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Controls
 
@@ -68,31 +67,9 @@ Partial Public Class pardakht_form
     ''' </summary>
     Private Sub update_shomareh_factor(shomareh_jadid As Object, tarikh_old As Object, shomareh_old As Object, tarikh_jadid As Object)
         Dim sh_jadid As Integer = CInt(num(shomareh_jadid))
-        Dim sh_old As Integer = CInt(num(shomareh_old))
         Dim tar_jadid As String = Convert.ToString(tarikh_jadid)
-        Dim tar_old As String = Convert.ToString(tarikh_old)
-        If sh_jadid = sh_old And tar_jadid = tar_old Then Exit Sub
-        If sh_jadid <= 0 Then Exit Sub
-
-        If kontrol_tarikh_salmali(tar_jadid) = False Then
-            msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 1)
-            Exit Sub
-        End If
-
-        Dim sal As String = CStr(sal_mali)
-        Dim tedad_ghabli As Object = ejra_ba_parameter(
-            "select count(id) from pardakht where bayegani=@sal and tarikh=@tarikh and shomareh=@shomareh",
-            True, New SqlParameter("@sal", sal), New SqlParameter("@tarikh", tar_jadid), New SqlParameter("@shomareh", sh_jadid))
-        If CInt(num(tedad_ghabli)) > 0 Then
-            If msgbox_hazf("با این شماره و تاریخ قبلا قبض پرداخت صادر شده است . آیا مایلید این قبض هم به قبض قبلی اضافه شود؟", 4, "کنترل قبض ها") <> 6 Then
-                Exit Sub
-            End If
-        End If
-
-        ejra_ba_parameter(
-            "update pardakht set tarikh=@tarikh_jadid, shomareh=@shomareh_jadid where bayegani=@sal and tarikh=@tarikh_old and shomareh=@shomareh_old",
-            False, New SqlParameter("@tarikh_jadid", tar_jadid), New SqlParameter("@shomareh_jadid", sh_jadid),
-            New SqlParameter("@sal", sal), New SqlParameter("@tarikh_old", tar_old), New SqlParameter("@shomareh_old", sh_old))
+        If Not taghir_shomareh_tarikh_ghabz("pardakht", "tarikh", "shomareh", "پرداخت",
+                                            CInt(num(shomareh_old)), Convert.ToString(tarikh_old), sh_jadid, tar_jadid) Then Exit Sub
 
         shomareh.Text = sh_jadid.ToString
         tarikh_persianDatePicker.text = tar_jadid
@@ -100,21 +77,5 @@ Partial Public Class pardakht_form
         namayesh_factor()
         msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
     End Sub
-
-    ''' <summary>
-    ''' Runs one statement with its values as parameters; with scalar it returns the first column
-    ''' of the first row (Nothing when there is none).
-    ''' </summary>
-    Private Shared Function ejra_ba_parameter(sql As String, scalar As Boolean, ParamArray parameters As SqlParameter()) As Object
-        Using conecto As New SqlConnection(Module_conection.ConnectionString)
-            Using command As New SqlCommand(sql, conecto)
-                command.Parameters.AddRange(parameters)
-                conecto.Open()
-                If scalar Then Return command.ExecuteScalar()
-                command.ExecuteNonQuery()
-                Return Nothing
-            End Using
-        End Using
-    End Function
 
 End Class
