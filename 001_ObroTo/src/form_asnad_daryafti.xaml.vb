@@ -81,9 +81,18 @@ Partial Public Class form_asnad_daryafti
         namayesh()
     End Sub
 
+    ''' <summary>
+    ''' The id of the selected cheque, or 0 when no row is selected or the user may not move
+    ''' cheques on the date given (the message says so).
+    ''' </summary>
     Private Function id_jari() As Long
         If grid.CurrentItem Is Nothing Then Return 0
-        Return CLng(CType(grid.CurrentItem, DataRowView)("id"))
+        Dim id As Long = CLng(CType(grid.CurrentItem, DataRowView)("id"))
+        If dasrasi_sabt_eslah(Me.Uid, text_tarikh.Text, Module_dadeha.id_user) = False Then
+            msgbox1("امکان انتقال برای شما تعریف نشده", "", 1)
+            Return 0
+        End If
+        Return id
     End Function
 
     Private Function tarikh_ok() As Boolean
@@ -109,10 +118,6 @@ Partial Public Class form_asnad_daryafti
     Private Sub button_vagozari_Click(sender As Object, e As RoutedEventArgs) Handles button_vagozari.Click
         Dim id As Long = id_jari()
         If id = 0 Then Exit Sub
-        If dasrasi_sabt_eslah(Me.Uid, text_tarikh.Text, Module_dadeha.id_user) = False Then
-            msgbox1("امکان انتقال برای شما تعریف نشده", "", 1)
-            Exit Sub
-        End If
         If combo_bank.SelectedValue Is Nothing Then
             payam_msgbox("بانک واگذاری را انتخاب کنید")
             combo_bank.Focus()
@@ -126,10 +131,6 @@ Partial Public Class form_asnad_daryafti
     Private Sub button_vosul_Click(sender As Object, e As RoutedEventArgs) Handles button_vosul.Click
         Dim id As Long = id_jari()
         If id = 0 Then Exit Sub
-        If dasrasi_sabt_eslah(Me.Uid, text_tarikh.Text, Module_dadeha.id_user) = False Then
-            msgbox1("امکان انتقال برای شما تعریف نشده", "", 1)
-            Exit Sub
-        End If
         If Not tarikh_ok() Then Exit Sub
         sqlExecute("update daryaft set tarikh_vosul_vagozari = N'" & sql_matn(text_tarikh.Text) & "' where id = " & id)
         sabt_asnad()
@@ -138,10 +139,6 @@ Partial Public Class form_asnad_daryafti
     Private Sub button_bargasht_Click(sender As Object, e As RoutedEventArgs) Handles button_bargasht.Click
         Dim id As Long = id_jari()
         If id = 0 Then Exit Sub
-        If dasrasi_sabt_eslah(Me.Uid, text_tarikh.Text, Module_dadeha.id_user) = False Then
-            msgbox1("امکان انتقال برای شما تعریف نشده", "", 1)
-            Exit Sub
-        End If
         If msgbox_hazf("آیا مایلید چک فوق به مرحله قبل برگردد ؟", 4, "اصلاح وضعیت چک") <> MessageBoxResult.Yes Then Exit Sub
         If noe = 1 Then
             sqlExecute("update daryaft set tarikh_vagozari = N'', kod_bank_vagozari = N'' where id = " & id)
