@@ -134,13 +134,20 @@ Partial Public Class frosh_restoran
         Dim rang As String = read_Write_IniFile("main_frosh", "color", "#FF0080FF", False)
         For Each t As frosh_restoran_item_tab In tab_ha()
             Try
-                Dim name_tab As String = tak_Data("select top(1) isnull(name_tab,'') from kala_fehrest where tab=" & CInt(t.Tag))
-                t.titr = If(name_tab > "", name_tab, "بخش " & t.Tag.ToString)
+                t.titr = name_bakhsh(CInt(t.Tag))
                 If t.radio_1.IsChecked <> True Then t.lab_color1.Content = rang
             Catch ex As Exception
             End Try
         Next
     End Sub
+
+    ''' <summary>
+    ''' The name of section (kala_fehrest tab) tab, or "بخش" and its number when it has none.
+    ''' </summary>
+    Private Function name_bakhsh(ByVal tab As Integer) As String
+        Dim name_tab As String = tak_Data("select top(1) isnull(name_tab,'') from kala_fehrest where tab=" & tab)
+        Return If(name_tab > "", name_tab, "بخش " & tab)
+    End Function
 
     ''' <summary>
     ''' Fills LayoutControl_1 with the items of the chosen tab (list_shomareh for tab 12). A tap

@@ -73,8 +73,8 @@ Partial Public Class frosh_restoran
     End Function
 
     ''' <summary>
-    ''' List N shows the items of section N (kala_fehrest tab N) under the section's name, named as
-    ''' fehrest_name names the tabs.
+    ''' List N shows the items of section N (kala_fehrest tab N) under the section's name
+    ''' (name_bakhsh, as the tabs are named).
     ''' </summary>
     Private Sub fehrest_list()
         list_por_shodan = True
@@ -84,8 +84,7 @@ Partial Public Class frosh_restoran
             For i As Integer = 0 To 5
                 Dim tab As Integer = i + 1
                 Try
-                    Dim name_tab As String = tak_Data("select top(1) isnull(name_tab,'') from kala_fehrest where tab=" & tab)
-                    labels(i).Content = If(name_tab > "", name_tab, "بخش " & tab)
+                    labels(i).Content = name_bakhsh(tab)
                     lists(i).DisplayMember = "name"
                     lists(i).ValueMember = "full_kod"
                     lists(i).ItemsSource = databasetable("select f.kod_kala as full_kod, k.name from kala_fehrest f inner join kala k on k.full_kod = f.kod_kala where f.tab=" & tab & " and isnull(f.kod_kala,'')<>'' order by f.radif").DefaultView
