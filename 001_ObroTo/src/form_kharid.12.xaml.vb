@@ -284,11 +284,7 @@ Partial Public Class form_kharid
 
     Private Sub image_grid_del_MouseDown(sender As Object, e As MouseButtonEventArgs)
         bastan_popup()
-        If sabt.ischecked Then
-            payam_msgbox("برای حذف یا تغییر بایستی فاکتور را از ثبت خارج نماپید ")
-        Else
-            _delete()
-        End If
+        del_record_Click(Nothing, Nothing)
     End Sub
 
     ''' <summary>Stock card of the row's item (form_kart_anbar_riz); its exit comes back through next1.</summary>
