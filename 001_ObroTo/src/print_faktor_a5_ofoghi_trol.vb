@@ -16,31 +16,23 @@ Partial Public Class print_faktor_a5_ofoghi_trol
     End Sub
 
     Private Sub daryaft_pardakht_emroz_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs)
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
     Private Sub XrLabel1_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs)
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
     Private Sub tozihat_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs)
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
     Private Sub XrLabel15_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs)
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
     Private Sub adres_kharidar_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs)
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
-    End Sub
-
-    ' The user writes the label's text on the preview; the document is built again to show it.
-    Private Sub virayesh_matn(lab As DevExpress.XtraReports.UI.XRLabel)
-        Dim matn As String = InputBox("متن جدید را وارد کنید", "ویرایش متن", lab.Text)
-        If matn = "" Then Return
-        lab.Text = matn
-        CreateDocument()
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
 End Class

@@ -77,15 +77,7 @@ Partial Public Class print_faktor_kharid_marjoei_as_frosh
     End Sub
 
     Private Sub mandeh_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles bed_bes_ghabl.PreviewDoubleClick, daryaft_pardakht_emroz.PreviewDoubleClick, jam_horof.PreviewDoubleClick, mandeh.PreviewDoubleClick, matn.PreviewDoubleClick
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
-    End Sub
-
-    ' The user writes the label's text on the preview; the document is built again to show it.
-    Private Sub virayesh_matn(lab As DevExpress.XtraReports.UI.XRLabel)
-        Dim matn As String = InputBox("متن جدید را وارد کنید", "ویرایش متن", lab.Text)
-        If matn = "" Then Return
-        lab.Text = matn
-        CreateDocument()
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
 End Class

@@ -48,15 +48,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2
         End Set
     End Property
     Private Sub takhfif_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles XrLabel1.PreviewDoubleClick, jam_factor_bad_takhfif.PreviewDoubleClick, mant.PreviewDoubleClick, takhfif.PreviewDoubleClick
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
-    End Sub
-
-    ' The user writes the label's text on the preview; the document is built again to show it.
-    Private Sub virayesh_matn(lab As DevExpress.XtraReports.UI.XRLabel)
-        Dim matn As String = InputBox("متن جدید را وارد کنید", "ویرایش متن", lab.Text)
-        If matn = "" Then Return
-        lab.Text = matn
-        CreateDocument()
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
 End Class

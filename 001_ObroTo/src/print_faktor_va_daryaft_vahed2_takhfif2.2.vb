@@ -88,19 +88,11 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif2
         End Try
     End Sub
     Private Sub XrLabel12_PreviewMouseDown(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles XrLabel12.PreviewMouseDown
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
     Private Sub mandeh_PreviewDoubleClick(sender As Object, e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles address.PreviewDoubleClick, bed_bes_ghabl.PreviewDoubleClick, daryaft_pardakht_emroz.PreviewDoubleClick, froshandeh_adres.PreviewDoubleClick, jam_horof.PreviewDoubleClick, kharidar.PreviewDoubleClick, mandeh.PreviewDoubleClick, matn.PreviewDoubleClick, name_sherkat.PreviewDoubleClick
-        virayesh_matn(DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
-    End Sub
-
-    ' The user writes the label's text on the preview; the document is built again to show it.
-    Private Sub virayesh_matn(lab As DevExpress.XtraReports.UI.XRLabel)
-        Dim matn As String = InputBox("متن جدید را وارد کنید", "ویرایش متن", lab.Text)
-        If matn = "" Then Return
-        lab.Text = matn
-        CreateDocument()
+        virayesh_matn(Me, DirectCast(sender, DevExpress.XtraReports.UI.XRLabel))
     End Sub
 
 End Class

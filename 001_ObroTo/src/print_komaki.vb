@@ -1,0 +1,16 @@
+''' <summary>
+''' Helpers shared by the report classes (print_*).
+''' </summary>
+Module print_komaki
+
+    ''' <summary>
+    ''' The user writes a label's text on the report's preview; the document is built again to show it.
+    ''' </summary>
+    Sub virayesh_matn(report As DevExpress.XtraReports.UI.XtraReport, lab As DevExpress.XtraReports.UI.XRLabel)
+        Dim matn As String = InputBox("متن جدید را وارد کنید", "ویرایش متن", lab.Text)
+        If matn = "" Then Return
+        lab.Text = matn
+        report.CreateDocument()
+    End Sub
+
+End Module
