@@ -78,11 +78,7 @@ Partial Public Class print_faktor_va_daryaft_vahed
         Dim takhfif As Double = Val(Replace(matn, ",", ""))
         Dim jam As Double = 0
         Dim dt As DataTable = TryCast(DataSource, DataTable)
-        If dt IsNot Nothing AndAlso dt.Columns.Contains("arzesh_kol") Then
-            For Each row As DataRow In dt.Rows
-                If Not IsDBNull(row("arzesh_kol")) Then jam += Convert.ToDouble(row("arzesh_kol"))
-            Next
-        End If
+        If dt IsNot Nothing AndAlso dt.Columns.Contains("arzesh_kol") Then jam = jam_sotoon(dt, "arzesh_kol")
         takhfif1.Text = format_ril(takhfif)
         mandeh1.Text = format_ril(jam - takhfif)
         mandeh_hrof()

@@ -13,4 +13,15 @@ Module print_komaki
         report.CreateDocument()
     End Sub
 
+    ''' <summary>
+    ''' Sum of a column of the rows (0 when there are none; empty cells count 0).
+    ''' </summary>
+    Function jam_sotoon(dt As DataTable, sotoon As String) As Double
+        Dim s As Double = 0
+        For Each row As DataRow In dt.Rows
+            If Not IsDBNull(row(sotoon)) Then s += Convert.ToDouble(row(sotoon))
+        Next
+        Return s
+    End Function
+
 End Module

@@ -22,18 +22,9 @@ Public Class print_list
     ' Takes the rows as the data source and writes the group's totals under them.
     Public Sub por_kardan(dt As DataTable)
         DataSource = dt
-        jam_hoghogh_kol.Text = String.Format("{0:N0}", jam(dt, "jam_hoghogh"))
-        jam_kosorat_kol.Text = String.Format("{0:N0}", jam(dt, "jam_kosorat"))
-        jam_pardakht_kol.Text = String.Format("{0:N0}", jam(dt, "jam_pardakht"))
+        jam_hoghogh_kol.Text = String.Format("{0:N0}", jam_sotoon(dt, "jam_hoghogh"))
+        jam_kosorat_kol.Text = String.Format("{0:N0}", jam_sotoon(dt, "jam_kosorat"))
+        jam_pardakht_kol.Text = String.Format("{0:N0}", jam_sotoon(dt, "jam_pardakht"))
     End Sub
-
-    ' Sum of a column of the rows (0 when there are none).
-    Public Shared Function jam(dt As DataTable, sotoon As String) As Double
-        Dim s As Double = 0
-        For Each row As DataRow In dt.Rows
-            If Not IsDBNull(row(sotoon)) Then s += Convert.ToDouble(row(sotoon))
-        Next
-        Return s
-    End Function
 
 End Class

@@ -32,19 +32,10 @@ Public Class print_traz_anbar
     ' Takes the rows as the data source and writes the totals of the period under them.
     Public Sub por_kardan(dt As DataTable)
         DataSource = dt
-        jam_vared.Text = String.Format("{0:N0}", jam(dt, "vared"))
-        jam_sader.Text = String.Format("{0:N0}", jam(dt, "sader"))
-        jam_ril_vared.Text = String.Format("{0:N0}", jam(dt, "ril_vared"))
-        jam_ril_sader.Text = String.Format("{0:N0}", jam(dt, "ril_sader"))
+        jam_vared.Text = String.Format("{0:N0}", jam_sotoon(dt, "vared"))
+        jam_sader.Text = String.Format("{0:N0}", jam_sotoon(dt, "sader"))
+        jam_ril_vared.Text = String.Format("{0:N0}", jam_sotoon(dt, "ril_vared"))
+        jam_ril_sader.Text = String.Format("{0:N0}", jam_sotoon(dt, "ril_sader"))
     End Sub
-
-    ' Sum of a column of the rows (0 when there are none).
-    Public Shared Function jam(dt As DataTable, sotoon As String) As Double
-        Dim s As Double = 0
-        For Each row As DataRow In dt.Rows
-            If Not IsDBNull(row(sotoon)) Then s += Convert.ToDouble(row(sotoon))
-        Next
-        Return s
-    End Function
 
 End Class

@@ -29,17 +29,8 @@ Public Class print_traz_kharid
     ' Takes the rows as the data source and writes the purchase and sale totals under them.
     Public Sub por_kardan(dt As DataTable)
         DataSource = dt
-        jam_ril_kharid.Text = String.Format("{0:N0}", jam(dt, "ril_kharid"))
-        jam_ril_frosh.Text = String.Format("{0:N0}", jam(dt, "ril_frosh"))
+        jam_ril_kharid.Text = String.Format("{0:N0}", jam_sotoon(dt, "ril_kharid"))
+        jam_ril_frosh.Text = String.Format("{0:N0}", jam_sotoon(dt, "ril_frosh"))
     End Sub
-
-    ' Sum of a column of the rows (0 when there are none).
-    Public Shared Function jam(dt As DataTable, sotoon As String) As Double
-        Dim s As Double = 0
-        For Each row As DataRow In dt.Rows
-            If Not IsDBNull(row(sotoon)) Then s += Convert.ToDouble(row(sotoon))
-        Next
-        Return s
-    End Function
 
 End Class
