@@ -21,8 +21,7 @@ Public Class print_gozaresh_jameh_kharid
             "FROM dbo.gardesh_kala(N'" & sal_mali.ToString & "') g LEFT OUTER JOIN dbo.kala k ON k.full_kod = g.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
             "LEFT OUTER JOIN dbo.tafzil_hesab h ON h.id = g.kod_hesab " &
             "WHERE g.jahat = 1 AND g.aval_doreh = 0 AND g.tarikh >= N'" & Replace(tarikh_az, "'", "''") & "' AND g.tarikh <= N'" & Replace(tarikh_ta, "'", "''") & "' " &
-            "AND (N'" & Replace(kod_anbar, "'", "''") & "' IN (N'', N'0') OR g.kod_anbar = N'" & Replace(kod_anbar, "'", "''") & "') " &
-            "AND (N'" & Replace(gorouh, "'", "''") & "' IN (N'', N'*') OR t.name LIKE N'%" & Replace(gorouh, "'", "''") & "%')) kh " &
+            "AND " & sharth_anbar_gorouh(kod_anbar, gorouh) & ") kh " &
             "LEFT OUTER JOIN dbo.kala k ON k.full_kod = kh.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
             "LEFT OUTER JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari " &
             "GROUP BY kh.kod_kala ORDER BY MAX(t.name), MAX(k.name)"

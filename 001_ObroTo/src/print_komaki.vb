@@ -24,4 +24,15 @@ Module print_komaki
         Return s
     End Function
 
+    ''' <summary>
+    ''' The filter of the warehouse reports over dbo.gardesh_kala (alias g, item group tafzil alias t):
+    ''' kod_anbar "" or "0" = every warehouse; gorouh "" or "*" = every item group, else part of the group name.
+    ''' </summary>
+    Function sharth_anbar_gorouh(kod_anbar As String, gorouh As String) As String
+        Dim anbar As String = Replace(kod_anbar, "'", "''")
+        Dim groh As String = Replace(gorouh, "'", "''")
+        Return "(N'" & anbar & "' IN (N'', N'0') OR g.kod_anbar = N'" & anbar & "') " &
+            "AND (N'" & groh & "' IN (N'', N'*') OR t.name LIKE N'%" & groh & "%') "
+    End Function
+
 End Module

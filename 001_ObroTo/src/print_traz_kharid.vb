@@ -12,8 +12,7 @@ Public Class print_traz_kharid
             "SUM(CASE WHEN g.jahat = -1 THEN -g.tedad ELSE 0 END) AS tedad_frosh, SUM(CASE WHEN g.jahat = -1 THEN g.ril ELSE 0 END) AS ril_frosh, " &
             "SUM(g.tedad) AS mandeh " &
             "FROM dbo.gardesh_kala(N'" & sal_mali.ToString & "') g LEFT OUTER JOIN dbo.kala k ON k.full_kod = g.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
-            "WHERE g.tarikh <= N'" & Replace(tarikh, "'", "''") & "' AND (N'" & Replace(kod_anbar, "'", "''") & "' IN (N'', N'0') OR g.kod_anbar = N'" & Replace(kod_anbar, "'", "''") & "') " &
-            "AND (N'" & Replace(gorouh, "'", "''") & "' IN (N'', N'*') OR t.name LIKE N'%" & Replace(gorouh, "'", "''") & "%') " &
+            "WHERE g.tarikh <= N'" & Replace(tarikh, "'", "''") & "' AND " & sharth_anbar_gorouh(kod_anbar, gorouh) &
             "GROUP BY g.kod_kala HAVING SUM(CASE WHEN g.jahat = 1 THEN g.tedad ELSE 0 END) <> 0 ORDER BY MAX(t.name), MAX(k.name)"
         name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
         Me.tarikh.Text = "تا تاریخ " & tarikh
