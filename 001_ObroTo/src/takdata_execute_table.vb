@@ -237,4 +237,43 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
         End If
         Return databasetable
     End Function ' دیتابیس تیبل
+
+    ''' <summary>tak_Data with the values as parameters (@name in the text); errors reach the caller.</summary>
+    Function tak_Data(ByVal Str__Sql As String, ByVal ParamArray parameters As SqlParameter()) As String
+        Using Conecto As New SqlConnection(Module_conection.ConnectionString)
+            Using Comando As New SqlCommand(Str__Sql, Conecto)
+                Comando.Parameters.AddRange(parameters)
+                Conecto.Open()
+                Using LectoX As SqlDataReader = Comando.ExecuteReader()
+                    If LectoX.Read Then Return Convert.ToString(LectoX(0))
+                End Using
+            End Using
+        End Using
+        Return ""
+    End Function
+
+    ''' <summary>sqlExecute with the values as parameters; any failure is ignored silently.</summary>
+    Sub sqlExecute(ByVal Str__Sql As String, ByVal ParamArray parameters As SqlParameter())
+        Try
+            Using Conecto As New SqlConnection(Module_conection.ConnectionString)
+                Dim command As New SqlCommand(Str__Sql, Conecto) With {.CommandTimeout = 3000}
+                command.Parameters.AddRange(parameters)
+                Conecto.Open()
+                command.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>databasetable with the values as parameters; on error the table comes back empty.</summary>
+    Function databasetable(ByVal sql As String, ByVal ParamArray parameters As SqlParameter()) As DataTable
+        Dim dtbl As New DataTable
+        Try
+            Dim dataadapter1 As New SqlDataAdapter(sql, Module_conection.ConnectionString)
+            dataadapter1.SelectCommand.Parameters.AddRange(parameters)
+            dataadapter1.Fill(dtbl)
+        Catch ex As Exception
+        End Try
+        Return dtbl
+    End Function
 End Module
