@@ -689,6 +689,27 @@ Namespace DevExpress.Xpf.Editors
         End Sub
     End Class
 
+    ''' Keeps the decimal Value of a numeric editor (PopupCalcEdit, SpinEdit) and its EditValue in step.
+    Friend Module DecimalValueSync
+        ''' Runs copy unless a copy between the two is already under way (busy is the editor's own flag).
+        Friend Sub CopyOnce(ByRef busy As Boolean, copy As Action)
+            If busy Then Return
+            busy = True
+            Try
+                copy()
+            Finally
+                busy = False
+            End Try
+        End Sub
+
+        ''' The decimal an EditValue stands for; 0 when it is empty or no number.
+        Friend Function ToDecimal(value As Object) As Decimal
+            Dim d As Decimal
+            If value IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(value, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Return d
+            Return 0D
+        End Function
+    End Module
+
     Public Class PopupCalcEdit
         Inherits PopupBaseEdit
         Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal), GetType(PopupCalcEdit), New FrameworkPropertyMetadata(CType(Nothing, Decimal), AddressOf ValueChangedCallback))
@@ -717,24 +738,11 @@ Namespace DevExpress.Xpf.Editors
             MaskType = MaskType.Numeric
         End Sub
         Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                EditValue = e.NewValue
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() EditValue = e.NewValue)
         End Sub
         Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
             MyBase.OnEditValueApplied(oldValue, newValue)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                Dim d As Decimal
-                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() Value = DecimalValueSync.ToDecimal(newValue))
         End Sub
     End Class
 
@@ -802,24 +810,11 @@ Namespace DevExpress.Xpf.Editors
             MaskType = MaskType.Numeric
         End Sub
         Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                EditValue = e.NewValue
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() EditValue = e.NewValue)
         End Sub
         Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
             MyBase.OnEditValueApplied(oldValue, newValue)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                Dim d As Decimal
-                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() Value = DecimalValueSync.ToDecimal(newValue))
         End Sub
         ''' Raises or lowers the value by Increment, kept within MinValue..MaxValue.
         Public Sub SpinUp()
