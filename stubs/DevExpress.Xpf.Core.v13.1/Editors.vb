@@ -962,8 +962,13 @@ Namespace DevExpress.Xpf.Editors
 
         ''' The rows the editor offers: ItemsSource when set, else Items.
         Public Function GetItemList() As IList
-            Dim src As Object = ItemsSource
-            If src Is Nothing Then Return _items
+            Return ItemListOf(ItemsSource, _items)
+        End Function
+
+        ''' The rows an editor's source stands for (a DataTable's default view, a list, a list source or
+        ''' any sequence); the editor's own items when there is no source.
+        Friend Shared Function ItemListOf(src As Object, items As IList) As IList
+            If src Is Nothing Then Return items
             If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
             If TypeOf src Is IList Then Return CType(src, IList)
             If TypeOf src Is IListSource Then Return CType(src, IListSource).GetList()
@@ -1171,11 +1176,7 @@ Namespace DevExpress.Xpf.Editors
             End Get
         End Property
         Private Function GetItemList() As IList
-            Dim src As Object = ItemsSource
-            If src Is Nothing Then Return _items
-            If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
-            If TypeOf src Is IList Then Return CType(src, IList)
-            Return CType(src, IEnumerable).Cast(Of Object)().ToList()
+            Return LookUpEditBase.ItemListOf(ItemsSource, _items)
         End Function
         Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
             If _selecting Then Return
