@@ -61,17 +61,10 @@ Namespace DevExpress.Xpf.Core
     End Class
 
     Public Class TabControlSelectionChangingEventArgs
-        Inherits RoutedEventArgs
+        Inherits TabControlSelectionChangedEventArgs
         Public Sub New(oldIndex As Integer, newIndex As Integer, oldItem As Object, newItem As Object)
-            OldSelectedIndex = oldIndex
-            NewSelectedIndex = newIndex
-            OldSelectedItem = oldItem
-            NewSelectedItem = newItem
+            MyBase.New(oldIndex, newIndex, oldItem, newItem)
         End Sub
-        Public ReadOnly Property OldSelectedIndex As Integer
-        Public ReadOnly Property NewSelectedIndex As Integer
-        Public ReadOnly Property OldSelectedItem As Object
-        Public ReadOnly Property NewSelectedItem As Object
         Public Property Cancel As Boolean
     End Class
 
