@@ -114,15 +114,6 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(AllowResizingProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly AllowMovingProperty As DependencyProperty = DependencyProperty.Register("AllowMoving", GetType(Boolean), GetType(BaseColumn), New FrameworkPropertyMetadata(True))
-        Public Property AllowMoving As Boolean
-            Get
-                Return CType(GetValue(AllowMovingProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowMovingProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly CellStyleProperty As DependencyProperty = DependencyProperty.Register("CellStyle", GetType(Style), GetType(BaseColumn), New FrameworkPropertyMetadata(Nothing))
         Public Property CellStyle As Style
             Get
@@ -292,24 +283,6 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(IsSmartProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly UnboundTypeProperty As DependencyProperty = DependencyProperty.Register("UnboundType", GetType(DevExpress.Data.UnboundColumnType), GetType(ColumnBase), New FrameworkPropertyMetadata(CType(Nothing, DevExpress.Data.UnboundColumnType)))
-        Public Property UnboundType As DevExpress.Data.UnboundColumnType
-            Get
-                Return CType(GetValue(UnboundTypeProperty), DevExpress.Data.UnboundColumnType)
-            End Get
-            Set(value As DevExpress.Data.UnboundColumnType)
-                SetValue(UnboundTypeProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly UnboundExpressionProperty As DependencyProperty = DependencyProperty.Register("UnboundExpression", GetType(String), GetType(ColumnBase), New FrameworkPropertyMetadata(Nothing))
-        Public Property UnboundExpression As String
-            Get
-                Return CType(GetValue(UnboundExpressionProperty), String)
-            End Get
-            Set(value As String)
-                SetValue(UnboundExpressionProperty, value)
-            End Set
-        End Property
         ''' The grid that holds the column.
         Public Property OwnerControl As GridControl
 
@@ -386,12 +359,6 @@ Namespace DevExpress.Xpf.Grid
                 Return Me.FirstOrDefault(Function(c) c.FieldName = fieldName)
             End Get
         End Property
-        Public Function GetColumnByFieldName(fieldName As String) As GridColumn
-            Return Me(fieldName)
-        End Function
-        Public Function GetColumnByName(name As String) As GridColumn
-            Return Me.FirstOrDefault(Function(c) c.Name = name)
-        End Function
     End Class
 
 End Namespace

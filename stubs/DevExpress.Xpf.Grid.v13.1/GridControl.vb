@@ -151,15 +151,8 @@ Namespace DevExpress.Xpf.Grid
 
         Private _rows As IList
         Private _syncing As Boolean
-        Private ReadOnly _selected As New ObservableCollection(Of Object)
 
         Protected MustOverride Function GetColumnList() As IList(Of GridColumn)
-
-        Public ReadOnly Property SelectedItems As ObservableCollection(Of Object)
-            Get
-                Return _selected
-            End Get
-        End Property
 
         Public Property FilterCriteria As DevExpress.Data.Filtering.CriteriaOperator
             Get
@@ -307,12 +300,6 @@ Namespace DevExpress.Xpf.Grid
             Return GetRows()(rowHandle)
         End Function
 
-        Public Function GetRowHandleByListIndex(listIndex As Integer) As Integer
-            Dim src As IList = GetSourceList()
-            If listIndex < 0 OrElse listIndex >= src.Count Then Return InvalidRowHandle
-            Return FindRowHandle(src(listIndex))
-        End Function
-
         Public Function GetListIndexByRowHandle(rowHandle As Integer) As Integer
             Dim row As Object = GetRow(rowHandle)
             If row Is Nothing Then Return -1
@@ -326,14 +313,6 @@ Namespace DevExpress.Xpf.Grid
                 Return -1
             End If
             Return src.IndexOf(row)
-        End Function
-
-        Public Function GetRowHandleByVisibleIndex(visibleIndex As Integer) As Integer
-            Return If(IsValidRowHandle(visibleIndex), visibleIndex, InvalidRowHandle)
-        End Function
-
-        Public Function GetRowVisibleIndexByHandle(rowHandle As Integer) As Integer
-            Return If(IsValidRowHandle(rowHandle), rowHandle, -1)
         End Function
 
         ''' The handle of a row object in the shown list, or InvalidRowHandle.
@@ -405,23 +384,8 @@ Namespace DevExpress.Xpf.Grid
         Public Sub SelectItem(rowHandle As Integer)
             Dim row As Object = GetRow(rowHandle)
             If row Is Nothing Then Return
-            If SelectionMode = MultiSelectMode.None Then _selected.Clear()
-            If Not _selected.Contains(row) Then _selected.Add(row)
             SelectedItem = row
         End Sub
-
-        Public Sub UnselectItem(rowHandle As Integer)
-            Dim row As Object = GetRow(rowHandle)
-            If row IsNot Nothing Then _selected.Remove(row)
-        End Sub
-
-        Public Sub UnselectAll()
-            _selected.Clear()
-        End Sub
-
-        Public Function GetSelectedRowHandles() As Integer()
-            Return _selected.Select(Function(r) FindRowHandle(r)).Where(Function(h) h >= 0).ToArray()
-        End Function
 
         Public Sub GroupBy(fieldName As String)
             Dim col As GridColumn = GetColumnList().FirstOrDefault(Function(c) c.FieldName = fieldName)
@@ -440,12 +404,6 @@ Namespace DevExpress.Xpf.Grid
             InvalidateRows()
         End Sub
 
-        Public Sub SortBy(column As GridColumn, order As DevExpress.Data.ColumnSortOrder)
-            If column Is Nothing Then Return
-            column.SortIndex = GetColumnList().Where(Function(c) c.SortOrder <> DevExpress.Data.ColumnSortOrder.None AndAlso c IsNot column).Count()
-            column.SortOrder = order
-        End Sub
-
         Public Sub ClearSorting()
             For Each c In GetColumnList()
                 c.SortOrder = DevExpress.Data.ColumnSortOrder.None
@@ -456,19 +414,7 @@ Namespace DevExpress.Xpf.Grid
         Public Sub ClearMRUFilter()
         End Sub
 
-        Public Sub ClearFilter()
-            FilterString = Nothing
-        End Sub
-
-        Public Sub BeginDataUpdate()
-        End Sub
-
-        Public Sub EndDataUpdate()
-            InvalidateRows()
-        End Sub
-
         Protected Overridable Sub OnItemsSourceChanged(e As DependencyPropertyChangedEventArgs)
-            _selected.Clear()
             InvalidateRows()
             RaiseEvent ItemsSourceChanged(Me, New ItemsSourceChangedEventArgs(e.OldValue, e.NewValue))
             If View IsNot Nothing Then View.FocusFirstRow()
@@ -548,7 +494,6 @@ Namespace DevExpress.Xpf.Grid
         Public Event CustomUnboundColumnData As GridColumnDataEventHandler
         Private ReadOnly _columns As New GridColumnCollection()
         Private ReadOnly _totalSummary As New ObservableCollection(Of GridSummaryItem)
-        Private ReadOnly _groupSummary As New ObservableCollection(Of GridSummaryItem)
 
         Public Sub New()
             AddHandler _columns.CollectionChanged, Sub(s, e)
@@ -571,12 +516,6 @@ Namespace DevExpress.Xpf.Grid
         Public ReadOnly Property TotalSummary As ObservableCollection(Of GridSummaryItem)
             Get
                 Return _totalSummary
-            End Get
-        End Property
-
-        Public ReadOnly Property GroupSummary As ObservableCollection(Of GridSummaryItem)
-            Get
-                Return _groupSummary
             End Get
         End Property
 
@@ -641,18 +580,6 @@ Namespace DevExpress.Xpf.Grid
             Return presenter.GetRowElement(GetRow(rowHandle))
         End Function
 
-        Public Sub ExpandAllGroups()
-        End Sub
-
-        Public Sub CollapseAllGroups()
-        End Sub
-
-        Public Sub ExpandGroupRow(rowHandle As Integer)
-        End Sub
-
-        Public Overloads Sub UpdateTotalSummary()
-            InvalidateRows()
-        End Sub
     End Class
 
     Public Class GridDataController
@@ -666,15 +593,6 @@ Namespace DevExpress.Xpf.Grid
                 Return _grid.VisibleRowCount
             End Get
         End Property
-        ''' All rows of the source list.
-        Public ReadOnly Property ListSourceRowCount As Integer
-            Get
-                Return _grid.GetSourceList().Count
-            End Get
-        End Property
-        Public Function GetListSourceRowValue(listSourceRowIndex As Integer, fieldName As String) As Object
-            Return _grid.GetListSourceRowCellValue(listSourceRowIndex, fieldName)
-        End Function
         Public Function GetRow(rowHandle As Integer) As Object
             Return _grid.GetRow(rowHandle)
         End Function

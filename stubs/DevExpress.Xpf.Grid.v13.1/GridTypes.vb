@@ -176,7 +176,6 @@ Namespace DevExpress.Xpf.Grid
             Me.Exception = exception
         End Sub
         Public Property ErrorText As String
-        Public Property WindowCaption As String
         Public ReadOnly Property Exception As Exception
         Public Property ExceptionMode As ExceptionMode = ExceptionMode.DisplayError
         Public Property IsValid As Boolean
@@ -235,7 +234,6 @@ Namespace DevExpress.Xpf.Grid
         Public ReadOnly Property Row As Object
         Public ReadOnly Property Value As Object
         Public Property DisplayText As String
-        Public Property ShowAsNullText As Boolean
     End Class
 
     Public Class ItemsSourceChangedEventArgs
@@ -261,11 +259,6 @@ Namespace DevExpress.Xpf.Grid
         Public ReadOnly Property Column As GridColumn
         Public ReadOnly Property ListSourceRowIndex As Integer
         Public ReadOnly Property IsGetData As Boolean
-        Public ReadOnly Property IsSetData As Boolean
-            Get
-                Return Not IsGetData
-            End Get
-        End Property
         Public Property Value As Object
         ''' A field of the source row, read from the grid's source list.
         Public Function GetListSourceFieldValue(fieldName As String) As Object
@@ -420,15 +413,6 @@ Namespace DevExpress.Xpf.Grid
             End Get
             Set(value As String)
                 SetValue(ShowInColumnProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AlignmentProperty As DependencyProperty = DependencyProperty.Register("Alignment", GetType(GridSummaryItemAlignment), GetType(GridSummaryItem), New FrameworkPropertyMetadata(CType(Nothing, GridSummaryItemAlignment)))
-        Public Property Alignment As GridSummaryItemAlignment
-            Get
-                Return CType(GetValue(AlignmentProperty), GridSummaryItemAlignment)
-            End Get
-            Set(value As GridSummaryItemAlignment)
-                SetValue(AlignmentProperty, value)
             End Set
         End Property
         Public Shared ReadOnly TagProperty As DependencyProperty = DependencyProperty.Register("Tag", GetType(Object), GetType(GridSummaryItem), New FrameworkPropertyMetadata(Nothing))

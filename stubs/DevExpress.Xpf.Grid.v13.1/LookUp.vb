@@ -5,10 +5,6 @@ Namespace DevExpress.Xpf.Grid.LookUp
         Inherits DevExpress.Xpf.Editors.BaseEditStyleSettings
     End Class
 
-    Public Class LookUpEditStyleSettings
-        Inherits DevExpress.Xpf.Editors.BaseEditStyleSettings
-    End Class
-
     Public Class LookUpEditSettings
         Inherits DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings
         Public Shared ReadOnly AutoPopulateColumnsProperty As DependencyProperty = DependencyProperty.Register("AutoPopulateColumns", GetType(Boolean), GetType(LookUpEditSettings), New FrameworkPropertyMetadata(True))

@@ -260,12 +260,6 @@ Namespace DevExpress.Xpf.Grid
             End Set
         End Property
 
-        Public ReadOnly Property DataControl As GridControl
-            Get
-                Return _grid
-            End Get
-        End Property
-
         Public ReadOnly Property RowCellMenuCustomizations As ObservableCollection(Of Object)
             Get
                 Return _rowCellMenu
@@ -285,27 +279,11 @@ Namespace DevExpress.Xpf.Grid
             End Get
         End Property
 
-        Public ReadOnly Property IsEditing As Boolean
-            Get
-                Return _editing
-            End Get
-        End Property
-
         Public ReadOnly Property DataRowCount As Integer
             Get
                 If _grid Is Nothing Then Return 0
                 Return _grid.VisibleRowCount
             End Get
-        End Property
-
-        Public Property FocusedColumn As GridColumn
-            Get
-                If _grid Is Nothing Then Return Nothing
-                Return _grid.CurrentColumn
-            End Get
-            Set(value As GridColumn)
-                If _grid IsNot Nothing Then _grid.CurrentColumn = value
-            End Set
         End Property
 
         Protected Overridable Sub OnFocusedRowHandleChanged(e As DependencyPropertyChangedEventArgs)
@@ -403,27 +381,6 @@ Namespace DevExpress.Xpf.Grid
             End If
         End Sub
 
-        ''' Adds an empty row to the source, focuses it and raises InitNewRow.
-        Public Sub AddNewRow()
-            If _grid Is Nothing Then Return
-            Dim src As IList = _grid.GetSourceList()
-            Dim added As Object = Nothing
-            If TypeOf src Is DataView Then
-                Dim dv As DataView = CType(src, DataView)
-                Dim rv As DataRowView = dv.AddNew()
-                rv.EndEdit()
-                added = rv
-            ElseIf TypeOf src Is IBindingList AndAlso CType(src, IBindingList).AllowNew Then
-                added = CType(src, IBindingList).AddNew()
-            Else
-                Return
-            End If
-            _grid.RefreshData()
-            Dim h As Integer = _grid.FindRowHandle(added)
-            FocusedRowHandle = h
-            RaiseEvent InitNewRow(Me, New InitNewRowEventArgs(h))
-        End Sub
-
         ''' Sets a cell as the user's edit does: ValidateCell first, then the value, CellValueChanged and RowUpdated.
         Public Function CommitCellValue(rowHandle As Integer, column As GridColumn, value As Object) As Boolean
             If _grid Is Nothing OrElse column Is Nothing Then Return False
@@ -468,32 +425,12 @@ Namespace DevExpress.Xpf.Grid
             RaiseEvent HiddenEditor(Me, New RoutedEventArgs())
         End Sub
 
-        Public Sub CloseEditor()
-            HideEditor()
-        End Sub
-
         Public Sub PostEditor()
             If _grid IsNot Nothing Then _grid.RefreshRow(FocusedRowHandle)
         End Sub
 
-        Public Function CommitEditing() As Boolean
-            PostEditor()
-            HideEditor()
-            Return True
-        End Function
-
-        Public Sub CancelRowEdit()
-            If _grid Is Nothing Then Return
-            Dim rv As DataRowView = TryCast(_grid.GetRow(FocusedRowHandle), DataRowView)
-            If rv IsNot Nothing AndAlso rv.IsEdit Then rv.CancelEdit()
-            HideEditor()
-        End Sub
-
         Public Sub ScrollIntoView(rowHandle As Integer)
             If _grid IsNot Nothing Then _grid.ScrollRowIntoView(rowHandle)
-        End Sub
-
-        Public Sub BestFitColumns()
         End Sub
 
         Public Shadows Function Focus() As Boolean
