@@ -23,24 +23,6 @@ Namespace DevExpress.Xpf.Bars
                 SetValue(ContentProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly GlyphProperty As DependencyProperty = DependencyProperty.Register("Glyph", GetType(ImageSource), GetType(BarItem), New FrameworkPropertyMetadata(Nothing))
-        Public Property Glyph As ImageSource
-            Get
-                Return CType(GetValue(GlyphProperty), ImageSource)
-            End Get
-            Set(value As ImageSource)
-                SetValue(GlyphProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly HintProperty As DependencyProperty = DependencyProperty.Register("Hint", GetType(Object), GetType(BarItem), New FrameworkPropertyMetadata(Nothing))
-        Public Property Hint As Object
-            Get
-                Return CType(GetValue(HintProperty), Object)
-            End Get
-            Set(value As Object)
-                SetValue(HintProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly IsEnabledProperty As DependencyProperty = DependencyProperty.Register("IsEnabled", GetType(Boolean), GetType(BarItem), New FrameworkPropertyMetadata(True))
         Public Property IsEnabled As Boolean
             Get
@@ -130,15 +112,6 @@ Namespace DevExpress.Xpf.Bars
                 SetValue(ContainerNameProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ContainerTypeProperty As DependencyProperty = DependencyProperty.Register("ContainerType", GetType(Object), GetType(BarDockInfo), New FrameworkPropertyMetadata(Nothing))
-        Public Property ContainerType As Object
-            Get
-                Return CType(GetValue(ContainerTypeProperty), Object)
-            End Get
-            Set(value As Object)
-                SetValue(ContainerTypeProperty, value)
-            End Set
-        End Property
     End Class
 
     <ContentProperty("ItemLinks")>
@@ -206,10 +179,6 @@ Namespace DevExpress.Xpf.Bars
                 Return _bars
             End Get
         End Property
-        ''' The item that a link names.
-        Public Function FindItem(name As String) As BarItem
-            Return _items.FirstOrDefault(Function(i) i.Name = name)
-        End Function
     End Class
 
 End Namespace

@@ -67,24 +67,6 @@ Namespace DevExpress.Xpf.Charts
                 SetValue(LabelsVisibilityProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ArgumentDataMemberProperty As DependencyProperty = DependencyProperty.Register("ArgumentDataMember", GetType(String), GetType(Series), New FrameworkPropertyMetadata(Nothing))
-        Public Property ArgumentDataMember As String
-            Get
-                Return CType(GetValue(ArgumentDataMemberProperty), String)
-            End Get
-            Set(value As String)
-                SetValue(ArgumentDataMemberProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ValueDataMemberProperty As DependencyProperty = DependencyProperty.Register("ValueDataMember", GetType(String), GetType(Series), New FrameworkPropertyMetadata(Nothing))
-        Public Property ValueDataMember As String
-            Get
-                Return CType(GetValue(ValueDataMemberProperty), String)
-            End Get
-            Set(value As String)
-                SetValue(ValueDataMemberProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly DataSourceProperty As DependencyProperty = DependencyProperty.Register("DataSource", GetType(Object), GetType(Series), New FrameworkPropertyMetadata(Nothing))
         Public Property DataSource As Object
             Get
@@ -117,15 +99,6 @@ Namespace DevExpress.Xpf.Charts
 
     Public Class BarSeries2D
         Inherits XYSeries2D
-        Public Shared ReadOnly BarWidthProperty As DependencyProperty = DependencyProperty.Register("BarWidth", GetType(Double), GetType(BarSeries2D), New FrameworkPropertyMetadata(0.6))
-        Public Property BarWidth As Double
-            Get
-                Return CType(GetValue(BarWidthProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(BarWidthProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class BarSideBySideSeries2D
@@ -134,15 +107,6 @@ Namespace DevExpress.Xpf.Charts
 
     Public Class RangeBarSideBySideSeries2D
         Inherits BarSeries2D
-        Public Shared ReadOnly Value2DataMemberProperty As DependencyProperty = DependencyProperty.Register("Value2DataMember", GetType(String), GetType(RangeBarSideBySideSeries2D), New FrameworkPropertyMetadata(Nothing))
-        Public Property Value2DataMember As String
-            Get
-                Return CType(GetValue(Value2DataMemberProperty), String)
-            End Get
-            Set(value As String)
-                SetValue(Value2DataMemberProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class LineSeries2D
@@ -164,28 +128,10 @@ Namespace DevExpress.Xpf.Charts
 
     Public Class PieSeries2D
         Inherits Series
-        Public Shared ReadOnly HoleRadiusPercentProperty As DependencyProperty = DependencyProperty.Register("HoleRadiusPercent", GetType(Double), GetType(PieSeries2D), New FrameworkPropertyMetadata(CType(Nothing, Double)))
-        Public Property HoleRadiusPercent As Double
-            Get
-                Return CType(GetValue(HoleRadiusPercentProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(HoleRadiusPercentProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class Pane
         Inherits DependencyObject
-        Public Shared ReadOnly DomainBrushProperty As DependencyProperty = DependencyProperty.Register("DomainBrush", GetType(Brush), GetType(Pane), New FrameworkPropertyMetadata(Nothing))
-        Public Property DomainBrush As Brush
-            Get
-                Return CType(GetValue(DomainBrushProperty), Brush)
-            End Get
-            Set(value As Brush)
-                SetValue(DomainBrushProperty, value)
-            End Set
-        End Property
     End Class
 
     <ContentProperty("Series")>
@@ -210,28 +156,10 @@ Namespace DevExpress.Xpf.Charts
                 SetValue(DefaultPaneProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly RotatedProperty As DependencyProperty = DependencyProperty.Register("Rotated", GetType(Boolean), GetType(XYDiagram2D), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property Rotated As Boolean
-            Get
-                Return CType(GetValue(RotatedProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(RotatedProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class SimpleDiagram2D
         Inherits Diagram
-        Public Shared ReadOnly DimensionProperty As DependencyProperty = DependencyProperty.Register("Dimension", GetType(Integer), GetType(SimpleDiagram2D), New FrameworkPropertyMetadata(3))
-        Public Property Dimension As Integer
-            Get
-                Return CType(GetValue(DimensionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(DimensionProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class Title

@@ -45,19 +45,6 @@ Namespace DevExpress.Xpf.Core
 
     Public Class TabControlScrollView
         Inherits TabControlViewBase
-        Public Shared ReadOnly AllowAnimationProperty As DependencyProperty = DependencyProperty.Register("AllowAnimation", GetType(Boolean), GetType(TabControlScrollView), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property AllowAnimation As Boolean
-            Get
-                Return CType(GetValue(AllowAnimationProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowAnimationProperty, value)
-            End Set
-        End Property
-    End Class
-
-    Public Class TabControlMultiLineView
-        Inherits TabControlViewBase
     End Class
 
     Public Class TabControlSelectionChangingEventArgs
@@ -86,15 +73,6 @@ Namespace DevExpress.Xpf.Core
     Public Delegate Sub TabControlSelectionChangedEventHandler(sender As Object, e As TabControlSelectionChangedEventArgs)
     Public Class DXTabItem
         Inherits TabItem
-        Public Shared ReadOnly AllowHideProperty As DependencyProperty = DependencyProperty.Register("AllowHide", GetType(Boolean), GetType(DXTabItem), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property AllowHide As Boolean
-            Get
-                Return CType(GetValue(AllowHideProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowHideProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class DXTabControl
@@ -140,19 +118,6 @@ Namespace DevExpress.Xpf.Core
             RaiseEvent SelectionChanged(Me, New TabControlSelectionChangedEventArgs(oldIndex, SelectedIndex, oldItem, newItem))
         End Sub
 
-        Public ReadOnly Property SelectedContainer As DXTabItem
-            Get
-                If TypeOf SelectedItem Is DXTabItem Then Return CType(SelectedItem, DXTabItem)
-                Return TryCast(ItemContainerGenerator.ContainerFromItem(SelectedItem), DXTabItem)
-            End Get
-        End Property
-
-        Public Sub SelectNext()
-            If SelectedIndex < Items.Count - 1 Then SelectedIndex += 1
-        End Sub
-        Public Sub SelectPrev()
-            If SelectedIndex > 0 Then SelectedIndex -= 1
-        End Sub
     End Class
 
     ''' Holds the name of the theme; the stand-in draws the plain WPF look whatever it is.
@@ -176,8 +141,6 @@ Namespace DevExpress.Xpf.Core
         Public Property ContainerFocusable As Boolean = True
         Public Property ShowModal As Boolean
         Public Property CloseOnEscape As Boolean = True
-        Public Property ShowApplyButton As Boolean
-        Public Property DialogId As String
     End Class
 
     ''' Shows content in a window of its own; the closed delegate gets the window's DialogResult.

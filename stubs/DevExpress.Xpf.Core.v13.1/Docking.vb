@@ -32,24 +32,6 @@ Namespace DevExpress.Xpf.Docking
                 SetValue(CaptionProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ShowCaptionProperty As DependencyProperty = DependencyProperty.Register("ShowCaption", GetType(Boolean), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(True))
-        Public Property ShowCaption As Boolean
-            Get
-                Return CType(GetValue(ShowCaptionProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(ShowCaptionProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AllowCloseProperty As DependencyProperty = DependencyProperty.Register("AllowClose", GetType(Boolean), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(True))
-        Public Property AllowClose As Boolean
-            Get
-                Return CType(GetValue(AllowCloseProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowCloseProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly IsActiveProperty As DependencyProperty = DependencyProperty.Register("IsActive", GetType(Boolean), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
         Public Property IsActive As Boolean
             Get
@@ -57,24 +39,6 @@ Namespace DevExpress.Xpf.Docking
             End Get
             Set(value As Boolean)
                 SetValue(IsActiveProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ItemWidthProperty As DependencyProperty = DependencyProperty.Register("ItemWidth", GetType(GridLength), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(GridLength.Auto))
-        Public Property ItemWidth As GridLength
-            Get
-                Return CType(GetValue(ItemWidthProperty), GridLength)
-            End Get
-            Set(value As GridLength)
-                SetValue(ItemWidthProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ItemHeightProperty As DependencyProperty = DependencyProperty.Register("ItemHeight", GetType(GridLength), GetType(BaseLayoutItem), New FrameworkPropertyMetadata(GridLength.Auto))
-        Public Property ItemHeight As GridLength
-            Get
-                Return CType(GetValue(ItemHeightProperty), GridLength)
-            End Get
-            Set(value As GridLength)
-                SetValue(ItemHeightProperty, value)
             End Set
         End Property
     End Class
@@ -88,24 +52,6 @@ Namespace DevExpress.Xpf.Docking
             End Get
             Set(value As Boolean)
                 SetValue(FocusContentOnActivatingProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AllowFloatProperty As DependencyProperty = DependencyProperty.Register("AllowFloat", GetType(Boolean), GetType(LayoutPanel), New FrameworkPropertyMetadata(True))
-        Public Property AllowFloat As Boolean
-            Get
-                Return CType(GetValue(AllowFloatProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowFloatProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AllowHideProperty As DependencyProperty = DependencyProperty.Register("AllowHide", GetType(Boolean), GetType(LayoutPanel), New FrameworkPropertyMetadata(True))
-        Public Property AllowHide As Boolean
-            Get
-                Return CType(GetValue(AllowHideProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowHideProperty, value)
             End Set
         End Property
     End Class
@@ -183,21 +129,6 @@ Namespace DevExpress.Xpf.Docking
 
     Public Class DockLayoutManager
         Inherits ContentControl
-        Public Shared ReadOnly LayoutRootProperty As DependencyProperty = DependencyProperty.Register("LayoutRoot", GetType(LayoutGroup), GetType(DockLayoutManager), New FrameworkPropertyMetadata(CType(Nothing, LayoutGroup)))
-        Public Property LayoutRoot As LayoutGroup
-            Get
-                Return CType(GetValue(LayoutRootProperty), LayoutGroup)
-            End Get
-            Set(value As LayoutGroup)
-                SetValue(LayoutRootProperty, value)
-            End Set
-        End Property
-        Private ReadOnly _autoHideGroups As New ObservableCollection(Of AutoHideGroup)
-        Public ReadOnly Property AutoHideGroups As ObservableCollection(Of AutoHideGroup)
-            Get
-                Return _autoHideGroups
-            End Get
-        End Property
     End Class
 
 End Namespace

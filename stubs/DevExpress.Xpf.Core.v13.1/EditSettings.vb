@@ -127,9 +127,6 @@ Namespace DevExpress.Xpf.Editors.Settings
             RaiseEvent GetIsActivatingKey(Me, e)
             Return e.IsActivatingKey
         End Function
-        Public Sub ProcessKey(key As Key, modifiers As ModifierKeys, editCore As IInputElement)
-            RaiseEvent ProcessActivatingKey(Me, New ProcessActivatingKeyEventArgs(key, modifiers, editCore))
-        End Sub
     End Class
 
     Public Class TextEditSettings
@@ -368,15 +365,6 @@ Namespace DevExpress.Xpf.Editors.Settings
 
     Public Class CalcEditSettings
         Inherits PopupBaseEditSettings
-        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(CalcEditSettings), New FrameworkPropertyMetadata(6))
-        Public Property Precision As Integer
-            Get
-                Return CType(GetValue(PrecisionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(PrecisionProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class CheckEditSettings

@@ -202,12 +202,6 @@ Namespace DevExpress.Xpf.Editors
             End Set
         End Property
 
-        Public Sub ClearError()
-        End Sub
-
-        Public Function DoValidate() As Boolean
-            Return True
-        End Function
     End Class
 
     Public Class TextEditBase
@@ -620,7 +614,6 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(IsTextEditableProperty, value)
             End Set
         End Property
-        Public Event DefaultButtonClick As RoutedEventHandler
         Private ReadOnly _buttons As New ObservableCollection(Of ButtonInfo)
         Public ReadOnly Property Buttons As ObservableCollection(Of ButtonInfo)
             Get
@@ -643,24 +636,6 @@ Namespace DevExpress.Xpf.Editors
         Private Shared Sub IsPopupOpenChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, PopupBaseEdit).OnIsPopupOpenChanged(e)
         End Sub
-        Public Shared ReadOnly PopupWidthProperty As DependencyProperty = DependencyProperty.Register("PopupWidth", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
-        Public Property PopupWidth As Double
-            Get
-                Return CType(GetValue(PopupWidthProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(PopupWidthProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly PopupHeightProperty As DependencyProperty = DependencyProperty.Register("PopupHeight", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
-        Public Property PopupHeight As Double
-            Get
-                Return CType(GetValue(PopupHeightProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(PopupHeightProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly ImmediatePopupProperty As DependencyProperty = DependencyProperty.Register("ImmediatePopup", GetType(Boolean), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
         Public Property ImmediatePopup As Boolean
             Get
@@ -680,9 +655,6 @@ Namespace DevExpress.Xpf.Editors
             Else
                 RaiseEvent PopupClosed(Me, New RoutedEventArgs())
             End If
-        End Sub
-        Public Sub ShowPopup()
-            IsPopupOpen = True
         End Sub
         Public Sub ClosePopup()
             IsPopupOpen = False
@@ -724,15 +696,6 @@ Namespace DevExpress.Xpf.Editors
         Private Shared Sub ValueChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, PopupCalcEdit).OnValueChanged(e)
         End Sub
-        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(PopupCalcEdit), New FrameworkPropertyMetadata(6))
-        Public Property Precision As Integer
-            Get
-                Return CType(GetValue(PrecisionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(PrecisionProperty, value)
-            End Set
-        End Property
         Private _inValue As Boolean
         Public Sub New()
             MaskType = MaskType.Numeric
@@ -794,15 +757,6 @@ Namespace DevExpress.Xpf.Editors
             End Get
             Set(value As Boolean)
                 SetValue(IsFloatValueProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AllowRoundOutOfRangeValueProperty As DependencyProperty = DependencyProperty.Register("AllowRoundOutOfRangeValue", GetType(Boolean), GetType(SpinEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property AllowRoundOutOfRangeValue As Boolean
-            Get
-                Return CType(GetValue(AllowRoundOutOfRangeValueProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowRoundOutOfRangeValueProperty, value)
             End Set
         End Property
         Private _inValue As Boolean
@@ -922,15 +876,6 @@ Namespace DevExpress.Xpf.Editors
             End Get
             Set(value As Boolean)
                 SetValue(IncrementalSearchProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AddNewButtonPlacementProperty As DependencyProperty = DependencyProperty.Register("AddNewButtonPlacement", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
-        Public Property AddNewButtonPlacement As Object
-            Get
-                Return CType(GetValue(AddNewButtonPlacementProperty), Object)
-            End Get
-            Set(value As Object)
-                SetValue(AddNewButtonPlacementProperty, value)
             End Set
         End Property
         Public Shared ReadOnly FilterConditionProperty As DependencyProperty = DependencyProperty.Register("FilterCondition", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
@@ -1163,16 +1108,10 @@ Namespace DevExpress.Xpf.Editors
         End Property
         Public Event SelectedIndexChanged As RoutedEventHandler
         Private ReadOnly _items As New ObservableCollection(Of Object)
-        Private ReadOnly _selectedItems As New ObservableCollection(Of Object)
         Private _selecting As Boolean
         Public ReadOnly Property Items As ObservableCollection(Of Object)
             Get
                 Return _items
-            End Get
-        End Property
-        Public ReadOnly Property SelectedItems As ObservableCollection(Of Object)
-            Get
-                Return _selectedItems
             End Get
         End Property
         Private Function GetItemList() As IList
@@ -1185,8 +1124,6 @@ Namespace DevExpress.Xpf.Editors
             _selecting = True
             Try
                 SelectedItem = If(i >= 0 AndAlso i < list.Count, list(i), Nothing)
-                _selectedItems.Clear()
-                If SelectedItem IsNot Nothing Then _selectedItems.Add(SelectedItem)
                 EditValue = LookUpEditBase.GetMember(SelectedItem, ValueMember)
             Finally
                 _selecting = False
@@ -1352,15 +1289,6 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(ValueProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(Calculator), New FrameworkPropertyMetadata(6))
-        Public Property Precision As Integer
-            Get
-                Return CType(GetValue(PrecisionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(PrecisionProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class SearchControl
@@ -1390,24 +1318,6 @@ Namespace DevExpress.Xpf.Editors
             End Get
             Set(value As Object)
                 SetValue(FilterCriteriaProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ShowFindButtonProperty As DependencyProperty = DependencyProperty.Register("ShowFindButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property ShowFindButton As Boolean
-            Get
-                Return CType(GetValue(ShowFindButtonProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(ShowFindButtonProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ShowClearButtonProperty As DependencyProperty = DependencyProperty.Register("ShowClearButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(True))
-        Public Property ShowClearButton As Boolean
-            Get
-                Return CType(GetValue(ShowClearButtonProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(ShowClearButtonProperty, value)
             End Set
         End Property
     End Class

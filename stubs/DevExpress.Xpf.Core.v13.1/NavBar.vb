@@ -1,15 +1,6 @@
-' Stand-in for DevExpress 13.1 (DevExpress.Xpf.NavBar): a navigation bar whose groups fold open and shut.
+' Stand-in for DevExpress 13.1 (DevExpress.Xpf.NavBar): the navigation bar's groups, which fold open and shut.
 
 Namespace DevExpress.Xpf.NavBar
-    <ContentProperty("Groups")>
-    Public Class NavBarControl
-        Inherits ItemsControl
-        Public ReadOnly Property Groups As ItemCollection
-            Get
-                Return Items
-            End Get
-        End Property
-    End Class
 
     ''' <summary>A group with a header; its content shows while IsExpanded is True. Click is raised when the header is clicked.</summary>
     Public Class NavBarGroup

@@ -85,10 +85,6 @@ Namespace DevExpress.Xpf.PivotGrid
         Public ReadOnly Property Value As Object
         Public Property DisplayText As String
         Public ReadOnly Property DataField As PivotGridField
-        Public Property ColumnField As PivotGridField
-        Public Property RowField As PivotGridField
-        Public Property ColumnValueType As Object
-        Public Property RowValueType As Object
     End Class
 
     Public Delegate Sub PivotCellDisplayTextEventHandler(sender As Object, e As PivotCellDisplayTextEventArgs)

@@ -53,9 +53,6 @@ Namespace DevExpress.Xpf.WindowsUI
                 _goingBack = False
             End Try
         End Sub
-        Public Sub ClearNavigationHistory()
-            _back.Clear()
-        End Sub
         Protected Overrides Sub OnContentChanged(oldContent As Object, newContent As Object)
             MyBase.OnContentChanged(oldContent, newContent)
             If Not _goingBack AndAlso oldContent IsNot Nothing Then _back.Push(oldContent)
