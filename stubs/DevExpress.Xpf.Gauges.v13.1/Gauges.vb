@@ -27,16 +27,6 @@ Namespace DevExpress.Xpf.Gauges
         End Sub
         Public ReadOnly Property Value As Double
         Public ReadOnly Property RangeValueType As RangeValueType
-        Public ReadOnly Property IsAbsolute As Boolean
-            Get
-                Return RangeValueType = RangeValueType.Absolute
-            End Get
-        End Property
-        Public ReadOnly Property IsPercent As Boolean
-            Get
-                Return RangeValueType = RangeValueType.Percent
-            End Get
-        End Property
     End Structure
     Public MustInherit Class ValueIndicatorBase
         Inherits DependencyObject
@@ -70,15 +60,6 @@ Namespace DevExpress.Xpf.Gauges
 
     Public Class ArcScaleRangeBar
         Inherits ValueIndicatorBase
-        Public Shared ReadOnly AnchorValueProperty As DependencyProperty = DependencyProperty.Register("AnchorValue", GetType(Double), GetType(ArcScaleRangeBar), New FrameworkPropertyMetadata(CType(Nothing, Double)))
-        Public Property AnchorValue As Double
-            Get
-                Return CType(GetValue(AnchorValueProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(AnchorValueProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class ArcScaleRange
@@ -132,24 +113,6 @@ Namespace DevExpress.Xpf.Gauges
                 SetValue(EndValueProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly StartAngleProperty As DependencyProperty = DependencyProperty.Register("StartAngle", GetType(Double), GetType(ArcScale), New FrameworkPropertyMetadata(-240.0))
-        Public Property StartAngle As Double
-            Get
-                Return CType(GetValue(StartAngleProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(StartAngleProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly EndAngleProperty As DependencyProperty = DependencyProperty.Register("EndAngle", GetType(Double), GetType(ArcScale), New FrameworkPropertyMetadata(60.0))
-        Public Property EndAngle As Double
-            Get
-                Return CType(GetValue(EndAngleProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(EndAngleProperty, value)
-            End Set
-        End Property
         Private ReadOnly _needles As New ObservableCollection(Of ArcScaleNeedle)
         Private ReadOnly _markers As New ObservableCollection(Of ArcScaleMarker)
         Private ReadOnly _rangeBars As New ObservableCollection(Of ArcScaleRangeBar)
@@ -181,10 +144,6 @@ Namespace DevExpress.Xpf.Gauges
         Inherits DependencyObject
     End Class
 
-    Public Class CircularGaugeModel
-        Inherits GaugeModelBase
-    End Class
-
     <ContentProperty("Scales")>
     Public Class CircularGaugeControl
         Inherits Control
@@ -214,15 +173,6 @@ Namespace DevExpress.Xpf.Gauges
             End Get
             Set(value As String)
                 SetValue(TextProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly SymbolCountProperty As DependencyProperty = DependencyProperty.Register("SymbolCount", GetType(Integer), GetType(DigitalGaugeControl), New FrameworkPropertyMetadata(CType(Nothing, Integer)))
-        Public Property SymbolCount As Integer
-            Get
-                Return CType(GetValue(SymbolCountProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(SymbolCountProperty, value)
             End Set
         End Property
     End Class

@@ -64,24 +64,6 @@ Namespace DevExpress.Xpf.LayoutControl
                 SetValue(VerticalHeaderAlignmentProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ContentChangeIntervalProperty As DependencyProperty = DependencyProperty.Register("ContentChangeInterval", GetType(TimeSpan), GetType(Tile), New FrameworkPropertyMetadata(CType(Nothing, TimeSpan)))
-        Public Property ContentChangeInterval As TimeSpan
-            Get
-                Return CType(GetValue(ContentChangeIntervalProperty), TimeSpan)
-            End Get
-            Set(value As TimeSpan)
-                SetValue(ContentChangeIntervalProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly AnimateContentChangeProperty As DependencyProperty = DependencyProperty.Register("AnimateContentChange", GetType(Boolean), GetType(Tile), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property AnimateContentChange As Boolean
-            Get
-                Return CType(GetValue(AnimateContentChangeProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AnimateContentChangeProperty, value)
-            End Set
-        End Property
         Private Shared ReadOnly TileTemplate As ControlTemplate = MakeTemplate()
         Private Shared Function MakeTemplate() As ControlTemplate
             Dim border As New FrameworkElementFactory(GetType(System.Windows.Controls.Border))
@@ -188,24 +170,6 @@ Namespace DevExpress.Xpf.LayoutControl
                 SetValue(AllowItemMovingProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly MaximizedElementProperty As DependencyProperty = DependencyProperty.Register("MaximizedElement", GetType(FrameworkElement), GetType(FlowLayoutControl), New FrameworkPropertyMetadata(CType(Nothing, FrameworkElement)))
-        Public Property MaximizedElement As FrameworkElement
-            Get
-                Return CType(GetValue(MaximizedElementProperty), FrameworkElement)
-            End Get
-            Set(value As FrameworkElement)
-                SetValue(MaximizedElementProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly BreakFlowToFitProperty As DependencyProperty = DependencyProperty.Register("BreakFlowToFit", GetType(Boolean), GetType(FlowLayoutControl), New FrameworkPropertyMetadata(True))
-        Public Property BreakFlowToFit As Boolean
-            Get
-                Return CType(GetValue(BreakFlowToFitProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(BreakFlowToFitProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class TileLayoutControl
@@ -249,15 +213,6 @@ Namespace DevExpress.Xpf.LayoutControl
                 SetValue(PaddingProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly IsCollapsibleProperty As DependencyProperty = DependencyProperty.Register("IsCollapsible", GetType(Boolean), GetType(LayoutGroup), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property IsCollapsible As Boolean
-            Get
-                Return CType(GetValue(IsCollapsibleProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(IsCollapsibleProperty, value)
-            End Set
-        End Property
         Public Property ItemSpace As Double
             Get
                 Return _itemSpace
@@ -275,24 +230,6 @@ Namespace DevExpress.Xpf.LayoutControl
 
     Public Class GroupBox
         Inherits HeaderedContentControl
-        Public Shared ReadOnly MinimizeElementVisibilityProperty As DependencyProperty = DependencyProperty.Register("MinimizeElementVisibility", GetType(Visibility), GetType(GroupBox), New FrameworkPropertyMetadata(Visibility.Collapsed))
-        Public Property MinimizeElementVisibility As Visibility
-            Get
-                Return CType(GetValue(MinimizeElementVisibilityProperty), Visibility)
-            End Get
-            Set(value As Visibility)
-                SetValue(MinimizeElementVisibilityProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly MaximizeElementVisibilityProperty As DependencyProperty = DependencyProperty.Register("MaximizeElementVisibility", GetType(Visibility), GetType(GroupBox), New FrameworkPropertyMetadata(Visibility.Collapsed))
-        Public Property MaximizeElementVisibility As Visibility
-            Get
-                Return CType(GetValue(MaximizeElementVisibilityProperty), Visibility)
-            End Get
-            Set(value As Visibility)
-                SetValue(MaximizeElementVisibilityProperty, value)
-            End Set
-        End Property
         Private Shared ReadOnly BoxTemplate As ControlTemplate = MakeTemplate()
         Private Shared Function MakeTemplate() As ControlTemplate
             Dim box As New FrameworkElementFactory(GetType(System.Windows.Controls.GroupBox))

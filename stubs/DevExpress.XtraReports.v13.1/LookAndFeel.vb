@@ -20,12 +20,6 @@ Namespace DevExpress.LookAndFeel
             End Set
         End Property
 
-        Public Property UseDefaultLookAndFeel As Boolean = True
-
-        Public Sub SetSkinStyle(skinName As String)
-            Me.SkinName = skinName
-        End Sub
-
         Public Event StyleChanged As EventHandler
     End Class
 

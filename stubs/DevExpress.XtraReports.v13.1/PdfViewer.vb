@@ -19,7 +19,6 @@ Namespace DevExpress.XtraPdfViewer
         Private _documentFilePath As String = ""
 
         Public Property ZoomMode As PdfZoomMode = PdfZoomMode.Custom
-        Public Property ZoomFactor As Single = 100.0!
 
         ''' <summary>The open PDF file. Setting a path loads that file, which must exist.</summary>
         Public Property DocumentFilePath As String
@@ -33,12 +32,6 @@ Namespace DevExpress.XtraPdfViewer
                     LoadDocument(value)
                 End If
             End Set
-        End Property
-
-        Public ReadOnly Property IsDocumentOpened As Boolean
-            Get
-                Return _documentFilePath <> ""
-            End Get
         End Property
 
         Public Sub LoadDocument(path As String)

@@ -25,10 +25,6 @@ Namespace DevExpress.Utils
             End Get
         End Property
 
-        Public Function ToPointF() As System.Drawing.PointF
-            Return New System.Drawing.PointF(X, Y)
-        End Function
-
         Public Shared ReadOnly Empty As New PointFloat(0, 0)
 
         Public Overrides Function ToString() As String

@@ -92,13 +92,7 @@ Namespace DevExpress.XtraReports.UI
 
     ''' <summary>Names of script procedures a control runs on its events.</summary>
     Public Class XRControlScripts
-        Public Property OnBeforePrint As String = ""
-        Public Property OnAfterPrint As String = ""
         Public Property OnTextChanged As String = ""
-        Public Property OnPreviewClick As String = ""
-        Public Property OnPreviewDoubleClick As String = ""
-        Public Property OnPreviewMouseDown As String = ""
-        Public Property OnPreviewMouseUp As String = ""
     End Class
 
     ''' <summary>Binds a control property to a data member of a data source, with a format string.</summary>
@@ -319,40 +313,16 @@ Namespace DevExpress.XtraReports.UI
         Public Property SnapLinePadding As PaddingInfo
         Public Property Visible As Boolean = True
         Public Property CanGrow As Boolean = True
-        Public Property CanShrink As Boolean
         Public Property KeepTogether As Boolean
         Public Property WordWrap As Boolean = True
         Public Property AnchorVertical As VerticalAnchorStyles = VerticalAnchorStyles.None
-        Public Property AnchorHorizontal As HorizontalAnchorStyles = HorizontalAnchorStyles.None
         Public Property StyleName As String = ""
-        Public Property EvenStyleName As String = ""
-        Public Property OddStyleName As String = ""
         Public Property XlsxFormatString As String = ""
-        Public Property NavigateUrl As String = ""
-        Public Property Bookmark As String = ""
         Public ReadOnly Property StylePriority As New StylePriority
         Public ReadOnly Property Scripts As New XRControlScripts
 
         Public Property LocationFloat As PointFloat
         Public Property SizeF As SizeF = New SizeF(100.0!, 23.0!)
-
-        Public Property LeftF As Single
-            Get
-                Return LocationFloat.X
-            End Get
-            Set(value As Single)
-                LocationFloat = New PointFloat(value, LocationFloat.Y)
-            End Set
-        End Property
-
-        Public Property TopF As Single
-            Get
-                Return LocationFloat.Y
-            End Get
-            Set(value As Single)
-                LocationFloat = New PointFloat(LocationFloat.X, value)
-            End Set
-        End Property
 
         Public Overridable Property WidthF As Single
             Get
@@ -388,12 +358,6 @@ Namespace DevExpress.XtraReports.UI
             Set(value As Integer)
                 HeightF = value
             End Set
-        End Property
-
-        Public ReadOnly Property BoundsF As RectangleF
-            Get
-                Return New RectangleF(LocationFloat.X, LocationFloat.Y, SizeF.Width, SizeF.Height)
-            End Get
         End Property
 
         Public ReadOnly Property Parent As XRControl
@@ -492,34 +456,6 @@ Namespace DevExpress.XtraReports.UI
 
         Protected Overridable Sub OnTextChanged(e As EventArgs)
             RaiseEvent TextChanged(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnBeforePrint(e As PrintEventArgs)
-            RaiseEvent BeforePrint(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnAfterPrint(e As EventArgs)
-            RaiseEvent AfterPrint(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnPreviewClick(e As PreviewMouseEventArgs)
-            RaiseEvent PreviewClick(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnPreviewDoubleClick(e As PreviewMouseEventArgs)
-            RaiseEvent PreviewDoubleClick(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnPreviewMouseDown(e As PreviewMouseEventArgs)
-            RaiseEvent PreviewMouseDown(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnPreviewMouseUp(e As PreviewMouseEventArgs)
-            RaiseEvent PreviewMouseUp(Me, e)
-        End Sub
-
-        Protected Overridable Sub OnPreviewMouseMove(e As PreviewMouseEventArgs)
-            RaiseEvent PreviewMouseMove(Me, e)
         End Sub
 
         Public Overrides Function ToString() As String
@@ -646,7 +582,6 @@ Namespace DevExpress.XtraReports.UI
         Inherits XRControl
 
         Public Property Image As Image
-        Public Property ImageUrl As String = ""
         Public Property Sizing As ImageSizeMode = ImageSizeMode.Normal
     End Class
 
@@ -654,8 +589,6 @@ Namespace DevExpress.XtraReports.UI
         Inherits XRControl
 
         Public Property LineDirection As LineDirection = LineDirection.Horizontal
-        Public Property LineWidth As Integer = 1
-        Public Property LineStyle As Drawing2D.DashStyle = Drawing2D.DashStyle.Solid
     End Class
 
     Public Class XRPageInfo
@@ -663,7 +596,6 @@ Namespace DevExpress.XtraReports.UI
 
         Public Property PageInfo As PageInfo = PageInfo.NumberOfTotal
         Public Property Format As String = ""
-        Public Property StartPageNumber As Integer = 1
     End Class
 
 End Namespace

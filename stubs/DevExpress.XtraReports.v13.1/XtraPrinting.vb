@@ -150,7 +150,6 @@ Namespace DevExpress.XtraPrinting
 
         Public Property BackColor As Color = Color.Transparent
         Public Property BorderColor As Color = Color.Black
-        Public Property Sides As BorderSide
         Public Property BorderWidth As Single
         Public Property Padding As PaddingInfo
     End Class
@@ -160,7 +159,6 @@ Namespace DevExpress.XtraPrinting
 
         Public ReadOnly Property InnerBricks As New List(Of Brick)
         Public Property Index As Integer
-        Public Property PageSize As SizeF
     End Class
 
     Public Class PageList
@@ -172,14 +170,7 @@ Namespace DevExpress.XtraPrinting
 
         Public Property Name As String = "Document"
         Public Property AutoFitToPagesWidth As Integer
-        Public Property ScaleFactor As Single = 1.0!
         Public ReadOnly Property Pages As New PageList
-
-        Public ReadOnly Property PageCount As Integer
-            Get
-                Return Pages.Count
-            End Get
-        End Property
 
         Public ReadOnly Property IsEmpty As Boolean
             Get
@@ -263,14 +254,6 @@ Namespace DevExpress.XtraPrinting
             Get
                 If _landscape Then Return New Rectangle(0, 0, _customSize.Height, _customSize.Width)
                 Return New Rectangle(0, 0, _customSize.Width, _customSize.Height)
-            End Get
-        End Property
-
-        ''' <summary>The page rectangle less the margins.</summary>
-        Public ReadOnly Property UsablePageSize As Size
-            Get
-                Dim b = Bounds
-                Return New Size(b.Width - _margins.Left - _margins.Right, b.Height - _margins.Top - _margins.Bottom)
             End Get
         End Property
 

@@ -38,9 +38,6 @@ Namespace DevExpress.XtraReports.UI
     ''' <summary>How a detail band lays its rows out in columns.</summary>
     Public Class MultiColumn
         Public Property Mode As MultiColumnMode = MultiColumnMode.None
-        Public Property ColumnCount As Integer = 1
-        Public Property ColumnWidth As Single
-        Public Property ColumnSpacing As Single
     End Class
 
     ''' <summary>A horizontal strip of a report that holds controls.</summary>
@@ -59,7 +56,6 @@ Namespace DevExpress.XtraReports.UI
     Public Class ReportPrintOptions
         Public Property DetailCountAtDesignTime As Integer
         Public Property DetailCountOnEmptyDataSource As Integer = 1
-        Public Property PrintOnEmptyDataSource As Boolean = True
     End Class
 
     Public Class DetailBand
@@ -100,13 +96,6 @@ Namespace DevExpress.XtraReports.UI
             MyBase.New(owner)
         End Sub
 
-        ''' <summary>The first band of the given type, or Nothing.</summary>
-        Public Function GetBandByType(bandType As Type) As Band
-            For Each b In Me
-                If bandType.IsInstanceOfType(b) Then Return b
-            Next
-            Return Nothing
-        End Function
     End Class
 
     ''' <summary>A named set of looks that controls take through StyleName.</summary>
@@ -124,7 +113,6 @@ Namespace DevExpress.XtraReports.UI
         Public Property BorderDashStyle As BorderDashStyle = BorderDashStyle.Solid
         Public Property Padding As PaddingInfo
         Public Property TextAlignment As TextAlignment = TextAlignment.TopLeft
-        Public ReadOnly Property StyleUsing As New StylePriority
     End Class
 
     Public Class XRControlStyleSheet
@@ -167,15 +155,6 @@ Namespace DevExpress.XtraReports.UI
                 Add(f)
             Next
         End Sub
-
-        Public Overloads ReadOnly Property Item(name As String) As CalculatedField
-            Get
-                For Each f In Me
-                    If f IsNot Nothing AndAlso f.Name = name Then Return f
-                Next
-                Return Nothing
-            End Get
-        End Property
     End Class
 
     ''' <summary>A condition under which a control takes other looks.</summary>
@@ -184,7 +163,6 @@ Namespace DevExpress.XtraReports.UI
         Inherits Component
 
         Public Property Name As String = ""
-        Public Property Condition As String = ""
         Public Property DataMember As String = ""
         Public Property DataSource As Object
     End Class
@@ -201,15 +179,6 @@ Namespace DevExpress.XtraReports.UI
 
     Public Class FormattingRuleSheet
         Inherits FormattingRuleCollection
-
-        Public Overloads ReadOnly Property Item(name As String) As FormattingRule
-            Get
-                For Each r In Me
-                    If r IsNot Nothing AndAlso r.Name = name Then Return r
-                Next
-                Return Nothing
-            End Get
-        End Property
     End Class
 
     ''' <summary>A report body bound to data: its bands and its data source/member.</summary>
@@ -230,7 +199,6 @@ Namespace DevExpress.XtraReports.UI
 
         Public Property DataSource As Object
         Public Property DataMember As String = ""
-        Public Property DataAdapter As Object
         Public Property FilterString As String = ""
 
         ''' <summary>Position of the data row the report is on (the first row until a document is built).</summary>
@@ -255,13 +223,6 @@ Namespace DevExpress.XtraReports.UI
             If TypeOf src Is IListSource Then Return DirectCast(src, IListSource).GetList()
             Return TryCast(src, IList)
         End Function
-
-        Public ReadOnly Property RowCount As Integer
-            Get
-                Dim list = GetDataList()
-                Return If(list Is Nothing, 0, list.Count)
-            End Get
-        End Property
 
         ''' <summary>The current data row, or Nothing when there is none.</summary>
         Public Function GetCurrentRow() As Object
@@ -319,7 +280,6 @@ Namespace DevExpress.XtraReports.UI
         Public Property DisplayName As String = ""
         Public Property ReportUnit As ReportUnit = ReportUnit.HundredthsOfAnInch
         Public Property PaperKind As PaperKind = PaperKind.Letter
-        Public Property PaperName As String = ""
         Public Property Landscape As Boolean
         Public Property Margins As Margins = New Margins(100, 100, 100, 100)
         Public Property PageWidth As Integer = 850
@@ -462,22 +422,6 @@ Namespace DevExpress.XtraReports.UI
         Private Sub EnsureDocument()
             If _disposed Then Throw New ObjectDisposedException(NameOf(ReportPrintTool))
             If _report.Pages.Count = 0 Then _report.CreateDocument()
-        End Sub
-
-        Public Sub ShowPreview()
-            EnsureDocument()
-        End Sub
-
-        Public Sub ShowPreview(lookAndFeel As DevExpress.LookAndFeel.UserLookAndFeel)
-            EnsureDocument()
-        End Sub
-
-        Public Sub ShowPreviewDialog()
-            EnsureDocument()
-        End Sub
-
-        Public Sub ShowPreviewDialog(lookAndFeel As DevExpress.LookAndFeel.UserLookAndFeel)
-            EnsureDocument()
         End Sub
 
         Public Sub ShowRibbonPreview()
