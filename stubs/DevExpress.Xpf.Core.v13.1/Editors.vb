@@ -202,12 +202,6 @@ Namespace DevExpress.Xpf.Editors
             End Set
         End Property
 
-        Public Sub ClearError()
-        End Sub
-
-        Public Function DoValidate() As Boolean
-            Return True
-        End Function
     End Class
 
     Public Class TextEditBase
@@ -620,7 +614,6 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(IsTextEditableProperty, value)
             End Set
         End Property
-        Public Event DefaultButtonClick As RoutedEventHandler
         Private ReadOnly _buttons As New ObservableCollection(Of ButtonInfo)
         Public ReadOnly Property Buttons As ObservableCollection(Of ButtonInfo)
             Get
@@ -643,24 +636,6 @@ Namespace DevExpress.Xpf.Editors
         Private Shared Sub IsPopupOpenChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, PopupBaseEdit).OnIsPopupOpenChanged(e)
         End Sub
-        Public Shared ReadOnly PopupWidthProperty As DependencyProperty = DependencyProperty.Register("PopupWidth", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
-        Public Property PopupWidth As Double
-            Get
-                Return CType(GetValue(PopupWidthProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(PopupWidthProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly PopupHeightProperty As DependencyProperty = DependencyProperty.Register("PopupHeight", GetType(Double), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(Double.NaN))
-        Public Property PopupHeight As Double
-            Get
-                Return CType(GetValue(PopupHeightProperty), Double)
-            End Get
-            Set(value As Double)
-                SetValue(PopupHeightProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly ImmediatePopupProperty As DependencyProperty = DependencyProperty.Register("ImmediatePopup", GetType(Boolean), GetType(PopupBaseEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
         Public Property ImmediatePopup As Boolean
             Get
@@ -681,13 +656,31 @@ Namespace DevExpress.Xpf.Editors
                 RaiseEvent PopupClosed(Me, New RoutedEventArgs())
             End If
         End Sub
-        Public Sub ShowPopup()
-            IsPopupOpen = True
-        End Sub
         Public Sub ClosePopup()
             IsPopupOpen = False
         End Sub
     End Class
+
+    ''' Keeps the decimal Value of a numeric editor (PopupCalcEdit, SpinEdit) and its EditValue in step.
+    Friend Module DecimalValueSync
+        ''' Runs copy unless a copy between the two is already under way (busy is the editor's own flag).
+        Friend Sub CopyOnce(ByRef busy As Boolean, copy As Action)
+            If busy Then Return
+            busy = True
+            Try
+                copy()
+            Finally
+                busy = False
+            End Try
+        End Sub
+
+        ''' The decimal an EditValue stands for; 0 when it is empty or no number.
+        Friend Function ToDecimal(value As Object) As Decimal
+            Dim d As Decimal
+            If value IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(value, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Return d
+            Return 0D
+        End Function
+    End Module
 
     Public Class PopupCalcEdit
         Inherits PopupBaseEdit
@@ -703,38 +696,16 @@ Namespace DevExpress.Xpf.Editors
         Private Shared Sub ValueChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, PopupCalcEdit).OnValueChanged(e)
         End Sub
-        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(PopupCalcEdit), New FrameworkPropertyMetadata(6))
-        Public Property Precision As Integer
-            Get
-                Return CType(GetValue(PrecisionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(PrecisionProperty, value)
-            End Set
-        End Property
         Private _inValue As Boolean
         Public Sub New()
             MaskType = MaskType.Numeric
         End Sub
         Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                EditValue = e.NewValue
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() EditValue = e.NewValue)
         End Sub
         Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
             MyBase.OnEditValueApplied(oldValue, newValue)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                Dim d As Decimal
-                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() Value = DecimalValueSync.ToDecimal(newValue))
         End Sub
     End Class
 
@@ -788,38 +759,16 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(IsFloatValueProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly AllowRoundOutOfRangeValueProperty As DependencyProperty = DependencyProperty.Register("AllowRoundOutOfRangeValue", GetType(Boolean), GetType(SpinEdit), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property AllowRoundOutOfRangeValue As Boolean
-            Get
-                Return CType(GetValue(AllowRoundOutOfRangeValueProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(AllowRoundOutOfRangeValueProperty, value)
-            End Set
-        End Property
         Private _inValue As Boolean
         Public Sub New()
             MaskType = MaskType.Numeric
         End Sub
         Protected Overridable Sub OnValueChanged(e As DependencyPropertyChangedEventArgs)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                EditValue = e.NewValue
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() EditValue = e.NewValue)
         End Sub
         Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
             MyBase.OnEditValueApplied(oldValue, newValue)
-            If _inValue Then Return
-            _inValue = True
-            Try
-                Dim d As Decimal
-                If newValue IsNot Nothing AndAlso Decimal.TryParse(Convert.ToString(newValue, CultureInfo.CurrentCulture), NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Value = d Else Value = 0D
-            Finally
-                _inValue = False
-            End Try
+            DecimalValueSync.CopyOnce(_inValue, Sub() Value = DecimalValueSync.ToDecimal(newValue))
         End Sub
         ''' Raises or lowers the value by Increment, kept within MinValue..MaxValue.
         Public Sub SpinUp()
@@ -929,15 +878,6 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(IncrementalSearchProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly AddNewButtonPlacementProperty As DependencyProperty = DependencyProperty.Register("AddNewButtonPlacement", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
-        Public Property AddNewButtonPlacement As Object
-            Get
-                Return CType(GetValue(AddNewButtonPlacementProperty), Object)
-            End Get
-            Set(value As Object)
-                SetValue(AddNewButtonPlacementProperty, value)
-            End Set
-        End Property
         Public Shared ReadOnly FilterConditionProperty As DependencyProperty = DependencyProperty.Register("FilterCondition", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing))
         Public Property FilterCondition As Object
             Get
@@ -967,8 +907,13 @@ Namespace DevExpress.Xpf.Editors
 
         ''' The rows the editor offers: ItemsSource when set, else Items.
         Public Function GetItemList() As IList
-            Dim src As Object = ItemsSource
-            If src Is Nothing Then Return _items
+            Return ItemListOf(ItemsSource, _items)
+        End Function
+
+        ''' The rows an editor's source stands for (a DataTable's default view, a list, a list source or
+        ''' any sequence); the editor's own items when there is no source.
+        Friend Shared Function ItemListOf(src As Object, items As IList) As IList
+            If src Is Nothing Then Return items
             If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
             If TypeOf src Is IList Then Return CType(src, IList)
             If TypeOf src Is IListSource Then Return CType(src, IListSource).GetList()
@@ -1163,24 +1108,14 @@ Namespace DevExpress.Xpf.Editors
         End Property
         Public Event SelectedIndexChanged As RoutedEventHandler
         Private ReadOnly _items As New ObservableCollection(Of Object)
-        Private ReadOnly _selectedItems As New ObservableCollection(Of Object)
         Private _selecting As Boolean
         Public ReadOnly Property Items As ObservableCollection(Of Object)
             Get
                 Return _items
             End Get
         End Property
-        Public ReadOnly Property SelectedItems As ObservableCollection(Of Object)
-            Get
-                Return _selectedItems
-            End Get
-        End Property
         Private Function GetItemList() As IList
-            Dim src As Object = ItemsSource
-            If src Is Nothing Then Return _items
-            If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
-            If TypeOf src Is IList Then Return CType(src, IList)
-            Return CType(src, IEnumerable).Cast(Of Object)().ToList()
+            Return LookUpEditBase.ItemListOf(ItemsSource, _items)
         End Function
         Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
             If _selecting Then Return
@@ -1189,8 +1124,6 @@ Namespace DevExpress.Xpf.Editors
             _selecting = True
             Try
                 SelectedItem = If(i >= 0 AndAlso i < list.Count, list(i), Nothing)
-                _selectedItems.Clear()
-                If SelectedItem IsNot Nothing Then _selectedItems.Add(SelectedItem)
                 EditValue = LookUpEditBase.GetMember(SelectedItem, ValueMember)
             Finally
                 _selecting = False
@@ -1356,15 +1289,6 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(ValueProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly PrecisionProperty As DependencyProperty = DependencyProperty.Register("Precision", GetType(Integer), GetType(Calculator), New FrameworkPropertyMetadata(6))
-        Public Property Precision As Integer
-            Get
-                Return CType(GetValue(PrecisionProperty), Integer)
-            End Get
-            Set(value As Integer)
-                SetValue(PrecisionProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class SearchControl
@@ -1394,24 +1318,6 @@ Namespace DevExpress.Xpf.Editors
             End Get
             Set(value As Object)
                 SetValue(FilterCriteriaProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ShowFindButtonProperty As DependencyProperty = DependencyProperty.Register("ShowFindButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
-        Public Property ShowFindButton As Boolean
-            Get
-                Return CType(GetValue(ShowFindButtonProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(ShowFindButtonProperty, value)
-            End Set
-        End Property
-        Public Shared ReadOnly ShowClearButtonProperty As DependencyProperty = DependencyProperty.Register("ShowClearButton", GetType(Boolean), GetType(SearchControl), New FrameworkPropertyMetadata(True))
-        Public Property ShowClearButton As Boolean
-            Get
-                Return CType(GetValue(ShowClearButtonProperty), Boolean)
-            End Get
-            Set(value As Boolean)
-                SetValue(ShowClearButtonProperty, value)
             End Set
         End Property
     End Class
