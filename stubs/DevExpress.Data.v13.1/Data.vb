@@ -16,16 +16,6 @@ Namespace DevExpress.Data
         Custom
         None
     End Enum
-
-    Public Enum UnboundColumnType
-        Bound
-        [Integer]
-        [Decimal]
-        [DateTime]
-        [String]
-        [Boolean]
-        [Object]
-    End Enum
 End Namespace
 
 Namespace DevExpress.XtraEditors.DXErrorProvider

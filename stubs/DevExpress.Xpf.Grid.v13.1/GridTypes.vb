@@ -87,12 +87,6 @@ Namespace DevExpress.Xpf.Grid
         All
     End Enum
 
-    Public Enum GridSummaryItemAlignment
-        [Default]
-        Left
-        Right
-    End Enum
-
     Public Class RowEventArgs
         Inherits RoutedEventArgs
         Public Sub New(rowHandle As Integer, row As Object)

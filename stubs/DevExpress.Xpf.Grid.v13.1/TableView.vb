@@ -245,11 +245,9 @@ Namespace DevExpress.Xpf.Grid
         Public Event FocusedRowHandleChanged As FocusedRowHandleChangedEventHandler
         Public Event CurrentColumnChanged As CurrentColumnChangedEventHandler
         Public Event ShownEditor As RoutedEventHandler
-        Public Event HiddenEditor As RoutedEventHandler
         Private _grid As GridControl
         Private ReadOnly _rowCellMenu As New ObservableCollection(Of Object)
         Private ReadOnly _formatConditions As New ObservableCollection(Of FormatCondition)
-        Private _editing As Boolean
 
         Public Property Grid As GridControl
             Get
@@ -411,22 +409,11 @@ Namespace DevExpress.Xpf.Grid
 
         Public Sub ShowEditor()
             If Not AllowEditing Then Return
-            _editing = True
             RaiseEvent ShownEditor(Me, New RoutedEventArgs())
         End Sub
 
         Public Sub ShowEditor(selectAll As Boolean)
             ShowEditor()
-        End Sub
-
-        Public Sub HideEditor()
-            If Not _editing Then Return
-            _editing = False
-            RaiseEvent HiddenEditor(Me, New RoutedEventArgs())
-        End Sub
-
-        Public Sub PostEditor()
-            If _grid IsNot Nothing Then _grid.RefreshRow(FocusedRowHandle)
         End Sub
 
         Public Sub ScrollIntoView(rowHandle As Integer)

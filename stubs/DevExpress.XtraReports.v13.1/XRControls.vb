@@ -31,14 +31,6 @@ Namespace DevExpress.XtraReports.UI
         Both = Top Or Bottom
     End Enum
 
-    <Flags>
-    Public Enum HorizontalAnchorStyles
-        None = 0
-        Left = 1
-        Right = 2
-        Both = Left Or Right
-    End Enum
-
     Public Enum SummaryRunning
         None = 0
         Group = 1
@@ -446,12 +438,9 @@ Namespace DevExpress.XtraReports.UI
         End Sub
 
         Public Event BeforePrint As PrintEventHandler
-        Public Event AfterPrint As EventHandler
         Public Event TextChanged As EventHandler
-        Public Event PreviewClick As PreviewMouseEventHandler
         Public Event PreviewDoubleClick As PreviewMouseEventHandler
         Public Event PreviewMouseDown As PreviewMouseEventHandler
-        Public Event PreviewMouseUp As PreviewMouseEventHandler
         Public Event PreviewMouseMove As PreviewMouseEventHandler
 
         Protected Overridable Sub OnTextChanged(e As EventArgs)
