@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
@@ -57,22 +58,26 @@ Partial Public Class form_kharid
             Exit Sub
         End If
 
-        Dim filter_new As String = " kod_noe_kharid in(0,1,2,3) and tarikh='" & sql_matn(tarikh_kharid) & "' and shomareh_factor= '" & sql_matn(shomareh_factor) & "' and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
-        Dim filter_old As String = " kod_noe_kharid in(0,1,2,3) and tarikh='" & sql_matn(tarikh_old) & "' and shomareh_factor= '" & sql_matn(shomareh_old) & "' and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
-        If tak_Data("select count(id) from kharid where " & filter_new) > "0" Then
+        Dim filter_new As String = " kod_noe_kharid in(0,1,2,3) and tarikh=@tarikh_new and shomareh_factor= @shomareh_new and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
+        Dim filter_old As String = " kod_noe_kharid in(0,1,2,3) and tarikh=@tarikh_old and shomareh_factor= @shomareh_old and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
+        If tak_Data("select count(id) from kharid where " & filter_new, New SqlParameter("@tarikh_new", tarikh_kharid), New SqlParameter("@shomareh_new", shomareh_factor)) > "0" Then
             If Not msgbox_hazf("با این شماره و تاریخ قبلا فاکتور صادر شده و ثبت شده است . آیا مایلید این فاکتور هم به فاکتور قبلی اضافه شود؟", 4, "کنترل فاکتورها") = 6 Then Exit Sub
         End If
 
         ' The voucher of the old number and date is taken back before the rows move.
-        sqlExecute("update kharid set sabt_hesabdari=0 where " & filter_old)
-        sqlExecute("exec dbo.update_asnad_kharid_kol 3,'" & sql_matn(tarikh_old) & "','" & sql_matn(shomareh_old) & "'")
+        sqlExecute("update kharid set sabt_hesabdari=0 where " & filter_old, New SqlParameter("@tarikh_old", tarikh_old), New SqlParameter("@shomareh_old", shomareh_old))
+        sqlExecute("exec dbo.update_asnad_kharid_kol 3,@tarikh_old,@shomareh_old", New SqlParameter("@tarikh_old", tarikh_old), New SqlParameter("@shomareh_old", shomareh_old))
         Try
-            sqlExecute("update kharid set tarikh='" & sql_matn(tarikh_kharid) & "',shomareh_factor= '" & sql_matn(shomareh_factor) & "' where " & filter_old)
+            sqlExecute("update kharid set tarikh=@tarikh_new,shomareh_factor= @shomareh_new where " & filter_old,
+                       New SqlParameter("@tarikh_new", tarikh_kharid), New SqlParameter("@shomareh_new", shomareh_factor),
+                       New SqlParameter("@tarikh_old", tarikh_old), New SqlParameter("@shomareh_old", shomareh_old))
         Catch ex As Exception
             msgbox1(ex.Message, "پیام سیستم", 1)
             Exit Sub
         End Try
-        sqlExecute("update hesab_asnad_auto set tarikh_factor='" & sql_matn(tarikh_kharid) & "',tarikh='" & sql_matn(tarikh_kharid) & "',shomareh_factor='" & sql_matn(shomareh_factor) & "',atf='" & sql_matn(shomareh_factor) & "' where bayegani='" & sql_matn(sal_mali) & "' and kod_eslah_konandeh =333 and tarikh='" & sql_matn(tarikh_old) & "' and shomareh_factor= '" & sql_matn(shomareh_old) & "'")
+        sqlExecute("update hesab_asnad_auto set tarikh_factor=@tarikh_new,tarikh=@tarikh_new,shomareh_factor=@shomareh_new,atf=@shomareh_new where bayegani=@bayegani and kod_eslah_konandeh =333 and tarikh=@tarikh_old and shomareh_factor= @shomareh_old",
+                   New SqlParameter("@tarikh_new", tarikh_kharid), New SqlParameter("@shomareh_new", shomareh_factor), New SqlParameter("@bayegani", CStr(sal_mali)),
+                   New SqlParameter("@tarikh_old", tarikh_old), New SqlParameter("@shomareh_old", shomareh_old))
 
         shomareh.Text = shomareh_factor
         tarikh_persianDatePicker.text = tarikh_kharid
@@ -159,7 +164,8 @@ Partial Public Class form_kharid
     ''' <summary>Other costs and notes of this purchase (form_frosh_kharid_sayer, kind 1 = purchase).</summary>
     Private Sub form_frosh_kharid_sayer1_MouseDown(sender As Object, e As MouseButtonEventArgs)
         If grid.VisibleRowCount < 1 Or form_frosh_kharid_sayer1.popup_open = True Then Exit Sub
-        Dim mandeh As Double = num(tak_Data("select isnull(sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end),0) from kharid where bayegani='" & sql_matn(sal_mali) & "' and isnull(nahveh_tasvieh,0)<>13 and kod_noe_kharid in(0,1,2,3) and tarikh='" & sql_matn(tarikh_persianDatePicker.text) & "' and shomareh_factor= '" & sql_matn(shomareh.Text) & "'"))
+        Dim mandeh As Double = num(tak_Data("select isnull(sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end),0) from kharid where bayegani=@bayegani and isnull(nahveh_tasvieh,0)<>13 and kod_noe_kharid in(0,1,2,3) and tarikh=@tarikh and shomareh_factor= @shomareh",
+                                            New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)))
         form_frosh_kharid_sayer1.noe_form = 1
         form_frosh_kharid_sayer1.ril_sanad = mandeh
         form_frosh_kharid_sayer1.shomareh_sanad = shomareh.Text
@@ -180,7 +186,8 @@ Partial Public Class form_kharid
             group_fi.ToolTip = Nothing
             Exit Sub
         End If
-        Dim akharin_fi As String = tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / nullif(tedad, 0))) FROM dbo.kharid WHERE (kod_kala = '" & sql_matn(combokala.value_combo) & "') and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)")
+        Dim akharin_fi As String = tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / nullif(tedad, 0))) FROM dbo.kharid WHERE (kod_kala = @kod_kala) and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)",
+                                            New SqlParameter("@kod_kala", combokala.value_combo))
         group_fi.ToolTip = "آخرین فی خرید : " & format_number(num(akharin_fi))
     End Sub
 
@@ -273,7 +280,8 @@ Partial Public Class form_kharid
                 payam_msgbox("اطلاعات کامل نیست")
                 Exit Sub
             End If
-            sqlExecute("update kharid set tedad='" & tedad_jadid.ToString & "',arzesh_kol='" & arzesh_jadid.ToString & "' where id=" & Convert.ToInt64(row("id")).ToString)
+            sqlExecute("update kharid set tedad=@tedad,arzesh_kol=@arzesh_kol where id=@id",
+                       New SqlParameter("@tedad", tedad_jadid), New SqlParameter("@arzesh_kol", arzesh_jadid), New SqlParameter("@id", Convert.ToInt64(row("id"))))
             bastan_popup()
             tarikh_shomareh_old = ""
             grid_update()

@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -30,8 +31,9 @@ Public Class form_kharid_fi_faktori
             " ISNULL(a.ril, 0) AS ril_ghabli, ISNULL(k.darsad_sood, ISNULL(a.darsad_sood, 0)) * 100 AS darsad," &
             " COALESCE(NULLIF(k.pish_farz_1_frosh, 0), a.ril, 0) AS ril_frosh" &
             " FROM dbo.kharid k LEFT OUTER JOIN dbo.kala a ON a.full_kod = k.kod_kala" &
-            " WHERE k.tarikh = N'" & Replace(_tarikh, "'", "''") & "' AND k.shomareh_factor = N'" & _shomareh & "'" &
-            " AND k.kod_noe_kharid IN (0, 1, 2, 3) AND ISNULL(k.mojodi_aval_doreh, 0) = 0 ORDER BY k.id")
+            " WHERE k.tarikh = @tarikh AND k.shomareh_factor = @shomareh" &
+            " AND k.kod_noe_kharid IN (0, 1, 2, 3) AND ISNULL(k.mojodi_aval_doreh, 0) = 0 ORDER BY k.id",
+            New SqlParameter("@tarikh", If(_tarikh, "")), New SqlParameter("@shomareh", CStr(_shomareh)))
         If dt.Rows.Count = 0 Then
             payam_msgbox("کالایی در این فاکتور ثبت نشده است")
             Close()
@@ -71,14 +73,14 @@ Public Class form_kharid_fi_faktori
             msgbox1("امکان ثبت برای شما تعریف نشده", "", 1)
             Exit Sub
         End If
-        Dim ci As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         For Each r As DataRow In dt.Rows
             Dim ril As Double = num(r("ril_frosh").ToString)
             If ril <= 0 Then Continue For
-            Dim darsad_sood As String = (num(r("darsad").ToString) / 100).ToString(ci)
-            Dim kod As String = Replace(r("kod_kala").ToString, "'", "''")
-            sqlExecute("update kala set ril = " & ril.ToString(ci) & ", darsad_sood = " & darsad_sood & " where full_kod = N'" & kod & "'")
-            sqlExecute("update kharid set pish_farz_1_frosh = " & ril.ToString(ci) & ", darsad_sood = " & darsad_sood & " where id = " & CLng(r("id")))
+            Dim darsad_sood As Double = num(r("darsad").ToString) / 100
+            sqlExecute("update kala set ril = @ril, darsad_sood = @darsad_sood where full_kod = @kod",
+                       New SqlParameter("@ril", ril), New SqlParameter("@darsad_sood", darsad_sood), New SqlParameter("@kod", r("kod_kala").ToString))
+            sqlExecute("update kharid set pish_farz_1_frosh = @ril, darsad_sood = @darsad_sood where id = @id",
+                       New SqlParameter("@ril", ril), New SqlParameter("@darsad_sood", darsad_sood), New SqlParameter("@id", CLng(r("id"))))
         Next
         msgbox1("قیمت فروش کالاهای فاکتور ثبت شد", "", 0)
         Close()
