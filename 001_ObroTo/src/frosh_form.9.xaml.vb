@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -30,13 +31,15 @@ Partial Public Class frosh_form
             Exit Sub
         End If
 
-        Dim sharh_daryaft As String = "from daryaft where  bayegani='" & sal_mali & "' and tarikh='" & sql_matn(tarikh_persianDatePicker.text) & "' and shomareh_frosh ='" & sql_matn(shomareh.Text) & "'"
-        If tak_Data("select isnull(sum(1),0) " & sharh_daryaft) > 0 Then
+        Dim sharh_daryaft As String = "from daryaft where  bayegani=@bayegani and tarikh=@tarikh and shomareh_frosh =@shomareh"
+        ' A parameter belongs to one command only, so each call gets its own.
+        Dim p_daryaft = Function() New SqlParameter() {New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)}
+        If tak_Data("select isnull(sum(1),0) " & sharh_daryaft, p_daryaft()) > 0 Then
             ' A receipt blocks deleting the last line of the invoice.
             If grid.VisibleRowCount = 1 Then
-                payam_msgbox(tak_Data("select 'طی قبض شماره '+convert(char(10),shomareh_ghabz_daryaft ) +' تاریخ '+ tarikh_ghabz_daryaft +' دریافتی ثبت شده است . ابتدا دریافتی حذف شود . سپس اقدام به حذف یا اصلاح گردد.' " & sharh_daryaft))
-                shomareh_factor_daryaft = tak_Data("select shomareh_ghabz_daryaft " & sharh_daryaft)
-                tarikh_factor_daryaft = tak_Data("select tarikh_ghabz_daryaft " & sharh_daryaft)
+                payam_msgbox(tak_Data("select 'طی قبض شماره '+convert(char(10),shomareh_ghabz_daryaft ) +' تاریخ '+ tarikh_ghabz_daryaft +' دریافتی ثبت شده است . ابتدا دریافتی حذف شود . سپس اقدام به حذف یا اصلاح گردد.' " & sharh_daryaft, p_daryaft()))
+                shomareh_factor_daryaft = tak_Data("select shomareh_ghabz_daryaft " & sharh_daryaft, p_daryaft())
+                tarikh_factor_daryaft = tak_Data("select tarikh_ghabz_daryaft " & sharh_daryaft, p_daryaft())
                 Exit Sub
             End If
             payam("برای این فروش دریافت انجام شده است", "", 1)
@@ -48,7 +51,7 @@ Partial Public Class frosh_form
             End If
         End If
         Try
-            sqlExecute("delete  frosh  where id = " & CLng(CType(grid.CurrentItem, DataRowView)("id")))
+            sqlExecute("delete  frosh  where id = @id", New SqlParameter("@id", CLng(CType(grid.CurrentItem, DataRowView)("id"))))
             If grid.IsValidRowHandle(view.FocusedRowHandle) Then view.DeleteRow(view.FocusedRowHandle)
             If noe = 0 Then view.Focus()
             update_poz_ril()
@@ -112,7 +115,7 @@ Partial Public Class frosh_form
         Dim shomareh_adad As Long
         If Not Long.TryParse(shomareh.Text, shomareh_adad) Then Exit Sub
         Try
-            sqlExecute(" afzodanihaye_kharid_frosh 2," & shomareh_adad & " ,'" & sql_matn(str_num(tarikh_persianDatePicker.text)) & "' ")
+            sqlExecute("exec afzodanihaye_kharid_frosh 2,@shomareh,@tarikh", New SqlParameter("@shomareh", shomareh_adad), New SqlParameter("@tarikh", str_num(tarikh_persianDatePicker.text)))
         Catch ex As Exception
         End Try
     End Sub
