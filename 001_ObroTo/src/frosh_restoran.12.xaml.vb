@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
@@ -91,8 +92,10 @@ Partial Public Class frosh_restoran
     Private Sub update_poz_ril()
         Try
             Dim ril, ril_daryaft_shod As Double
-            ril = num(tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "'  and frosh_shomareh_factor ='" + Replace(shomareh.Text, "'", "''") + "'  and   noe_frosh in (3,9)  "))
-            ril_daryaft_shod = num(tak_Data("select isnull(sum(ril),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "' and shomareh_frosh ='" + Replace(shomareh.Text, "'", "''") + "'"))
+            ril = num(tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani=@bayegani and  tarikh_frosh =@tarikh  and frosh_shomareh_factor =@shomareh  and   noe_frosh in (3,9)  ",
+                               New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)))
+            ril_daryaft_shod = num(tak_Data("select isnull(sum(ril),0) from daryaft where  bayegani=@bayegani and tarikh=@tarikh and shomareh_frosh =@shomareh",
+                                            New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)))
 
             mandeh_jam.EditValue = ril
             mandeh_pardakht_nashodeh.EditValue = ril - ril_daryaft_shod
@@ -119,7 +122,7 @@ Partial Public Class frosh_restoran
     Private Function combokala_EditValue() As String
         combokalaEditValue = "0"
         If combokalatext > "" Then
-            Dim kod As String = tak_Data("select top(1) full_kod from kala where name=N'" & Replace(combokalatext, "'", "''") & "'")
+            Dim kod As String = tak_Data("select top(1) full_kod from kala where name=@name", New SqlParameter("@name", combokalatext))
             If kod > "" Then combokalaEditValue = kod
         End If
         Return combokalaEditValue
@@ -145,7 +148,7 @@ Partial Public Class frosh_restoran
     ''' The name of section (kala_fehrest tab) tab, or "بخش" and its number when it has none.
     ''' </summary>
     Private Function name_bakhsh(ByVal tab As Integer) As String
-        Dim name_tab As String = tak_Data("select top(1) isnull(name_tab,'') from kala_fehrest where tab=" & tab)
+        Dim name_tab As String = tak_Data("select top(1) isnull(name_tab,'') from kala_fehrest where tab=@tab", New SqlParameter("@tab", tab))
         Return If(name_tab > "", name_tab, "بخش " & tab)
     End Function
 
@@ -159,12 +162,14 @@ Partial Public Class frosh_restoran
             If index_tab = 12 And Val(list_shomareh) > 0 Then tab = CInt(Val(list_shomareh))
             LayoutControl_1.Children.Clear()
             Dim kod_anbar As String = Convert.ToString(combo_noe_anbar.SelectedValue)
-            For Each row As DataRow In databasetable("select kod_kala from kala_fehrest where tab=" & tab & " and isnull(kod_kala,'')<>'' order by radif").Rows
+            For Each row As DataRow In databasetable("select kod_kala from kala_fehrest where tab=@tab and isnull(kod_kala,'')<>'' order by radif", New SqlParameter("@tab", tab)).Rows
                 Dim kala As New frosh_restoran_kala
                 kala.kodanbar = kod_anbar
                 kala.kodkala = row(0).ToString
                 Try
-                    kala.mandeh_mojodi.value_dravirix = tak_Data(" select dbo.darsad_frosh_rozaneh('" & Replace(kala.kodkala, "'", "''") & "','" & Replace(kod_anbar, "'", "''") & "','" & sal_mali & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "',  0, 0)")
+                    kala.mandeh_mojodi.value_dravirix = tak_Data(" select dbo.darsad_frosh_rozaneh(@kod_kala,@kod_anbar,@bayegani,@tarikh,  0, 0)",
+                                                                 New SqlParameter("@kod_kala", kala.kodkala), New SqlParameter("@kod_anbar", kod_anbar),
+                                                                 New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text))
                 Catch ex As Exception
                 End Try
                 Dim click As New kala_restoran_click With {.kala = kala, .form = Me}
@@ -219,8 +224,10 @@ Partial Public Class frosh_restoran
                 Exit Sub
             End If
 
-            sqlExecute("delete  frosh where bayegani='" & sal_mali & "' and  tarikh_frosh='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "' and  frosh_shomareh_factor='" + Replace(shomareh.Text, "'", "''") + "' and noe_frosh =3 and kod_kala=(SELECT TOP(1) full_kod FROM kala where Name Like N'%تخفیف%')")
-            Dim tedad_kol As Double = num(tak_Data("select sum(arzesh_kol) from   frosh where bayegani='" & sal_mali & "' and  tarikh_frosh='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "' and  frosh_shomareh_factor='" + Replace(shomareh.Text, "'", "''") + "' and noe_frosh =3 and left (kod_kala,3)<>'999'"))
+            sqlExecute("delete  frosh where bayegani=@bayegani and  tarikh_frosh=@tarikh and  frosh_shomareh_factor=@shomareh and noe_frosh =3 and kod_kala=(SELECT TOP(1) full_kod FROM kala where Name Like N'%تخفیف%')",
+                       New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
+            Dim tedad_kol As Double = num(tak_Data("select sum(arzesh_kol) from   frosh where bayegani=@bayegani and  tarikh_frosh=@tarikh and  frosh_shomareh_factor=@shomareh and noe_frosh =3 and left (kod_kala,3)<>'999'",
+                                                   New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)))
             combokalatext = tak_Data("SELECT TOP(1) name FROM kala where Name Like N'%تخفیف%'")
 
             Dim takhfif As String = ""
@@ -377,8 +384,9 @@ Partial Public Class frosh_restoran
         Dim rows As DataRowCollection
         Try
             rows = databasetable("SELECT f.frosh_shomareh_factor, MAX(ISNULL(a.name, N'')), SUM(ISNULL(f.arzesh_kol, 0)) FROM frosh f LEFT OUTER JOIN ashkhas a ON f.kod_kharidar = a.id " _
-                                 & " WHERE f.bayegani='" & sal_mali & "' AND f.tarikh_frosh='" & Replace(tarikh, "'", "''") & "' AND NOT f.noe_frosh IN (7,8,333) AND NOT ISNULL(f.noe_ashkhas,0) = 71 " _
-                                 & " GROUP BY f.frosh_shomareh_factor ORDER BY f.frosh_shomareh_factor").Rows
+                                 & " WHERE f.bayegani=@bayegani AND f.tarikh_frosh=@tarikh AND NOT f.noe_frosh IN (7,8,333) AND NOT ISNULL(f.noe_ashkhas,0) = 71 " _
+                                 & " GROUP BY f.frosh_shomareh_factor ORDER BY f.frosh_shomareh_factor",
+                                 New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", If(tarikh, ""))).Rows
         Catch ex As Exception
             payam(ex.Message, "", 1)
             Exit Sub
@@ -477,19 +485,21 @@ Partial Public Class frosh_restoran
                                                             + "LEFT OUTER JOIN (SELECT        tarikh, shomareh_frosh, bayegani, SUM(ISNULL(ril, 0)) AS ril " _
                                                             + " FROM            dbo.daryaft AS daryaft_1 " _
                                                             + " GROUP BY tarikh, shomareh_frosh, bayegani " _
-                                                            + " HAVING (bayegani = N'" & sal_mali & "')) AS daryaft " _
+                                                            + " HAVING (bayegani = @bayegani)) AS daryaft " _
                                                             + "ON dbo.frosh.frosh_shomareh_factor = daryaft.shomareh_frosh AND dbo.frosh.tarikh_frosh = daryaft.tarikh " _
                                                             + "GROUP BY dbo.frosh.tarikh_frosh, dbo.frosh.kod_kharidar, dbo.frosh.bayegani, dbo.frosh.frosh_shomareh_factor, dbo.ashkhas.name " _
-                                                            + "HAVING (MIN(dbo.ashkhas.noe) = 0) AND (dbo.frosh.bayegani = N'" & sal_mali & "')  AND (SUM(dbo.frosh.arzesh_kol) - ISNULL(MAX(daryaft.ril), 0) <> 0) " _
-                                                            + "ORDER BY tarikh DESC, shomareh DESC").Rows
+                                                            + "HAVING (MIN(dbo.ashkhas.noe) = 0) AND (dbo.frosh.bayegani = @bayegani)  AND (SUM(dbo.frosh.arzesh_kol) - ISNULL(MAX(daryaft.ril), 0) <> 0) " _
+                                                            + "ORDER BY tarikh DESC, shomareh DESC",
+                                                            New SqlParameter("@bayegani", CStr(sal_mali))).Rows
             For Each row As DataRow In table
                 Dim tarikh_t As String = row(0).ToString
                 Dim shomareh_t As String = row(1).ToString
                 Dim text_kol As String = ""
                 For Each kala As DataRow In databasetable("SELECT dbo.kala.name as kala , dbo.frosh.tedad AS tedad  " _
                                    + "FROM  dbo.frosh LEFT OUTER JOIN  dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod  " _
-                                   + "WHERE (dbo.frosh.tarikh_frosh = N'" & Replace(tarikh_t, "'", "''") & "') AND (dbo.frosh.bayegani = N'" & sal_mali & "') " _
-                                   + "AND (dbo.frosh.frosh_shomareh_factor = '" & Replace(shomareh_t, "'", "''") & "')").Rows
+                                   + "WHERE (dbo.frosh.tarikh_frosh = @tarikh) AND (dbo.frosh.bayegani = @bayegani) " _
+                                   + "AND (dbo.frosh.frosh_shomareh_factor = @shomareh)",
+                                   New SqlParameter("@tarikh", tarikh_t), New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@shomareh", shomareh_t)).Rows
                     text_kol += kala(0).ToString & "[" & format_number(num(kala(1))) & "]"
                 Next
                 Dim factor As New frosh_tasvieh_nashodeh(tarikh_t, shomareh_t, row(2).ToString, text_kol, row(3).ToString)
@@ -528,7 +538,8 @@ Partial Public Class frosh_restoran
 
     ''' <summary>This user's cash box summary for the invoice date (dbo.gozaresh_sandogh).</summary>
     Private Sub image_sandogh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_sandogh.MouseDown
-        payam_msgbox("    " & tak_Data("select dbo.gozaresh_sandogh('" & sal_mali & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "','" & Replace(CStr(id_user), "'", "''") & "',0)").ToString)
+        payam_msgbox("    " & tak_Data("select dbo.gozaresh_sandogh(@bayegani,@tarikh,@karbar,0)",
+                                      New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@karbar", CStr(id_user))).ToString)
     End Sub
 
     ''' <summary>Returns the invoice: frosh_bargashti records the goods back and pays the customer.</summary>
@@ -548,7 +559,8 @@ Partial Public Class frosh_restoran
     ''' </summary>
     Private Sub form_frosh_kharid_sayer1_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles form_frosh_kharid_sayer1.MouseDown
         If grid.VisibleRowCount < 1 Or form_frosh_kharid_sayer1.popup_open = True Then Exit Sub
-        Dim mandeh As Double = num(tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and noe_frosh in (3,9) and  tarikh_frosh ='" + Replace(tarikh_persianDatePicker.text, "'", "''") + "'  and frosh_shomareh_factor ='" + Replace(shomareh.Text, "'", "''") + "'"))
+        Dim mandeh As Double = num(tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani=@bayegani and noe_frosh in (3,9) and  tarikh_frosh =@tarikh  and frosh_shomareh_factor =@shomareh",
+                                            New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text)))
         form_frosh_kharid_sayer1.ril_sanad = mandeh
         form_frosh_kharid_sayer1.shomareh_sanad = shomareh.Text
         form_frosh_kharid_sayer1.popup_open = True
@@ -575,7 +587,7 @@ Partial Public Class frosh_restoran
                 If InStr(comboashkhas.Text, "متفرقه") > 0 Then
                     payam_msgbox("امکان تغییر برای مشتریان متفرقه  نمی باشد")
                 ElseIf msgbox_eslah(" آیا مایلید این خریدار  از مشتریان عادی به مشتریان ویژه تغییر داده شود ؟    ", 4, "تغییر نوع خریدار") = 6 Then
-                    sqlExecute("update ashkhas set noe=1 where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
+                    sqlExecute("update ashkhas set noe=1 where id=@id", New SqlParameter("@id", comboashkhas.value_combo))
                 End If
             End If
         Catch ex As Exception
@@ -591,10 +603,9 @@ Partial Public Class frosh_restoran
     ''' </summary>
     Private Sub popup_exit_karbar_Opened(sender As Object, e As EventArgs) Handles popup_exit_karbar.Opened
         Try
-            Dim karbar As String = Replace(CStr(id_user), "'", "''")
-            Dim tarikh As String = Replace(tarikh_roz, "'", "''")
-            Dim mojodi As Double = num(tak_Data("select isnull((select sum(isnull(ril,0)) from daryaft where convert(nvarchar(10),bayegani)='" & sal_mali & "' and isnull(nullif(tarikh_ghabz_daryaft,N''),tarikh)='" & tarikh & "' and noe_daryaft in (1,4) and convert(nvarchar(50),isnull(kod_sandoghdar,kod_daryaf_konandeh))='" & karbar & "'),0)" _
-                                                & " - isnull((select sum(isnull(mablagh,0)) from pardakht where convert(nvarchar(10),bayegani)='" & sal_mali & "' and tarikh='" & tarikh & "' and isnull(noe_pardakht,0)<>2 and convert(nvarchar(50),kod_sandoghdar)='" & karbar & "'),0)"))
+            Dim mojodi As Double = num(tak_Data("select isnull((select sum(isnull(ril,0)) from daryaft where convert(nvarchar(10),bayegani)=@bayegani and isnull(nullif(tarikh_ghabz_daryaft,N''),tarikh)=@tarikh and noe_daryaft in (1,4) and convert(nvarchar(50),isnull(kod_sandoghdar,kod_daryaf_konandeh))=@karbar),0)" _
+                                                & " - isnull((select sum(isnull(mablagh,0)) from pardakht where convert(nvarchar(10),bayegani)=@bayegani and tarikh=@tarikh and isnull(noe_pardakht,0)<>2 and convert(nvarchar(50),kod_sandoghdar)=@karbar),0)",
+                                                New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", If(tarikh_roz, "")), New SqlParameter("@karbar", CStr(id_user))))
             text_mojodi_sandogh.EditValue = format_number(mojodi)
             combo_sandoghdar.name_combo = "sandogh"
         Catch ex As Exception
@@ -621,9 +632,9 @@ Partial Public Class frosh_restoran
         If comboashkhas.value_combo = "0" Then Exit Sub
         kharidar_dar_taghir = True
         Try
-            Dim kod As String = Replace(comboashkhas.value_combo, "'", "''")
-            labeladdress.Content = tak_Data("select address from ashkhas where id='" & kod & "'")
-            labelmobile.Content = tak_Data("select mobile_1 from ashkhas where id='" & kod & "'")
+            Dim kod As String = comboashkhas.value_combo
+            labeladdress.Content = tak_Data("select address from ashkhas where id=@id", New SqlParameter("@id", kod))
+            labelmobile.Content = tak_Data("select mobile_1 from ashkhas where id=@id", New SqlParameter("@id", kod))
 
             Dim satr As DataRowView = TryCast(grid.CurrentItem, DataRowView)
             If grid.VisibleRowCount = 0 Or satr Is Nothing Then Exit Sub
@@ -637,12 +648,14 @@ Partial Public Class frosh_restoran
                 comboashkhas.Text = satr("kharidar_name").ToString
                 Exit Sub
             End If
-            If num(tak_Data("select isnull(sum(1),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_frosh ='" & Replace(shomareh.Text, "'", "''") & "'")) > 0 Then
+            If num(tak_Data("select isnull(sum(1),0) from daryaft where  bayegani=@bayegani and tarikh=@tarikh and shomareh_frosh =@shomareh",
+                            New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))) > 0 Then
                 payam_msgbox("از این مشتری  وجه دریافت شده است , برای تغییر نام بایستی  ابتدا  وجوه  دریافتی  برگشت شود")
                 comboashkhas.Text = satr("kharidar_name").ToString
                 Exit Sub
             End If
-            sqlExecute("update frosh set kod_kharidar ='" & kod & "' where bayegani='" & sal_mali & "' and tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    ")
+            sqlExecute("update frosh set kod_kharidar =@kod where bayegani=@bayegani and tarikh_frosh =@tarikh and  frosh_shomareh_factor  = @shomareh  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    ",
+                       New SqlParameter("@kod", kod), New SqlParameter("@bayegani", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", Convert.ToInt32(shomareh.Text)))
             payam_msgbox("  نام خریدار  از   " & satr("kharidar_name").ToString & " به نام " & comboashkhas.Text & "  تغییر داده شد  ")
             name_hesab_daftar = comboashkhas.Text
             kode_hesab_daftar = comboashkhas.value_combo

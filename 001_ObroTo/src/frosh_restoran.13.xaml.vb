@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.ServiceProcess
 Imports System.Windows
 Imports System.Windows.Controls
@@ -87,7 +88,7 @@ Partial Public Class frosh_restoran
                     labels(i).Content = name_bakhsh(tab)
                     lists(i).DisplayMember = "name"
                     lists(i).ValueMember = "full_kod"
-                    lists(i).ItemsSource = databasetable("select f.kod_kala as full_kod, k.name from kala_fehrest f inner join kala k on k.full_kod = f.kod_kala where f.tab=" & tab & " and isnull(f.kod_kala,'')<>'' order by f.radif").DefaultView
+                    lists(i).ItemsSource = databasetable("select f.kod_kala as full_kod, k.name from kala_fehrest f inner join kala k on k.full_kod = f.kod_kala where f.tab=@tab and isnull(f.kod_kala,'')<>'' order by f.radif", New SqlParameter("@tab", tab)).DefaultView
                     lists(i).SelectedIndex = -1
                 Catch ex As Exception
                 End Try
