@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -61,12 +62,12 @@ Class kala_new
         Dim barcode As String = Trim(text_barcode.Text)
 
         ' An item of that name already exists: it is taken as it is.
-        If num(tak_Data("select count(id) from kala where name = N'" & sql_matn(name) & "'")) > 0 Then
+        If num(tak_Data("select count(id) from kala where name = @name", New SqlParameter("@name", name))) > 0 Then
             Module_dadeha.public_name_kala = name
             Close()
             Exit Sub
         End If
-        If barcode > "" AndAlso num(tak_Data("select count(id) from kala where barcode = N'" & sql_matn(barcode) & "'")) > 0 Then
+        If barcode > "" AndAlso num(tak_Data("select count(id) from kala where barcode = @barcode", New SqlParameter("@barcode", barcode))) > 0 Then
             payam_msgbox("این بارکد قبلا برای کالای دیگری تعریف شده است")
             text_barcode.Focus()
             Exit Sub
@@ -83,9 +84,11 @@ Class kala_new
             ' kala_id is the next number in the group and category (as kala_new_add numbers it),
             ' and full_kod is group (3 digits) + category (3) + kala_id (10).
             sqlExecute("insert into kala (groh_kala_id, dasteh_kala_id, kala_id, vahed_meghdari, name, barcode, ril, kala_active) values (" &
-                       groh & "," & dasteh & "," &
-                       "(select isnull((select max(convert(int, kala_id)) + 1 from kala where kala_id < 999999000 and groh_kala_id = " & groh & " and dasteh_kala_id = " & dasteh & "), 1))," &
-                       vahed & ",N'" & sql_matn(name) & "',N'" & sql_matn(barcode) & "'," & ril.ToString(Globalization.CultureInfo.InvariantCulture) & ",1)")
+                       "@groh,@dasteh," &
+                       "(select isnull((select max(convert(int, kala_id)) + 1 from kala where kala_id < 999999000 and groh_kala_id = @groh and dasteh_kala_id = @dasteh), 1))," &
+                       "@vahed,@name,@barcode,@ril,1)",
+                       New SqlParameter("@groh", groh), New SqlParameter("@dasteh", dasteh), New SqlParameter("@vahed", vahed),
+                       New SqlParameter("@name", name), New SqlParameter("@barcode", barcode), New SqlParameter("@ril", ril))
             sqlExecute("update kala set full_kod = (CONVERT([nvarchar](16),(format(CONVERT([int],[groh_kala_id]),'000')+format(CONVERT([int],[dasteh_kala_id]),'000'))+format(CONVERT([int],[kala_id]),'0000000000'))) where isnull(full_kod,'') = ''")
         Catch ex As Exception
             msgbox1(ex.Message, "پیام سیستم", 1)
@@ -103,8 +106,4 @@ Class kala_new
     Private Sub image_exit_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_exit.MouseDown
         Close()
     End Sub
-
-    Private Shared Function sql_matn(ByVal matn As String) As String
-        Return Replace(matn, "'", "''")
-    End Function
 End Class

@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports DevExpress.Xpf.Editors
 
 ''' <summary>
@@ -64,7 +65,7 @@ Partial Public Class karton_adad
         End Get
         Set(value As String)
             _kod_kala = If(value, "")
-            Dim t As DataTable = takdata_execute_table.databasetable("SELECT isnull(v.tedad_kol,0) FROM dbo.kala k LEFT OUTER JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari WHERE k.full_kod = N'" & Replace(_kod_kala, "'", "''") & "'")
+            Dim t As DataTable = takdata_execute_table.databasetable("SELECT isnull(v.tedad_kol,0) FROM dbo.kala k LEFT OUTER JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari WHERE k.full_kod = @kod", New SqlParameter("@kod", _kod_kala))
             _tedad_kol = 0
             If t.Rows.Count > 0 AndAlso IsNumeric(t.Rows(0)(0)) Then _tedad_kol = CDbl(t.Rows(0)(0))
             namayesh_karton()
