@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows.Input
 Imports DevExpress.Xpf.LayoutControl
 
@@ -161,15 +162,18 @@ Partial Public Class MainViewPage
         _tarikh = Replace(Replace(Replace(_tarikh, " ", "_"), ":", ""), "/", "_")
         Dim path As String
         Try
-            path = tak_Data(" SELECT top 1 physical_name AS current_file_location FROM sys.master_files  where CHARINDEX('" & Replace(test_database.name_file, "'", "''") & "'+ '.mdf' ,physical_name)>0 ")
+            path = tak_Data(" SELECT top 1 physical_name AS current_file_location FROM sys.master_files  where CHARINDEX(@nam_file + '.mdf' ,physical_name)>0 ",
+                            New SqlParameter("@nam_file", test_database.name_file))
             path = Mid(path, 1, InStr(path.ToLower, "datamodel") - 2)
         Catch ex As Exception
             path = CurDir()
         End Try
-        path = Replace(path, "'", "''")
+        ' The database name is an identifier and stays in the text; the file and set names are parameters.
         Dim bank As String = Replace(test_database.name_file, "]", "]]")
         Try
-            sqlExecute_time("USE [master]  BACKUP DATABASE [" & bank & "] TO  DISK = N'" & path & "\backup\file_backup" & _tarikh & "_" & Replace(test_database.name_file, "'", "''") & ".MDF.bak ' WITH NOFORMAT, NOINIT,  NAME = N'" & path & "\backup\file_backup" & _tarikh & " Backup', SKIP, NOREWIND, NOUNLOAD,  STATS = 10")
+            sqlExecute_time("USE [master]  BACKUP DATABASE [" & bank & "] TO  DISK = @disk WITH NOFORMAT, NOINIT,  NAME = @nam_backup, SKIP, NOREWIND, NOUNLOAD,  STATS = 10",
+                            New SqlParameter("@disk", path & "\backup\file_backup" & _tarikh & "_" & test_database.name_file & ".MDF.bak "),
+                            New SqlParameter("@nam_backup", path & "\backup\file_backup" & _tarikh & " Backup"))
             msgbox1("عملیات تهیه  بک آپ با موفقیت انجام شد", "", 0)
         Catch ex As Exception
             payam_msgbox(ex.Message)

@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' Re-saving the year's sales after new purchases (form_khadamat, frosh_sabt_mojadad,
 ''' amval_ghabz, masraf_tolid F6).
@@ -11,7 +13,7 @@ Module sabt_mojadad
     ''' </summary>
     Public Sub sabt_mojadad_gh_t_sh_frosh_ba_kharid_jadid_va_update_sanad()
         Dim pmb As New msgbox_wait("درحال ثبت مجدد قیمت تمام شده فروش و صدور اسناد ...", 2, "")
-        takdata_execute_table.sqlExecute_time("exec dbo.ghimat_update " & sal_mali)
+        takdata_execute_table.sqlExecute_time("exec dbo.ghimat_update @sal", New SqlParameter("@sal", sal_mali))
         sabt_automat_faktorha(0)
         msgbox1("قیمت تمام شده فاکتورهای فروش سال مالی با خریدهای جدید مجددا ثبت شد و اسناد بروز شد", , 0)
     End Sub

@@ -265,6 +265,19 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
         End Try
     End Sub
 
+    ''' <summary>sqlExecute_time with the values as parameters (30000-second timeout); any failure is ignored silently.</summary>
+    Sub sqlExecute_time(ByVal Str__Sql As String, ByVal ParamArray parameters As SqlParameter())
+        Try
+            Using Conecto As New SqlConnection(Module_conection.ConnectionString)
+                Dim command As New SqlCommand(Str__Sql, Conecto) With {.CommandTimeout = 30000}
+                command.Parameters.AddRange(parameters)
+                Conecto.Open()
+                command.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
     ''' <summary>databasetable with the values as parameters; on error the table comes back empty.</summary>
     Function databasetable(ByVal sql As String, ByVal ParamArray parameters As SqlParameter()) As DataTable
         Dim dtbl As New DataTable
