@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 Imports DevExpress.Xpf.Charts
@@ -30,8 +31,8 @@ Public Class chart_manabeh
                 " SUM(CASE WHEN moi_id = dbo.moein_auto(241) THEN ISNULL(debit, 0) - ISNULL(credit, 0) ELSE 0 END) AS bank," &
                 " SUM(CASE WHEN moi_id IN (dbo.moein_auto(23900), dbo.moein_auto(23901)) THEN ISNULL(debit, 0) - ISNULL(credit, 0) ELSE 0 END) AS chek," &
                 " SUM(CASE WHEN moi_id = dbo.moein_auto(33901) THEN ISNULL(credit, 0) - ISNULL(debit, 0) ELSE 0 END) AS chek_pardakhtani" &
-                " FROM dbo.hesab_asnad_auto WHERE CONVERT(nvarchar(10), bayegani) = N'" & sal_mali & "'" &
-                " GROUP BY CASE WHEN ISNUMERIC(SUBSTRING(tarikh, 6, 2)) = 1 THEN CONVERT(int, SUBSTRING(tarikh, 6, 2)) ELSE 0 END")
+                " FROM dbo.hesab_asnad_auto WHERE CONVERT(nvarchar(10), bayegani) = @sal" &
+                " GROUP BY CASE WHEN ISNUMERIC(SUBSTRING(tarikh, 6, 2)) = 1 THEN CONVERT(int, SUBSTRING(tarikh, 6, 2)) ELSE 0 END", New SqlParameter("@sal", CStr(sal_mali)))
 
             Dim mah_ha As New DataTable
             mah_ha.Columns.Add("mah", GetType(String))

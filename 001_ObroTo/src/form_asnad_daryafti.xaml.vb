@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -44,14 +45,15 @@ Partial Public Class form_asnad_daryafti
                 sql &= " AND ISNULL(d.tarikh_vagozari, N'') <> N'' AND ISNULL(d.tarikh_vosul_vagozari, N'') = N''"
             Case Else
                 ' Collected ones of the working year only.
-                sql &= " AND ISNULL(d.tarikh_vosul_vagozari, N'') <> N'' AND (dbo.sal_mali(d.tarikh_vosul_vagozari) = N'" & sal_mali & "' OR CONVERT(nvarchar(10), d.bayegani) = N'" & sal_mali & "')"
+                sql &= " AND ISNULL(d.tarikh_vosul_vagozari, N'') <> N'' AND (dbo.sal_mali(d.tarikh_vosul_vagozari) = @sal OR CONVERT(nvarchar(10), d.bayegani) = @sal)"
         End Select
         Return sql & " ORDER BY d.tarikh_chek, d.id"
     End Function
 
     Private Sub namayesh()
         Try
-            Dim dt As DataTable = databasetable(sql_noe())
+            ' @sal is used by the collected view only; the other views leave it unused.
+            Dim dt As DataTable = databasetable(sql_noe(), New SqlParameter("@sal", CStr(sal_mali)))
             grid.ItemsSource = dt
             Dim jam As Double = 0
             For Each r As DataRow In dt.Rows
@@ -124,7 +126,8 @@ Partial Public Class form_asnad_daryafti
             Exit Sub
         End If
         If Not tarikh_ok() Then Exit Sub
-        sqlExecute("update daryaft set tarikh_vagozari = N'" & sql_matn(text_tarikh.Text) & "', kod_bank_vagozari = N'" & sql_matn(combo_bank.SelectedValue.ToString) & "' where id = " & id)
+        sqlExecute("update daryaft set tarikh_vagozari = @tarikh, kod_bank_vagozari = @bank where id = @id",
+                   New SqlParameter("@tarikh", text_tarikh.Text), New SqlParameter("@bank", combo_bank.SelectedValue.ToString), New SqlParameter("@id", id))
         sabt_asnad()
     End Sub
 
@@ -132,7 +135,7 @@ Partial Public Class form_asnad_daryafti
         Dim id As Long = id_jari()
         If id = 0 Then Exit Sub
         If Not tarikh_ok() Then Exit Sub
-        sqlExecute("update daryaft set tarikh_vosul_vagozari = N'" & sql_matn(text_tarikh.Text) & "' where id = " & id)
+        sqlExecute("update daryaft set tarikh_vosul_vagozari = @tarikh where id = @id", New SqlParameter("@tarikh", text_tarikh.Text), New SqlParameter("@id", id))
         sabt_asnad()
     End Sub
 
@@ -141,10 +144,10 @@ Partial Public Class form_asnad_daryafti
         If id = 0 Then Exit Sub
         If msgbox_hazf("آیا مایلید چک فوق به مرحله قبل برگردد ؟", 4, "اصلاح وضعیت چک") <> MessageBoxResult.Yes Then Exit Sub
         If noe = 1 Then
-            sqlExecute("update daryaft set tarikh_vagozari = N'', kod_bank_vagozari = N'' where id = " & id)
+            sqlExecute("update daryaft set tarikh_vagozari = N'', kod_bank_vagozari = N'' where id = @id", New SqlParameter("@id", id))
         Else
             ' A collected cheque goes back to the bank it was handed to, or to the cash box.
-            sqlExecute("update daryaft set tarikh_vosul_vagozari = N'', kod_bank_vagozari = CASE WHEN ISNULL(tarikh_vagozari, N'') = N'' THEN N'' ELSE kod_bank_vagozari END where id = " & id)
+            sqlExecute("update daryaft set tarikh_vosul_vagozari = N'', kod_bank_vagozari = CASE WHEN ISNULL(tarikh_vagozari, N'') = N'' THEN N'' ELSE kod_bank_vagozari END where id = @id", New SqlParameter("@id", id))
         End If
         sabt_asnad()
     End Sub
@@ -167,8 +170,4 @@ Partial Public Class form_asnad_daryafti
         grid_SelectedItemChanged(Nothing, Nothing)
         wind_nemoneh_box.Text = "دریافت ها"
     End Sub
-
-    Private Shared Function sql_matn(ByVal matn As String) As String
-        Return Replace(matn, "'", "''")
-    End Function
 End Class

@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -36,25 +37,27 @@ Public Class moghayerat_bank2
             text_mandeh_bank.Focus()
             Exit Sub
         End If
-        Dim bank As String = Replace(combo_bank.SelectedValue.ToString, "'", "''")
-        Dim tarikh As String = Replace(text_tarikh.Text, "'", "''")
+        Dim bank As String = combo_bank.SelectedValue.ToString
+        Dim tarikh As String = text_tarikh.Text
         Try
             Dim mandeh_daftar As Double = num(tak_Data(
                 "SELECT ISNULL(SUM(ISNULL(debit, 0) - ISNULL(credit, 0)), 0) FROM dbo.hesab_asnad_auto" &
-                " WHERE moi_id = dbo.moein_auto(241) AND CONVERT(nvarchar(20), tafzil_1) = N'" & bank & "'" &
-                " AND CONVERT(nvarchar(10), bayegani) = N'" & sal_mali & "' AND tarikh <= N'" & tarikh & "'"))
+                " WHERE moi_id = dbo.moein_auto(241) AND CONVERT(nvarchar(20), tafzil_1) = @bank" &
+                " AND CONVERT(nvarchar(10), bayegani) = @sal AND tarikh <= @tarikh",
+                New SqlParameter("@bank", bank), New SqlParameter("@sal", CStr(sal_mali)), New SqlParameter("@tarikh", tarikh)))
             Dim dt As DataTable = databasetable(
                 "SELECT N'چک پرداختی پاس نشده' AS noe, -1 AS alamat, p.tarikh, p.shomareh_chek, p.tarikh_chek, COALESCE(a.name, t.name) AS name, p.mablagh, p.sharh" &
                 " FROM dbo.pardakht p LEFT OUTER JOIN dbo.ashkhas a ON a.id = p.kod_daryaft_konandeh LEFT OUTER JOIN dbo.tafzil t ON t.id = p.kod_daryaft_konandeh" &
-                " WHERE p.noe_pardakht = 2 AND CONVERT(nvarchar(20), p.kod_pardakht_konandeh) = N'" & bank & "'" &
-                " AND ISNULL(p.tarikh_chek, N'') <= N'" & tarikh & "' AND (ISNULL(p.tarikh_pass_chek, N'') = N'' OR p.tarikh_pass_chek > N'" & tarikh & "')" &
+                " WHERE p.noe_pardakht = 2 AND CONVERT(nvarchar(20), p.kod_pardakht_konandeh) = @bank" &
+                " AND ISNULL(p.tarikh_chek, N'') <= @tarikh AND (ISNULL(p.tarikh_pass_chek, N'') = N'' OR p.tarikh_pass_chek > @tarikh)" &
                 " UNION ALL " &
                 "SELECT N'چک دریافتی وصول نشده', 1, d.tarikh, d.shomareh_chek, d.tarikh_chek, COALESCE(a.name, t.name), d.ril, d.sharh" &
                 " FROM dbo.daryaft d LEFT OUTER JOIN dbo.ashkhas a ON a.id = d.kod_pardakht_konandeh LEFT OUTER JOIN dbo.tafzil t ON t.id = d.kod_pardakht_konandeh" &
-                " WHERE d.noe_daryaft IN (3, 6, 12) AND CONVERT(nvarchar(20), d.kod_bank_vagozari) = N'" & bank & "'" &
-                " AND ISNULL(d.tarikh_vagozari, N'') <> N'' AND d.tarikh_vagozari <= N'" & tarikh & "' AND ISNULL(d.tarikh_chek, N'') <= N'" & tarikh & "'" &
-                " AND (ISNULL(d.tarikh_vosul_vagozari, N'') = N'' OR d.tarikh_vosul_vagozari > N'" & tarikh & "')" &
-                " ORDER BY 1, 5")
+                " WHERE d.noe_daryaft IN (3, 6, 12) AND CONVERT(nvarchar(20), d.kod_bank_vagozari) = @bank" &
+                " AND ISNULL(d.tarikh_vagozari, N'') <> N'' AND d.tarikh_vagozari <= @tarikh AND ISNULL(d.tarikh_chek, N'') <= @tarikh" &
+                " AND (ISNULL(d.tarikh_vosul_vagozari, N'') = N'' OR d.tarikh_vosul_vagozari > @tarikh)" &
+                " ORDER BY 1, 5",
+                New SqlParameter("@bank", bank), New SqlParameter("@tarikh", tarikh))
             grid.ItemsSource = dt
             Dim chek_pardakhti, chek_daryafti As Double
             For Each r As DataRow In dt.Rows

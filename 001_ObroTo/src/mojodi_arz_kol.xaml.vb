@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -16,7 +17,7 @@ Public Class mojodi_arz_kol
     End Sub
 
     Private Sub mojodi_arz_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        Dim tarikh As String = Replace(tarikh_roz_sal(), "'", "''")
+        Dim tarikh As String = tarikh_roz_sal()
         lab_tarikh.Content = tarikh
         Try
             grid.ItemsSource = databasetable(
@@ -24,10 +25,10 @@ Public Class mojodi_arz_kol
                 " ISNULL(d.tedad, 0) - ISNULL(p.tedad, 0) AS mandeh, ISNULL(d.ril, 0) AS ril_daryaft, ISNULL(p.ril, 0) AS ril_pardakht" &
                 " FROM dbo.tafzil t" &
                 " LEFT OUTER JOIN (SELECT noe_daryaft AS kod, SUM(ISNULL(TRY_CONVERT(float, shomareh_chek), 0)) AS tedad, SUM(ISNULL(ril, 0)) AS ril FROM dbo.daryaft" &
-                "   WHERE ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh) <= N'" & tarikh & "' GROUP BY noe_daryaft) d ON d.kod = t.id" &
+                "   WHERE ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh) <= @tarikh GROUP BY noe_daryaft) d ON d.kod = t.id" &
                 " LEFT OUTER JOIN (SELECT noe_pardakht AS kod, SUM(ISNULL(TRY_CONVERT(float, shomareh_chek), 0)) AS tedad, SUM(ISNULL(mablagh, 0)) AS ril FROM dbo.pardakht" &
-                "   WHERE tarikh <= N'" & tarikh & "' GROUP BY noe_pardakht) p ON p.kod = t.id" &
-                " WHERE t.tepe = 12 ORDER BY t.id")
+                "   WHERE tarikh <= @tarikh GROUP BY noe_pardakht) p ON p.kod = t.id" &
+                " WHERE t.tepe = 12 ORDER BY t.id", New SqlParameter("@tarikh", tarikh))
         Catch ex As Exception
             msgbox1(ex.Message, "پیام سیستم", 1)
         End Try

@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -63,7 +64,7 @@ Public Class sardkhaneh
                 "SELECT i.id, i.tarikh, i.kod_kala, k.name AS name_kala, i.noe_box, s.name_salon," &
                 " CASE WHEN i.in_out = 1 THEN i.vazn ELSE 0 END AS vazn_vared, CASE WHEN i.in_out = 0 THEN i.vazn ELSE 0 END AS vazn_sader, i.in_out, i.vazn, i.sharh" &
                 " FROM dbo.sard_in_out i LEFT OUTER JOIN dbo.kala k ON k.full_kod = i.kod_kala LEFT OUTER JOIN dbo.sard_salon s ON s.id = i.noe_box" &
-                " WHERE i.id_gharardad = " & id & " ORDER BY i.tarikh, i.id")
+                " WHERE i.id_gharardad = @id ORDER BY i.tarikh, i.id", New SqlParameter("@id", id))
             grid_in_out.ItemsSource = dt
             ' Rent: each movement changes the weight in store from its date; the weight held
             ' between two dates is charged for the days between them, up to the working date.
@@ -115,9 +116,9 @@ Public Class sardkhaneh
             text_ril_kilo.Focus()
             Exit Sub
         End If
-        sqlExecute("INSERT INTO sard_gharardad (kod_moshtari, tarikh, ril_kilo_roz, sharh, bayegani) VALUES (N'" &
-                   sql_matn(combo_moshtari.SelectedValue.ToString) & "', N'" & sql_matn(text_tarikh.Text) & "', " &
-                   ril_kilo.ToString(Globalization.CultureInfo.InvariantCulture) & ", N'" & sql_matn(text_sharh.Text) & "', N'" & sal_mali & "')")
+        sqlExecute("INSERT INTO sard_gharardad (kod_moshtari, tarikh, ril_kilo_roz, sharh, bayegani) VALUES (@kod_moshtari, @tarikh, @ril_kilo_roz, @sharh, @sal)",
+                   New SqlParameter("@kod_moshtari", combo_moshtari.SelectedValue.ToString), New SqlParameter("@tarikh", text_tarikh.Text),
+                   New SqlParameter("@ril_kilo_roz", ril_kilo), New SqlParameter("@sharh", text_sharh.Text), New SqlParameter("@sal", CStr(sal_mali)))
         namayesh_gharardad()
     End Sub
 
@@ -146,9 +147,10 @@ Public Class sardkhaneh
         Dim salon As String = "0"
         If combo_salon.SelectedValue IsNot Nothing Then salon = combo_salon.SelectedValue.ToString
         sardkhaneh_gharardad_salon = salon
-        sqlExecute("INSERT INTO sard_in_out (id_gharardad, tarikh, kod_kala, noe_box, in_out, vazn, sharh) VALUES (" & id & ", N'" &
-                   sql_matn(text_tarikh.Text) & "', N'" & sql_matn(combo_kala.SelectedValue.ToString) & "', " & CInt(num(salon)) & ", " &
-                   in_out & ", " & vazn.ToString(Globalization.CultureInfo.InvariantCulture) & ", N'" & sql_matn(text_sharh.Text) & "')")
+        sqlExecute("INSERT INTO sard_in_out (id_gharardad, tarikh, kod_kala, noe_box, in_out, vazn, sharh) VALUES (@id, @tarikh, @kod_kala, @noe_box, @in_out, @vazn, @sharh)",
+                   New SqlParameter("@id", id), New SqlParameter("@tarikh", text_tarikh.Text), New SqlParameter("@kod_kala", combo_kala.SelectedValue.ToString),
+                   New SqlParameter("@noe_box", CInt(num(salon))), New SqlParameter("@in_out", in_out), New SqlParameter("@vazn", vazn),
+                   New SqlParameter("@sharh", text_sharh.Text))
         Dim satr As Integer = view.FocusedRowHandle
         namayesh_gharardad()
         view.FocusedRowHandle = satr
@@ -165,7 +167,7 @@ Public Class sardkhaneh
     Private Sub button_hazf_Click(sender As Object, e As RoutedEventArgs) Handles button_hazf.Click
         If grid_in_out.CurrentItem Is Nothing Then Exit Sub
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", 4, "حذف رکورد") <> MessageBoxResult.Yes Then Exit Sub
-        sqlExecute("DELETE sard_in_out WHERE id = " & CLng(CType(grid_in_out.CurrentItem, DataRowView)("id")))
+        sqlExecute("DELETE sard_in_out WHERE id = @id", New SqlParameter("@id", CLng(CType(grid_in_out.CurrentItem, DataRowView)("id"))))
         Dim satr As Integer = view.FocusedRowHandle
         namayesh_gharardad()
         view.FocusedRowHandle = satr
@@ -174,8 +176,4 @@ Public Class sardkhaneh
     Private Sub image_refresh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_refresh.MouseDown
         namayesh_gharardad()
     End Sub
-
-    Private Shared Function sql_matn(ByVal matn As String) As String
-        Return Replace(matn, "'", "''")
-    End Function
 End Class
