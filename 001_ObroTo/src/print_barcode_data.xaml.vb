@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 Imports DevExpress.XtraReports.UI
@@ -33,13 +34,14 @@ Public Class print_barcode_data
             sql = "SELECT a.full_kod, a.name, COALESCE(NULLIF(LTRIM(RTRIM(a.barcode)), N''), a.full_kod) AS barcode, ISNULL(a.ril, 0) AS ril," &
                   " CONVERT(int, CEILING(SUM(ISNULL(k.tedad, 0)))) AS tedad" &
                   " FROM dbo.kharid k INNER JOIN dbo.kala a ON a.full_kod = k.kod_kala" &
-                  " WHERE k.mojodi_aval_doreh = 1 AND k.bayegani = N'" & sal_mali & "'" &
+                  " WHERE k.mojodi_aval_doreh = 1 AND k.bayegani = @sal" &
                   " GROUP BY a.full_kod, a.name, a.barcode, a.ril ORDER BY a.name"
         Else
             sql = "SELECT full_kod, name, COALESCE(NULLIF(LTRIM(RTRIM(barcode)), N''), full_kod) AS barcode, ISNULL(ril, 0) AS ril, 0 AS tedad" &
                   " FROM dbo.kala WHERE ISNULL(kala_active, 1) = 1 AND LEFT(full_kod, 3) <> '999' ORDER BY name"
         End If
-        dt = databasetable(sql)
+        ' @sal is used by the opening-stock list (noe 2) only.
+        dt = databasetable(sql, New SqlParameter("@sal", CStr(sal_mali)))
         If _kod_kala > "" AndAlso _tedad > 0 Then
             For Each r As DataRow In dt.Select("full_kod = '" & Replace(_kod_kala, "'", "''") & "'")
                 r("tedad") = _tedad

@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports DevExpress.XtraReports.UI
 
 ''' <summary>
@@ -14,7 +15,7 @@ Partial Public Class print_fish
             "isnull(s.sayer_kosorat,0)+isnull(s.bedehi,0) AS ril_bedehi, a.name, g.name_groh " &
             "FROM dbo." & jadval & " s LEFT OUTER JOIN dbo.ashkhas a ON s.id_ashkhas = a.id " &
             "LEFT OUTER JOIN dbo.hoghogh_groh g ON s.kod_groh = g.id_groh " &
-            "WHERE s.kod_groh = " & kod_groh.ToString & If(mah > 0, " AND s.mah = " & mah.ToString, "") &
+            "WHERE s.kod_groh = @kod_groh" & If(mah > 0, " AND s.mah = @mah", "") &
             " ORDER BY s.id_ashkhas, s.mah"
         nam_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
         ' As on the payroll screen, the last row of the item definitions names the items; a
@@ -25,7 +26,7 @@ Partial Public Class print_fish
                 If rel.ItemArray.Length > i + 1 Then item_ha(i).Text = rel.ItemArray(i + 1).ToString
             Next
         Next
-        DataSource = databasetable(sel)
+        DataSource = databasetable(sel, New SqlParameter("@kod_groh", kod_groh), New SqlParameter("@mah", mah))
         Using tool As New ReportPrintTool(Me)
             tool.ShowRibbonPreviewDialog()
         End Using

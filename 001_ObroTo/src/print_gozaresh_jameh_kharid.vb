@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' Purchase summary of a period (form_mojodi_anabarha): per item its first four purchases and its last one
 ''' in the period (seller, date, quantity, rials and unit price of each), from the purchase rows of
@@ -18,15 +20,16 @@ Public Class print_gozaresh_jameh_kharid
             "FROM (SELECT g.kod_kala, g.tarikh, g.tedad, g.ril, ISNULL(h.name, '') AS froshandeh, " &
             "ROW_NUMBER() OVER (PARTITION BY g.kod_kala ORDER BY g.tarikh, g.shomareh_factor, g.id) AS radif, " &
             "COUNT(*) OVER (PARTITION BY g.kod_kala) AS tedad_radif " &
-            "FROM dbo.gardesh_kala(N'" & sal_mali.ToString & "') g LEFT OUTER JOIN dbo.kala k ON k.full_kod = g.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
+            "FROM dbo.gardesh_kala(@sal) g LEFT OUTER JOIN dbo.kala k ON k.full_kod = g.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
             "LEFT OUTER JOIN dbo.tafzil_hesab h ON h.id = g.kod_hesab " &
-            "WHERE g.jahat = 1 AND g.aval_doreh = 0 AND g.tarikh >= N'" & Replace(tarikh_az, "'", "''") & "' AND g.tarikh <= N'" & Replace(tarikh_ta, "'", "''") & "' " &
-            "AND " & sharth_anbar_gorouh(kod_anbar, gorouh) & ") kh " &
+            "WHERE g.jahat = 1 AND g.aval_doreh = 0 AND g.tarikh >= @tarikh_az AND g.tarikh <= @tarikh_ta " &
+            "AND " & sharth_anbar_gorouh() & ") kh " &
             "LEFT OUTER JOIN dbo.kala k ON k.full_kod = kh.kod_kala LEFT OUTER JOIN dbo.tafzil t ON t.id = k.groh_kala_id " &
             "LEFT OUTER JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari " &
             "GROUP BY kh.kod_kala ORDER BY MAX(t.name), MAX(k.name)"
         name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
-        por_kardan(databasetable(sel))
+        por_kardan(databasetable(sel, parameterha_anbar_gorouh(kod_anbar, gorouh,
+            New SqlParameter("@sal", CStr(sal_mali)), New SqlParameter("@tarikh_az", tarikh_az), New SqlParameter("@tarikh_ta", tarikh_ta))))
         Using tool As New DevExpress.XtraReports.UI.ReportPrintTool(Me)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()

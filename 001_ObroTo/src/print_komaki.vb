@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' Helpers shared by the report classes (print_*).
 ''' </summary>
@@ -27,12 +29,21 @@ Module print_komaki
     ''' <summary>
     ''' The filter of the warehouse reports over dbo.gardesh_kala (alias g, item group tafzil alias t):
     ''' kod_anbar "" or "0" = every warehouse; gorouh "" or "*" = every item group, else part of the group name.
+    ''' The values travel as the parameters @kod_anbar and @gorouh, which parameterha_anbar_gorouh makes.
     ''' </summary>
-    Function sharth_anbar_gorouh(kod_anbar As String, gorouh As String) As String
-        Dim anbar As String = Replace(kod_anbar, "'", "''")
-        Dim groh As String = Replace(gorouh, "'", "''")
-        Return "(N'" & anbar & "' IN (N'', N'0') OR g.kod_anbar = N'" & anbar & "') " &
-            "AND (N'" & groh & "' IN (N'', N'*') OR t.name LIKE N'%" & groh & "%') "
+    Function sharth_anbar_gorouh() As String
+        Return "(@kod_anbar IN (N'', N'0') OR g.kod_anbar = @kod_anbar) " &
+            "AND (@gorouh IN (N'', N'*') OR t.name LIKE N'%' + @gorouh + N'%') "
+    End Function
+
+    ''' <summary>
+    ''' The statement's other parameters followed by @kod_anbar and @gorouh of sharth_anbar_gorouh.
+    ''' </summary>
+    Function parameterha_anbar_gorouh(kod_anbar As String, gorouh As String, ParamArray sayer As SqlParameter()) As SqlParameter()
+        Dim list As New List(Of SqlParameter)(sayer)
+        list.Add(New SqlParameter("@kod_anbar", kod_anbar))
+        list.Add(New SqlParameter("@gorouh", gorouh))
+        Return list.ToArray()
     End Function
 
 End Module

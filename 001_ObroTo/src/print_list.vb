@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' Payroll list of one work group (hoghogh): each person's pay, deductions and net pay of the year
 ''' from _hoghogh_sal, with the group's totals.
@@ -9,10 +11,10 @@ Public Class print_list
         Dim sel As String = "SELECT ROW_NUMBER() OVER (ORDER BY s.id_ashkhas, s.mah) AS radif, s.id_ashkhas, a.name, s.mah, s.tedad_roz, " &
             "s.jam_hoghogh, s.jam_kosorat, s.jam_pardakht " &
             "FROM dbo._hoghogh_sal s LEFT OUTER JOIN dbo.ashkhas a ON s.id_ashkhas = a.id " &
-            "WHERE s.kod_groh = " & kod_groh.ToString & " ORDER BY s.id_ashkhas, s.mah"
+            "WHERE s.kod_groh = @kod_groh ORDER BY s.id_ashkhas, s.mah"
         name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
-        name_groh.Text = tak_Data("select top(1) name_groh from hoghogh_groh where id_groh = " & kod_groh.ToString)
-        por_kardan(databasetable(sel))
+        name_groh.Text = tak_Data("select top(1) name_groh from hoghogh_groh where id_groh = @kod_groh", New SqlParameter("@kod_groh", kod_groh))
+        por_kardan(databasetable(sel, New SqlParameter("@kod_groh", kod_groh)))
         Using tool As New DevExpress.XtraReports.UI.ReportPrintTool(Me)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()

@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' Profit-and-loss statement of the fiscal year (menu Tite_423): the balance of every income and expense
 ''' account (moein codes 4 to 9) from the voucher lines, without the closing voucher (noe 10, tafzil_1 27),
@@ -10,13 +12,13 @@ Public Class print_sood_zian
         Dim sel As String = "SELECT h.moi_id, MAX(m.moi_title) AS moi_title, SUM(ISNULL(h.debit, 0)) AS bedehkar, SUM(ISNULL(h.credit, 0)) AS bestankar, " &
             "SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0)) AS mablagh " &
             "FROM dbo.hesab_asnad_auto h LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id " &
-            "WHERE CONVERT(nvarchar(10), h.bayegani) = N'" & sal_mali.ToString & "' " &
+            "WHERE CONVERT(nvarchar(10), h.bayegani) = @sal " &
             "AND LEFT(CONVERT(nvarchar(20), h.moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8', N'9') " &
             "AND NOT (ISNULL(h.noe, 0) = 10 AND ISNULL(h.tafzil_1, 0) = 27) " &
             "GROUP BY h.moi_id HAVING SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0)) <> 0 ORDER BY h.moi_id"
         name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")
         tarikh.Text = tarikh_roz
-        por_kardan(databasetable(sel))
+        por_kardan(databasetable(sel, New SqlParameter("@sal", CStr(sal_mali))))
         Using tool As New DevExpress.XtraReports.UI.ReportPrintTool(Me)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()

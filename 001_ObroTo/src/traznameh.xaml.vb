@@ -1,4 +1,5 @@
 Imports System.Data
+Imports System.Data.SqlClient
 Imports System.Windows
 Imports System.Windows.Input
 
@@ -25,11 +26,12 @@ Public Class traznameh
         Try
             Dim kod_sod_zian As String = tak_Data("SELECT top(1) [id] FROM hesab_moi where sanad_auto = 441")
             Dim node As String = file_dll_read("traznameh")
-            node = Replace(node, "kod_sod_zian_jari", kod_sod_zian)
-            ' sal_mali_old first: the shorter token is inside it.
-            node = Replace(node, "sal_mali_old", (sal_mali - 1).ToString)
-            node = Replace(node, "sal_mali", sal_mali.ToString)
-            Dim dt As DataTable = databasetable(node)
+            ' The script's quoted tokens become parameters.
+            node = Replace(node, "N'kod_sod_zian_jari'", "@kod_sod_zian")
+            node = Replace(node, "N'sal_mali_old'", "@sal_ghabl")
+            node = Replace(node, "N'sal_mali'", "@sal")
+            Dim dt As DataTable = databasetable(node, New SqlParameter("@kod_sod_zian", kod_sod_zian),
+                                                New SqlParameter("@sal", CStr(sal_mali)), New SqlParameter("@sal_ghabl", CStr(sal_mali - 1)))
 
             Dim natijeh As New DataTable
             natijeh.Columns.Add("bakhsh", GetType(String))
