@@ -391,8 +391,7 @@ Partial Public Class Sharik_MainWindows
                 Dim current_file_location As String
                 Try
 
-                    current_file_location = tak_data(" SELECT top 1 physical_name AS current_file_location FROM sys.master_files  where CHARINDEX(@nam_file + '.mdf' ,physical_name)>0 ",
-                                                     New SqlParameter("@nam_file", test_database.name_file))
+                    current_file_location = tak_data(" SELECT top 1 physical_name AS current_file_location FROM sys.master_files  where CHARINDEX('" & test_database.name_file & "'+ '.mdf' ,physical_name)>0 ")
                     Dim _position As Integer = InStr(current_file_location.ToLower, "datamodel")
                     ' InStr returns 0 when "datamodel" is absent, so Mid gets a negative length
                     ' and throws. The catch then falls back to CurDir(). Otherwise the path is cut
@@ -409,9 +408,7 @@ Partial Public Class Sharik_MainWindows
                     ' NOINIT appends to the target file, and the timestamp in _tarikh keeps each
                     ' exit's file name distinct. SQL Server needs the backup folder to already
                     ' exist.
-                    sqlExecute_time("USE [master]  BACKUP DATABASE [" & test_database.name_file & "] TO  DISK = @disk WITH NOFORMAT, NOINIT,  NAME = @nam_backup, SKIP, NOREWIND, NOUNLOAD,  STATS = 10",
-                                    New SqlParameter("@disk", current_file_location & "\backup\file_backup" & _tarikh & "_" & test_database.name_file & ".MDF.bak "),
-                                    New SqlParameter("@nam_backup", current_file_location & "\backup\file_backup" & _tarikh & " Backup"))
+                    sqlExecute_time("USE [master]  BACKUP DATABASE [" & test_database.name_file & "] TO  DISK = N'" & current_file_location & "\backup\file_backup" & _tarikh & "_" & test_database.name_file & ".MDF.bak ' WITH NOFORMAT, NOINIT,  NAME = N'" & current_file_location & "\backup\file_backup" & _tarikh & " Backup', SKIP, NOREWIND, NOUNLOAD,  STATS = 10")
                     msgbox1("عملیات تهیه  بک آپ با موفقیت انجام شد", "", 0)
 
                 Catch ex As Exception
