@@ -254,22 +254,18 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
 
     ''' <summary>sqlExecute with the values as parameters; any failure is ignored silently.</summary>
     Sub sqlExecute(ByVal Str__Sql As String, ByVal ParamArray parameters As SqlParameter())
-        Try
-            Using Conecto As New SqlConnection(Module_conection.ConnectionString)
-                Dim command As New SqlCommand(Str__Sql, Conecto) With {.CommandTimeout = 3000}
-                command.Parameters.AddRange(parameters)
-                Conecto.Open()
-                command.ExecuteNonQuery()
-            End Using
-        Catch ex As Exception
-        End Try
+        ejra_ba_parameter(Str__Sql, 3000, parameters)
     End Sub
 
     ''' <summary>sqlExecute_time with the values as parameters (30000-second timeout); any failure is ignored silently.</summary>
     Sub sqlExecute_time(ByVal Str__Sql As String, ByVal ParamArray parameters As SqlParameter())
+        ejra_ba_parameter(Str__Sql, 30000, parameters)
+    End Sub
+
+    Private Sub ejra_ba_parameter(ByVal Str__Sql As String, ByVal timeout As Integer, ByVal parameters As SqlParameter())
         Try
             Using Conecto As New SqlConnection(Module_conection.ConnectionString)
-                Dim command As New SqlCommand(Str__Sql, Conecto) With {.CommandTimeout = 30000}
+                Dim command As New SqlCommand(Str__Sql, Conecto) With {.CommandTimeout = timeout}
                 command.Parameters.AddRange(parameters)
                 Conecto.Open()
                 command.ExecuteNonQuery()
