@@ -32,11 +32,15 @@ Public Class Login
         Catch ex As Exception
             ConnectionString = ""
         End Try
-        If ConnectionString = "" Then
-            bank_vasl()
-        Else
-            fehrest_karbaran()
-        End If
+        If ConnectionString <> "" Then fehrest_karbaran()
+    End Sub
+
+    ''' <summary>
+    ''' The connect window opens once this window is shown: opened before ShowDialog, it would be
+    ''' disabled with the other windows.
+    ''' </summary>
+    Private Sub Login_ContentRendered(sender As Object, e As EventArgs) Handles Me.ContentRendered
+        If ConnectionString = "" Then bank_vasl()
     End Sub
 
     ''' <summary>
@@ -133,6 +137,8 @@ Public Class Login
             conent_user_to_data(id_user.ToString, pass_user.Password)
         End If
 
+        ' The company database, which the backups and the restore name.
+        test_database.name_file = New SqlConnectionStringBuilder(ConnectionString).InitialCatalog
         payam_nasb = chek_Decoding_dectop()
         vorod_ok = True
         RaiseEvent menuEvent()

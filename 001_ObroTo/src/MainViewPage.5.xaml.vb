@@ -42,6 +42,8 @@ Partial Public Class MainViewPage
         label_name_sherkat.Content = name_sherkat
         label_salmali2.Content = name_user
         noe_menu = num_Integer(read_Write_IniFile("main", "noe_menu", noe_menu.ToString, False))
+        ' The tiles hidden by kind of business (cold store) need it before the main window's data_entry.
+        noe_faaliat = num_Integer(tak_Data("select isnull(noe_faaliat,0) from options"))
         titr_remove_insert()
         menu_noe_model()
         titl_color()
@@ -316,6 +318,11 @@ Partial Public Class MainViewPage
     Private Sub Tite_502_Click(sender As Object, e As RoutedEventArgs) Handles Tite_502.Click
         Dim th As New user_pass_chang()
         th.Show()
+    End Sub
+
+    Private Sub Tite_504_Click(sender As Object, e As RoutedEventArgs) Handles Tite_504.Click
+        Dim splesh As New SplashScreen1()
+        splesh.Show()
     End Sub
 #End Region
 

@@ -42,7 +42,7 @@ Public Class Login_to_data
     Private Sub Get_ServerList()
 
         textBox_login.Text = "lanvatro"
-        textBox_password.Password = "SQL_PASSWORD_PLACEHOLDER"
+        textBox_password.Password = "DB_PASSWORD_PLACEHOLDER"
         Dim ds As String = ""
         Try
             ds = read_Write_IniFile("sqlservername", "name", ".\SQLEXPRESS", False)
@@ -90,7 +90,7 @@ Public Class Login_to_data
 
 
         Dim user As String = "lanvatro"
-        Dim qu As String = "USE [master] " & " CREATE LOGIN [" & user & "] WITH PASSWORD=N'SQL_PASSWORD_PLACEHOLDER'" & _
+        Dim qu As String = "USE [master] " & " CREATE LOGIN [" & user & "] WITH PASSWORD=N'DB_PASSWORD_PLACEHOLDER'" & _
        " , DEFAULT_DATABASE=[master], CHECK_EXPIRATION=OFF, CHECK_POLICY=OFF " & _
 " ALTER SERVER ROLE [bulkadmin] ADD MEMBER [" & user & "] " & _
  " ALTER SERVER ROLE [dbcreator] ADD MEMBER [" & user & "] " & _
@@ -133,7 +133,7 @@ Public Class Login_to_data
             Me.text_payam.Text = ex.Message
         End Try
         Try
-            qu = "ALTER LOGIN [lanvatro] WITH PASSWORD='SQL_PASSWORD_PLACEHOLDER'"
+            qu = "ALTER LOGIN [lanvatro] WITH PASSWORD='DB_PASSWORD_PLACEHOLDER'"
             qu1 = "ALTER LOGIN [1002] WITH PASSWORD='1'"
             Dim t1 As String
             t1 = get_Data(qu, Connection_String)
@@ -195,7 +195,7 @@ Public Class Login_to_data
             payam_msgbox(ex.Message)
         End Try
         Try
-            ConnectionString = Replace(Replace(My.Computer.FileSystem.ReadAllText(server_dir() & "\DataModel\server.txt"), "userpass", "SQL_PASSWORD_PLACEHOLDER"), "username", "lanvatro")
+            ConnectionString = Replace(Replace(My.Computer.FileSystem.ReadAllText(server_dir() & "\DataModel\server.txt"), "userpass", "DB_PASSWORD_PLACEHOLDER"), "username", "lanvatro")
 
             sa_pass_active()
         Catch ex As Exception

@@ -357,8 +357,8 @@ Module module_ramz
             sql = "ALTER LOGIN [" & name & "] WITH PASSWORD='" & pass_sql & "'"
             sqlExecute_super(sql)
             ConnectionString = My.Computer.FileSystem.ReadAllText(serverdir.server_dir & "\DataModel\server.txt")
-            ConnectionString = Replace(ConnectionString, "userpass", "YOUR_SQL_PASSWORD")
-            ConnectionString = Replace(ConnectionString, "username", "appadmin")
+            ConnectionString = Replace(ConnectionString, "userpass", "DB_PASSWORD_PLACEHOLDER")
+            ConnectionString = Replace(ConnectionString, "username", "lanvatro")
             conent_user_to_data(name, pass)
             takdata_execute_table.sqlExecute("   update acc_user set user_noe =1 where id in " & _
             " ( select top(1)  id  from acc_user where  " & _
@@ -395,8 +395,8 @@ Module module_ramz
     Public Sub conent_to_data()
         Dim con_str As String
         con_str = My.Computer.FileSystem.ReadAllText(serverdir.server_dir & "\DataModel\server.txt")
-        con_str = Replace(con_str, "userpass", "YOUR_SQL_PASSWORD")
-        con_str = Replace(con_str, "username", "appadmin")
+        con_str = Replace(con_str, "userpass", "DB_PASSWORD_PLACEHOLDER")
+        con_str = Replace(con_str, "username", "lanvatro")
 
         Try
             Dim CB As New SqlConnectionStringBuilder(Replace(con_str, "10000", "30"))
@@ -414,10 +414,10 @@ Module module_ramz
 
     Public Sub conent_user_to_data(ByVal user As String, ByVal pass As String)
         Try
-            Dim Database_Connection_pers = Replace(ConnectionString, "appadmin\", "\______\")
-            Database_Connection_pers = Replace(Database_Connection_pers, "YOUR_SQL_PASSWORD", pass)
-            Database_Connection_pers = Replace(Database_Connection_pers, "appadmin", user)
-            Database_Connection_pers = Replace(Database_Connection_pers, "\______\", "appadmin\")
+            Dim Database_Connection_pers = Replace(ConnectionString, "lanvatro\", "\______\")
+            Database_Connection_pers = Replace(Database_Connection_pers, "DB_PASSWORD_PLACEHOLDER", pass)
+            Database_Connection_pers = Replace(Database_Connection_pers, "lanvatro", user)
+            Database_Connection_pers = Replace(Database_Connection_pers, "\______\", "lanvatro\")
             ConnectionString = Database_Connection_pers
         Catch ex As Exception
             payam_msgbox(ex.Message & "پیام 88 سیستم")

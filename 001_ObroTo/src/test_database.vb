@@ -231,8 +231,6 @@ Module test_database
 
             mySqlConnection = New SqlClient.SqlConnection("Data Source=" & server_sql & " ;Initial Catalog=master;Integrated Security=True")
             mySqlConnection.Open()
-            ' Overwrites name_file with the opened connection's database.
-            name_file = mySqlConnection.Database
             Dim command As String = "ALTER DATABASE [" & name_file & "] SET MULTI_USER WITH NO_WAIT"
             mySqlCommand = New SqlClient.SqlCommand(command, mySqlConnection)
             mySqlCommand.ExecuteNonQuery()

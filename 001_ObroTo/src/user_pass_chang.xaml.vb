@@ -27,7 +27,7 @@ Public Class user_pass_chang
             If (PasswordBox1.Password = PasswordBox2.Password And PasswordBox1.Password > "") Then
                 Dim d As New Class_date
                 takdata_execute_table.sqlExecute("ALTER LOGIN [" & Replace(id_user.ToString, "]", "]]") & "] WITH  CHECK_EXPIRATION=OFF, CHECK_POLICY=OFF ,PASSWORD='" & Replace(PasswordBox2.Password, "'", "''") & "'")
-                ConnectionString = Replace(Replace(My.Computer.FileSystem.ReadAllText(ObroTo.serverdir.server_dir & "\DataModel\server.txt"), "userpass", "<SERVICE_ACCOUNT_PASSWORD>"), "username", "<SERVICE_ACCOUNT_USER>")
+                ConnectionString = Replace(Replace(My.Computer.FileSystem.ReadAllText(ObroTo.serverdir.server_dir & "\DataModel\server.txt"), "userpass", "DB_PASSWORD_PLACEHOLDER"), "username", "lanvatro")
                 conent_user_to_data(id_user.ToString, PasswordBox2.Password)
                 Dim p1 = "YOUR_ENCRYPTION_KEY"
                 Dim first_pws As New elrivel(p1)

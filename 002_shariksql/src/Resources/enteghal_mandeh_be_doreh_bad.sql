@@ -1,5 +1,5 @@
 -- Year end: carry the account balances and the warehouses' closing stock into the next fiscal year
--- (form_khadamat, button_enteghal). No placeholders: the year is the user's current year, dbo.sal().
+-- (form_khadamat, button_enteghal). No placeholders: the year is the user's working year, dbo.sal_jari_user().
 -- The caller renumbers and posts the year's documents and runs update_hesab_moein_bed_bes first.
 -- 1. Opening voucher of the next year (noe 10): the balance of every balance-sheet account (moein codes 1, 2, 3)
 --    per detail accounts; the result of the income and expense accounts (4 to 9) goes to the profit-and-loss
@@ -7,7 +7,7 @@
 -- 2. Opening stock of the next year (kharid, kod_noe_kharid 6, mojodi_aval_doreh True, already posted):
 --    per item and warehouse the stock left (dbo.mojodi_kala) at the year's average purchase cost.
 SET NOCOUNT ON;
-DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal());
+DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal_jari_user());
 DECLARE @sal_bad nvarchar(4) = CONVERT(nvarchar(4), CONVERT(int, @sal) + 1);
 DECLARE @shoroe nvarchar(5) = ISNULL(NULLIF((SELECT TOP (1) sal_shoroe FROM dbo.options), N''), N'01/01');
 DECLARE @tarikh nvarchar(10) = @sal_bad + N'/' + @shoroe;

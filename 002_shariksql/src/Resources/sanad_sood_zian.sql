@@ -1,11 +1,11 @@
 -- Closing profit-and-loss voucher of the fiscal year (form_khadamat, button_sood_zian).
--- No placeholders: the year is the user's current year, dbo.sal(). The caller posts the year's documents and
+-- No placeholders: the year is the user's working year, dbo.sal_jari_user(). The caller posts the year's documents and
 -- runs update_hesab_moein_bed_bes first, then this text as one batch, then asnad_shomareh_sanad_update 1.
 -- Every line has noe 10 and tafzil_1 27, the marks the caller uses to find and delete this voucher.
 -- Each income and expense account (moein codes 4 to 9) is closed by its balance for the year, and the
 -- net goes to the profit-and-loss account (sanad_auto 441).
 SET NOCOUNT ON;
-DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal());
+DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal_jari_user());
 DECLARE @moi_sood_zian nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 441);
 DECLARE @payan nvarchar(5) = ISNULL(NULLIF((SELECT TOP (1) sal_payan FROM dbo.options), N''), N'12/29');
 DECLARE @tarikh nvarchar(10) = CASE WHEN LEFT(@payan, 2) = N'12' THEN @sal ELSE CONVERT(nvarchar(4), CONVERT(int, @sal) + 1) END + N'/' + @payan;

@@ -1,12 +1,12 @@
 -- Partners' profit sharing (StoredProcedures.mohasebeh_sharik, from form_sharik). No placeholders: the year is
--- the user's current year, dbo.sal(). Rebuilds the work tables the partner reports read:
+-- the user's working year, dbo.sal_jari_user(). Rebuilds the work tables the partner reports read:
 --   _sod_zian_kala         profit of the sale lines covered by a contract (sharik_sood_bar_asas_kod_kala)
 --   _gardesh_sarmayeh      partners' capital movements, each weighted by the days left in the year
 --   _gardesh_sarmayeh_kol  per partner: the weighted sum and the average capital of the year
 --   _sood_zian             each shareholder's share of the profit (name, shomareh, sharh_jadval, sahm_sood)
 -- Partners are ashkhas with noe 4; capital accounts are the moein codes starting with 3.
 SET NOCOUNT ON;
-DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal());
+DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal_jari_user());
 -- day of the year of a 'yyyy/mm/dd' date: months 1-6 have 31 days, 7-11 have 30
 DECLARE @roz_sal int = 365;
 IF RIGHT(ISNULL((SELECT TOP (1) sal_payan FROM dbo.options), N'12/29'), 5) = N'12/30' SET @roz_sal = 366;
