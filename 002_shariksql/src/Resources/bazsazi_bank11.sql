@@ -433,16 +433,17 @@ BEGIN
     RETURN dbo.round_adad_sql(dbo.fi_vahed_kharid(@kod_kala) * (1 + @sood))
 END
 GO
--- Unit price before the line discount (darsad_takhfif is a percent).
+-- Unit price before the line discount (darsad_takhfif is a percent). The line total is
+-- (fi * tedad - fi * raygan) * (1 - darsad_takhfif / 100): the free units (raygan) are not paid.
 IF OBJECT_ID(N'dbo.fi_ghabl_az_takhfif', N'FN') IS NOT NULL DROP FUNCTION dbo.fi_ghabl_az_takhfif
 GO
 CREATE FUNCTION dbo.fi_ghabl_az_takhfif (@arzesh_kol float, @darsad_takhfif float, @raygan float, @tedad float)
 RETURNS float
 AS
 BEGIN
-    IF ISNULL(@tedad, 0) = 0 RETURN 0
+    IF ISNULL(@tedad, 0) = 0 OR ISNULL(@tedad, 0) = ISNULL(@raygan, 0) RETURN 0
     IF ISNULL(@darsad_takhfif, 0) >= 100 RETURN 0
-    RETURN ISNULL(@arzesh_kol, 0) / (1 - ISNULL(@darsad_takhfif, 0) / 100.0) / @tedad
+    RETURN ISNULL(@arzesh_kol, 0) / (1 - ISNULL(@darsad_takhfif, 0) / 100.0) / (@tedad - ISNULL(@raygan, 0))
 END
 GO
 -- Line total before the discount; NULL for a zero total so callers may divide by it.
