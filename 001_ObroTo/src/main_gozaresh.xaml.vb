@@ -135,7 +135,7 @@ Partial Public Class main_gozaresh
 
             ' The script writes into the chosen .mdb file. Any failure here or at process start is
             ' shown to the user instead of being raised.
-            sqlExecute(Doc_rename)
+            ejraie_sql_in_mdb_file(Doc_rename)
             Dim ss As String
             ' The tax tool is expected next to the chosen file, e.g. D:\Tax\TTMS.mdb gives
             ' D:\Tax\TTMS_New.exe. The path only changes if it contains "TTMS.mdb".
