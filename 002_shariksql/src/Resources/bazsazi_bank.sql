@@ -786,7 +786,12 @@ CREATE TABLE dbo.[hoghogh_item_hoghogh] (
     [name_item7] nvarchar(100) NULL,
     [name_item8] nvarchar(100) NULL,
     [name_item9] nvarchar(100) NULL,
-    [name_item10] nvarchar(100) NULL
+    [name_item10] nvarchar(100) NULL,
+    [name_item11] nvarchar(100) NULL,
+    [name_item12] nvarchar(100) NULL,
+    [name_item13] nvarchar(100) NULL,
+    [name_item14] nvarchar(100) NULL,
+    [name_item15] nvarchar(100) NULL
 );
 GO
 -- add the columns an older hoghogh_item_hoghogh lacks
@@ -802,35 +807,100 @@ INSERT INTO @c (n, t) VALUES
     (N'name_item7', N'nvarchar(100) NULL'),
     (N'name_item8', N'nvarchar(100) NULL'),
     (N'name_item9', N'nvarchar(100) NULL'),
-    (N'name_item10', N'nvarchar(100) NULL');
+    (N'name_item10', N'nvarchar(100) NULL'),
+    (N'name_item11', N'nvarchar(100) NULL'),
+    (N'name_item12', N'nvarchar(100) NULL'),
+    (N'name_item13', N'nvarchar(100) NULL'),
+    (N'name_item14', N'nvarchar(100) NULL'),
+    (N'name_item15', N'nvarchar(100) NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_item_hoghogh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_item_hoghogh', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_item_hoghogh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel') IS NULL
 CREATE TABLE dbo.[hoghogh_itemhaye_kamel] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_hoghogh_itemhaye_kamel PRIMARY KEY,
-    [sharh_noe_kamel] nvarchar(250) NULL
+    [sharh_noe_kamel] nvarchar(250) NULL,
+    [fild1] bit NULL,
+    [fild2] bit NULL,
+    [fild3] bit NULL,
+    [fild4] bit NULL,
+    [fild5] bit NULL,
+    [fild6] bit NULL,
+    [fild7] bit NULL,
+    [fild8] bit NULL,
+    [fild9] bit NULL,
+    [fild10] bit NULL,
+    [fild11] bit NULL,
+    [fild12] bit NULL,
+    [fild13] bit NULL,
+    [fild14] bit NULL,
+    [fild15] bit NULL
 );
 GO
 -- add the columns an older hoghogh_itemhaye_kamel lacks
 DECLARE @c TABLE (n sysname, t nvarchar(200));
 DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
-    (N'sharh_noe_kamel', N'nvarchar(250) NULL');
+    (N'sharh_noe_kamel', N'nvarchar(250) NULL'),
+    (N'fild1', N'bit NULL'),
+    (N'fild2', N'bit NULL'),
+    (N'fild3', N'bit NULL'),
+    (N'fild4', N'bit NULL'),
+    (N'fild5', N'bit NULL'),
+    (N'fild6', N'bit NULL'),
+    (N'fild7', N'bit NULL'),
+    (N'fild8', N'bit NULL'),
+    (N'fild9', N'bit NULL'),
+    (N'fild10', N'bit NULL'),
+    (N'fild11', N'bit NULL'),
+    (N'fild12', N'bit NULL'),
+    (N'fild13', N'bit NULL'),
+    (N'fild14', N'bit NULL'),
+    (N'fild15', N'bit NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_itemhaye_kamel] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_itemhaye_kamel', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_itemhaye_kamel', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar') IS NULL
 CREATE TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_hoghogh_itemhayeh_mashmol_ezafehkar PRIMARY KEY,
-    [sharh_noe_mohasebeh_ezafeh_kar] nvarchar(250) NULL
+    [sharh_noe_mohasebeh_ezafeh_kar] nvarchar(250) NULL,
+    [fild1] bit NULL,
+    [fild2] bit NULL,
+    [fild3] bit NULL,
+    [fild4] bit NULL,
+    [fild5] bit NULL,
+    [fild6] bit NULL,
+    [fild7] bit NULL,
+    [fild8] bit NULL,
+    [fild9] bit NULL,
+    [fild10] bit NULL,
+    [fild11] bit NULL,
+    [fild12] bit NULL,
+    [fild13] bit NULL,
+    [fild14] bit NULL,
+    [fild15] bit NULL
 );
 GO
 -- add the columns an older hoghogh_itemhayeh_mashmol_ezafehkar lacks
 DECLARE @c TABLE (n sysname, t nvarchar(200));
 DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
-    (N'sharh_noe_mohasebeh_ezafeh_kar', N'nvarchar(250) NULL');
+    (N'sharh_noe_mohasebeh_ezafeh_kar', N'nvarchar(250) NULL'),
+    (N'fild1', N'bit NULL'),
+    (N'fild2', N'bit NULL'),
+    (N'fild3', N'bit NULL'),
+    (N'fild4', N'bit NULL'),
+    (N'fild5', N'bit NULL'),
+    (N'fild6', N'bit NULL'),
+    (N'fild7', N'bit NULL'),
+    (N'fild8', N'bit NULL'),
+    (N'fild9', N'bit NULL'),
+    (N'fild10', N'bit NULL'),
+    (N'fild11', N'bit NULL'),
+    (N'fild12', N'bit NULL'),
+    (N'fild13', N'bit NULL'),
+    (N'fild14', N'bit NULL'),
+    (N'fild15', N'bit NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_itemhayeh_mashmol_ezafehkar] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_itemhayeh_mashmol_ezafehkar', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
@@ -839,7 +909,24 @@ CREATE TABLE dbo.[hoghogh_karkard] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_hoghogh_karkard PRIMARY KEY,
     [kod_karkonan] int NULL,
     [sal] nvarchar(4) NULL,
-    [mah] int NULL
+    [mah] int NULL,
+    [roz_kar] float NULL,
+    [roz_ghibat] float NULL,
+    [roz_morakhsi_bedon_hoghogh] float NULL,
+    [roz_estehlaji] float NULL,
+    [roz_2_shift] float NULL,
+    [roz_3_shift] float NULL,
+    [roz_shift_khas] float NULL,
+    [roz_mamoriat] float NULL,
+    [saat_ezafehkari] float NULL,
+    [saat_tatilkari] float NULL,
+    [shab_kari] float NULL,
+    [saat_kasr_kar] float NULL,
+    [mosaedeh] float NULL,
+    [padash_modirat] float NULL,
+    [sayer_kosorat] float NULL,
+    [bedehi] float NULL,
+    [mandeh_az_ghabl] float NULL
 );
 GO
 -- add the columns an older hoghogh_karkard lacks
@@ -848,7 +935,24 @@ DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
     (N'kod_karkonan', N'int NULL'),
     (N'sal', N'nvarchar(4) NULL'),
-    (N'mah', N'int NULL');
+    (N'mah', N'int NULL'),
+    (N'roz_kar', N'float NULL'),
+    (N'roz_ghibat', N'float NULL'),
+    (N'roz_morakhsi_bedon_hoghogh', N'float NULL'),
+    (N'roz_estehlaji', N'float NULL'),
+    (N'roz_2_shift', N'float NULL'),
+    (N'roz_3_shift', N'float NULL'),
+    (N'roz_shift_khas', N'float NULL'),
+    (N'roz_mamoriat', N'float NULL'),
+    (N'saat_ezafehkari', N'float NULL'),
+    (N'saat_tatilkari', N'float NULL'),
+    (N'shab_kari', N'float NULL'),
+    (N'saat_kasr_kar', N'float NULL'),
+    (N'mosaedeh', N'float NULL'),
+    (N'padash_modirat', N'float NULL'),
+    (N'sayer_kosorat', N'float NULL'),
+    (N'bedehi', N'float NULL'),
+    (N'mandeh_az_ghabl', N'float NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_karkard] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_karkard', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_karkard', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
@@ -876,7 +980,24 @@ IF OBJECT_ID(N'dbo.hoghogh_zarib_bimeh', N'U') IS NULL AND OBJECT_ID(N'dbo.hogho
 CREATE TABLE dbo.[hoghogh_zarib_bimeh] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_hoghogh_zarib_bimeh PRIMARY KEY,
     [sharh_noe_bimeh] nvarchar(250) NULL,
-    [kod_hesab_bimeh] int NULL
+    [kod_hesab_bimeh] int NULL,
+    [darsad_sahm_kargar] float NULL,
+    [darsad_sahm_karfarma] float NULL,
+    [fild1] bit NULL,
+    [fild2] bit NULL,
+    [fild3] bit NULL,
+    [fild4] bit NULL,
+    [fild5] bit NULL,
+    [fild6] bit NULL,
+    [fild7] bit NULL,
+    [fild8] bit NULL,
+    [fild9] bit NULL,
+    [fild10] bit NULL,
+    [fild11] bit NULL,
+    [fild12] bit NULL,
+    [fild13] bit NULL,
+    [fild14] bit NULL,
+    [fild15] bit NULL
 );
 GO
 -- add the columns an older hoghogh_zarib_bimeh lacks
@@ -884,7 +1005,24 @@ DECLARE @c TABLE (n sysname, t nvarchar(200));
 DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
     (N'sharh_noe_bimeh', N'nvarchar(250) NULL'),
-    (N'kod_hesab_bimeh', N'int NULL');
+    (N'kod_hesab_bimeh', N'int NULL'),
+    (N'darsad_sahm_kargar', N'float NULL'),
+    (N'darsad_sahm_karfarma', N'float NULL'),
+    (N'fild1', N'bit NULL'),
+    (N'fild2', N'bit NULL'),
+    (N'fild3', N'bit NULL'),
+    (N'fild4', N'bit NULL'),
+    (N'fild5', N'bit NULL'),
+    (N'fild6', N'bit NULL'),
+    (N'fild7', N'bit NULL'),
+    (N'fild8', N'bit NULL'),
+    (N'fild9', N'bit NULL'),
+    (N'fild10', N'bit NULL'),
+    (N'fild11', N'bit NULL'),
+    (N'fild12', N'bit NULL'),
+    (N'fild13', N'bit NULL'),
+    (N'fild14', N'bit NULL'),
+    (N'fild15', N'bit NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_zarib_bimeh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_zarib_bimeh', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_zarib_bimeh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
@@ -892,7 +1030,17 @@ IF OBJECT_ID(N'dbo.hoghogh_zarib_maliat', N'U') IS NULL AND OBJECT_ID(N'dbo.hogh
 CREATE TABLE dbo.[hoghogh_zarib_maliat] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_hoghogh_zarib_maliat PRIMARY KEY,
     [name_noe_maliat] nvarchar(250) NULL,
-    [kod_hesab_darari] int NULL
+    [kod_hesab_darari] int NULL,
+    [mablagh_maaf] float NULL,
+    [saghf1] float NULL,
+    [darsad1] float NULL,
+    [saghf2] float NULL,
+    [darsad2] float NULL,
+    [saghf3] float NULL,
+    [darsad3] float NULL,
+    [saghf4] float NULL,
+    [darsad4] float NULL,
+    [darsad5] float NULL
 );
 GO
 -- add the columns an older hoghogh_zarib_maliat lacks
@@ -900,7 +1048,17 @@ DECLARE @c TABLE (n sysname, t nvarchar(200));
 DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
     (N'name_noe_maliat', N'nvarchar(250) NULL'),
-    (N'kod_hesab_darari', N'int NULL');
+    (N'kod_hesab_darari', N'int NULL'),
+    (N'mablagh_maaf', N'float NULL'),
+    (N'saghf1', N'float NULL'),
+    (N'darsad1', N'float NULL'),
+    (N'saghf2', N'float NULL'),
+    (N'darsad2', N'float NULL'),
+    (N'saghf3', N'float NULL'),
+    (N'darsad3', N'float NULL'),
+    (N'saghf4', N'float NULL'),
+    (N'darsad4', N'float NULL'),
+    (N'darsad5', N'float NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_zarib_maliat] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_zarib_maliat', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_zarib_maliat', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
