@@ -200,6 +200,36 @@ BEGIN
     IF NOT EXISTS (SELECT 1 FROM dbo.vahed_meghdari WHERE id = 2)
         INSERT INTO dbo.vahed_meghdari (id, name, zarib_tabdil_vazn_to_garam) VALUES (2, N'گرم', 1);
 
+    -- code lists of the payroll pickers (koding_jadid: MCode the list, SCode the code, SDesc the name):
+    -- 1 education, 2 jobs, 4 months, 8 banks, 15 employment kinds, 16 insurance kinds (ahkam_hoghogh,
+    -- karkard_mah, hoghogh, hoghogh_list_bank). A picker's value is MCode and SCode written together
+    -- and so is the id, but the months' ids are 301-312 (hoghogh takes id - 300 as the month).
+    INSERT INTO dbo.koding_jadid (id, mcode, scode, sdesc)
+    SELECT k.id, k.m, k.s, k.d
+    FROM (SELECT CASE WHEN v.m = N'4' THEN 300 + CONVERT(int, v.s) ELSE CONVERT(int, v.m + v.s) END AS id, v.m, v.s, v.d
+          FROM (VALUES
+            (N'1', N'01', N'بی سواد'), (N'1', N'02', N'زیر دیپلم'), (N'1', N'03', N'دیپلم'), (N'1', N'04', N'فوق دیپلم'),
+            (N'1', N'05', N'لیسانس'), (N'1', N'06', N'فوق لیسانس'), (N'1', N'07', N'دکترا'),
+            (N'2', N'01', N'مدیر عامل'), (N'2', N'02', N'مدیر'), (N'2', N'03', N'حسابدار'), (N'2', N'04', N'کارمند اداری'),
+            (N'2', N'05', N'فروشنده'), (N'2', N'06', N'صندوقدار'), (N'2', N'07', N'انباردار'), (N'2', N'08', N'کارپرداز'),
+            (N'2', N'09', N'کارگر ساده'), (N'2', N'10', N'کارگر ماهر'), (N'2', N'11', N'تکنسین'), (N'2', N'12', N'طلا ساز'),
+            (N'2', N'13', N'آشپز'), (N'2', N'14', N'راننده'), (N'2', N'15', N'نگهبان'), (N'2', N'16', N'خدمات'),
+            (N'4', N'01', N'فروردین'), (N'4', N'02', N'اردیبهشت'), (N'4', N'03', N'خرداد'), (N'4', N'04', N'تیر'),
+            (N'4', N'05', N'مرداد'), (N'4', N'06', N'شهریور'), (N'4', N'07', N'مهر'), (N'4', N'08', N'آبان'),
+            (N'4', N'09', N'آذر'), (N'4', N'10', N'دی'), (N'4', N'11', N'بهمن'), (N'4', N'12', N'اسفند'),
+            (N'8', N'01', N'بانک ملی'), (N'8', N'02', N'بانک سپه'), (N'8', N'03', N'بانک صادرات'), (N'8', N'04', N'بانک تجارت'),
+            (N'8', N'05', N'بانک ملت'), (N'8', N'06', N'بانک کشاورزی'), (N'8', N'07', N'بانک مسکن'), (N'8', N'08', N'بانک رفاه کارگران'),
+            (N'8', N'09', N'بانک توسعه صادرات'), (N'8', N'10', N'بانک صنعت و معدن'), (N'8', N'11', N'پست بانک'), (N'8', N'12', N'بانک توسعه تعاون'),
+            (N'8', N'13', N'بانک اقتصاد نوین'), (N'8', N'14', N'بانک پارسیان'), (N'8', N'15', N'بانک پاسارگاد'), (N'8', N'16', N'بانک سامان'),
+            (N'8', N'17', N'بانک سینا'), (N'8', N'18', N'بانک کارآفرین'), (N'8', N'19', N'بانک شهر'), (N'8', N'20', N'بانک دی'),
+            (N'8', N'21', N'بانک سرمایه'), (N'8', N'22', N'بانک آینده'), (N'8', N'23', N'بانک خاورمیانه'), (N'8', N'24', N'بانک ایران زمین'),
+            (N'8', N'25', N'بانک گردشگری'), (N'8', N'26', N'بانک قرض الحسنه مهر ایران'), (N'8', N'27', N'بانک قرض الحسنه رسالت'),
+            (N'15', N'01', N'دائم'), (N'15', N'02', N'قراردادی'), (N'15', N'03', N'پیمانی'), (N'15', N'04', N'ساعتی'),
+            (N'15', N'05', N'پاره وقت'),
+            (N'16', N'01', N'تامین اجتماعی'), (N'16', N'02', N'خدمات درمانی'), (N'16', N'03', N'نیروهای مسلح'), (N'16', N'04', N'سایر صندوق ها'),
+            (N'16', N'05', N'بدون بیمه')) v (m, s, d)) k
+    WHERE NOT EXISTS (SELECT 1 FROM dbo.koding_jadid j WHERE j.id = k.id OR (j.mcode = k.m AND j.scode = k.s));
+
     -- form permissions (dasrasi_user reads the column of the user's kind by form name):
     -- noe 1 = data entry, 0 = viewing; 9 any date, 8 same year, 2 today only, 0 none
     DECLARE @f TABLE (name_form nvarchar(100), noe int);
