@@ -201,6 +201,8 @@ BEGIN
         INSERT INTO dbo.vahed_meghdari (id, name, zarib_tabdil_vazn_to_garam) VALUES (2, N'گرم', 1);
 
     -- form permissions (dasrasi_user reads the column of the user's kind by form name):
+    -- one row for every name it is asked about (the menu names view_form_select checks, the screens' Uid);
+    -- missing rows are added to an existing database too
     -- noe 1 = data entry, 0 = viewing; 9 any date, 8 same year, 2 today only, 0 none
     DECLARE @f TABLE (name_form nvarchar(100), noe int);
     INSERT INTO @f (name_form, noe) VALUES
@@ -227,6 +229,12 @@ BEGIN
         (N'کارت کالا', 1),
         (N'گزارش های جامع مدیریتی', 1),
         (N'یادداشت روزانه', 1),
+        (N'اسناد دریافتی نزد صندوق / نزد بانک / وصول شده', 1),
+        (N'اموال و دارائیها', 1),
+        (N'حقوق و دستمزد', 1),
+        (N'سیستم', 1),
+        (N'فاکتور طلا', 1),
+        (N'قرارداد های خرید و فروش', 1),
         (N'استفاده از محاسبه اب شناور', 0),
         (N'اشخاص', 0),
         (N'تراز ماهیانه حساب ها', 0),
@@ -244,6 +252,12 @@ BEGIN
         (N'موجودی انبارها', 0),
         (N'پروژه ها / کالای در جریان ساخت', 0),
         (N'گالری', 0),
+        (N'بهای تمام شده تولید', 0),
+        (N'ترازنامه', 0),
+        (N'خلاصه عملیات روزانه', 0),
+        (N'دفتر روزنامه', 0),
+        (N'موجودی انبارهای طلا', 0),
+        (N'نمودار نقدینگی', 0),
         (N'گزارش های جامع فروش', 0);
     INSERT INTO dbo.dastrasi_new (name_form, noe, modir, modir_mali, modir_frosh, raeis_hesabdari, hesabdar,
         sandoghdar, anbardar, karpardaz, froshandeh1, froshandeh2, froshandeh3, sayer1, sayer2, sayer3, sayer4, sayer5)
