@@ -372,8 +372,43 @@ Class form_khadamat
         Uid = "خدمات و پشتیبانی سیستم"
     End Sub
 
+    ''' <summary>
+    ''' A receipt or a payment is picked from its list (shomareh_kharid_frosh), shomareh_tarikh_chang
+    ''' asks for its new number and date, and its okEvent moves the document there
+    ''' (taghir_shomareh_tarikh_ghabz, as the receipt and payment screens do).
+    ''' </summary>
     Private Sub button_taghir_shomareh_Click(sender As Object, e As System.EventArgs) Handles button_taghir_shomareh.Click
-        Dim x As New shomareh_tarikh_chang
+        Dim entekhab As Integer = msgbox_3_item("شماره و تاریخ کدام سند تغییر کند ؟", "قبض دریافت", "قبض پرداخت")
+        If entekhab <> 1 And entekhab <> 2 Then Return
+        Dim daryaft As Boolean = (entekhab = 1)
+
+        shomareh_factor_daryaft = "" : tarikh_factor_daryaft = ""
+        shomareh_factor_pardakht = "" : tarikh_factor_pardakht = ""
+        Dim list As New shomareh_kharid_frosh(If(daryaft, 3, 4), 0, "")
+        list.ShowDialog()
+        Dim shomareh_old As Integer = CInt(num(If(daryaft, shomareh_factor_daryaft, shomareh_factor_pardakht)))
+        Dim tarikh_old As String = If(daryaft, tarikh_factor_daryaft, tarikh_factor_pardakht)
+        If shomareh_old <= 0 Then Return
+
+        If Not dasrasi_user.dasrasi_sabt_eslah(Me.Uid, tarikh_old, id_user) Then
+            payam_msgbox("امکان اصلاح در این تاریخ برای شما تعریف نشده")
+            Return
+        End If
+
+        Dim x As New shomareh_tarikh_chang With {.shomareh = shomareh_old, .tarikh = tarikh_old}
+        ' The dialog raises okEvent on its button and again when it unloads: the first one moves the
+        ' document.
+        Dim ok As shomareh_tarikh_chang.okEventEventHandler = Nothing
+        ok = Sub()
+                 RemoveHandler x.okEvent, ok
+                 If taghir_shomareh_tarikh_ghabz(If(daryaft, "daryaft", "pardakht"), If(daryaft, "tarikh_ghabz_daryaft", "tarikh"),
+                                                 If(daryaft, "shomareh_ghabz_daryaft", "shomareh"), If(daryaft, "دریافت", "پرداخت"),
+                                                 shomareh_old, tarikh_old, x.shomareh, x.tarikh) Then
+                     msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
+                 End If
+             End Sub
+        AddHandler x.okEvent, ok
+        x.ShowDialog()
     End Sub
 
     Private Sub button_bank_to_bank_Click(sender As Object, e As System.EventArgs) Handles button_bank_to_bank.Click
