@@ -1967,7 +1967,7 @@ CREATE TABLE dbo.[yaddasht] (
     [id] int IDENTITY(1,1) NOT NULL CONSTRAINT PK_yaddasht PRIMARY KEY,
     [kod] int NULL,
     [text] nvarchar(4000) NULL,
-    [tarikh] nvarchar(10) NULL
+    [tarikh] datetime NULL CONSTRAINT DF_yaddasht_tarikh DEFAULT (getdate())
 );
 GO
 -- add the columns an older yaddasht lacks
@@ -1976,9 +1976,19 @@ DECLARE @s nvarchar(max) = N'';
 INSERT INTO @c (n, t) VALUES
     (N'kod', N'int NULL'),
     (N'text', N'nvarchar(4000) NULL'),
-    (N'tarikh', N'nvarchar(10) NULL');
+    (N'tarikh', N'datetime NULL CONSTRAINT DF_yaddasht_tarikh DEFAULT (getdate())');
 SELECT @s += N'ALTER TABLE dbo.[yaddasht] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.yaddasht', n) IS NULL;
 IF OBJECT_ID(N'dbo.yaddasht', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+-- tarikh holds the moment the note is written (the screen shows its date and time): an older
+-- nvarchar(10) tarikh becomes datetime (a text that is no date is cleared) and gets its default
+IF EXISTS (SELECT 1 FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.yaddasht') AND name = N'tarikh' AND system_type_id <> TYPE_ID(N'datetime'))
+BEGIN
+    UPDATE dbo.yaddasht SET tarikh = NULL WHERE TRY_CONVERT(datetime, tarikh) IS NULL;
+    ALTER TABLE dbo.yaddasht ALTER COLUMN tarikh datetime NULL;
+END
+IF OBJECT_ID(N'dbo.yaddasht', N'U') IS NOT NULL AND NOT EXISTS (SELECT 1 FROM sys.default_constraints
+    WHERE parent_object_id = OBJECT_ID(N'dbo.yaddasht') AND parent_column_id = COLUMNPROPERTY(OBJECT_ID(N'dbo.yaddasht'), N'tarikh', 'ColumnId'))
+    ALTER TABLE dbo.yaddasht ADD CONSTRAINT DF_yaddasht_tarikh DEFAULT (getdate()) FOR tarikh;
 GO
 IF OBJECT_ID(N'dbo.zarib_hazineh_in_kala', N'U') IS NULL AND OBJECT_ID(N'dbo.zarib_hazineh_in_kala') IS NULL
 CREATE TABLE dbo.[zarib_hazineh_in_kala] (
