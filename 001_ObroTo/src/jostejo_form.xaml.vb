@@ -88,7 +88,8 @@ Partial Public Class jostejo_form
                 fild = "frosher_name"
             End If
             If noe = 2 Then
-                fild = "kharidar_name"
+                ' The buyer's name is the ashkhas name that the sale query joins.
+                fild = "dbo.ashkhas.name"
             End If
             If noe = 3 Then
                 fild = "pardakht_konandeh_name"

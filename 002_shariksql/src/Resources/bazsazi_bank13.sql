@@ -401,7 +401,8 @@ SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.moi_id, m.moi_title,
        h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name,
        h.tafzil_2, COALESCE(a2.name, t2.name) AS tafzil_2_name,
        h.tafzil_3, COALESCE(a3.name, t3.name) AS tafzil_3_name,
-       h.sharh, ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.noe, h.shomareh_factor
+       h.sharh, ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.noe, h.shomareh_factor,
+       h.shomareh_auto, h.sabt
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
 LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
