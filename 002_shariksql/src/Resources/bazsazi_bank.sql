@@ -620,7 +620,7 @@ IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_kol') IS NULL
 CREATE TABLE dbo.[hesab_kol] (
-    [id] int NOT NULL CONSTRAINT PK_hesab_kol PRIMARY KEY,
+    [id] nvarchar(20) NOT NULL CONSTRAINT PK_hesab_kol PRIMARY KEY,
     [kol_title] nvarchar(250) NULL,
     [type] int NULL
 );
@@ -636,7 +636,7 @@ IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_moi') IS NULL
 CREATE TABLE dbo.[hesab_moi] (
-    [id] int NOT NULL CONSTRAINT PK_hesab_moi PRIMARY KEY,
+    [id] nvarchar(20) NOT NULL CONSTRAINT PK_hesab_moi PRIMARY KEY,
     [moi_title] nvarchar(250) NULL,
     [type] int NULL,
     [sanad_auto] int NULL
@@ -651,6 +651,27 @@ INSERT INTO @c (n, t) VALUES
     (N'sanad_auto', N'int NULL');
 SELECT @s += N'ALTER TABLE dbo.[hesab_moi] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_moi', n) IS NULL;
 IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+GO
+-- the ids of hesab_kol and hesab_moi are text, as the voucher screen reads them (id + '>' + title);
+-- an older int id becomes text under its primary key (numeric ids still join and compare with int columns)
+DECLARE @t TABLE (n sysname);
+INSERT INTO @t (n) VALUES (N'hesab_kol'), (N'hesab_moi');
+DECLARE @n sysname, @pk sysname, @s nvarchar(max);
+WHILE EXISTS (SELECT 1 FROM @t)
+BEGIN
+    SELECT TOP (1) @n = n FROM @t;
+    DELETE @t WHERE n = @n;
+    IF TYPE_NAME((SELECT user_type_id FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.' + @n, N'U') AND name = N'id')) = N'int'
+    BEGIN
+        SET @pk = (SELECT name FROM sys.key_constraints WHERE parent_object_id = OBJECT_ID(N'dbo.' + @n, N'U') AND type = N'PK');
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' DROP CONSTRAINT ' + QUOTENAME(@pk);
+        IF @pk IS NOT NULL EXEC (@s);
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' ALTER COLUMN [id] nvarchar(20) NOT NULL';
+        EXEC (@s);
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' ADD CONSTRAINT ' + QUOTENAME(N'PK_' + @n) + N' PRIMARY KEY ([id])';
+        EXEC (@s);
+    END
+END
 GO
 IF OBJECT_ID(N'dbo.hoghogh_ahkam', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_ahkam') IS NULL
 CREATE TABLE dbo.[hoghogh_ahkam] (
