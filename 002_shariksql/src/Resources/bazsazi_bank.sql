@@ -544,7 +544,7 @@ CREATE TABLE dbo.[hesab_asnad_auto] (
     [id_other] int NULL,
     [tarikh] nvarchar(10) NULL,
     [shomareh] int NULL,
-    [shomareh_auto] int NULL,
+    [shomareh_auto] bigint NULL,
     [moi_id] int NULL,
     [tafzil_1] int NULL,
     [tafzil_2] int NULL,
@@ -577,7 +577,7 @@ INSERT INTO @c (n, t) VALUES
     (N'id_other', N'int NULL'),
     (N'tarikh', N'nvarchar(10) NULL'),
     (N'shomareh', N'int NULL'),
-    (N'shomareh_auto', N'int NULL'),
+    (N'shomareh_auto', N'bigint NULL'),
     (N'moi_id', N'int NULL'),
     (N'tafzil_1', N'int NULL'),
     (N'tafzil_2', N'int NULL'),
@@ -603,6 +603,15 @@ INSERT INTO @c (n, t) VALUES
     (N'sabt_kol', N'bit NULL');
 SELECT @s += N'ALTER TABLE dbo.[hesab_asnad_auto] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_asnad_auto', n) IS NULL;
 IF OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+GO
+-- shomareh_auto holds the 11-digit key of dbo.shomareh_sanad (1 mm dd k nnnnn): an older int column
+-- becomes bigint and its 10-digit keys (1 mm dd k nnnn) take the new layout
+IF TYPE_NAME((SELECT user_type_id FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') AND name = N'shomareh_auto')) = N'int'
+BEGIN
+    EXEC (N'ALTER TABLE dbo.[hesab_asnad_auto] ALTER COLUMN [shomareh_auto] bigint NULL');
+    EXEC (N'UPDATE dbo.[hesab_asnad_auto] SET shomareh_auto = shomareh_auto / 10000 * 100000 + shomareh_auto % 10000
+            WHERE shomareh_auto BETWEEN 1000000000 AND 9999999999');
+END
 GO
 IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_groh') IS NULL
 CREATE TABLE dbo.[hesab_groh] (

@@ -173,13 +173,13 @@ BEGIN
     RETURN N'false'
 END
 GO
--- Sortable voucher key: 1, month, day, document kind, number (last 4 digits).
--- Its 6th character is the kind the screens read back: 1 manual, 2 purchase,
--- 3 sale, 4 receipt, 5 payment, 6 other.
+-- Sortable voucher key of 11 digits: 1, month, day, document kind, number (last 5 digits).
+-- Its 6th character, counted from either end, is the kind the screens read back
+-- (Right(Left(x, 6), 1) and Left(Right(x, 6), 1)): 1 manual, 2 purchase, 3 sale, 4 receipt, 5 payment, 6 other.
 IF OBJECT_ID(N'dbo.shomareh_sanad', N'FN') IS NOT NULL DROP FUNCTION dbo.shomareh_sanad
 GO
 CREATE FUNCTION dbo.shomareh_sanad (@noe int, @tarikh nvarchar(10), @shomareh bigint)
-RETURNS int
+RETURNS bigint
 AS
 BEGIN
     DECLARE @k int = CASE
@@ -191,7 +191,7 @@ BEGIN
         ELSE 6 END
     DECLARE @mm int = ISNULL(TRY_CONVERT(int, SUBSTRING(@tarikh, 6, 2)), 0)
     DECLARE @dd int = ISNULL(TRY_CONVERT(int, SUBSTRING(@tarikh, 9, 2)), 0)
-    RETURN 1000000000 + @mm * 10000000 + @dd * 100000 + @k * 10000 + CONVERT(int, ABS(ISNULL(@shomareh, 0)) % 10000)
+    RETURN 10000000000 + @mm * CONVERT(bigint, 100000000) + @dd * 1000000 + @k * 100000 + ABS(ISNULL(@shomareh, 0)) % 100000
 END
 GO
 -- 1 when the file exists on the server machine, else 0 (xp_fileexist; 0 when not allowed).
