@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Profit-and-loss statement of the fiscal year (menu Tite_423): the balance of every income and expense
-''' account (moein codes 4 to 9) from the voucher lines, without the closing voucher (noe 10, tafzil_1 27),
-''' with the income, the expenses and the net profit or loss.
+''' account (moein codes 4 to 8; 9 are the memo and gold-weight accounts) from the voucher lines, without
+''' the closing voucher (noe 10, tafzil_1 27), with the income, the expenses and the net profit or loss.
 ''' </summary>
 Public Class print_sood_zian
 
@@ -13,7 +13,7 @@ Public Class print_sood_zian
             "SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0)) AS mablagh " &
             "FROM dbo.hesab_asnad_auto h LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id " &
             "WHERE CONVERT(nvarchar(10), h.bayegani) = @sal " &
-            "AND LEFT(CONVERT(nvarchar(20), h.moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8', N'9') " &
+            "AND LEFT(CONVERT(nvarchar(20), h.moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8') " &
             "AND NOT (ISNULL(h.noe, 0) = 10 AND ISNULL(h.tafzil_1, 0) = 27) " &
             "GROUP BY h.moi_id HAVING SUM(ISNULL(h.credit, 0) - ISNULL(h.debit, 0)) <> 0 ORDER BY h.moi_id"
         name_sherkat.Text = tak_Data("select top(1) name_sherkat  from options")

@@ -2,8 +2,8 @@
 -- No placeholders: the year is the user's current year, dbo.sal(). The caller posts the year's documents and
 -- runs update_hesab_moein_bed_bes first, then this text as one batch, then asnad_shomareh_sanad_update 1.
 -- Every line has noe 10 and tafzil_1 27, the marks the caller uses to find and delete this voucher.
--- Each income and expense account (moein codes 4 to 9) is closed by its balance for the year, and the
--- net goes to the profit-and-loss account (sanad_auto 441).
+-- Each income and expense account (moein codes 4 to 8; 9 are the memo and gold-weight accounts) is closed
+-- by its balance for the year, and the net goes to the profit-and-loss account (sanad_auto 441).
 SET NOCOUNT ON;
 DECLARE @sal nvarchar(4) = CONVERT(nvarchar(4), dbo.sal());
 DECLARE @moi_sood_zian nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 441);
@@ -20,7 +20,7 @@ BEGIN
     INTO #mandeh
     FROM dbo.hesab_asnad_auto
     WHERE bayegani = @sal
-      AND LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8', N'9')
+      AND LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8')
       AND CONVERT(nvarchar(20), moi_id) <> @moi_sood_zian
     GROUP BY CONVERT(nvarchar(20), moi_id)
     HAVING SUM(ISNULL(debit, 0) - ISNULL(credit, 0)) <> 0;

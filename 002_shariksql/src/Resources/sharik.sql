@@ -19,12 +19,12 @@ DECLARE @hazineh money = ISNULL((
       AND LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'6', N'7', N'8')
       AND moi_id NOT IN (SELECT id FROM dbo.hesab_moi WHERE sanad_auto = 711)), 0);
 DECLARE @frosh_kol money = ISNULL((SELECT SUM(ISNULL(arzesh_kol, 0)) FROM dbo.frosh WHERE bayegani = @sal), 0);
--- net profit of the year: income minus expenses, without the closing voucher
+-- net profit of the year: income minus expenses (moein codes 4 to 8), without the closing voucher
 DECLARE @sood_khales money = ISNULL((
     SELECT -SUM(ISNULL(debit, 0) - ISNULL(credit, 0))
     FROM dbo.hesab_asnad_auto
     WHERE bayegani = @sal
-      AND LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8', N'9')
+      AND LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8')
       AND NOT (ISNULL(noe, 0) = 10 AND ISNULL(tafzil_1, 0) = 27)), 0);
 
 ---------------------------------------------------------------- _sod_zian_kala

@@ -5,7 +5,8 @@
 --   groh 1: current assets (moein codes 11...)        groh 2: other assets (1...)
 --   groh 3: current liabilities (21...)                groh 4: other liabilities (2...)
 --   groh 5: equity; onvan is exactly N'سرمایه' for the capital accounts (3...), and N'سود و زیان' for the
---           result: the profit-and-loss account plus every income and expense account (4... to 9...).
+--           result: the profit-and-loss account plus every income and expense account (4... to 8...); the memo
+--           and gold-weight accounts (9...) are neither.
 -- Rows are per kol account (first four digits of moi_id); groh 5 rows are per onvan.
 SELECT groh,
        onvan,
@@ -34,7 +35,7 @@ FROM (
         FROM (
             SELECT CONVERT(nvarchar(20), moi_id) AS moi,
                    CASE WHEN CONVERT(nvarchar(20), moi_id) = N'kod_sod_zian_jari'
-                          OR LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8', N'9')
+                          OR LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'4', N'5', N'6', N'7', N'8')
                         THEN 1 ELSE 0 END AS sood_zian,
                    CASE WHEN bayegani = N'sal_mali' THEN ISNULL(debit, 0) - ISNULL(credit, 0) ELSE 0 END AS mablagh,
                    CASE WHEN bayegani = N'sal_mali_old' THEN ISNULL(debit, 0) - ISNULL(credit, 0) ELSE 0 END AS mablagh_sal_ghabl
