@@ -2,7 +2,8 @@
 -- Accounts come from hesab_moi.sanad_auto (dbo.moein_auto): 224 stock, 240 cash, 2402 currency
 -- cash, 241 bank, 23900/23901 cheques received in cash box / at bank, 23902 debtors,
 -- 33901 cheques payable, 339 creditors, 600 sales, 601 sales discounts, 629 other income,
--- 700 expenses, 711 cost of sales, 901/902 gold weight control.
+-- 700 expenses, 711 cost of sales, 901/902 gold weight control. A document one of whose accounts
+-- is missing posts nothing (and a procedure that marks it posted leaves it unposted).
 -- noe of a line: 1 purchase, 2 sale, 88 sale cost/return, 3 receipt, 4 payment, 6 made jewellery,
 -- 8 purchase return, 0 manual (atf 6313999 = transfer voucher), > 1000 gold exchange.
 
@@ -110,6 +111,7 @@ BEGIN
     DECLARE @moi_ril nvarchar(20) = dbo.moein_auto(23902)
     DECLARE @moi_tala nvarchar(20) = dbo.moein_auto(ISNULL((SELECT TOP (1) kod_bes_bed_tala FROM dbo.options), 339))
     IF @moi_tala IS NULL SET @moi_tala = dbo.moein_auto(902)
+    IF @moi_ril IS NULL OR @moi_tala IS NULL RETURN
     DECLARE @tafzil_ril nvarchar(20) = CASE WHEN ISNULL(@hesab_havaleh, N'0') NOT IN (N'', N'0') THEN @hesab_havaleh ELSE @kod_ashkhas END
     DECLARE @bed bit = CASE WHEN ABS(ISNULL(@noe, 0)) % 2 = 1 THEN 1 ELSE 0 END
     DECLARE @sharh nvarchar(300) = N'تبادل طلا و ریال - وزن ' + dbo.format_number(@vazn) + N' عیار ' + dbo.format_number(@ayar)
@@ -152,6 +154,7 @@ BEGIN
       AND ISNULL(tarikh_bargasht, N'') = N''
     GROUP BY kod_anbar, kod_froshandeh, CASE WHEN ISNULL(TRY_CONVERT(int, tolidi), 0) <> 0 THEN 1 ELSE 0 END
     HAVING SUM(ISNULL(arzesh_kol, 0)) <> 0
+    IF @moi_anbar IS NULL OR EXISTS (SELECT 1 FROM @k WHERE CASE WHEN tolidi = 1 THEN @moi_hazineh ELSE @moi_froshandeh END IS NULL) RETURN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
                                  kod_hesabdar, sabt, sharh, debit, credit, bayegani, id_other)
     SELECT @tarikh, @shomareh, @sh, @moi_anbar, kod_anbar, N'0', N'0', @noe_sanad, @shomareh, @tarikh, hesabdar, 1, sharh, ril, 0, @sal, 0 FROM @k
@@ -181,6 +184,7 @@ BEGIN
     DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe IN (1, 6) AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh)
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     DECLARE @sharh nvarchar(300) = N'خرید طی فاکتور ' + @shomareh
+    IF dbo.moein_auto(224) IS NULL OR dbo.moein_auto(339) IS NULL RETURN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
                                  kod_hesabdar, sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
     VALUES (@tarikh, @shomareh, @sh, dbo.moein_auto(224), @anbar, N'0', N'0', 1, @shomareh, @tarikh, @hesabdar, 1, @sharh, @ril, 0, @sal, @id, dbo.shomareh_sanad(1, @tarikh, @shomareh)),
@@ -232,6 +236,7 @@ BEGIN
     DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 8 AND tarikh = @tarikh_bargasht AND bayegani = @sal)
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     DECLARE @sharh nvarchar(300) = N'برگشت از خرید فاکتور ' + @shomareh + N' مورخ ' + @tarikh
+    IF dbo.moein_auto(339) IS NULL OR dbo.moein_auto(224) IS NULL RETURN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
                                  sabt, sharh, debit, credit, tedad, bayegani, id_other, shomareh_auto)
     VALUES (@tarikh_bargasht, 0, @sh, dbo.moein_auto(339), @froshandeh, N'0', N'0', 8, @shomareh, @tarikh, 1, @sharh, @ril, 0, @tedad, @sal, @id, dbo.shomareh_sanad(8, @tarikh_bargasht, 0)),
@@ -275,11 +280,12 @@ BEGIN
     FROM dbo.frosh WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
       AND ISNULL(TRY_CONVERT(int, noe_frosh), 0) NOT IN (333) AND ISNULL(tarikh_bargasht, N'') = N''
     GROUP BY kod_anbar
+    IF EXISTS (SELECT 1 FROM @f WHERE moi_id IS NULL AND ISNULL(debit, 0) + ISNULL(credit, 0) <> 0) RETURN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
                                  sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
     SELECT @tarikh, 0, @sh, moi_id, tafzil_1, tafzil_2, N'0', noe_sanad, @shomareh, @tarikh, 1, sharh, debit, credit, @sal, 0,
            dbo.shomareh_sanad(2, @tarikh, 0)
-    FROM @f WHERE ISNULL(debit, 0) + ISNULL(credit, 0) <> 0 AND moi_id IS NOT NULL
+    FROM @f WHERE ISNULL(debit, 0) + ISNULL(credit, 0) <> 0
     UPDATE dbo.frosh SET sabt_hesabdari = 1 WHERE tarikh_frosh = @tarikh AND CONVERT(nvarchar(20), frosh_shomareh_factor) = @shomareh
 END
 GO
@@ -322,12 +328,13 @@ BEGIN
     DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe IN (2, 88) AND tarikh = @tarikh AND bayegani = @sal AND shomareh = 0)
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     DECLARE @sharh nvarchar(300) = N'برگشت از فروش فاکتور ' + @shomareh + N' مورخ ' + @tarikh_frosh
+    IF dbo.moein_auto(600) IS NULL OR dbo.moein_auto(23902) IS NULL OR (@cost <> 0 AND (dbo.moein_auto(224) IS NULL OR dbo.moein_auto(711) IS NULL)) RETURN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, shomareh_factor, tarikh_factor,
                                  sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
     SELECT @tarikh, 0, @sh, m, t, N'0', N'0', 88, @shomareh, @tarikh_frosh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(2, @tarikh, 0)
     FROM (VALUES (dbo.moein_auto(600), N'0', @ril, CONVERT(money, 0)), (dbo.moein_auto(23902), @kharidar, 0, @ril),
                  (dbo.moein_auto(224), @anbar, @cost, 0), (dbo.moein_auto(711), N'0', 0, @cost)) v (m, t, d, c)
-    WHERE d + c <> 0 AND m IS NOT NULL
+    WHERE d + c <> 0
 END
 GO
 -- Receipt voucher (noe 3, id_other = the receipt line): cash 240 / card 241 / cheque in cash
@@ -359,6 +366,7 @@ BEGIN
     SET @sal = dbo.sal_mali(@tarikh)
     DECLARE @moi nvarchar(20) = dbo.moein_auto(CASE WHEN @noe_d IN (1, 4) THEN 240 WHEN @noe_d IN (2, 5) THEN 241
                                                     WHEN @noe_d IN (3, 6, 12) THEN 23900 ELSE 2402 END)
+    IF @moi IS NULL OR dbo.moein_auto(23902) IS NULL OR (@ezafeh <> 0 AND dbo.moein_auto(601) IS NULL) RETURN
     DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 3 AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(atf, 0) = 0)
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
@@ -408,7 +416,7 @@ BEGIN
     CROSS APPLY (VALUES (dbo.moein_auto(23901), CONVERT(nvarchar(20), d.kod_bank_vagozari), d.ril, CONVERT(money, 0)),
                         (dbo.moein_auto(23900), CONVERT(nvarchar(20), d.kod_daryaf_konandeh), 0, d.ril)) v (m, t, d, c)
     WHERE d.noe_daryaft IN (3, 6, 12) AND ISNULL(d.tarikh_vagozari, N'') <> N'' AND dbo.sal_mali(d.tarikh_vagozari) = @sal
-      AND ISNULL(d.ril, 0) <> 0 AND v.m IS NOT NULL
+      AND ISNULL(d.ril, 0) <> 0 AND dbo.moein_auto(23901) IS NOT NULL AND dbo.moein_auto(23900) IS NOT NULL
 END
 GO
 -- Cheques collected (tarikh_vosul_vagozari in the working year): bank 241 debit, cheques at
@@ -458,15 +466,16 @@ BEGIN
     FROM dbo.pardakht WHERE id = @id
     IF @tarikh IS NULL OR @ril = 0 RETURN
     SET @sal = dbo.sal_mali(@tarikh)
+    DECLARE @moi_bed nvarchar(20) = dbo.moein_auto(CASE WHEN @noe_p = 5 THEN 700 ELSE 339 END),
+            @moi_bes nvarchar(20) = dbo.moein_auto(CASE WHEN @noe_p = 1 THEN 240 WHEN @noe_p = 2 THEN 33901 WHEN @noe_p IN (3, 5, 6) THEN 241
+                                                        WHEN @noe_p = 4 THEN 23900 ELSE 2402 END)
+    IF @moi_bed IS NULL OR @moi_bes IS NULL RETURN
     DECLARE @sh int = (SELECT TOP (1) shomareh_update FROM dbo.hesab_asnad_auto WHERE noe = 4 AND tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh_factor) = @shomareh AND ISNULL(atf, 0) = 0)
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
                                  sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
     SELECT @tarikh, @shomareh, @sh, m, t, N'0', N'0', 4, 0, @shomareh, @tarikh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(4, @tarikh, TRY_CONVERT(bigint, @shomareh))
-    FROM (VALUES (dbo.moein_auto(CASE WHEN @noe_p = 5 THEN 700 ELSE 339 END), @payee, @ril, CONVERT(money, 0)),
-                 (dbo.moein_auto(CASE WHEN @noe_p = 1 THEN 240 WHEN @noe_p = 2 THEN 33901 WHEN @noe_p IN (3, 5, 6) THEN 241
-                                      WHEN @noe_p = 4 THEN 23900 ELSE 2402 END), @payer, 0, @ril)) v (m, t, d, c)
-    WHERE m IS NOT NULL
+    FROM (VALUES (@moi_bed, @payee, @ril, CONVERT(money, 0)), (@moi_bes, @payer, 0, @ril)) v (m, t, d, c)
     IF @akharin = 1 UPDATE dbo.pardakht SET sabt = 1 WHERE tarikh = @tarikh AND CONVERT(nvarchar(20), shomareh) = @shomareh
 END
 GO
@@ -504,7 +513,8 @@ BEGIN
            N'پاس شدن چک ' + ISNULL(p.shomareh_chek, N''), v.d, v.c, dbo.sal_mali(p.tarikh_pass_chek), p.id, dbo.shomareh_sanad(4, p.tarikh_pass_chek, 0)
     FROM dbo.pardakht p
     CROSS APPLY (VALUES (dbo.moein_auto(33901), p.mablagh, CONVERT(money, 0)), (dbo.moein_auto(241), 0, p.mablagh)) v (m, d, c)
-    WHERE p.id = @id AND ISNULL(p.tarikh_pass_chek, N'') <> N'' AND ISNULL(p.mablagh, 0) <> 0 AND v.m IS NOT NULL
+    WHERE p.id = @id AND ISNULL(p.tarikh_pass_chek, N'') <> N'' AND ISNULL(p.mablagh, 0) <> 0
+      AND dbo.moein_auto(33901) IS NOT NULL AND dbo.moein_auto(241) IS NOT NULL
     EXEC dbo.asnad_shomareh_sanad_update 1
 END
 GO
@@ -525,7 +535,7 @@ BEGIN
     FROM dbo.pardakht p
     CROSS APPLY (VALUES (dbo.moein_auto(33901), CONVERT(nvarchar(20), p.kod_pardakht_konandeh), p.mablagh, CONVERT(money, 0)),
                         (dbo.moein_auto(339), CONVERT(nvarchar(20), ISNULL(p.kod_daryaft_konandeh, p.kod_daryaf_konandeh)), 0, p.mablagh)) v (m, t, d, c)
-    WHERE p.id = @id AND ISNULL(p.mablagh, 0) <> 0 AND v.m IS NOT NULL
+    WHERE p.id = @id AND ISNULL(p.mablagh, 0) <> 0 AND dbo.moein_auto(33901) IS NOT NULL AND dbo.moein_auto(339) IS NOT NULL
     EXEC dbo.asnad_shomareh_sanad_update 1
 END
 GO
@@ -688,7 +698,7 @@ BEGIN
     OUTER APPLY (SELECT TOP (1) CONVERT(nvarchar(20), n.moein_zakhireh) AS moein_zakhireh FROM dbo.amval_nerkh n WHERE n.kod_daraei = f.kod_kharidar ORDER BY n.id) z
     CROSS APPLY (VALUES (dbo.moein_auto(700), CONVERT(nvarchar(20), ISNULL(a.markaz_hazineh, 0)), CONVERT(money, a.estehlak_jari), CONVERT(money, 0)),
                         (z.moein_zakhireh, CONVERT(nvarchar(20), f.kod_kharidar), 0, CONVERT(money, a.estehlak_jari))) v (m, t, d, c)
-    WHERE a.bayegani = @sal AND ISNULL(a.estehlak_jari, 0) <> 0 AND z.moein_zakhireh IS NOT NULL AND v.m IS NOT NULL
+    WHERE a.bayegani = @sal AND ISNULL(a.estehlak_jari, 0) <> 0 AND z.moein_zakhireh IS NOT NULL AND dbo.moein_auto(700) IS NOT NULL
     UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(33, tarikh, shomareh) WHERE bayegani = @sal AND noe = 0 AND atf = N'72'
 END
 GO
@@ -720,6 +730,7 @@ BEGIN
     DECLARE @ezafeh money = @jari - @posted
     DECLARE @sood money = @ril + @anbashteh + @jari - @arzesh
     DECLARE @zakhireh nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), moein_zakhireh) FROM dbo.amval_nerkh WHERE kod_daraei = @daraei ORDER BY id)
+    IF dbo.moein_auto(23902) IS NULL OR (dbo.moein_auto(700) IS NULL AND (@ezafeh <> 0 OR @sood < 0)) OR (dbo.moein_auto(629) IS NULL AND @sood > 0) RETURN
     DECLARE @sh int
     EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     DECLARE @sharh nvarchar(300) = N'فروش دارائی ' + @name
@@ -732,7 +743,7 @@ BEGIN
                  (ISNULL(dbo.moein_auto(111), dbo.moein_auto(23902)), CONVERT(nvarchar(20), @daraei), 0, @arzesh),
                  (dbo.moein_auto(629), N'0', 0, CASE WHEN @sood > 0 THEN @sood ELSE 0 END),
                  (dbo.moein_auto(700), @markaz, CASE WHEN @sood < 0 THEN -@sood ELSE 0 END, 0)) v (m, t, d, c)
-    WHERE d + c <> 0 AND m IS NOT NULL
+    WHERE d + c <> 0
 END
 GO
 -- Payroll voucher of month @mah (noe 0, atf 6313998, id_other = the month): computes the month

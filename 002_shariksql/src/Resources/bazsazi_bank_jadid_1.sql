@@ -162,12 +162,15 @@ BEGIN
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111002, N'بانک ها', 1, 241);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 242) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1111003)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111003, N'تنخواه گردان', 1, 242);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 2402) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1111004)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111004, N'صندوق ارزی', 1, 2402);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 23902) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1112001, N'بدهکاران', 1, 23902);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112002) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1112002, N'اسناد دریافتنی', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 23901) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112003)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1112003, N'اسناد دریافتنی نزد بانک', 1, 23901);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1113001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1113001, N'موجودی کالا', 1);
-    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 224) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004)
-        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1116004, N'مالیات و عوارض ارزش افزوده خرید', 1, 224);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1116004, N'مالیات و عوارض ارزش افزوده خرید', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 339) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (2111001, N'بستانکاران', 2, 339);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111002) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (2111002, N'اسناد پرداختنی', 2);
@@ -177,6 +180,8 @@ BEGIN
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (4111001, N'فروش کالا', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 629) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111002)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (4111002, N'درآمدهای متفرقه', 2, 629);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 601) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111003)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (4111003, N'تخفیفات فروش', 0, 601);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 5111001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (5111001, N'بهای تمام شده کالای فروش رفته', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 700) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 6111001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (6111001, N'هزینه ها', 1, 700);
@@ -184,6 +189,22 @@ BEGIN
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (9111001, N'حساب های انتظامی - سطح یک', 0, 901);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 902) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 9111002)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (9111002, N'حساب های انتظامی - سطح دو', 0, 902);
+    -- the stock code 224 was first seeded on 1116004, the purchase VAT account: it leaves it for 1113001 (below),
+    -- and so do the automatic stock lines posted there (not the VAT lines, id_other 21/22/121)
+    IF EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004 AND sanad_auto = 224 AND moi_title = N'مالیات و عوارض ارزش افزوده خرید')
+       AND EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1113001 AND ISNULL(sanad_auto, 0) = 0)
+    BEGIN
+        UPDATE dbo.hesab_moi SET sanad_auto = NULL WHERE id = 1116004;
+        UPDATE dbo.hesab_asnad_auto SET moi_id = 1113001
+        WHERE moi_id = 1116004 AND (noe IN (1, 2, 6, 8, 88) OR (noe = 10 AND atf = N'1'))
+          AND NOT (ISNULL(id_other, 0) IN (21, 22, 121) AND sharh LIKE N'%ارزش افزوده%');
+    END
+    -- the seed's own accounts carry the codes of the automatic vouchers (sanad_auto_form) that they stand for,
+    -- where no other account holds the code
+    UPDATE m SET sanad_auto = c.sanad_auto
+    FROM dbo.hesab_moi m
+    JOIN (VALUES (1112002, 23900), (1113001, 224), (2111002, 33901), (4111001, 600), (5111001, 711)) c (id, sanad_auto) ON m.id = c.id
+    WHERE ISNULL(m.sanad_auto, 0) = 0 AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi x WHERE x.sanad_auto = c.sanad_auto);
 
     -- detail accounts the code relies on: a warehouse (default store: max(id) where tepe = 7),
     -- the cash box, and item group/category 999 (non-stock lines: left(kod_kala,3) = '999')

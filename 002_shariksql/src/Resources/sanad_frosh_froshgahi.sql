@@ -4,13 +4,15 @@
 -- Every day that has an unposted sale line is posted again as one voucher (noe 2):
 --   per invoice: debit trade debtors (sanad_auto 23902, detail = buyer), credit sales (sanad_auto 600, detail = warehouse);
 --   per warehouse: debit cost of goods sold (sanad_auto 711), credit inventory (sanad_auto 224), at the lines' cost.
+-- While one of these four accounts is missing nothing is posted (the days keep their vouchers).
 SET NOCOUNT ON;
 DECLARE @sal nvarchar(4) = salmalijari;
 
-DECLARE @moi_bedehkaran nvarchar(20) = ISNULL((SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 23902), N'1113001');
-DECLARE @moi_frosh nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 600);
-DECLARE @moi_bahaye_tamam nvarchar(20) = (SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 711);
-DECLARE @moi_mojodi nvarchar(20) = ISNULL((SELECT TOP (1) CONVERT(nvarchar(20), id) FROM dbo.hesab_moi WHERE sanad_auto = 224), N'1116004');
+DECLARE @moi_bedehkaran nvarchar(20) = dbo.moein_auto(23902);
+DECLARE @moi_frosh nvarchar(20) = dbo.moein_auto(600);
+DECLARE @moi_bahaye_tamam nvarchar(20) = dbo.moein_auto(711);
+DECLARE @moi_mojodi nvarchar(20) = dbo.moein_auto(224);
+IF @moi_bedehkaran IS NULL OR @moi_frosh IS NULL OR @moi_bahaye_tamam IS NULL OR @moi_mojodi IS NULL RETURN;
 
 -- days to post: an unposted line, or a sales voucher left without any sale (invoice deleted)
 DECLARE @roz TABLE (tarikh nvarchar(10) PRIMARY KEY);
@@ -75,7 +77,7 @@ SELECT 0, x.tarikh, s.shomareh, s.shomareh, @moi_frosh, x.kod_anbar, 0, 0, 0, 2,
        CASE WHEN x.mablagh > 0 THEN x.mablagh ELSE 0 END,
        @sal, s.shomareh
 FROM #faktor AS x INNER JOIN #sanad AS s ON s.tarikh = x.tarikh
-WHERE x.mablagh <> 0 AND @moi_frosh IS NOT NULL;
+WHERE x.mablagh <> 0;
 
 -- cost of the day's sales, per warehouse
 INSERT INTO dbo.hesab_asnad_auto
@@ -90,8 +92,7 @@ FROM (SELECT tarikh, kod_anbar, MAX(kod_hesabdar) AS kod_hesabdar, SUM(bahaye_ta
       FROM #faktor GROUP BY tarikh, kod_anbar) AS b
      INNER JOIN #sanad AS s ON s.tarikh = b.tarikh
      CROSS JOIN (SELECT @moi_bahaye_tamam AS moi_id, 1 AS bed UNION ALL SELECT @moi_mojodi, 0) AS m
-WHERE b.bahaye_tamam <> 0
-  AND @moi_bahaye_tamam IS NOT NULL;
+WHERE b.bahaye_tamam <> 0;
 
 DROP TABLE #faktor;
 DROP TABLE #sanad;
