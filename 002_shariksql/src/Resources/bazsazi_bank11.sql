@@ -1121,8 +1121,8 @@ RETURN
     LEFT JOIN dbo.tafzil t ON t.id = h.kod_froshandeh
     WHERE h.rn = 1
 GO
--- Unpaid part of each sale invoice of the working year: invoice total (arzesh_kol), received
--- against it (daryaft.shomareh_frosh / tarikh, with surplus or shortage) and the rest.
+-- Unpaid part of each sale invoice of the working year: invoice total (arzesh_kol), settled
+-- against it (daryaft.ril of the receipts with its shomareh_frosh / tarikh) and the rest.
 -- @tarikh '' = every invoice; otherwise the invoices of that day.
 IF OBJECT_ID(N'dbo.daryaft_mandeh', N'IF') IS NOT NULL DROP FUNCTION dbo.daryaft_mandeh
 GO
@@ -1138,10 +1138,11 @@ RETURN
           WHERE bayegani = dbo.sal_jari_user() AND (ISNULL(@tarikh, N'') = N'' OR tarikh_frosh = @tarikh)
             AND ISNULL(noe_frosh, 0) NOT IN (7, 8, 333) AND ISNULL(noe_ashkhas, 0) <> 71 AND ISNULL(tarikh_bargasht, N'') = N''
           GROUP BY tarikh_frosh, frosh_shomareh_factor) f
-    OUTER APPLY (SELECT SUM(ISNULL(x.ril, 0) + ISNULL(x.ril_taffikh_ezafeh_kasri, 0)) AS daryafti FROM dbo.daryaft x
+    OUTER APPLY (SELECT SUM(ISNULL(x.ril, 0)) AS daryafti FROM dbo.daryaft x
                  WHERE x.shomareh_frosh = f.frosh_shomareh_factor AND x.tarikh = f.tarikh_frosh) d
 GO
--- Lines of one receipt (number, date) with the payer's name.
+-- Lines of one receipt (number, date) with the payer's name; ril is the amount settled, ril_daryafti the
+-- money received (ril + ril_taffikh_ezafeh_kasri), which the receipt screen puts back in its amount field.
 IF OBJECT_ID(N'dbo.daryaft_shomareh', N'IF') IS NOT NULL DROP FUNCTION dbo.daryaft_shomareh
 GO
 CREATE FUNCTION dbo.daryaft_shomareh (@shomareh bigint, @tarikh nvarchar(10))
@@ -1149,7 +1150,7 @@ RETURNS TABLE
 AS
 RETURN
     SELECT d.id, d.shomareh_ghabz_daryaft, d.tarikh_ghabz_daryaft, d.kod_pardakht_konandeh, d.noe_daryaft, d.tarikh, d.shomareh_frosh,
-           d.sharh, d.sabt, d.ril, d.ril AS ril_daryafti, d.ril_taffikh_ezafeh_kasri, d.shomareh_chek, d.shomareh_jari, d.tarikh_chek,
+           d.sharh, d.sabt, d.ril, ISNULL(d.ril, 0) + ISNULL(d.ril_taffikh_ezafeh_kasri, 0) AS ril_daryafti, d.ril_taffikh_ezafeh_kasri, d.shomareh_chek, d.shomareh_jari, d.tarikh_chek,
            d.bank_name, d.serial_chek, d.kod_daryaf_konandeh, d.kod_sandoghdar, d.kod_bank_vagozari, d.tarikh_vagozari,
            d.tarikh_vosul_vagozari, d.noe_ashkhas, d.bayegani,
            ISNULL(p.name, t.name) AS pardakht_konandeh_name, t2.name AS daryaft_konandeh_name

@@ -337,10 +337,11 @@ BEGIN
     WHERE d + c <> 0
 END
 GO
--- Receipt voucher (noe 3, id_other = the receipt line): cash 240 / card 241 / cheque in cash
--- box 23900 / currency 2402 debit, payer credit (debtors). A surplus or shortage
--- (ril_taffikh_ezafeh_kasri) goes to sales discounts 601. @noe 2 (re)posts, 3 removes
--- (with the cheque's later bank lines). @akharin = 1 (last line of the receipt) marks it posted.
+-- Receipt voucher (noe 3, id_other = the receipt line), as the receipt screen stores it (ril = the amount
+-- settled, ril_taffikh_ezafeh_kasri = the extra amount (+) or discount (-)): cash 240 / card 241 / cheque in
+-- cash box 23900 / currency 2402 debit with the money received (ril + adjustment), payer credit (debtors)
+-- with ril; the adjustment goes to sales discounts 601, an extra amount credit, a discount debit.
+-- @noe 2 (re)posts, 3 removes (with the cheque's later bank lines). @akharin = 1 (last line of the receipt) marks it posted.
 IF OBJECT_ID(N'dbo.update_asnad_daryaft', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft
 GO
 CREATE PROCEDURE dbo.update_asnad_daryaft @noe int, @id bigint, @akharin int = 0
@@ -372,10 +373,10 @@ BEGIN
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, shomareh_factor, tarikh_factor,
                                  sabt, sharh, debit, credit, bayegani, id_other, shomareh_auto)
     SELECT @tarikh, @shomareh, @sh, m, t, N'0', N'0', 3, 0, @shomareh, @tarikh, 1, @sharh, d, c, @sal, @id, dbo.shomareh_sanad(3, @tarikh, TRY_CONVERT(bigint, @shomareh))
-    FROM (VALUES (@moi, @gerendeh, @ril, CONVERT(money, 0)),
-                 (dbo.moein_auto(601), N'0', CASE WHEN @ezafeh > 0 THEN @ezafeh ELSE 0 END, CASE WHEN @ezafeh < 0 THEN -@ezafeh ELSE 0 END),
-                 (dbo.moein_auto(23902), @payer, 0, @ril + @ezafeh)) v (m, t, d, c)
-    WHERE d + c <> 0 AND m IS NOT NULL
+    FROM (VALUES (@moi, @gerendeh, @ril + @ezafeh, CONVERT(money, 0)),
+                 (dbo.moein_auto(601), N'0', CASE WHEN @ezafeh < 0 THEN -@ezafeh ELSE 0 END, CASE WHEN @ezafeh > 0 THEN @ezafeh ELSE 0 END),
+                 (dbo.moein_auto(23902), @payer, 0, @ril)) v (m, t, d, c)
+    WHERE d + c <> 0
     IF @akharin = 1 UPDATE dbo.daryaft SET sabt = 1 WHERE tarikh_ghabz_daryaft = @tarikh AND CONVERT(nvarchar(20), shomareh_ghabz_daryaft) = @shomareh
 END
 GO

@@ -104,7 +104,7 @@ BEGIN
              CASE WHEN @joze = 1 THEN b.id ELSE 0 END,
              CASE WHEN @joze = 1 THEN N' ' + ISNULL(k.name, N'') ELSE N'' END
 
-    -- receipts from the person (cash, card, cheque, currency)
+    -- receipts from the person (cash, card, cheque, currency), by the amount settled (ril)
     INSERT INTO @t
     SELECT CONVERT(nvarchar(50), d.kod_pardakht_konandeh), 10,
            CASE WHEN @vagheei = 1 AND ISNULL(d.tarikh_chek, N'') > N'' THEN d.tarikh_chek
@@ -115,7 +115,7 @@ BEGIN
                 WHEN d.noe_daryaft IN (3, 6, 12) THEN N'دریافت چک ' + ISNULL(d.shomareh_chek, N'') + N' سررسید ' + ISNULL(d.tarikh_chek, N'') + N' ' + ISNULL(d.bank_name, N'')
                 WHEN d.noe_daryaft > 6 THEN N'دریافت ارز ' + ISNULL(d.bank_name, N'')
                 ELSE N'دریافت' END + ISNULL(N' ' + d.sharh, N''),
-           0, ISNULL(d.ril, 0) + ISNULL(d.ril_taffikh_ezafeh_kasri, 0), 0, 0, 0, d.id
+           0, ISNULL(d.ril, 0), 0, 0, 0, d.id
     FROM dbo.daryaft d
     WHERE (@kod IS NULL OR CONVERT(nvarchar(50), d.kod_pardakht_konandeh) = @kod)
       AND (@sal IS NULL OR CONVERT(nvarchar(10), d.bayegani) = @sal)
