@@ -422,6 +422,8 @@ END
 GO
 -- Cheques collected (tarikh_vosul_vagozari in the working year): bank 241 debit, cheques at
 -- bank 23901 (or in cash box 23900 when never handed over) credit. Lines noe 3, atf 2.
+-- A cheque handed on to a person in a payment (pardakht_form: kod_bank_vagozari = the payee, no
+-- handover to a bank) is not collected: its payment voucher (update_asnad_pardakht) posts it.
 IF OBJECT_ID(N'dbo.update_asnad_daryaft_vosul_shodeh_kol', N'P') IS NOT NULL DROP PROCEDURE dbo.update_asnad_daryaft_vosul_shodeh_kol
 GO
 CREATE PROCEDURE dbo.update_asnad_daryaft_vosul_shodeh_kol
@@ -439,7 +441,9 @@ BEGIN
                         (CASE WHEN ISNULL(d.tarikh_vagozari, N'') <> N'' THEN dbo.moein_auto(23901) ELSE dbo.moein_auto(23900) END,
                          CONVERT(nvarchar(20), CASE WHEN ISNULL(d.tarikh_vagozari, N'') <> N'' THEN d.kod_bank_vagozari ELSE d.kod_daryaf_konandeh END), 0, d.ril)) v (m, t, d, c)
     WHERE d.noe_daryaft IN (3, 6, 12) AND ISNULL(d.tarikh_vosul_vagozari, N'') <> N'' AND dbo.sal_mali(d.tarikh_vosul_vagozari) = @sal
-      AND ISNULL(d.ril, 0) <> 0 AND v.m IS NOT NULL
+      AND ISNULL(d.ril, 0) <> 0 AND (ISNULL(d.tarikh_vagozari, N'') <> N'' OR ISNULL(d.kod_bank_vagozari, 0) = 0)
+      AND dbo.moein_auto(241) IS NOT NULL
+      AND dbo.moein_auto(CASE WHEN ISNULL(d.tarikh_vagozari, N'') <> N'' THEN 23901 ELSE 23900 END) IS NOT NULL
     EXEC dbo.asnad_shomareh_sanad_update 1
 END
 GO
