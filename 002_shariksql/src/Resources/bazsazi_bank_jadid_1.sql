@@ -149,6 +149,7 @@ BEGIN
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1113) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1113, N'موجودی کالا', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1116) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1116, N'پیش پرداخت ها', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1117) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1117, N'کالای در جریان ساخت', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1211) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1211, N'دارایی های ثابت مشهود', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 2111) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (2111, N'حساب ها و اسناد پرداختنی', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 3111) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (3111, N'سرمایه', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 3112) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (3112, N'سود و زیان', 0);
@@ -171,6 +172,7 @@ BEGIN
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1112003, N'اسناد دریافتنی نزد بانک', 1, 23901);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1113001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1113001, N'موجودی کالا', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1116004, N'مالیات و عوارض ارزش افزوده خرید', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1211001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1211001, N'استهلاک انباشته دارایی های ثابت', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 339) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (2111001, N'بستانکاران', 2, 339);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111002) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (2111002, N'اسناد پرداختنی', 2);
@@ -214,6 +216,15 @@ BEGIN
         INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (999, N'خدمات و سایر', 6, 0);
     IF NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE id = 888)
         INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (888, N'سایر', 8, 0);
+    -- fixed assets: an asset group (tepe 71 within the codes 1..100 that amval_ghabz and amval read through
+    -- tafzil_oprator) and for every group its rate row (amval_nerkh_estehlak edits it; a rate above 1 is
+    -- straight line over that many years, dbo.estehlak) on the accumulated depreciation account 1211001
+    IF NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE tepe = 71 AND id BETWEEN 1 AND 100) AND NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE id = 71)
+        INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (71, N'اثاثه و منصوبات', 71, 0);
+    INSERT INTO dbo.amval_nerkh (kod_daraei, moein_zakhireh, estehlak_nerkh)
+    SELECT t.id, 1211001, 10 FROM dbo.tafzil t
+    WHERE t.tepe = 71 AND t.id BETWEEN 1 AND 100 AND EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1211001)
+      AND NOT EXISTS (SELECT 1 FROM dbo.amval_nerkh n WHERE n.kod_daraei = t.id);
 
     -- units: count and gram (zarib = grams per unit, used by the gold screens)
     IF NOT EXISTS (SELECT 1 FROM dbo.vahed_meghdari WHERE id = 1)
