@@ -544,7 +544,7 @@ CREATE TABLE dbo.[hesab_asnad_auto] (
     [id_other] int NULL,
     [tarikh] nvarchar(10) NULL,
     [shomareh] int NULL,
-    [shomareh_auto] int NULL,
+    [shomareh_auto] bigint NULL,
     [moi_id] int NULL,
     [tafzil_1] int NULL,
     [tafzil_2] int NULL,
@@ -577,7 +577,7 @@ INSERT INTO @c (n, t) VALUES
     (N'id_other', N'int NULL'),
     (N'tarikh', N'nvarchar(10) NULL'),
     (N'shomareh', N'int NULL'),
-    (N'shomareh_auto', N'int NULL'),
+    (N'shomareh_auto', N'bigint NULL'),
     (N'moi_id', N'int NULL'),
     (N'tafzil_1', N'int NULL'),
     (N'tafzil_2', N'int NULL'),
@@ -604,6 +604,15 @@ INSERT INTO @c (n, t) VALUES
 SELECT @s += N'ALTER TABLE dbo.[hesab_asnad_auto] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_asnad_auto', n) IS NULL;
 IF OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
+-- shomareh_auto holds the 11-digit key of dbo.shomareh_sanad (1 mm dd k nnnnn): an older int column
+-- becomes bigint and its 10-digit keys (1 mm dd k nnnn) take the new layout
+IF TYPE_NAME((SELECT user_type_id FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.hesab_asnad_auto', N'U') AND name = N'shomareh_auto')) = N'int'
+BEGIN
+    EXEC (N'ALTER TABLE dbo.[hesab_asnad_auto] ALTER COLUMN [shomareh_auto] bigint NULL');
+    EXEC (N'UPDATE dbo.[hesab_asnad_auto] SET shomareh_auto = shomareh_auto / 10000 * 100000 + shomareh_auto % 10000
+            WHERE shomareh_auto BETWEEN 1000000000 AND 9999999999');
+END
+GO
 IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_groh') IS NULL
 CREATE TABLE dbo.[hesab_groh] (
     [id] int NOT NULL CONSTRAINT PK_hesab_groh PRIMARY KEY,
@@ -620,7 +629,7 @@ IF OBJECT_ID(N'dbo.hesab_groh', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_kol') IS NULL
 CREATE TABLE dbo.[hesab_kol] (
-    [id] int NOT NULL CONSTRAINT PK_hesab_kol PRIMARY KEY,
+    [id] nvarchar(20) NOT NULL CONSTRAINT PK_hesab_kol PRIMARY KEY,
     [kol_title] nvarchar(250) NULL,
     [type] int NULL
 );
@@ -636,7 +645,7 @@ IF OBJECT_ID(N'dbo.hesab_kol', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
 IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NULL AND OBJECT_ID(N'dbo.hesab_moi') IS NULL
 CREATE TABLE dbo.[hesab_moi] (
-    [id] int NOT NULL CONSTRAINT PK_hesab_moi PRIMARY KEY,
+    [id] nvarchar(20) NOT NULL CONSTRAINT PK_hesab_moi PRIMARY KEY,
     [moi_title] nvarchar(250) NULL,
     [type] int NULL,
     [sanad_auto] int NULL
@@ -651,6 +660,27 @@ INSERT INTO @c (n, t) VALUES
     (N'sanad_auto', N'int NULL');
 SELECT @s += N'ALTER TABLE dbo.[hesab_moi] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hesab_moi', n) IS NULL;
 IF OBJECT_ID(N'dbo.hesab_moi', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
+GO
+-- the ids of hesab_kol and hesab_moi are text, as the voucher screen reads them (id + '>' + title);
+-- an older int id becomes text under its primary key (numeric ids still join and compare with int columns)
+DECLARE @t TABLE (n sysname);
+INSERT INTO @t (n) VALUES (N'hesab_kol'), (N'hesab_moi');
+DECLARE @n sysname, @pk sysname, @s nvarchar(max);
+WHILE EXISTS (SELECT 1 FROM @t)
+BEGIN
+    SELECT TOP (1) @n = n FROM @t;
+    DELETE @t WHERE n = @n;
+    IF TYPE_NAME((SELECT user_type_id FROM sys.columns WHERE object_id = OBJECT_ID(N'dbo.' + @n, N'U') AND name = N'id')) = N'int'
+    BEGIN
+        SET @pk = (SELECT name FROM sys.key_constraints WHERE parent_object_id = OBJECT_ID(N'dbo.' + @n, N'U') AND type = N'PK');
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' DROP CONSTRAINT ' + QUOTENAME(@pk);
+        IF @pk IS NOT NULL EXEC (@s);
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' ALTER COLUMN [id] nvarchar(20) NOT NULL';
+        EXEC (@s);
+        SET @s = N'ALTER TABLE dbo.' + QUOTENAME(@n) + N' ADD CONSTRAINT ' + QUOTENAME(N'PK_' + @n) + N' PRIMARY KEY ([id])';
+        EXEC (@s);
+    END
+END
 GO
 IF OBJECT_ID(N'dbo.hoghogh_ahkam', N'U') IS NULL AND OBJECT_ID(N'dbo.hoghogh_ahkam') IS NULL
 CREATE TABLE dbo.[hoghogh_ahkam] (

@@ -149,6 +149,7 @@ BEGIN
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1113) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1113, N'موجودی کالا', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1116) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1116, N'پیش پرداخت ها', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1117) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1117, N'کالای در جریان ساخت', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 1211) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (1211, N'دارایی های ثابت مشهود', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 2111) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (2111, N'حساب ها و اسناد پرداختنی', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 3111) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (3111, N'سرمایه', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_kol WHERE id = 3112) INSERT INTO dbo.hesab_kol (id, kol_title, type) VALUES (3112, N'سود و زیان', 0);
@@ -162,12 +163,16 @@ BEGIN
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111002, N'بانک ها', 1, 241);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 242) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1111003)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111003, N'تنخواه گردان', 1, 242);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 2402) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1111004)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1111004, N'صندوق ارزی', 1, 2402);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 23902) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1112001, N'بدهکاران', 1, 23902);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112002) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1112002, N'اسناد دریافتنی', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 23901) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1112003)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1112003, N'اسناد دریافتنی نزد بانک', 1, 23901);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1113001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1113001, N'موجودی کالا', 1);
-    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 224) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004)
-        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (1116004, N'مالیات و عوارض ارزش افزوده خرید', 1, 224);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1116004, N'مالیات و عوارض ارزش افزوده خرید', 1);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1211001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (1211001, N'استهلاک انباشته دارایی های ثابت', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 339) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (2111001, N'بستانکاران', 2, 339);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 2111002) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (2111002, N'اسناد پرداختنی', 2);
@@ -177,6 +182,8 @@ BEGIN
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (4111001, N'فروش کالا', 2);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 629) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111002)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (4111002, N'درآمدهای متفرقه', 2, 629);
+    IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 601) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 4111003)
+        INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (4111003, N'تخفیفات فروش', 0, 601);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 5111001) INSERT INTO dbo.hesab_moi (id, moi_title, type) VALUES (5111001, N'بهای تمام شده کالای فروش رفته', 1);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 700) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 6111001)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (6111001, N'هزینه ها', 1, 700);
@@ -184,6 +191,22 @@ BEGIN
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (9111001, N'حساب های انتظامی - سطح یک', 0, 901);
     IF NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE sanad_auto = 902) AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 9111002)
         INSERT INTO dbo.hesab_moi (id, moi_title, type, sanad_auto) VALUES (9111002, N'حساب های انتظامی - سطح دو', 0, 902);
+    -- the stock code 224 was first seeded on 1116004, the purchase VAT account: it leaves it for 1113001 (below),
+    -- and so do the automatic stock lines posted there (not the VAT lines, id_other 21/22/121)
+    IF EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1116004 AND sanad_auto = 224 AND moi_title = N'مالیات و عوارض ارزش افزوده خرید')
+       AND EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1113001 AND ISNULL(sanad_auto, 0) = 0)
+    BEGIN
+        UPDATE dbo.hesab_moi SET sanad_auto = NULL WHERE id = 1116004;
+        UPDATE dbo.hesab_asnad_auto SET moi_id = 1113001
+        WHERE moi_id = 1116004 AND (noe IN (1, 2, 6, 8, 88) OR (noe = 10 AND atf = N'1'))
+          AND NOT (ISNULL(id_other, 0) IN (21, 22, 121) AND sharh LIKE N'%ارزش افزوده%');
+    END
+    -- the seed's own accounts carry the codes of the automatic vouchers (sanad_auto_form) that they stand for,
+    -- where no other account holds the code
+    UPDATE m SET sanad_auto = c.sanad_auto
+    FROM dbo.hesab_moi m
+    JOIN (VALUES (1112002, 23900), (1113001, 224), (2111002, 33901), (4111001, 600), (5111001, 711)) c (id, sanad_auto) ON m.id = c.id
+    WHERE ISNULL(m.sanad_auto, 0) = 0 AND NOT EXISTS (SELECT 1 FROM dbo.hesab_moi x WHERE x.sanad_auto = c.sanad_auto);
 
     -- detail accounts the code relies on: a warehouse (default store: max(id) where tepe = 7),
     -- the cash box, and item group/category 999 (non-stock lines: left(kod_kala,3) = '999')
@@ -193,6 +216,15 @@ BEGIN
         INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (999, N'خدمات و سایر', 6, 0);
     IF NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE id = 888)
         INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (888, N'سایر', 8, 0);
+    -- fixed assets: an asset group (tepe 71 within the codes 1..100 that amval_ghabz and amval read through
+    -- tafzil_oprator) and for every group its rate row (amval_nerkh_estehlak edits it; a rate above 1 is
+    -- straight line over that many years, dbo.estehlak) on the accumulated depreciation account 1211001
+    IF NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE tepe = 71 AND id BETWEEN 1 AND 100) AND NOT EXISTS (SELECT 1 FROM dbo.tafzil WHERE id = 71)
+        INSERT INTO dbo.tafzil (id, name, tepe, noe_tala) VALUES (71, N'اثاثه و منصوبات', 71, 0);
+    INSERT INTO dbo.amval_nerkh (kod_daraei, moein_zakhireh, estehlak_nerkh)
+    SELECT t.id, 1211001, 10 FROM dbo.tafzil t
+    WHERE t.tepe = 71 AND t.id BETWEEN 1 AND 100 AND EXISTS (SELECT 1 FROM dbo.hesab_moi WHERE id = 1211001)
+      AND NOT EXISTS (SELECT 1 FROM dbo.amval_nerkh n WHERE n.kod_daraei = t.id);
 
     -- units: count and gram (zarib = grams per unit, used by the gold screens)
     IF NOT EXISTS (SELECT 1 FROM dbo.vahed_meghdari WHERE id = 1)
