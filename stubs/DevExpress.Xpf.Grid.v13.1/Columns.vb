@@ -21,12 +21,13 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(HeaderTemplateProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly WidthProperty As DependencyProperty = DependencyProperty.Register("Width", GetType(Double), GetType(BaseColumn), New FrameworkPropertyMetadata(Double.NaN))
-        Public Property Width As Double
+        ' A width in pixels, Auto or star ("*", "2*"), as a WPF DataGrid column takes it.
+        Public Shared ReadOnly WidthProperty As DependencyProperty = DependencyProperty.Register("Width", GetType(DataGridLength), GetType(BaseColumn), New FrameworkPropertyMetadata(DataGridLength.Auto))
+        Public Property Width As DataGridLength
             Get
-                Return CType(GetValue(WidthProperty), Double)
+                Return CType(GetValue(WidthProperty), DataGridLength)
             End Get
-            Set(value As Double)
+            Set(value As DataGridLength)
                 SetValue(WidthProperty, value)
             End Set
         End Property
@@ -147,7 +148,7 @@ Namespace DevExpress.Xpf.Grid
         Public ReadOnly Property ActualHeaderWidth As Double
             Get
                 If ActualWidth > 0 Then Return ActualWidth
-                Return If(Double.IsNaN(Width), MinWidth, Width)
+                Return If(Width.IsAbsolute, Width.Value, MinWidth)
             End Get
         End Property
     End Class

@@ -66,7 +66,7 @@ Namespace DevExpress.Xpf.Grid
                     End If
                     col.Header = c.Header
                     col.IsReadOnly = c.ReadOnly OrElse Not c.AllowEditing OrElse (view IsNot Nothing AndAlso Not view.AllowEditing)
-                    If Not Double.IsNaN(c.Width) Then col.Width = New DataGridLength(c.Width)
+                    col.Width = c.Width
                     col.MinWidth = c.MinWidth
                     If Not Double.IsInfinity(c.MaxWidth) Then col.MaxWidth = c.MaxWidth
                     col.CanUserSort = False

@@ -12,6 +12,7 @@ Namespace DevExpress.Xpf.Grid
         Always
         Never
         HotKey
+        Auto
     End Enum
 
     Public Enum ExceptionMode
