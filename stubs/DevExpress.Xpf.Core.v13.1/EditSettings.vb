@@ -243,12 +243,12 @@ Namespace DevExpress.Xpf.Editors.Settings
     <ContentProperty("Items")>
     Public Class ComboBoxEditSettings
         Inherits PopupBaseEditSettings
-        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(ComboBoxEditSettings), New FrameworkPropertyMetadata(Nothing))
-        Public Property ItemsSource As IEnumerable
+        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(Object), GetType(ComboBoxEditSettings), New FrameworkPropertyMetadata(Nothing))
+        Public Property ItemsSource As Object
             Get
-                Return CType(GetValue(ItemsSourceProperty), IEnumerable)
+                Return GetValue(ItemsSourceProperty)
             End Get
-            Set(value As IEnumerable)
+            Set(value As Object)
                 SetValue(ItemsSourceProperty, value)
             End Set
         End Property

@@ -1,6 +1,7 @@
-' Stand-in for DevExpress 13.1 (DevExpress.Xpf.Editors): the editors. Each holds its EditValue and raises EditValueChanging/EditValueChanged when it changes; the text editors show a plain TextBox.
+' Stand-in for DevExpress 13.1 (DevExpress.Xpf.Editors): the editors. Each holds its EditValue and raises EditValueChanging/EditValueChanged when it changes; the text editors show a plain TextBox, the list, password, search and calculator editors WPF's own controls.
 
 Imports System.Globalization
+Imports System.Text.RegularExpressions
 Imports System.Windows.Controls.Primitives
 Namespace DevExpress.Xpf.Editors
     Public Enum MaskType
@@ -81,6 +82,26 @@ Namespace DevExpress.Xpf.Editors
     Public Delegate Sub EditValueChangingEventHandler(sender As Object, e As EditValueChangingEventArgs)
     Public Delegate Sub EditValueChangedEventHandler(sender As Object, e As EditValueChangedEventArgs)
     Public Delegate Sub ProcessNewValueEventHandler(sender As Object, e As ProcessNewValueEventArgs)
+    ''' Shows a list's item as the text its editor gives for it (its DisplayMember).
+    Friend Class ItemTextConverter
+        Implements IValueConverter
+        Private ReadOnly _text As Func(Of Object, Object)
+        Private Sub New(text As Func(Of Object, Object))
+            _text = text
+        End Sub
+        Friend Shared Function TemplateOf(text As Func(Of Object, Object)) As DataTemplate
+            Dim block As New FrameworkElementFactory(GetType(TextBlock))
+            block.SetBinding(TextBlock.TextProperty, New Binding() With {.Converter = New ItemTextConverter(text)})
+            Return New DataTemplate() With {.VisualTree = block}
+        End Function
+        Public Function ToText(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
+            Return Convert.ToString(_text(value), culture)
+        End Function
+        Public Function FromText(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
+            Return Binding.DoNothing
+        End Function
+    End Class
+
     Public Class BaseEditStyleSettings
         Inherits DependencyObject
     End Class
@@ -302,13 +323,20 @@ Namespace DevExpress.Xpf.Editors
         Private _syncing As Boolean
         Protected Friend TextBoxPart As TextBox
 
-        Private Shared ReadOnly TextTemplate As ControlTemplate = MakeTemplate()
+        Private Shared ReadOnly TextTemplate As New ControlTemplate(GetType(TextEditBase)) With {.VisualTree = BorderAround(TextBoxFactory())}
 
-        Private Shared Function MakeTemplate() As ControlTemplate
+        ''' The editor's border (its BorderBrush, BorderThickness and Background) around a part.
+        Friend Shared Function BorderAround(part As FrameworkElementFactory) As FrameworkElementFactory
             Dim border As New FrameworkElementFactory(GetType(System.Windows.Controls.Border))
             border.SetValue(System.Windows.Controls.Border.BorderBrushProperty, New TemplateBindingExtension(Control.BorderBrushProperty))
             border.SetValue(System.Windows.Controls.Border.BorderThicknessProperty, New TemplateBindingExtension(Control.BorderThicknessProperty))
             border.SetValue(System.Windows.Controls.Border.BackgroundProperty, New TemplateBindingExtension(Control.BackgroundProperty))
+            border.AppendChild(part)
+            Return border
+        End Function
+
+        ''' The text box (PART_Editor) that shows and edits the editor's Text.
+        Friend Shared Function TextBoxFactory() As FrameworkElementFactory
             Dim box As New FrameworkElementFactory(GetType(TextBox), "PART_Editor")
             box.SetValue(TextBox.BorderThicknessProperty, New Thickness(0))
             box.SetValue(TextBox.BackgroundProperty, Brushes.Transparent)
@@ -321,8 +349,7 @@ Namespace DevExpress.Xpf.Editors
             box.SetValue(TextBox.IsReadOnlyProperty, New TemplateBindingExtension(IsReadOnlyProperty))
             box.SetValue(TextBox.TextAlignmentProperty, New TemplateBindingExtension(TextAlignmentProperty))
             box.SetBinding(TextBox.TextProperty, New Binding("Text") With {.RelativeSource = RelativeSource.TemplatedParent, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
-            border.AppendChild(box)
-            Return New ControlTemplate(GetType(TextEditBase)) With {.VisualTree = border}
+            Return box
         End Function
 
         Public Sub New()
@@ -340,11 +367,11 @@ Namespace DevExpress.Xpf.Editors
 
         Protected Overrides Sub OnGotKeyboardFocus(e As KeyboardFocusChangedEventArgs)
             MyBase.OnGotKeyboardFocus(e)
-            If TextBoxPart IsNot Nothing AndAlso e.NewFocus Is Me Then TextBoxPart.Focus()
+            If EditCore IsNot Nothing AndAlso e.NewFocus Is Me Then EditCore.Focus()
         End Sub
 
-        ''' The inner text box, as the editor's core element.
-        Public ReadOnly Property EditCore As IInputElement
+        ''' The inner element that takes the keys (the text box), as the editor's core element.
+        Public Overridable ReadOnly Property EditCore As IInputElement
             Get
                 Return TextBoxPart
             End Get
@@ -539,13 +566,31 @@ Namespace DevExpress.Xpf.Editors
         End Function
 
         Protected Overrides Function ParseText(text As String) As Object
-            If MaskType = MaskType.Numeric Then
-                If String.IsNullOrEmpty(text) Then Return Nothing
-                Dim d As Decimal
-                If Decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Return d
-            End If
+            If MaskType = MaskType.Numeric Then Return NumberOf(text)
             Return text
         End Function
+
+        ''' The Decimal a numeric editor's text stands for: 0 when it is empty, the EditValue as it was when it is no number.
+        Protected Function NumberOf(text As String) As Object
+            Dim d As Decimal
+            If String.IsNullOrWhiteSpace(text) OrElse text.Trim() = "-" Then Return 0D
+            If Decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, d) Then Return d
+            Return EditValue
+        End Function
+
+        ''' Whether the text the user is typing fits the mask (a numeric mask takes a number only).
+        Protected Overridable Function IsTextAllowed(text As String) As Boolean
+            Dim d As Decimal
+            Return MaskType <> MaskType.Numeric OrElse text.Trim() = "" OrElse text.Trim() = "-" OrElse Decimal.TryParse(text, NumberStyles.Number, CultureInfo.CurrentCulture, d)
+        End Function
+
+        ''' A typed character that would make the text break the mask is not taken.
+        Protected Overrides Sub OnPreviewTextInput(e As TextCompositionEventArgs)
+            MyBase.OnPreviewTextInput(e)
+            Dim box As TextBox = TextBoxPart
+            If e.Handled OrElse box Is Nothing OrElse e.OriginalSource IsNot box Then Return
+            If Not IsTextAllowed(box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text)) Then e.Handled = True
+        End Sub
     End Class
 
     Public Class ButtonInfo
@@ -778,11 +823,30 @@ Namespace DevExpress.Xpf.Editors
             SetSpun(Value - Increment)
         End Sub
         Private Sub SetSpun(v As Decimal)
+            If Not IsFloatValue Then v = Decimal.Truncate(v)
+            EditValue = InRange(v)
+        End Sub
+        Private Function InRange(v As Decimal) As Decimal
             If MinValue.HasValue AndAlso v < MinValue.Value Then v = MinValue.Value
             If MaxValue.HasValue AndAlso v > MaxValue.Value Then v = MaxValue.Value
-            If Not IsFloatValue Then v = Decimal.Truncate(v)
-            EditValue = v
-        End Sub
+            Return v
+        End Function
+        ''' Typed text gives a Decimal within MinValue..MaxValue, whatever the mask.
+        Protected Overrides Function ParseText(text As String) As Object
+            Dim v As Object = NumberOf(text)
+            Return If(TypeOf v Is Decimal, InRange(CDec(v)), v)
+        End Function
+        ''' The typed text must fit a RegEx mask and give no number above MaxValue (nor a negative one below MinValue).
+        Protected Overrides Function IsTextAllowed(text As String) As Boolean
+            If MaskType = MaskType.RegEx AndAlso Not String.IsNullOrEmpty(Mask) Then
+                If Not Regex.IsMatch(text, "^(?:" & Mask & ")$") Then Return False
+            ElseIf Not MyBase.IsTextAllowed(text) Then
+                Return False
+            End If
+            Dim d As Decimal
+            If Not Decimal.TryParse(text, NumberStyles.Number, CultureInfo.CurrentCulture, d) Then Return True
+            Return Not (MaxValue.HasValue AndAlso d > MaxValue.Value) AndAlso Not (MinValue.HasValue AndAlso d < MinValue.Value AndAlso d <= 0)
+        End Function
         Protected Overrides Sub OnPreviewKeyDown(e As KeyEventArgs)
             MyBase.OnPreviewKeyDown(e)
             If e.Handled OrElse IsReadOnly Then Return
@@ -800,17 +864,18 @@ Namespace DevExpress.Xpf.Editors
 
     Public Class LookUpEditBase
         Inherits PopupBaseEdit
-        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf ItemsSourceChangedCallback))
-        Public Property ItemsSource As IEnumerable
+        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf ItemsSourceChangedCallback))
+        Public Property ItemsSource As Object
             Get
-                Return CType(GetValue(ItemsSourceProperty), IEnumerable)
+                Return GetValue(ItemsSourceProperty)
             End Get
-            Set(value As IEnumerable)
+            Set(value As Object)
                 SetValue(ItemsSourceProperty, value)
             End Set
         End Property
         Private Shared Sub ItemsSourceChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, LookUpEditBase).OnItemsSourceChanged(e)
+            CType(d, LookUpEditBase).ShowList()
         End Sub
         Public Shared ReadOnly DisplayMemberProperty As DependencyProperty = DependencyProperty.Register("DisplayMember", GetType(String), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf DisplayMemberChangedCallback))
         Public Property DisplayMember As String
@@ -847,6 +912,7 @@ Namespace DevExpress.Xpf.Editors
         End Property
         Private Shared Sub SelectedIndexChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, LookUpEditBase).OnSelectedIndexChanged(e)
+            CType(d, LookUpEditBase).ShowList()
         End Sub
         Public Shared ReadOnly SelectedItemProperty As DependencyProperty = DependencyProperty.Register("SelectedItem", GetType(Object), GetType(LookUpEditBase), New FrameworkPropertyMetadata(Nothing, AddressOf SelectedItemChangedCallback))
         Public Property SelectedItem As Object
@@ -891,12 +957,77 @@ Namespace DevExpress.Xpf.Editors
         Public Event SelectedIndexChanged As RoutedEventHandler
         Private ReadOnly _items As New ObservableCollection(Of Object)
         Private _selecting As Boolean
+        Private _combo As ComboBox
+        Private _showing As Boolean
 
         Public ReadOnly Property Items As ObservableCollection(Of Object)
             Get
                 Return _items
             End Get
         End Property
+
+        ''' A WPF ComboBox (PART_Combo) offers the list; the text box lies over its text area while IsTextEditable.
+        Private Shared ReadOnly ListTemplate As ControlTemplate = MakeListTemplate()
+        Private Shared Function MakeListTemplate() As ControlTemplate
+            Dim panel As New FrameworkElementFactory(GetType(Grid))
+            Dim combo As New FrameworkElementFactory(GetType(ComboBox), "PART_Combo")
+            combo.SetBinding(ComboBox.IsDropDownOpenProperty, New Binding("IsPopupOpen") With {.RelativeSource = RelativeSource.TemplatedParent, .Mode = BindingMode.TwoWay})
+            panel.AppendChild(combo)
+            Dim box As FrameworkElementFactory = TextBoxFactory()
+            box.SetValue(TextBox.BackgroundProperty, New TemplateBindingExtension(BackgroundProperty))
+            box.SetValue(FrameworkElement.MarginProperty, New Thickness(2, 2, SystemParameters.VerticalScrollBarWidth + 2, 2))
+            box.SetBinding(UIElement.VisibilityProperty, New Binding("IsTextEditable") With {.RelativeSource = RelativeSource.TemplatedParent, .Converter = New BooleanToVisibilityConverter()})
+            panel.AppendChild(box)
+            Return New ControlTemplate(GetType(LookUpEditBase)) With {.VisualTree = panel}
+        End Function
+
+        Public Sub New()
+            Template = ListTemplate
+        End Sub
+
+        Public Overrides Sub OnApplyTemplate()
+            MyBase.OnApplyTemplate()
+            If _combo IsNot Nothing Then RemoveHandler _combo.SelectionChanged, AddressOf OnComboPicked
+            _combo = TryCast(GetTemplateChild("PART_Combo"), ComboBox)
+            If _combo Is Nothing Then Return
+            _combo.ItemTemplate = ItemTextConverter.TemplateOf(AddressOf GetDisplayOf)
+            AddHandler _combo.SelectionChanged, AddressOf OnComboPicked
+            ShowList()
+        End Sub
+
+        ''' The text box while the text is editable, else the list.
+        Public Overrides ReadOnly Property EditCore As IInputElement
+            Get
+                Return If(IsTextEditable, MyBase.EditCore, _combo)
+            End Get
+        End Property
+
+        ''' The list shows the editor's rows and selection.
+        Private Sub ShowList()
+            If _combo Is Nothing Then Return
+            _showing = True
+            Try
+                _combo.ItemsSource = GetItemList()
+                _combo.SelectedIndex = SelectedIndex
+            Finally
+                _showing = False
+            End Try
+        End Sub
+
+        ''' A row picked in the list becomes the editor's selection (a read-only editor keeps its own).
+        Private Sub OnComboPicked(sender As Object, e As SelectionChangedEventArgs)
+            e.Handled = True
+            If _showing OrElse _combo.SelectedIndex < 0 Then Return
+            If IsReadOnly Then ShowList() Else SelectedIndex = _combo.SelectedIndex
+        End Sub
+
+        Protected Overrides Sub OnPreviewKeyDown(e As KeyEventArgs)
+            MyBase.OnPreviewKeyDown(e)
+            If Not e.Handled AndAlso (e.Key = Key.F4 OrElse (e.Key = Key.System AndAlso e.SystemKey = Key.Down)) Then
+                IsPopupOpen = Not IsPopupOpen
+                e.Handled = True
+            End If
+        End Sub
 
         ''' The selected entry of the list itself (for a DataView source, its DataRowView).
         Public ReadOnly Property SelectedItemValue As Object
@@ -912,7 +1043,7 @@ Namespace DevExpress.Xpf.Editors
 
         ''' The rows an editor's source stands for (a DataTable's default view, a list, a list source or
         ''' any sequence); the editor's own items when there is no source.
-        Friend Shared Function ItemListOf(src As Object, items As IList) As IList
+        Public Shared Function ItemListOf(src As Object, items As IList) As IList
             If src Is Nothing Then Return items
             If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
             If TypeOf src Is IList Then Return CType(src, IList)
@@ -1039,14 +1170,14 @@ Namespace DevExpress.Xpf.Editors
         Inherits ComboBoxEdit
         Public Sub New()
             For Each f As FontFamily In Fonts.SystemFontFamilies.OrderBy(Function(x) x.Source)
-                Items.Add(f.Source)
+                Items.Add(f)
             Next
         End Sub
     End Class
 
     Public Class ListBoxEdit
         Inherits BaseEdit
-        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing))
+        Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing, AddressOf ItemsSourceChangedCallback))
         Public Property ItemsSource As IEnumerable
             Get
                 Return CType(GetValue(ItemsSourceProperty), IEnumerable)
@@ -1084,6 +1215,7 @@ Namespace DevExpress.Xpf.Editors
         End Property
         Private Shared Sub SelectedIndexChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, ListBoxEdit).OnSelectedIndexChanged(e)
+            CType(d, ListBoxEdit).ShowList()
         End Sub
         Public Shared ReadOnly SelectedItemProperty As DependencyProperty = DependencyProperty.Register("SelectedItem", GetType(Object), GetType(ListBoxEdit), New FrameworkPropertyMetadata(Nothing, AddressOf SelectedItemChangedCallback))
         Public Property SelectedItem As Object
@@ -1109,6 +1241,8 @@ Namespace DevExpress.Xpf.Editors
         Public Event SelectedIndexChanged As RoutedEventHandler
         Private ReadOnly _items As New ObservableCollection(Of Object)
         Private _selecting As Boolean
+        Private _list As ListBox
+        Private _showing As Boolean
         Public ReadOnly Property Items As ObservableCollection(Of Object)
             Get
                 Return _items
@@ -1117,6 +1251,53 @@ Namespace DevExpress.Xpf.Editors
         Private Function GetItemList() As IList
             Return LookUpEditBase.ItemListOf(ItemsSource, _items)
         End Function
+
+        ''' A WPF ListBox (PART_List) shows the rows and takes the pick.
+        Private Shared ReadOnly ListTemplate As ControlTemplate = MakeTemplate()
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim list As New FrameworkElementFactory(GetType(ListBox), "PART_List")
+            list.SetValue(ListBox.SelectionModeProperty, New TemplateBindingExtension(SelectionModeProperty))
+            Return New ControlTemplate(GetType(ListBoxEdit)) With {.VisualTree = list}
+        End Function
+        Public Sub New()
+            Template = ListTemplate
+        End Sub
+        Public Overrides Sub OnApplyTemplate()
+            MyBase.OnApplyTemplate()
+            If _list IsNot Nothing Then RemoveHandler _list.SelectionChanged, AddressOf OnListPicked
+            _list = TryCast(GetTemplateChild("PART_List"), ListBox)
+            If _list Is Nothing Then Return
+            _list.ItemTemplate = ItemTextConverter.TemplateOf(Function(item) LookUpEditBase.GetMember(item, DisplayMember))
+            AddHandler _list.SelectionChanged, AddressOf OnListPicked
+            ShowList()
+        End Sub
+        Private Sub ShowList()
+            If _list Is Nothing Then Return
+            _showing = True
+            Try
+                _list.ItemsSource = GetItemList()
+                _list.SelectedIndex = SelectedIndex
+            Finally
+                _showing = False
+            End Try
+        End Sub
+        Private Sub OnListPicked(sender As Object, e As SelectionChangedEventArgs)
+            e.Handled = True
+            If Not _showing Then SelectedIndex = _list.SelectedIndex
+        End Sub
+        ''' New rows come with no selection: the old row, index and value are dropped.
+        Private Shared Sub ItemsSourceChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            Dim edit As ListBoxEdit = CType(d, ListBoxEdit)
+            edit._selecting = True
+            Try
+                edit.SelectedIndex = -1
+                edit.SelectedItem = Nothing
+                edit.EditValue = Nothing
+            Finally
+                edit._selecting = False
+            End Try
+            edit.ShowList()
+        End Sub
         Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
             If _selecting Then Return
             Dim list As IList = GetItemList()
@@ -1136,8 +1317,41 @@ Namespace DevExpress.Xpf.Editors
         End Sub
     End Class
 
+    ''' Draws a WPF PasswordBox (PART_Password), kept in step with Text, so the password is not shown.
     Public Class PasswordBoxEdit
         Inherits TextEditBase
+        Private _box As PasswordBox
+        Private Shared ReadOnly PasswordTemplate As ControlTemplate = MakeTemplate()
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim box As New FrameworkElementFactory(GetType(PasswordBox), "PART_Password")
+            box.SetValue(PasswordBox.BorderThicknessProperty, New Thickness(0))
+            box.SetValue(PasswordBox.BackgroundProperty, Brushes.Transparent)
+            box.SetValue(PasswordBox.PaddingProperty, New TemplateBindingExtension(PaddingProperty))
+            box.SetValue(PasswordBox.MaxLengthProperty, New TemplateBindingExtension(MaxLengthProperty))
+            Return New ControlTemplate(GetType(PasswordBoxEdit)) With {.VisualTree = BorderAround(box)}
+        End Function
+        Public Sub New()
+            Template = PasswordTemplate
+        End Sub
+        Public Overrides Sub OnApplyTemplate()
+            MyBase.OnApplyTemplate()
+            _box = TryCast(GetTemplateChild("PART_Password"), PasswordBox)
+            If _box Is Nothing Then Return
+            AddHandler _box.PasswordChanged, Sub() Text = _box.Password
+            ShowPassword()
+        End Sub
+        Public Overrides ReadOnly Property EditCore As IInputElement
+            Get
+                Return _box
+            End Get
+        End Property
+        Protected Overrides Sub OnTextChanged(e As DependencyPropertyChangedEventArgs)
+            MyBase.OnTextChanged(e)
+            ShowPassword()
+        End Sub
+        Private Sub ShowPassword()
+            If _box IsNot Nothing AndAlso _box.Password <> If(Text, "") Then _box.Password = If(Text, "")
+        End Sub
         Public Property Password As String
             Get
                 Return Text
@@ -1278,6 +1492,8 @@ Namespace DevExpress.Xpf.Editors
         End Sub
     End Class
 
+    ' A plain calculator: a display over a pad of WPF buttons, worked by clicks or by typed keys (digits, . + - * /,
+    ' = or Enter, Backspace, Escape or Delete to clear); Value is the number shown.
     Public Class Calculator
         Inherits Control
         Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal), GetType(Calculator), New FrameworkPropertyMetadata(CType(Nothing, Decimal)))
@@ -1289,10 +1505,111 @@ Namespace DevExpress.Xpf.Editors
                 SetValue(ValueProperty, value)
             End Set
         End Property
+        Private Shared ReadOnly PadKeys As String() = {"C", "<", "/", "*", "7", "8", "9", "-", "4", "5", "6", "+", "1", "2", "3", "=", "0", "."}
+        Private Shared ReadOnly PadTemplate As ControlTemplate = MakeTemplate()
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim panel As New FrameworkElementFactory(GetType(DockPanel))
+            panel.SetValue(FrameworkElement.FlowDirectionProperty, FlowDirection.LeftToRight)
+            Dim screen As New FrameworkElementFactory(GetType(TextBlock), "PART_Display")
+            screen.SetValue(DockPanel.DockProperty, Dock.Top)
+            screen.SetValue(TextBlock.TextAlignmentProperty, TextAlignment.Right)
+            screen.SetValue(TextBlock.FontSizeProperty, 20.0)
+            screen.SetValue(TextBlock.PaddingProperty, New Thickness(4))
+            panel.AppendChild(screen)
+            Dim pad As New FrameworkElementFactory(GetType(UniformGrid))
+            pad.SetValue(UniformGrid.ColumnsProperty, 4)
+            For Each k As String In PadKeys
+                Dim b As New FrameworkElementFactory(GetType(Button))
+                b.SetValue(ContentControl.ContentProperty, k)
+                b.SetValue(UIElement.FocusableProperty, False)
+                b.SetValue(FrameworkElement.MarginProperty, New Thickness(2))
+                pad.AppendChild(b)
+            Next
+            panel.AppendChild(pad)
+            Return New ControlTemplate(GetType(Calculator)) With {.VisualTree = panel}
+        End Function
+        Private _screen As TextBlock
+        Private _entry As String = "0"
+        Private _total As Decimal
+        Private _op As String = ""
+        Private _fresh As Boolean = True
+        Public Sub New()
+            Template = PadTemplate
+            Focusable = True
+            [AddHandler](ButtonBase.ClickEvent, New RoutedEventHandler(Sub(s, e) Press(CStr(CType(e.OriginalSource, Button).Content))))
+        End Sub
+        Public Overrides Sub OnApplyTemplate()
+            MyBase.OnApplyTemplate()
+            _screen = TryCast(GetTemplateChild("PART_Display"), TextBlock)
+            If _screen IsNot Nothing Then _screen.Text = _entry
+        End Sub
+        Protected Overrides Sub OnTextInput(e As TextCompositionEventArgs)
+            MyBase.OnTextInput(e)
+            If e.Text.Length = 1 AndAlso "0123456789.+-*/=".Contains(e.Text) Then
+                Press(e.Text)
+                e.Handled = True
+            End If
+        End Sub
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            Select Case e.Key
+                Case Key.Enter : Press("=")
+                Case Key.Back : Press("<")
+                Case Key.Escape, Key.Delete : Press("C")
+                Case Else : Return
+            End Select
+            e.Handled = True
+        End Sub
+        ''' One key: a digit or the point adds to the number being typed; an operator or = works out the pending one.
+        Private Sub Press(k As String)
+            Try
+                Select Case k
+                    Case "C"
+                        _entry = "0" : _total = 0 : _op = "" : _fresh = True
+                    Case "<"
+                        If Not _fresh Then _entry = If(_entry.Length > 1, _entry.Substring(0, _entry.Length - 1), "0")
+                    Case "+", "-", "*", "/", "="
+                        If Not _fresh OrElse _op = "" Then _total = Work(_total, _op, Decimal.Parse(_entry, CultureInfo.InvariantCulture))
+                        _op = If(k = "=", "", k)
+                        _entry = _total.ToString(CultureInfo.InvariantCulture)
+                        _fresh = True
+                    Case Else
+                        If _fresh Then _entry = "0" : _fresh = False
+                        If k = "." Then
+                            If Not _entry.Contains(".") Then _entry &= "."
+                        Else
+                            _entry = If(_entry = "0", k, _entry & k)
+                        End If
+                End Select
+                Value = Decimal.Parse(_entry, CultureInfo.InvariantCulture)
+            Catch ex As OverflowException
+                Press("C")
+            End Try
+            If _screen IsNot Nothing Then _screen.Text = _entry
+        End Sub
+        Private Shared Function Work(a As Decimal, op As String, b As Decimal) As Decimal
+            Select Case op
+                Case "+" : Return a + b
+                Case "-" : Return a - b
+                Case "*" : Return a * b
+                Case "/" : Return If(b = 0, a, a / b)
+            End Select
+            Return b
+        End Function
     End Class
 
+    ''' Draws a WPF TextBox whose text is SearchText.
     Public Class SearchControl
         Inherits Control
+        Private Shared ReadOnly SearchTemplate As ControlTemplate = MakeTemplate()
+        Private Shared Function MakeTemplate() As ControlTemplate
+            Dim box As New FrameworkElementFactory(GetType(TextBox), "PART_Editor")
+            box.SetBinding(TextBox.TextProperty, New Binding("SearchText") With {.RelativeSource = RelativeSource.TemplatedParent, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+            Return New ControlTemplate(GetType(SearchControl)) With {.VisualTree = box}
+        End Function
+        Public Sub New()
+            Template = SearchTemplate
+        End Sub
         Public Shared ReadOnly SearchTextProperty As DependencyProperty = DependencyProperty.Register("SearchText", GetType(String), GetType(SearchControl), New FrameworkPropertyMetadata(Nothing))
         Public Property SearchText As String
             Get
