@@ -328,6 +328,11 @@ Namespace DevExpress.Xpf.Grid
         Protected Overridable Sub OnSortOrderChanged(e As DependencyPropertyChangedEventArgs)
             If OwnerControl IsNot Nothing Then OwnerControl.InvalidateRows()
         End Sub
+
+        ''' A column shown or hidden is drawn again.
+        Protected Overrides Sub OnVisibleChanged(e As DependencyPropertyChangedEventArgs)
+            If OwnerControl IsNot Nothing Then OwnerControl.RefreshColumns()
+        End Sub
     End Class
 
     ' Child columns written inside a column (a header over several columns) are kept in Columns.

@@ -8,6 +8,12 @@ Namespace DevExpress.Xpf.Grid
             If Presenter IsNot Nothing Then Presenter.Dispatcher.BeginInvoke(New Action(AddressOf Presenter.ShowRows), Windows.Threading.DispatcherPriority.DataBind)
         End Sub
 
+        ''' The columns are drawn again: a column shown or hidden, the view's editing, search panel or filter row changed.
+        Friend Sub RefreshColumns()
+            InvalidateRows()
+            If Presenter IsNot Nothing Then Presenter.Rebuild()
+        End Sub
+
         Protected Overrides Sub OnCurrentShown()
             If Presenter IsNot Nothing Then Presenter.ShowCurrent()
         End Sub

@@ -160,7 +160,7 @@ Namespace DevExpress.Xpf.Grid
                 Return New DevExpress.Data.Filtering.CriteriaOperator(FilterString)
             End Get
             Set(value As DevExpress.Data.Filtering.CriteriaOperator)
-                FilterString = If(value Is Nothing, Nothing, value.ToString())
+                FilterString = If(value Is Nothing, Nothing, value.ToString().Trim())
             End Set
         End Property
 
@@ -414,10 +414,21 @@ Namespace DevExpress.Xpf.Grid
         Public Sub ClearMRUFilter()
         End Sub
 
+        ''' New rows: the columns are generated as AutoGenerateColumns asks, and the focus goes straight to the
+        ''' first new row (the old row is not looked for among the new ones) before ItemsSourceChanged is raised.
         Protected Overridable Sub OnItemsSourceChanged(e As DependencyPropertyChangedEventArgs)
-            InvalidateRows()
-            RaiseEvent ItemsSourceChanged(Me, New ItemsSourceChangedEventArgs(e.OldValue, e.NewValue))
+            _syncing = True
+            Try
+                GenerateColumns()
+                InvalidateRows()
+            Finally
+                _syncing = False
+            End Try
             If View IsNot Nothing Then View.FocusFirstRow()
+            RaiseEvent ItemsSourceChanged(Me, New ItemsSourceChangedEventArgs(e.OldValue, e.NewValue))
+        End Sub
+
+        Protected Overridable Sub GenerateColumns()
         End Sub
 
         Protected Overridable Sub OnFilterStringChanged(e As DependencyPropertyChangedEventArgs)
@@ -534,20 +545,55 @@ Namespace DevExpress.Xpf.Grid
 
         ''' The text a cell shows: the value formatted by the column's settings, passed through CustomColumnDisplayText.
         Public Function GetCellDisplayText(rowHandle As Integer, fieldName As String) As String
-            Dim col As GridColumn = _columns(fieldName)
-            Dim value As Object = GetCellValue(rowHandle, fieldName)
+            Return DisplayTextOf(_columns(fieldName), rowHandle, GetRow(rowHandle), GetCellValue(rowHandle, fieldName))
+        End Function
+
+        ''' The text of a row's value in a column: a list column's (ComboBoxEditSettings) display member for the
+        ''' value, formatted by the settings' DisplayFormat, then passed through CustomColumnDisplayText.
+        Friend Function DisplayTextOf(col As GridColumn, rowHandle As Integer, row As Object, value As Object) As String
+            Dim shown As Object = value
+            Dim list As DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings = If(col Is Nothing, Nothing, TryCast(col.EditSettings, DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings))
+            If list IsNot Nothing Then
+                For Each item As Object In DevExpress.Xpf.Editors.LookUpEditBase.ItemListOf(list.ItemsSource, list.Items)
+                    Dim v As Object = DevExpress.Xpf.Editors.LookUpEditBase.GetMember(item, list.ValueMember)
+                    If Object.Equals(v, value) OrElse (value IsNot Nothing AndAlso Convert.ToString(v) = Convert.ToString(value)) Then
+                        shown = DevExpress.Xpf.Editors.LookUpEditBase.GetMember(item, list.DisplayMember)
+                        Exit For
+                    End If
+                Next
+            End If
             Dim text As String
             Dim fmt As String = Nothing
             If col IsNot Nothing AndAlso col.EditSettings IsNot Nothing Then fmt = col.EditSettings.DisplayFormat
-            If Not String.IsNullOrEmpty(fmt) AndAlso TypeOf value Is IFormattable Then
-                text = If(fmt.Contains("{"), String.Format(CultureInfo.CurrentCulture, fmt, value), CType(value, IFormattable).ToString(fmt, CultureInfo.CurrentCulture))
+            If Not String.IsNullOrEmpty(fmt) AndAlso TypeOf shown Is IFormattable Then
+                text = If(fmt.Contains("{"), String.Format(CultureInfo.CurrentCulture, fmt, shown), CType(shown, IFormattable).ToString(fmt, CultureInfo.CurrentCulture))
             Else
-                text = If(value Is Nothing OrElse TypeOf value Is DBNull, "", Convert.ToString(value, CultureInfo.CurrentCulture))
+                text = If(shown Is Nothing OrElse TypeOf shown Is DBNull, "", Convert.ToString(shown, CultureInfo.CurrentCulture))
             End If
-            Dim e As New CustomColumnDisplayTextEventArgs(col, rowHandle, GetListIndexByRowHandle(rowHandle), GetRow(rowHandle), value, text)
+            Dim e As New CustomColumnDisplayTextEventArgs(col, rowHandle, GetListIndexByRowHandle(rowHandle), row, value, text)
             RaiseEvent CustomColumnDisplayText(Me, e)
             Return e.DisplayText
         End Function
+
+        ''' AutoGenerateColumns: a column for each field of the rows (AddNew: for the fields that have none;
+        ''' RemoveOld: in place of the old columns; KeepOld: only while the grid has no columns).
+        Protected Overrides Sub GenerateColumns()
+            Dim mode As AutoGenerateColumnsMode = AutoGenerateColumns
+            If mode = AutoGenerateColumnsMode.None OrElse (mode = AutoGenerateColumnsMode.KeepOld AndAlso _columns.Count > 0) Then Return
+            Dim list As IList = GetSourceList()
+            Dim fields As PropertyDescriptorCollection
+            If TypeOf list Is ITypedList Then
+                fields = CType(list, ITypedList).GetItemProperties(Nothing)
+            ElseIf list.Count > 0 AndAlso list(0) IsNot Nothing Then
+                fields = TypeDescriptor.GetProperties(list(0))
+            Else
+                Return
+            End If
+            If mode = AutoGenerateColumnsMode.RemoveOld Then _columns.Clear()
+            For Each f As PropertyDescriptor In fields
+                If _columns(f.Name) Is Nothing AndAlso Not GetType(IBindingList).IsAssignableFrom(f.PropertyType) Then _columns.Add(New GridColumn() With {.FieldName = f.Name})
+            Next
+        End Sub
 
         Public Function GetCellDisplayText(rowHandle As Integer, column As GridColumn) As String
             If column Is Nothing Then Return ""

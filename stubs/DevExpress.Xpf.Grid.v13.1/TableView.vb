@@ -16,7 +16,7 @@ Namespace DevExpress.Xpf.Grid
         Private Shared Sub FocusedRowHandleChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             CType(d, DataViewBase).OnFocusedRowHandleChanged(e)
         End Sub
-        Public Shared ReadOnly AllowEditingProperty As DependencyProperty = DependencyProperty.Register("AllowEditing", GetType(Boolean), GetType(DataViewBase), New FrameworkPropertyMetadata(True))
+        Public Shared ReadOnly AllowEditingProperty As DependencyProperty = DependencyProperty.Register("AllowEditing", GetType(Boolean), GetType(DataViewBase), New FrameworkPropertyMetadata(True, AddressOf RedrawCallback))
         Public Property AllowEditing As Boolean
             Get
                 Return CType(GetValue(AllowEditingProperty), Boolean)
@@ -34,7 +34,7 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(NavigationStyleProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ShowSearchPanelModeProperty As DependencyProperty = DependencyProperty.Register("ShowSearchPanelMode", GetType(ShowSearchPanelMode), GetType(DataViewBase), New FrameworkPropertyMetadata(CType(Nothing, ShowSearchPanelMode)))
+        Public Shared ReadOnly ShowSearchPanelModeProperty As DependencyProperty = DependencyProperty.Register("ShowSearchPanelMode", GetType(ShowSearchPanelMode), GetType(DataViewBase), New FrameworkPropertyMetadata(CType(Nothing, ShowSearchPanelMode), AddressOf RedrawCallback))
         Public Property ShowSearchPanelMode As ShowSearchPanelMode
             Get
                 Return CType(GetValue(ShowSearchPanelModeProperty), ShowSearchPanelMode)
@@ -303,9 +303,22 @@ Namespace DevExpress.Xpf.Grid
             If h <> FocusedRowHandle Then FocusedRowHandle = h
         End Sub
 
+        ''' Focuses the first row; when the handle stays the same, the row behind it is taken up all the same.
         Friend Sub FocusFirstRow()
             If _grid Is Nothing Then Return
-            FocusedRowHandle = If(_grid.VisibleRowCount > 0, 0, DataControlBase.InvalidRowHandle)
+            Dim h As Integer = If(_grid.VisibleRowCount > 0, 0, DataControlBase.InvalidRowHandle)
+            If h <> FocusedRowHandle Then
+                FocusedRowHandle = h
+            Else
+                FocusedRow = _grid.GetRow(h)
+                _grid.OnFocusedRowMoved(h)
+            End If
+        End Sub
+
+        ''' Editing, the search panel and the filter row change how the grid is drawn.
+        Friend Shared Sub RedrawCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            Dim v As DataViewBase = CType(d, DataViewBase)
+            If v.Grid IsNot Nothing Then v.Grid.RefreshColumns()
         End Sub
 
         Friend Sub RaiseCurrentColumnChanged(e As CurrentColumnChangedEventArgs)
@@ -540,7 +553,7 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(UseEvenRowBackgroundProperty, value)
             End Set
         End Property
-        Public Shared ReadOnly ShowAutoFilterRowProperty As DependencyProperty = DependencyProperty.Register("ShowAutoFilterRow", GetType(Boolean), GetType(TableView), New FrameworkPropertyMetadata(CType(Nothing, Boolean)))
+        Public Shared ReadOnly ShowAutoFilterRowProperty As DependencyProperty = DependencyProperty.Register("ShowAutoFilterRow", GetType(Boolean), GetType(TableView), New FrameworkPropertyMetadata(CType(Nothing, Boolean), AddressOf RedrawCallback))
         Public Property ShowAutoFilterRow As Boolean
             Get
                 Return CType(GetValue(ShowAutoFilterRowProperty), Boolean)
