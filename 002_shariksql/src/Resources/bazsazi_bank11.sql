@@ -589,12 +589,14 @@ RETURN
            f.kod_kala, f.sharh_kala_dar_in_kharid, f.vazn, f.tedad, f.ayar_tala, f.standard_vazn, f.ojrat_ril, f.ojrat_darsad_tala,
            f.arzesh_roz_tala, f.arzesh_kol, f.javaher_ril, f.darsad_arzesh_amani, f.darsad_takhfif, f.frosh_ba_tala,
            f.tarikh_bargasht, f.ghimat_tamam_shodeh_frosh, f.noe_ashkhas, f.kod_anbar, f.frosh_time AS time_sabt,
-           f.kod_bed_bes_va_raygan AS raygan, f.kod_bed_bes_va_raygan AS kod_bes,
+           f.kod_bed_bes_va_raygan, f.kod_bed_bes_va_raygan AS raygan, f.kod_bed_bes_va_raygan AS kod_bes,
            CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, f.kod_bed_bes_va_raygan, f.tedad)) AS fi_frosh,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, f.kod_bed_bes_va_raygan, f.tedad)) AS fi_ghabl_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, f.kod_bed_bes_va_raygan, f.tedad)) AS fi,
            CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, f.kod_bed_bes_va_raygan, f.tedad), 0)) AS jam_ghabl_az_takhfif,
            a.name AS anbar_name, u1.acc_user_name AS anbarer_name, u2.acc_user_name AS hesaber_name, u3.acc_user_name AS bill_editor_name,
            ISNULL(p.name, t.name) AS kharidar_name,
-           k.full_kod, k.barcode, k.name AS kala_name, k.moshakhasat, k.sharh, k.vahed_meghdari, k.ril, k.darsad_sood, k.kala_active,
+           k.full_kod, k.barcode, k.name AS kala_name, k.name AS name_kala, k.moshakhasat, k.sharh, k.vahed_meghdari, k.ril, k.darsad_sood, k.kala_active,
            k.maliat, k.image_kod, k.fi_karkhaneh, v.name AS vahed_name, v.name AS weight_name,
            g.name AS groh_kala_name, d.name AS dasteh_kala_name
     FROM dbo.frosh f
@@ -624,10 +626,12 @@ RETURN
            h.ojrat_ril, h.ojrat_darsad_tala, h.arzesh_kol, h.arzesh_roz_tala, h.kod_froshandeh, h.darsad_arzesh_amani,
            h.mojodi_aval_doreh, h.kharid_ba_tala, h.bayegani, h.kod_sandoghdar, h.kod_hesabdar, h.darsad_takhfif, h.darsad_sood,
            h.pish_farz_1_frosh, h.nahveh_tasvieh, h.tarikh_bargasht, h.arzesh_bargashti, h.sabt_hesabdari, h.shomareh_sanad,
-           h.tolidi, h.kodjavaher, h.kod_bed_bes_va_raygan AS raygan, h.tarikh_eslah, h.kod_eslah_konandeh, h.noe_ashkhas,
+           h.tolidi, h.kodjavaher, h.kod_javaher, h.kod_bed_bes_va_raygan AS raygan, h.tarikh_eslah, h.kod_eslah_konandeh, h.noe_ashkhas,
            CONVERT(money, dbo.fi_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, h.kod_bed_bes_va_raygan, h.tedad)) AS fi_kharid,
-           a.name AS anbar_name, u1.acc_user_name AS anbarer_name, ISNULL(p.name, t.name) AS frosher_name,
-           k.full_kod, k.barcode, k.name, k.sharh, k.vahed_meghdari, k.ril, k.maliat, k.image_kod,
+           CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, h.kod_bed_bes_va_raygan, h.tedad), 0)) AS jam_ghabl_az_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(h.arzesh_kol, h.darsad_takhfif, h.kod_bed_bes_va_raygan, h.tedad)) AS fi, h.arzesh_kol AS arzesh,
+           a.name AS anbar_name, u1.acc_user_name AS anbarer_name, ISNULL(p.name, t.name) AS frosher_name, ISNULL(p.name, t.name) AS kharidar_name,
+           k.full_kod, k.barcode, k.name, k.name AS name_kala, k.sharh, k.vahed_meghdari, k.ril, k.maliat, k.image_kod,
            v.name AS vahed_name, v.name AS weight_name, g.name AS groh_kala_name, d.name AS dasteh_kala_name
     FROM dbo.kharid h
     LEFT JOIN dbo.kala k ON k.full_kod = h.kod_kala
@@ -641,7 +645,9 @@ RETURN
     WHERE h.shomareh_factor = @shomareh AND h.tarikh = @tarikh
       AND (@noe = 1 OR ISNULL(h.kod_noe_kharid, 0) IN (0, 1, 2, 3))
 GO
--- Purchase invoices of a supplier in a year with the payments settled against them (tasvihe).
+-- Purchase invoices of a supplier in a year with the payments settled against them (tasvihe):
+-- ril_pardakht = the payment, ril_manzor_shodeh = its part set against this invoice,
+-- ezafeh_kasr_manzori = what of the payment is not yet set against any invoice.
 IF OBJECT_ID(N'dbo.tasvieh_kharid', N'IF') IS NOT NULL DROP FUNCTION dbo.tasvieh_kharid
 GO
 CREATE FUNCTION dbo.tasvieh_kharid (@kod_froshandeh nvarchar(20), @sal nvarchar(4))
@@ -649,8 +655,8 @@ RETURNS TABLE
 AS
 RETURN
     SELECT fa.shomareh_factor, fa.shomareh_factor_froshandeh, fa.tarikh, fa.ril_factor,
-           ts.id_pardakht, ts.ril AS ril_pardakht, pd.shomareh AS shomareh_pardakht, pd.tarikh AS tarikh_pardakht,
-           CONVERT(money, 0) AS ezafeh_kasr_manzori,
+           ts.id_pardakht, pd.mablagh AS ril_pardakht, ts.ril AS ril_manzor_shodeh, pd.shomareh AS shomareh_pardakht, pd.tarikh AS tarikh_pardakht,
+           CONVERT(money, ISNULL(pd.mablagh, 0) - ISNULL((SELECT SUM(y.ril) FROM dbo.tasvihe y WHERE y.id_pardakht = ts.id_pardakht), 0)) AS ezafeh_kasr_manzori,
            fa.ril_factor - ISNULL((SELECT SUM(x.ril) FROM dbo.tasvihe x
                                    WHERE x.bayegani = @sal AND x.shomareh_froshandeh = fa.shomareh_factor), 0) AS mandeh_factor
     FROM (SELECT shomareh_factor, MAX(shomareh_factor_froshandeh) AS shomareh_factor_froshandeh, MIN(tarikh) AS tarikh,
@@ -675,7 +681,8 @@ RETURN
            f.noe_frosh AS noe_sefaresh, f.kod_kharidar AS kod_sefareshdahandeh, ISNULL(p.name, t.name) AS name_sefaresh_dahandeh,
            t2.name AS name_tamirkar, f.kod_kala, k.name AS name_kala, v.name AS vahed, f.tedad,
            CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi, f.arzesh_kol,
-           f.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh
+           f.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh,
+           f.kod_anbar, f.kod_anbardar, f.vazn, k.image_kod, f.kod_bed_bes_va_raygan AS kod_tamirkar
     FROM dbo.sefaresh s
     JOIN dbo.frosh f ON f.frosh_shomareh_factor = s.shomareh_frosh AND f.tarikh_frosh = s.tarikh_frosh
     LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
@@ -813,7 +820,7 @@ CREATE FUNCTION dbo.mohasebat_anbar_ayar (@sal nvarchar(4))
 RETURNS TABLE
 AS
 RETURN
-    SELECT m.kod_anbar, a.name AS anbar_name, m.kod_kala, k.name, m.ayar_tala, m.tedad_mandeh, m.mandeh_vazn, m.standard_vazn,
+    SELECT m.kod_anbar, a.name AS anbar_name, m.kod_kala, k.full_kod, k.name, m.ayar_tala, m.tedad_mandeh, m.mandeh_vazn, m.standard_vazn,
            m.mandeh_vazn * ISNULL(m.ayar_tala, 750) / 750.0 AS vazn_750
     FROM (SELECT kod_anbar, kod_kala, ayar_tala, SUM(tedad) AS tedad_mandeh, SUM(vazn) AS mandeh_vazn, SUM(standard_vazn) AS standard_vazn
           FROM dbo.gardesh_kala(@sal) GROUP BY kod_anbar, kod_kala, ayar_tala) m
@@ -1220,7 +1227,8 @@ RETURN
 GO
 -- Pieces of a jewellery-making invoice: one row per piece (kod_javaher) with its parts added up
 -- (31 gold, 32/35 stones, 33 labour), the purchase row made from it (id_kharid) and kod_kharid,
--- the purchase type the piece is posted with (30 = made piece).
+-- the purchase type the piece is posted with (30 = made piece); ril_ghabel_pardakht = the parts
+-- not settled in gold.
 IF OBJECT_ID(N'dbo.javaher_sakht_kol', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht_kol
 GO
 CREATE FUNCTION dbo.javaher_sakht_kol (@shomareh bigint, @tarikh nvarchar(10))
@@ -1238,7 +1246,12 @@ RETURN
            SUM(CASE WHEN j.kod_noe_kharid IN (33, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS ojrat_ril,
            SUM(CASE WHEN j.kod_noe_kharid IN (32, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS kharid_sang_ril,
            SUM(CASE WHEN j.kod_noe_kharid IN (32, 33, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS jam_sang_ojrat,
-           SUM(ISNULL(j.ril, 0)) AS ril
+           SUM(ISNULL(j.ril, 0)) AS ril,
+           SUM(CASE WHEN j.kod_noe_kharid = 31 THEN ISNULL(j.ril, 0) ELSE 0 END) AS arzesh_payeh,
+           SUM(CASE WHEN j.kod_noe_kharid IN (32, 35) THEN ISNULL(j.ril, 0) ELSE 0 END) AS arzesh_sang,
+           SUM(CASE WHEN j.kod_noe_kharid = 33 THEN ISNULL(j.ril, 0) ELSE 0 END) AS ojrat_abkari_mekhraj_sayer,
+           SUM(CASE WHEN ISNULL(j.kharid_ba_tala, 0) = 0 THEN ISNULL(j.ril, 0) ELSE 0 END) AS ril_ghabel_pardakht,
+           SUM(ISNULL(j.ril, 0)) AS arzesh_kol, MAX(j.kod_sandoghdar) AS kod_sandoghdar
     FROM dbo.javaher j
     LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
     LEFT JOIN dbo.ashkhas p ON p.id = j.kod_mekhrajkar
