@@ -244,7 +244,7 @@ IF OBJECT_ID(N'dbo.sorat_hesab_tarikh_vagheei') IS NOT NULL DROP FUNCTION dbo.so
 GO
 CREATE FUNCTION dbo.sorat_hesab_tarikh_vagheei(@kod nvarchar(50), @noe int)
 RETURNS @t TABLE (
-    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharhsorat nvarchar(500),
+    radif int PRIMARY KEY, noe int, tarikh nvarchar(10), shomareh nvarchar(50), sharh nvarchar(500),
     bedehi_ril float, talab_ril float, mandeh float,
     bedehi_talaei float, talab_talaei float, mandeh_tala float, mazaneh float)
 AS
@@ -413,7 +413,8 @@ LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
 WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
 GO
 
--- Account book of a moein account in the current year. @tafzili 0 = every detail account;
+-- Account book of a moein account in the current year, mandeh = running balance in date order,
+-- with the voucher's user names for the ledger print. @tafzili 0 = every detail account;
 -- @sath5/@sath6: -1 = rows without that level, 0 = any, else that code.
 IF OBJECT_ID(N'dbo.vouch_filter_for_dafater') IS NOT NULL DROP FUNCTION dbo.vouch_filter_for_dafater
 GO
@@ -424,11 +425,26 @@ RETURN
 SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.moi_id, m.moi_title,
        h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name, h.tafzil_2, h.tafzil_3,
        h.noe, h.shomareh_factor, h.tarikh_factor, h.sharh,
-       ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.vazn, h.shomareh_update, h.bayegani
+       ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.vazn, h.shomareh_update, h.bayegani,
+       SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) OVER (ORDER BY h.tarikh, h.shomareh_update, h.id ROWS UNBOUNDED PRECEDING) AS mandeh,
+       h.shomareh_update AS shomareh_sanad, h.shomareh_auto, h.sabt, h.kod_hesabdar, h.modir_id, h.tarikh_eslah_sanad,
+       h.kod_eslah_konandeh, h.vazn_darsadi, h.tedad, h.ojrat, h.atf, h.id_other,
+       COALESCE(a2.name, t2.name) AS tafzil_2_name, COALESCE(a3.name, t3.name) AS tafzil_3_name,
+       u1.acc_user_name AS hesaber_name, u2.acc_user_name AS head_hesabing_name, u3.acc_user_name AS doc_editor_1_name,
+       k.kol_title, g.group_title
 FROM dbo.hesab_asnad_auto h
 LEFT OUTER JOIN dbo.hesab_moi m ON m.id = h.moi_id
+LEFT OUTER JOIN dbo.hesab_kol k ON k.id = LEFT(h.moi_id, 4)
+LEFT OUTER JOIN dbo.hesab_groh g ON g.id = LEFT(h.moi_id, 2)
 LEFT OUTER JOIN dbo.ashkhas a1 ON a1.id = h.tafzil_1
 LEFT OUTER JOIN dbo.tafzil t1 ON t1.id = h.tafzil_1
+LEFT OUTER JOIN dbo.ashkhas a2 ON a2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.tafzil t2 ON t2.id = h.tafzil_2
+LEFT OUTER JOIN dbo.ashkhas a3 ON a3.id = h.tafzil_3
+LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
+LEFT OUTER JOIN dbo.acc_user u1 ON u1.id = h.kod_hesabdar
+LEFT OUTER JOIN dbo.acc_user u2 ON u2.id = h.modir_id
+LEFT OUTER JOIN dbo.acc_user u3 ON u3.id = h.kod_eslah_konandeh
 WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND CONVERT(nvarchar(20), h.moi_id) = @moein
   AND (ISNULL(@tafzili, 0) <= 0 OR h.tafzil_1 = @tafzili)
@@ -560,7 +576,9 @@ RETURN
 SELECT d.tarikh, d.shomareh_update AS shomareh, d.sharh, ISNULL(d.debit, 0) AS jam,
        d.id AS id_bed, ISNULL(c.id, d.id) AS id_bes, d.modir_id,
        d.moi_id AS moi_id_bed, mb.moi_title AS moi_title_bed, d.tafzil_1 AS tafzil_bed, COALESCE(ab.name, tb.name) AS name_bed,
-       c.moi_id AS moi_id_bes, ms.moi_title AS moi_title_bes, c.tafzil_1 AS tafzil_bes, COALESCE(as1.name, ts.name) AS name_bes
+       c.moi_id AS moi_id_bes, ms.moi_title AS moi_title_bes, c.tafzil_1 AS tafzil_bes, COALESCE(as1.name, ts.name) AS name_bes,
+       d.moi_id AS moi_bed, d.tafzil_1 AS tafzil_1_bed, d.tafzil_2 AS tafzil_2_bed,
+       c.moi_id AS moi_bes, c.tafzil_1 AS tafzil_1_bes, c.tafzil_2 AS tafzil_2_bes
 FROM dbo.hesab_asnad_auto d
 LEFT OUTER JOIN dbo.hesab_asnad_auto c ON c.id = d.id + 1 AND c.atf = N'6313999'
 LEFT OUTER JOIN dbo.hesab_moi mb ON mb.id = d.moi_id
@@ -634,7 +652,7 @@ CREATE FUNCTION dbo.sorat_motalebat_shenavar_aghsat(@noe int)
 RETURNS TABLE
 AS
 RETURN
-SELECT g.kod_kharidar AS id, a.name, g.id AS id_ghest, g.tarikh_sarresid, g.ril, g.noe_ghest,
+SELECT g.id, g.kod_kharidar, a.name, g.tarikh_sarresid, g.ril, g.noe_ghest,
        a.mobile_1, a.tel, a.address
 FROM dbo.hesab_aghsati g
 LEFT OUTER JOIN dbo.ashkhas a ON a.id = g.kod_kharidar

@@ -56,10 +56,11 @@ IF OBJECT_ID(N'dbo.frosh_kol') IS NULL EXEC (N'
 CREATE VIEW dbo.frosh_kol AS
 SELECT * FROM dbo.frosh_del');
 GO
+-- item groups; form_sharik's lookup shows [نام]
 IF OBJECT_ID(N'dbo.View_tafzil_group', N'V') IS NOT NULL DROP VIEW dbo.View_tafzil_group;
 GO
 CREATE VIEW dbo.View_tafzil_group AS
-SELECT id, name, noe_tala FROM dbo.tafzil WHERE tepe = 6;
+SELECT id, name, noe_tala, name AS [نام] FROM dbo.tafzil WHERE tepe = 6;
 GO
 -- item categories; the screens read the Persian column names
 IF OBJECT_ID(N'dbo.View_dasteh_kala', N'V') IS NOT NULL DROP VIEW dbo.View_dasteh_kala;
