@@ -88,7 +88,7 @@ Partial Class print_hesab_tala
         Me.sharh_satr.Name = "sharh_satr"
         Me.sharh_satr.SizeF = New System.Drawing.SizeF(125.0!, 23.0!)
         Me.sharh_satr.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.sharh_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "sharh")})
+        Me.sharh_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "sharhsorat")})
         '
         'debit_satr
         '
@@ -96,7 +96,7 @@ Partial Class print_hesab_tala
         Me.debit_satr.Name = "debit_satr"
         Me.debit_satr.SizeF = New System.Drawing.SizeF(125.0!, 23.0!)
         Me.debit_satr.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.debit_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "debit")})
+        Me.debit_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "bedehi_ril")})
         '
         'credit_satr
         '
@@ -104,7 +104,7 @@ Partial Class print_hesab_tala
         Me.credit_satr.Name = "credit_satr"
         Me.credit_satr.SizeF = New System.Drawing.SizeF(125.0!, 23.0!)
         Me.credit_satr.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.credit_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "credit")})
+        Me.credit_satr.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "talab_ril")})
         '
         'mandeh_satr
         '
