@@ -17,14 +17,6 @@ Public Class FunctionColumnsTests
         "name_sang", "vazn_sang", "name_ojrat", "kharid_mordeh", "ending"} Select "form_sakht_javaher.grid_joz." & c).
         Concat({"pardakht_form.grid.zero"}).ToArray()
 
-    Private Shared Function RepoRoot() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d, "ObroTo.sln"))
-            d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        Return d
-    End Function
-
     ' Columns of every table, view and table-valued function of the scripts.
     Private Shared Function Sotoonha(root As String) As Dictionary(Of String, List(Of String))
         Dim natijeh As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
@@ -104,7 +96,7 @@ Public Class FunctionColumnsTests
 
     <Fact>
     Public Sub grids_and_combos_read_only_the_columns_of_their_function()
-        Dim root = RepoRoot()
+        Dim root = XamlResourceTests.RepoRoot()
         Dim src = Path.Combine(root, "001_ObroTo", "src")
         Dim sotoon = Sotoonha(root)
         ' class -> control -> function and the extra columns of its select, Nothing for another fill

@@ -3,21 +3,13 @@ Imports System.Text.RegularExpressions
 ' The system jobs of the services screen and the access rights behind every screen.
 Public Class SystemScreenTests
 
-    Private Shared Function RepoRoot() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d, "ObroTo.sln"))
-            d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        Return d
-    End Function
-
     ' view_form_select asks dasrasi_user about each screen it opens, and dasrasi_user refuses a name
     ' without a dastrasi_new row (which the access screen cannot add): insert_First_record seeds one
     ' for every screen name, except those that view_form_select checks under another right or skips
     ' before the check, and the main menu, which always opens.
     <Fact>
     Public Sub every_screen_that_view_form_select_checks_has_a_seeded_access_row()
-        Dim code = File.ReadAllText(Path.Combine(RepoRoot(), "001_ObroTo", "src", "Sharik_MainWindows.3.xaml.vb"))
+        Dim code = File.ReadAllText(Path.Combine(XamlResourceTests.RepoRoot(), "001_ObroTo", "src", "Sharik_MainWindows.3.xaml.vb"))
         Dim start = code.IndexOf("Private Sub view_form_select(")
         Dim check = code.IndexOf("dasrasi_user.dasrasi_user_form_loaded(name_dasrasi)", start)
         Dim body = code.Substring(start, code.IndexOf("End Sub", check) - start)

@@ -9,7 +9,7 @@ Public Class XamlResourceTests
     Private Shared ReadOnly PackUri As New Regex("=""((?:pack://application:,,,)?/[^""{};/]+;component/[^""{}]*)""", RegexOptions.IgnoreCase)
     Private Shared ReadOnly Component As New Regex("^(?:pack://application:,,,)?/([^/;]+);component/(.*)$", RegexOptions.IgnoreCase)
 
-    Private Shared Function RepoRoot() As String
+    Friend Shared Function RepoRoot() As String
         Dim d As String = AppDomain.CurrentDomain.BaseDirectory
         While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d, "ObroTo.sln"))
             d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
