@@ -207,7 +207,7 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         '
         Me.row_text.Borders = CType((DevExpress.XtraPrinting.BorderSide.Right Or DevExpress.XtraPrinting.BorderSide.Bottom), DevExpress.XtraPrinting.BorderSide)
         Me.row_text.BorderWidth = 1
-        Me.row_text.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "View_frosh.radif")})
+        Me.row_text.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "View_frosh.row")})
         Me.row_text.Font = New System.Drawing.Font("B Zar", 12.0!)
         Me.row_text.KeepTogether = True
         Me.row_text.LocationFloat = New DevExpress.Utils.PointFloat(1084.546!, 0.0!)
