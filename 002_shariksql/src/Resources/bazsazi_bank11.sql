@@ -683,7 +683,7 @@ RETURN
            f.noe_frosh AS noe_sefaresh, f.kod_kharidar AS kod_sefareshdahandeh, ISNULL(p.name, t.name) AS name_sefaresh_dahandeh,
            t2.name AS name_tamirkar, f.kod_kala, k.name AS name_kala, v.name AS vahed, f.tedad,
            CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi, f.arzesh_kol,
-           f.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh,
+           f.darsad_takhfif AS takhfif, f.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh,
            f.kod_anbar, f.kod_anbardar, f.vazn, k.image_kod, f.kod_bed_bes_va_raygan AS kod_tamirkar
     FROM dbo.sefaresh s
     JOIN dbo.frosh f ON f.frosh_shomareh_factor = s.shomareh_frosh AND f.tarikh_frosh = s.tarikh_frosh
