@@ -31,13 +31,13 @@ Public Class print_barcode_data
     Private Sub print_barcode_data_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Dim sql As String
         If _noe = 2 Then
-            sql = "SELECT a.full_kod, a.name, COALESCE(NULLIF(LTRIM(RTRIM(a.barcode)), N''), a.full_kod) AS barcode, ISNULL(a.ril, 0) AS ril," &
+            sql = "SELECT a.full_kod, a.name, COALESCE(NULLIF(LTRIM(RTRIM(a.barcode)), N''), a.full_kod) AS barcode, ISNULL(a.ril, 0) AS ril, a.sharh," &
                   " CONVERT(int, CEILING(SUM(ISNULL(k.tedad, 0)))) AS tedad" &
                   " FROM dbo.kharid k INNER JOIN dbo.kala a ON a.full_kod = k.kod_kala" &
                   " WHERE k.mojodi_aval_doreh = 1 AND k.bayegani = @sal" &
-                  " GROUP BY a.full_kod, a.name, a.barcode, a.ril ORDER BY a.name"
+                  " GROUP BY a.full_kod, a.name, a.barcode, a.ril, a.sharh ORDER BY a.name"
         Else
-            sql = "SELECT full_kod, name, COALESCE(NULLIF(LTRIM(RTRIM(barcode)), N''), full_kod) AS barcode, ISNULL(ril, 0) AS ril, 0 AS tedad" &
+            sql = "SELECT full_kod, name, COALESCE(NULLIF(LTRIM(RTRIM(barcode)), N''), full_kod) AS barcode, ISNULL(ril, 0) AS ril, sharh, 0 AS tedad" &
                   " FROM dbo.kala WHERE ISNULL(kala_active, 1) = 1 AND LEFT(full_kod, 3) <> '999' ORDER BY name"
         End If
         ' @sal is used by the opening-stock list (noe 2) only.
@@ -84,11 +84,12 @@ Public Class print_barcode_data
         barchasb.Columns.Add("name", GetType(String))
         barchasb.Columns.Add("ril", GetType(Decimal))
         barchasb.Columns.Add("name_sherkat", GetType(String))
+        barchasb.Columns.Add("sharh", GetType(String))
         Dim radif As Integer = 0
         For Each r As DataRow In dt.Rows
             For i As Integer = 1 To CInt(num(r("tedad").ToString))
                 radif += 1
-                barchasb.Rows.Add(radif, r("full_kod"), r("full_kod"), r("barcode"), r("name"), CDec(num(r("ril").ToString)), name_sherkat)
+                barchasb.Rows.Add(radif, r("full_kod"), r("full_kod"), r("barcode"), r("name"), CDec(num(r("ril").ToString)), name_sherkat, r("sharh"))
             Next
         Next
         If radif = 0 Then
