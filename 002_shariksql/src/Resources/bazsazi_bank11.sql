@@ -811,8 +811,8 @@ CREATE FUNCTION dbo.mojodi_anbar_tedadi (@sal nvarchar(4))
 RETURNS TABLE
 AS
 RETURN
-    SELECT kod_anbar, anbar_name, kod_kala, name, barcode, groh_kala_name, weight_name,
-           tedad_mandeh AS mandeh_tedad, mandeh_vazn, ISNULL(fi, 0) AS ril
+    SELECT kod_anbar, anbar_name, kod_kala, name, name AS name_kala, barcode, groh_kala_name, weight_name,
+           tedad_mandeh, tedad_mandeh AS mandeh_tedad, mandeh_vazn, ISNULL(fi, 0) AS ril
     FROM dbo.mohasebat_anbar_new_roz(@sal, N'')
 GO
 -- Gold stock per warehouse, item and purity.
