@@ -1231,7 +1231,7 @@ GO
 -- Pieces of a jewellery-making invoice: one row per piece (kod_javaher) with its parts added up
 -- (31 gold, 32/35 stones, 33 labour), the purchase row made from it (id_kharid) and kod_kharid,
 -- the purchase type the piece is posted with (30 = made piece); ril_ghabel_pardakht = the parts
--- not settled in gold.
+-- not settled in gold; barcode_froshandeh = the delivered weight, which form_sakht_javaher keeps on the gold line.
 IF OBJECT_ID(N'dbo.javaher_sakht_kol', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht_kol
 GO
 CREATE FUNCTION dbo.javaher_sakht_kol (@shomareh bigint, @tarikh nvarchar(10))
@@ -1240,6 +1240,7 @@ AS
 RETURN
     SELECT j.kod_javaher AS id, j.kod_javaher, MAX(k.name) AS name_javaher, 30 AS kod_kharid,
            MAX(j.id_kharid) AS id_kharid, CONVERT(bit, MIN(CONVERT(int, ISNULL(j.sabt, 0)))) AS sabt,
+           MAX(CASE WHEN j.kod_noe_kharid = 31 THEN j.barcode_froshandeh END) AS barcode_froshandeh,
            j.tarikh, j.shomareh_factor, MAX(j.kod_anbar) AS kod_anbar, MAX(j.kod_anbardar) AS kod_anbardar,
            MAX(j.kod_mekhrajkar) AS kod_mekhrajkar, MAX(ISNULL(p.name, t.name)) AS name_froshandeh,
            SUM(CASE WHEN j.kod_noe_kharid = 31 THEN ISNULL(j.vazn, 0) ELSE 0 END) AS vazn,
