@@ -223,7 +223,7 @@ SELECT h.id, h.kod_noe_kharid, h.tarikh, h.shomareh_factor, h.kod_froshandeh, h.
        h.bayegani, h.mojodi_aval_doreh, h.kod_anbar, h.kod_kala, h.sharh_kala_dar_in_kharid, h.vazn, h.tedad,
        h.ayar_tala, h.standard_vazn, h.ojrat_ril, h.ojrat_darsad_tala, h.arzesh_roz_tala, h.arzesh_kol,
        h.kod_javaher, h.darsad_sood, h.pish_farz_1_frosh, h.kharid_ba_tala, h.tarikh_bargasht, h.sabt_hesabdari,
-       CASE WHEN ISNULL(h.tedad, 0) = 0 THEN h.arzesh_kol ELSE h.arzesh_kol / h.tedad END AS fi_kharid,
+       h.barcode_kala, CASE WHEN ISNULL(h.tedad, 0) = 0 THEN h.arzesh_kol ELSE h.arzesh_kol / h.tedad END AS fi_kharid,
        k.name, k.full_kod, k.barcode, k.image_kod, v.name AS vahed_name, an.name AS anbar_name,
        COALESCE(t.name, p.name) AS frosher_name
 FROM dbo.kharid h
