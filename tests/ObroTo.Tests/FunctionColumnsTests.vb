@@ -4,9 +4,9 @@ Imports Microsoft.SqlServer.TransactSql.ScriptDom
 
 ' A grid or combo box that a screen fills with "select [...,] * from dbo.<function or view>(...)"
 ' shows and reads only columns that the function returns: the FieldName, DisplayMember(Path) and
-' ValueMember/SelectedValuePath of its view (matched as WPF does, with case) and the code's
-' GetCellValue / CurrentItem reads (a DataRowView, without case). Controls that some fill loads
-' otherwise are left out.
+' ValueMember/SelectedValuePath of its view (matched as WPF does, with case, in every fill of the
+' control) and the code's GetCellValue / CurrentItem reads (a DataRowView, without case, in one of
+' its fills). Controls that some fill loads otherwise are left out.
 Public Class FunctionColumnsTests
 
     ' Left as they are: form_sakht_javaher's grid_joz keeps the first commit's ring-making columns,
@@ -118,7 +118,7 @@ Public Class FunctionColumnsTests
                     por(kelas)(fill.Groups(1).Value).Add(If(az.Success, Tuple.Create(az.Groups(2).Value, az.Groups(1).Value), Nothing))
                 End If
                 For Each r As Match In Regex.Matches(khat, "(?:Me\.)?(?<g>\w+)\.(?:[GS]etCellValue\([^,]*,\s*|CurrentItem\(\s*)""(?<c>\w+)""|" &
-                                                     "(?:CType|DirectCast)\(\s*(?:Me\.)?(?<g>\w+)\.CurrentItem\s*,\s*(?:System\.Data\.)?DataRowView\)\)?\s*(?:\(\s*""(?<c>\w+)""|!(?<c>\w+))")
+                                                     "(?:CType|DirectCast)\(\s*(?:Me\.)?(?<g>\w+)\.CurrentItem\s*,\s*(?:System\.Data\.)?DataRowView\)\)?\s*(?:(?:\.Item)?\(\s*""(?<c>\w+)""|!(?<c>\w+))")
                     khandan.Add(Tuple.Create(kelas, r.Groups("g").Value, r.Groups("c").Value, False, Path.GetFileName(f)))
                 Next
             Next
@@ -141,8 +141,10 @@ Public Class FunctionColumnsTests
             Dim manba = por(k.Item1)(k.Item2)
             If manba.Any(Function(m) m Is Nothing OrElse Not sotoon.ContainsKey(m.Item1)) Then Continue For
             If bedon_sotoon.Contains(k.Item1 & "." & k.Item2 & "." & k.Item3) Then Continue For
-            Dim hast = manba.Any(Function(m) sotoon(m.Item1).Concat(Regex.Matches(m.Item2, "\bas\s+\[?(\w+)", RegexOptions.IgnoreCase).Cast(Of Match)().Select(Function(a) a.Groups(1).Value)).
-                                     Any(Function(s) String.Equals(s, k.Item3, If(k.Item4, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase))))
+            Dim dar As Func(Of Tuple(Of String, String), Boolean) = Function(m) sotoon(m.Item1).Concat(Regex.Matches(m.Item2, "\bas\s+\[?(\w+)", RegexOptions.IgnoreCase).Cast(Of Match)().Select(Function(a) a.Groups(1).Value)).
+                                     Any(Function(s) String.Equals(s, k.Item3, If(k.Item4, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)))
+            ' a view's path shows its column after every fill; the code reads in the mode of one of them
+            Dim hast = If(k.Item4, manba.All(dar), manba.Any(dar))
             If Not hast Then khata.Add(k.Item5 & ": " & k.Item2 & "." & k.Item3 & " <- " & String.Join(", ", manba.Select(Function(m) m.Item1).Distinct()))
         Next
         Assert.True(khata.Count = 0, String.Join(vbLf, khata.Distinct()))
