@@ -675,6 +675,7 @@ END
 GO
 
 -- Cash box summary of a user for a day (@noe 0) or for the year up to that day (@noe 1), as text.
+-- Money received is ril (settled) + ril_taffikh_ezafeh_kasri (extra amount or discount), as the receipt slip prints it.
 IF OBJECT_ID(N'dbo.gozaresh_sandogh') IS NOT NULL DROP FUNCTION dbo.gozaresh_sandogh
 GO
 CREATE FUNCTION dbo.gozaresh_sandogh(@sal nvarchar(10), @tarikh nvarchar(10), @user nvarchar(50), @noe int)
@@ -682,9 +683,9 @@ RETURNS nvarchar(400)
 AS
 BEGIN
     DECLARE @naghd float, @kart float, @chek float, @pardakht float
-    SELECT @naghd = SUM(CASE WHEN noe_daryaft IN (1, 4) THEN ISNULL(ril, 0) ELSE 0 END),
-           @kart = SUM(CASE WHEN noe_daryaft IN (2, 5) THEN ISNULL(ril, 0) ELSE 0 END),
-           @chek = SUM(CASE WHEN noe_daryaft IN (3, 6, 12) THEN ISNULL(ril, 0) ELSE 0 END)
+    SELECT @naghd = SUM(CASE WHEN noe_daryaft IN (1, 4) THEN ISNULL(ril, 0) + ISNULL(ril_taffikh_ezafeh_kasri, 0) ELSE 0 END),
+           @kart = SUM(CASE WHEN noe_daryaft IN (2, 5) THEN ISNULL(ril, 0) + ISNULL(ril_taffikh_ezafeh_kasri, 0) ELSE 0 END),
+           @chek = SUM(CASE WHEN noe_daryaft IN (3, 6, 12) THEN ISNULL(ril, 0) + ISNULL(ril_taffikh_ezafeh_kasri, 0) ELSE 0 END)
     FROM dbo.daryaft
     WHERE CONVERT(nvarchar(10), bayegani) = @sal
       AND ((@noe = 0 AND ISNULL(NULLIF(tarikh_ghabz_daryaft, N''), tarikh) = @tarikh)
