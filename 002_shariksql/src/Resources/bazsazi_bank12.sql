@@ -763,6 +763,7 @@ CREATE PROCEDURE dbo.update_sanad_hoghogh @sal nvarchar(4), @mah int, @tarikh nv
 AS
 BEGIN
     SET NOCOUNT ON
+    IF dbo.moein_auto(700) IS NULL OR dbo.moein_auto(339) IS NULL RETURN
     DECLARE @sh int = (SELECT TOP (1) shomareh FROM dbo.hesab_asnad_auto WHERE bayegani = @sal AND atf = N'6313998' AND id_other = @mah)
     DELETE dbo.hesab_asnad_auto WHERE bayegani = @sal AND atf = N'6313998' AND id_other = @mah
     EXEC dbo.mohasebeh_hoghogh @sal, @mah
@@ -792,7 +793,7 @@ BEGIN
           UNION ALL SELECT ISNULL(dbo.moein_auto(23904), @moi_jari), id_ashkhas, 0, vam FROM @h
           UNION ALL SELECT ISNULL(dbo.moein_auto(23903), @moi_jari), id_ashkhas, 0, mosaedeh FROM @h
           UNION ALL SELECT @moi_jari, id_ashkhas, 0, hazineh - bimeh - maliat - vam - mosaedeh FROM @h) x
-    WHERE ISNULL(d, 0) + ISNULL(c, 0) <> 0 AND m IS NOT NULL
+    WHERE ISNULL(d, 0) + ISNULL(c, 0) <> 0
 END
 GO
 -- Value of a part taken into a jewellery-making invoice (javaher row @id_javaher) when none was
