@@ -589,7 +589,7 @@ Partial Class print_grid
                     Or DevExpress.XtraPrinting.BorderSide.Bottom), DevExpress.XtraPrinting.BorderSide)
         Me.fild14.BorderWidth = 1
         Me.fild14.CanGrow = False
-        Me.fild14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild0", "{0:#,#}")})
+        Me.fild14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild14", "{0:#,#}")})
         Me.fild14.Font = New System.Drawing.Font("B nazanin", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.fild14.ForeColor = System.Drawing.Color.Black
         Me.fild14.LocationFloat = New DevExpress.Utils.PointFloat(2.568547!, 0.0!)
@@ -1682,7 +1682,7 @@ Partial Class print_grid
                     Or DevExpress.XtraPrinting.BorderSide.Bottom), DevExpress.XtraPrinting.BorderSide)
         Me.jam14.BorderWidth = 1
         Me.jam14.CanGrow = False
-        Me.jam14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild0", "{0:#,#}")})
+        Me.jam14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild14", "{0:#,#}")})
         Me.jam14.Font = New System.Drawing.Font("B nazanin", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.jam14.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.jam14.LocationFloat = New DevExpress.Utils.PointFloat(3.719208!, 0.0!)
@@ -1932,7 +1932,7 @@ Partial Class print_grid
                     Or DevExpress.XtraPrinting.BorderSide.Bottom), DevExpress.XtraPrinting.BorderSide)
         Me.jam_s14.BorderWidth = 1
         Me.jam_s14.CanGrow = False
-        Me.jam_s14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild0", "{0:#,#}")})
+        Me.jam_s14.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "fild14", "{0:#,#}")})
         Me.jam_s14.Font = New System.Drawing.Font("B nazanin", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.jam_s14.ForeColor = System.Drawing.Color.Black
         Me.jam_s14.LocationFloat = New DevExpress.Utils.PointFloat(0.0!, 0.0!)
