@@ -956,7 +956,8 @@ CREATE TABLE dbo.[hoghogh_karkard] (
     [padash_modirat] float NULL,
     [sayer_kosorat] float NULL,
     [bedehi] float NULL,
-    [mandeh_az_ghabl] float NULL
+    [mandeh_az_ghabl] float NULL,
+    [jam] float NULL
 );
 GO
 -- add the columns an older hoghogh_karkard lacks
@@ -982,7 +983,8 @@ INSERT INTO @c (n, t) VALUES
     (N'padash_modirat', N'float NULL'),
     (N'sayer_kosorat', N'float NULL'),
     (N'bedehi', N'float NULL'),
-    (N'mandeh_az_ghabl', N'float NULL');
+    (N'mandeh_az_ghabl', N'float NULL'),
+    (N'jam', N'float NULL');
 SELECT @s += N'ALTER TABLE dbo.[hoghogh_karkard] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.hoghogh_karkard', n) IS NULL;
 IF OBJECT_ID(N'dbo.hoghogh_karkard', N'U') IS NOT NULL AND @s <> N'' EXEC (@s);
 GO
