@@ -156,6 +156,7 @@ Public Class tafzili_form
                 sqlExecute("insert tafzil_tafkik (id) select '" & sql_text(_id) & "'")
             End If
             sqlExecute("update tafzil_tafkik set kol='" & sql_text(CType(grid.CurrentItem, DataRowView)("kol")) & "', " & " moi='" & sql_text(CType(grid.CurrentItem, DataRowView)("moi")) & "', " & " tafzil='" & sql_text(CType(grid.CurrentItem, DataRowView)("tafzil")) & "' " & " where id='" & sql_text(_id) & "'")
+            Exit Sub
         End If
         If col_chang_name = "id" Then _id = old_value
         sqlup = "update tafzil set " & col_chang_name & "=N'" & Replace(new_value, "'", "''") & "' where id = N'" & sql_text(_id) & "'"
