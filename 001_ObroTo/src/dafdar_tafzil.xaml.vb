@@ -88,10 +88,11 @@ Public Class dafdar_tafzil
         deletequery = " where moi_title=N'" & moein & "' and tafzil_1_name=N'" & tafzili & "'"
         ' With a preset account and no matching detail id, only rows whose tafzil_1 is 0 are kept.
         If name_hesab_moein > "" And tafzili_id = "0" Then
-            grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)  where tafzil_1 =0 ")
+            sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)  where tafzil_1 =0 "
         Else
-            grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)")
+            sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)"
         End If
+        grid.ItemsSource = takdata_execute_table.databasetable(sql_where_daftar)
         ' Running balance over rows in visible order: debit 100 then credit 30 gives 70, and a
         ' further credit 50 gives 20. It is written only here, so re-sorting or filtering the grid
         ' later leaves the stale values in place.
@@ -167,7 +168,7 @@ Public Class dafdar_tafzil
             Dim sql_ As String = sql_where_daftar & " order by tarikh,shomareh,moi_id,tafzil_1,debit,credit,id"
             rep.DataSource = takdata_execute_table.databasetable(sql_)
             ' The sign picks the label, so -1500 prints as 1,500 credit. Zero prints as debit.
-            bedehi = Convert.ToDouble(takdata_execute_table.tak_Data("SELECT sum(debit)-sum(credit) from  " & sql_where_daftar & " "))
+            bedehi = Convert.ToDouble(takdata_execute_table.tak_Data("SELECT sum(debit)-sum(credit) from  ( " & sql_where_daftar & " ) tt"))
             If bedehi < 0 Then
                 rep.XrLabel14.Text = " مانده " & String.Format("{0:N0}", bedehi * -1) & " بستانکار "
             Else
