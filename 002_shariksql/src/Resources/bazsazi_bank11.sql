@@ -670,30 +670,29 @@ RETURN
     LEFT JOIN dbo.tasvihe ts ON ts.bayegani = @sal AND ts.shomareh_froshandeh = fa.shomareh_factor
     LEFT JOIN dbo.pardakht pd ON pd.id = ts.id_pardakht
 GO
--- Customer orders of a year (sefaresh joined to their sale lines).
--- @vaziat: 0 all, 1 not delivered, 2 delivered.
+-- Customer orders of a year (sefaresh), with the customer, item and repairer names.
+-- @vaziat: 0 the open orders, 1 the delivered ones (tahvil set when the sale is issued).
 IF OBJECT_ID(N'dbo.sefareshat', N'IF') IS NOT NULL DROP FUNCTION dbo.sefareshat
 GO
 CREATE FUNCTION dbo.sefareshat (@sal nvarchar(4), @vaziat int)
 RETURNS TABLE
 AS
 RETURN
-    SELECT f.id, s.id AS id_sefaresh, s.sefaresh_shomareh, s.tarikh_sefaresh, f.frosh_time AS sefaresh_time,
-           s.tahvil, CASE WHEN ISNULL(s.tahvil, 0) <> 0 THEN f.tarikh_eslah ELSE N'' END AS tarikh_tahvil,
-           f.noe_frosh AS noe_sefaresh, f.kod_kharidar AS kod_sefareshdahandeh, ISNULL(p.name, t.name) AS name_sefaresh_dahandeh,
-           t2.name AS name_tamirkar, f.kod_kala, k.name AS name_kala, v.name AS vahed, f.tedad,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, 0, f.tedad)) AS fi, f.arzesh_kol,
-           f.darsad_takhfif AS takhfif, f.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh,
-           f.kod_anbar, f.kod_anbardar, f.vazn, k.image_kod, f.kod_bed_bes_va_raygan AS kod_tamirkar
+    SELECT s.id, s.id AS id_sefaresh, s.sefaresh_shomareh, s.tarikh_sefaresh, s.sefaresh_time,
+           s.tahvil, s.tarikh_tahvil,
+           s.noe_sefaresh, s.kod_sefareshdahandeh, ISNULL(p.name, t.name) AS name_sefaresh_dahandeh,
+           CASE WHEN ISNULL(s.kod_tamirkar, 0) = 0 THEN N'فروشگاه' ELSE t2.name END AS name_tamirkar, s.kod_kala, k.name AS name_kala, v.name AS vahed, s.tedad,
+           CONVERT(money, s.arzesh_kol / NULLIF(s.tedad, 0)) AS fi, s.arzesh_kol,
+           0 AS takhfif, 0 AS raygan, s.sharh_kala_dar_in_kharid, s.shomareh_frosh, s.tarikh_frosh,
+           s.kod_anbar, s.kod_anbardar, s.vazn, k.image_kod, s.kod_tamirkar
     FROM dbo.sefaresh s
-    JOIN dbo.frosh f ON f.frosh_shomareh_factor = s.shomareh_frosh AND f.tarikh_frosh = s.tarikh_frosh
-    LEFT JOIN dbo.kala k ON k.full_kod = f.kod_kala
+    LEFT JOIN dbo.kala k ON k.full_kod = s.kod_kala
     LEFT JOIN dbo.vahed_meghdari v ON v.id = k.vahed_meghdari
-    LEFT JOIN dbo.ashkhas p ON p.id = f.kod_kharidar
-    LEFT JOIN dbo.tafzil t ON t.id = f.kod_kharidar
-    LEFT JOIN dbo.tafzil t2 ON t2.id = f.kod_bed_bes_va_raygan
+    LEFT JOIN dbo.ashkhas p ON p.id = s.kod_sefareshdahandeh
+    LEFT JOIN dbo.tafzil t ON t.id = s.kod_sefareshdahandeh
+    LEFT JOIN dbo.ashkhas t2 ON t2.id = s.kod_tamirkar
     WHERE s.bayegani = @sal
-      AND (@vaziat = 0 OR (@vaziat = 1 AND ISNULL(s.tahvil, 0) = 0) OR (@vaziat = 2 AND ISNULL(s.tahvil, 0) <> 0))
+      AND ((@vaziat = 0 AND ISNULL(s.tahvil, 0) = 0) OR (@vaziat = 1 AND ISNULL(s.tahvil, 0) <> 0))
 GO
 -- Stock card of an item in a warehouse up to a date, with running balances.
 -- @noe_hesabdari = 0 (gold): weights too; otherwise quantities and values.
