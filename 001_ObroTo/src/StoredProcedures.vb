@@ -334,11 +334,11 @@ Module StoredProcedures
                                    , ByVal noe_ashkhas As String) As Boolean
 
         sql_str = "INSERT INTO [dbo].[daryaft] ([shomareh_ghabz_daryaft],[tarikh_ghabz_daryaft],[kod_pardakht_konandeh],[noe_daryaft] " & _
-                   ",[tarikh],[shomareh_frosh],[sharh],[sabt],[ril],[ril_taffikh_ezafeh_kasri],[shomareh_chek],[shomareh_jari],[tarikh_chek],[bank_name],[kod_daryaf_konandeh],[bayegani],[serial_chek],[noe_ashkhas]) " & _
+                   ",[tarikh],[shomareh_frosh],[sharh],[sabt],[ril],[ril_taffikh_ezafeh_kasri],[shomareh_chek],[shomareh_jari],[tarikh_chek],[bank_name],[kod_daryaf_konandeh],[kod_sandoghdar],[bayegani],[serial_chek],[noe_ashkhas]) " & _
                    "VALUES ( " & shomareh_ghabz_daryaft & ",'" & sql_text(tarikh_ghabz_daryaft) & "','" & sql_text(kod_pardakht_konandeh) & "'," & noe_daryaft & ",'" & _
-                   sql_text(tarikh) & "','" & shomareh_frosh & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & "," & ril_taffikh_ezafeh_kasri & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_daryaf_konandeh) & "', '" & sal_mali & "','" & sql_text(sryal_chek) & "','" & sql_text(noe_ashkhas) & "' )"
+                   sql_text(tarikh) & "','" & shomareh_frosh & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & "," & ril_taffikh_ezafeh_kasri & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_daryaf_konandeh) & "',@kod_sandoghdar, '" & sal_mali & "','" & sql_text(sryal_chek) & "','" & sql_text(noe_ashkhas) & "' )"
         Try
-            sqlExecute(sql_str)
+            sqlExecute(sql_str, New SqlParameter("@kod_sandoghdar", id_user))
             Return True
         Catch ex As Exception
             Return False
