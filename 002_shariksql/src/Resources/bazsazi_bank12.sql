@@ -84,11 +84,11 @@ BEGIN
     IF ISNULL(@id_sanad, 0) > 0 SET @sh = @id_sanad
     ELSE EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     INSERT dbo.hesab_asnad_auto (tarikh, shomareh, shomareh_update, moi_id, tafzil_1, tafzil_2, tafzil_3, noe, atf, id_other,
-                                 shomareh_factor, tarikh_factor, kod_hesabdar, sabt, sharh, debit, credit, bayegani)
+                                 shomareh_factor, tarikh_factor, kod_hesabdar, modir_id, sabt, sharh, debit, credit, bayegani)
     VALUES (@tarikh, @sh, @sh, @moi_bed, @kod_daryaft_konandeh, CASE WHEN @k_bed IN (N'555', N'666') THEN @tafzil_2 ELSE N'0' END, N'0',
-            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, 1, @sharh, @mablagh, 0, @sal),
+            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, @id_user, 1, @sharh, @mablagh, 0, @sal),
            (@tarikh, @sh, @sh, @moi_bes, @kod_pardakht_konandeh, CASE WHEN @k_bes IN (N'555', N'666') THEN @tafzil_2 ELSE N'0' END, N'0',
-            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, 1, @sharh, 0, @mablagh, @sal)
+            0, 6313999, @noe_enteghal, @sh, @tarikh, @id_user, @id_user, 1, @sharh, 0, @mablagh, @sal)
     UPDATE dbo.hesab_asnad_auto SET shomareh_auto = dbo.shomareh_sanad(3, tarikh, shomareh)
     WHERE bayegani = @sal AND tarikh = @tarikh AND shomareh = @sh AND atf = 6313999
 END
