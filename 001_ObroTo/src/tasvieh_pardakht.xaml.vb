@@ -67,7 +67,7 @@ Public Class tasvieh_pardakht
             grid1.ItemsSource = databasetable("select id,tarikh,shomareh,'پرداختی به ایشان ' as sharh,mablagh from pardakht " & _
                                               " where bayegani='" & matn_sql(sal_mali) & "' and kod_daryaft_konandeh='" & matn_sql(comboashkhas.value_combo) & _
                                               "' and id not in (select id_pardakht from tasvihe)" & _
-                                              " union all select id_pardakht,tarikh_pardakht,shomareh_pardakht,'الباقی قبض ' +'('+dbo.format_number(ril_pardakht) + ') ریالی'  as sharh,ezafeh_kasr_manzori " & _
+                                              " union all select distinct id_pardakht,tarikh_pardakht,shomareh_pardakht,'الباقی قبض ' +'('+dbo.format_number(ril_pardakht) + ') ریالی'  as sharh,ezafeh_kasr_manzori " & _
                                              " from  dbo.tasvieh_kharid ('" & matn_sql(comboashkhas.value_combo) & "','" & matn_sql(sal_mali) & "')" & _
                                               " where   ezafeh_kasr_manzori<>0")
 
