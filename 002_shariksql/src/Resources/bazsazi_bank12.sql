@@ -756,7 +756,9 @@ GO
 -- expense 700 (detail: the group's cost centre) = gross - absence deduction + employer's insurance;
 -- credit: insurance payable 339 (detail hoghogh_zarib_bimeh.kod_hesab_bimeh of the group) employee's
 -- and employer's share, tax payable 339 (detail hoghogh_zarib_maliat.kod_hesab_darari), loans 23904,
--- advances 23903, and the rest to the employee's current account 23905 (else creditors 339).
+-- advances 23903, other deductions (sayer_kosorat) payable 339 (no detail), the employee's debt (bedehi)
+-- to debtors 23902, and the payslip's net (jam_pardakht) to the employee's current account 23905 (else
+-- creditors 339); the remainder from before (mandeh_az_ghabl), already owed there, is debited to it.
 IF OBJECT_ID(N'dbo.update_sanad_hoghogh', N'P') IS NOT NULL DROP PROCEDURE dbo.update_sanad_hoghogh
 GO
 CREATE PROCEDURE dbo.update_sanad_hoghogh @sal nvarchar(4), @mah int, @tarikh nvarchar(10), @id_user nvarchar(20)
@@ -771,13 +773,14 @@ BEGIN
     IF @sh IS NULL EXEC dbo.shomareh_sanad_sanad_jadid @sal, @sh OUTPUT
     DECLARE @moi_jari nvarchar(20) = ISNULL(dbo.moein_auto(23905), dbo.moein_auto(339))
     DECLARE @h TABLE (id_ashkhas nvarchar(20), markaz nvarchar(20), bimeh_tafzil nvarchar(20), maliat_tafzil nvarchar(20),
-                      hazineh money, bimeh money, maliat money, vam money, mosaedeh money)
+                      hazineh money, bimeh money, maliat money, vam money, mosaedeh money, sayer money, bedehi money, mandeh money)
     INSERT @h
     SELECT CONVERT(nvarchar(20), h.id_ashkhas), CONVERT(nvarchar(20), ISNULL(g.kod_markaz_hazineh, 0)),
            CONVERT(nvarchar(20), ISNULL(b.kod_hesab_bimeh, 0)), CONVERT(nvarchar(20), ISNULL(m.kod_hesab_darari, 0)),
            ROUND(ISNULL(h.jam_hoghogh, 0) - ISNULL(h.ril_kasri_kar, 0) + ISNULL(h.ril_bimeh_karfarma, 0), 0),
            ROUND(ISNULL(h.ril_bimeh_kargar, 0) + ISNULL(h.ril_bimeh_karfarma, 0), 0), ROUND(ISNULL(h.ril_maliat, 0), 0),
-           ROUND(ISNULL(h.vam, 0), 0), ROUND(ISNULL(h.mosaedeh, 0), 0)
+           ROUND(ISNULL(h.vam, 0), 0), ROUND(ISNULL(h.mosaedeh, 0), 0),
+           ROUND(ISNULL(h.sayer_kosorat, 0), 0), ROUND(ISNULL(h.bedehi, 0), 0), ROUND(ISNULL(h.mandeh_az_ghabl, 0), 0)
     FROM dbo._hoghogh2 h
     LEFT JOIN dbo.hoghogh_groh g ON g.id_groh = h.kod_groh
     LEFT JOIN dbo.hoghogh_zarib_bimeh b ON b.id = g.kod_mohasebeh_bimeh
@@ -792,7 +795,10 @@ BEGIN
           UNION ALL SELECT dbo.moein_auto(339), maliat_tafzil, 0, SUM(maliat) FROM @h GROUP BY maliat_tafzil
           UNION ALL SELECT ISNULL(dbo.moein_auto(23904), @moi_jari), id_ashkhas, 0, vam FROM @h
           UNION ALL SELECT ISNULL(dbo.moein_auto(23903), @moi_jari), id_ashkhas, 0, mosaedeh FROM @h
-          UNION ALL SELECT @moi_jari, id_ashkhas, 0, hazineh - bimeh - maliat - vam - mosaedeh FROM @h) x
+          UNION ALL SELECT dbo.moein_auto(339), N'0', 0, SUM(sayer) FROM @h
+          UNION ALL SELECT ISNULL(dbo.moein_auto(23902), @moi_jari), id_ashkhas, 0, bedehi FROM @h
+          UNION ALL SELECT @moi_jari, id_ashkhas, mandeh, 0 FROM @h
+          UNION ALL SELECT @moi_jari, id_ashkhas, 0, hazineh + mandeh - bimeh - maliat - vam - mosaedeh - sayer - bedehi FROM @h) x
     WHERE ISNULL(d, 0) + ISNULL(c, 0) <> 0
 END
 GO
