@@ -86,9 +86,10 @@ Public Class dafdar_tafzil
         label_tafzili.Content = tafzili
 
         deletequery = " where moi_title=N'" & moein & "' and tafzil_1_name=N'" & tafzili & "'"
-        ' With a preset account and no matching detail id, only rows whose tafzil_1 is 0 are kept.
+        ' With a preset account and no matching detail id, only rows whose tafzil_1 is 0 are kept
+        ' (-1, inside the function, so its running balance counts those rows alone).
         If name_hesab_moein > "" And tafzili_id = "0" Then
-            sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)  where tafzil_1 =0 "
+            sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','-1',0,0)"
         Else
             sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)"
         End If

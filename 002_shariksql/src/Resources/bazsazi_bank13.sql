@@ -414,8 +414,9 @@ LEFT OUTER JOIN dbo.tafzil t3 ON t3.id = h.tafzil_3
 WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
 GO
 
--- Account book of a moein account in the current year, mandeh = running balance in date order,
--- with the voucher's user names for the ledger print. @tafzili 0 = every detail account;
+-- Account book of a moein account in the current year, mandeh = running balance in the order the
+-- ledger prints list the rows (date, voucher, account, detail, debit, credit, id), with the voucher's
+-- user names for the ledger print. @tafzili 0 = every detail account, -1 = rows without one;
 -- @sath5/@sath6: -1 = rows without that level, 0 = any, else that code.
 IF OBJECT_ID(N'dbo.vouch_filter_for_dafater') IS NOT NULL DROP FUNCTION dbo.vouch_filter_for_dafater
 GO
@@ -427,7 +428,7 @@ SELECT h.id, h.tarikh, h.shomareh_update AS shomareh, h.moi_id, m.moi_title,
        h.tafzil_1, COALESCE(a1.name, t1.name) AS tafzil_1_name, h.tafzil_2, h.tafzil_3,
        h.noe, h.shomareh_factor, h.tarikh_factor, h.sharh,
        ISNULL(h.debit, 0) AS debit, ISNULL(h.credit, 0) AS credit, h.vazn, h.shomareh_update, h.bayegani,
-       SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) OVER (ORDER BY h.tarikh, h.shomareh_update, h.id ROWS UNBOUNDED PRECEDING) AS mandeh,
+       SUM(ISNULL(h.debit, 0) - ISNULL(h.credit, 0)) OVER (ORDER BY h.tarikh, h.shomareh_update, h.moi_id, h.tafzil_1, ISNULL(h.debit, 0), ISNULL(h.credit, 0), h.id ROWS UNBOUNDED PRECEDING) AS mandeh,
        h.shomareh_update AS shomareh_sanad, h.shomareh_auto, h.sabt, h.kod_hesabdar, h.modir_id, h.tarikh_eslah_sanad,
        h.kod_eslah_konandeh, h.vazn_darsadi, h.tedad, h.ojrat, h.atf, h.id_other,
        COALESCE(a2.name, t2.name) AS tafzil_2_name, COALESCE(a3.name, t3.name) AS tafzil_3_name,
@@ -448,7 +449,7 @@ LEFT OUTER JOIN dbo.acc_user u2 ON u2.id = h.modir_id
 LEFT OUTER JOIN dbo.acc_user u3 ON u3.id = h.kod_eslah_konandeh
 WHERE CONVERT(nvarchar(10), h.bayegani) = dbo.sal_jari_user()
   AND CONVERT(nvarchar(20), h.moi_id) = @moein
-  AND (ISNULL(@tafzili, 0) <= 0 OR h.tafzil_1 = @tafzili)
+  AND (ISNULL(@tafzili, 0) = 0 OR (@tafzili = -1 AND h.tafzil_1 = 0) OR h.tafzil_1 = @tafzili)
   AND (ISNULL(@sath5, 0) = 0 OR (@sath5 = -1 AND ISNULL(h.tafzil_2, 0) = 0) OR h.tafzil_2 = @sath5)
   AND (ISNULL(@sath6, 0) = 0 OR (@sath6 = -1 AND ISNULL(h.tafzil_3, 0) = 0) OR h.tafzil_3 = @sath6)
 GO
