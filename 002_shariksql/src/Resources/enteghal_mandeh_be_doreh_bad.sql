@@ -2,8 +2,8 @@
 -- (form_khadamat, button_enteghal). No placeholders: the year is the user's working year, dbo.sal_jari_user().
 -- The caller renumbers and posts the year's documents and runs update_hesab_moein_bed_bes first.
 -- 1. Opening voucher of the next year (noe 10): the balance of every balance-sheet account (moein codes 1, 2, 3)
---    per detail accounts; the result of the income and expense accounts (4 to 9) goes to the profit-and-loss
---    account (sanad_auto 441, detail 27). A carried voucher from an earlier run is replaced.
+--    and memo account (9) per detail accounts; the result of the income and expense accounts (4 to 8) goes to
+--    the profit-and-loss account (sanad_auto 441, detail 27). A carried voucher from an earlier run is replaced.
 -- 2. Opening stock of the next year (kharid, kod_noe_kharid 6, mojodi_aval_doreh True, already posted):
 --    per item and warehouse the stock left (dbo.mojodi_kala) at the year's average purchase cost.
 SET NOCOUNT ON;
@@ -21,15 +21,15 @@ BEGIN
     SELECT m.moi_id, m.tafzil_1, m.tafzil_2, m.tafzil_3, SUM(m.mandeh) AS mandeh
     INTO #mandeh
     FROM (
-        SELECT CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3')
+        SELECT CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3', N'9')
                     THEN CONVERT(nvarchar(20), moi_id) ELSE @moi_sood_zian END AS moi_id,
-               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3')
+               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3', N'9')
                          AND CONVERT(nvarchar(20), moi_id) <> ISNULL(@moi_sood_zian, N'')
                     THEN ISNULL(tafzil_1, 0) ELSE 27 END AS tafzil_1,
-               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3')
+               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3', N'9')
                          AND CONVERT(nvarchar(20), moi_id) <> ISNULL(@moi_sood_zian, N'')
                     THEN ISNULL(tafzil_2, 0) ELSE 0 END AS tafzil_2,
-               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3')
+               CASE WHEN LEFT(CONVERT(nvarchar(20), moi_id), 1) IN (N'1', N'2', N'3', N'9')
                          AND CONVERT(nvarchar(20), moi_id) <> ISNULL(@moi_sood_zian, N'')
                     THEN ISNULL(tafzil_3, 0) ELSE 0 END AS tafzil_3,
                ISNULL(debit, 0) - ISNULL(credit, 0) AS mandeh
