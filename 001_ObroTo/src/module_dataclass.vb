@@ -444,6 +444,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Close()
 
         ' The caller's statement runs only after the whole bundled script, and outside any Catch,
         ' so its errors reach the caller.
