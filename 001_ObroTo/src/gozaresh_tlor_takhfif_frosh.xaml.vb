@@ -99,7 +99,7 @@ Class gozaresh_tlor_takhfif_frosh
                                              "  dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod LEFT OUTER JOIN " &
                                              " dbo.ashkhas AS ashkhas_1 ON dbo.frosh.kod_sandoghdar = ashkhas_1.id LEFT OUTER JOIN " &
                                              " dbo.ashkhas ON dbo.frosh.kod_kharidar = dbo.ashkhas.id " &
-                                             " WHERE (dbo.frosh.kod_bed_bes_va_raygan > 0) AND (LEFT(dbo.frosh.kod_kala, 3) <> N'999') AND " &
+                                             " WHERE (dbo.frosh.kod_bed_bes_va_raygan > 0) AND (LEFT(dbo.frosh.kod_kala, 3) <> N'999') AND (ISNULL(dbo.frosh.noe_frosh, 0) <> 7) AND " &
                                              "(dbo.frosh.bayegani = N'" & Replace(CStr(sal_mali), "'", "''") & "')")
         End If
     End Sub

@@ -578,7 +578,8 @@ RETURN
     WHERE ISNULL(k.kala_active, 1) <> 0 AND ISNULL(b.barcode, N'') <> N''
 GO
 -- Lines of one sale invoice (number, date) with item, unit, warehouse and people names.
--- A service line (item code 999...) keeps its worker in kod_bed_bes_va_raygan: it has no free units.
+-- A service line (item code 999...) keeps its worker in kod_bed_bes_va_raygan, and a consumption or
+-- production line (noe_frosh 7) its project or cost centre: neither has free units.
 IF OBJECT_ID(N'dbo.frosh_faktor', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_faktor
 GO
 CREATE FUNCTION dbo.frosh_faktor (@shomareh bigint, @tarikh nvarchar(10))
@@ -592,10 +593,10 @@ RETURN
            f.arzesh_roz_tala, f.arzesh_kol, f.javaher_ril, f.darsad_arzesh_amani, f.darsad_takhfif, f.frosh_ba_tala,
            f.tarikh_bargasht, f.ghimat_tamam_shodeh_frosh, f.noe_ashkhas, f.kod_anbar, f.frosh_time AS time_sabt,
            f.kod_bed_bes_va_raygan, f.kod_bed_bes_va_raygan AS raygan, f.kod_bed_bes_va_raygan AS kod_bes,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_frosh,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_ghabl_takhfif,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi,
-           CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad), 0)) AS jam_ghabl_az_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_frosh,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_ghabl_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi,
+           CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad), 0)) AS jam_ghabl_az_takhfif,
            a.name AS anbar_name, u1.acc_user_name AS anbarer_name, u2.acc_user_name AS hesaber_name, u3.acc_user_name AS bill_editor_name,
            ISNULL(p.name, t.name) AS kharidar_name,
            k.full_kod, k.barcode, k.name AS kala_name, k.name AS name_kala, k.moshakhasat, k.sharh, k.vahed_meghdari, k.ril, k.darsad_sood, k.kala_active,

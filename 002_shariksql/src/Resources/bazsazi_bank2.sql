@@ -191,10 +191,11 @@ SELECT f.id, f.noe_frosh, f.tarikh_frosh, f.kod_kharidar, f.frosh_shomareh_facto
        f.frosh_ba_tala, f.tarikh_bargasht, f.darsad_arzesh_amani, f.darsad_takhfif,
        f.ghimat_tamam_shodeh_frosh, f.kod_bed_bes_va_raygan AS raygan, f.noe_ashkhas,
        -- unit price before the line discount and the free units, as dbo.fi_ghabl_az_takhfif gives it
-       -- (on a service line, item code 999..., kod_bed_bes_va_raygan holds the worker, not free units)
+       -- (on a service line, item code 999..., kod_bed_bes_va_raygan holds the worker, and on a
+       -- consumption or production line, noe_frosh 7, the project or cost centre, not free units)
        CASE WHEN ISNULL(f.tedad, 0) = 0 THEN f.arzesh_kol
             ELSE f.arzesh_kol / NULLIF(1 - ISNULL(f.darsad_takhfif, 0) / 100.0, 0)
-                 / NULLIF(f.tedad - CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE ISNULL(f.kod_bed_bes_va_raygan, 0) END, 0) END AS fi_frosh,
+                 / NULLIF(f.tedad - CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE ISNULL(f.kod_bed_bes_va_raygan, 0) END, 0) END AS fi_frosh,
        k.full_kod, k.barcode, k.name AS kala_name, k.sharh, k.vahed_meghdari, k.ril, k.darsad_sood,
        k.kala_active, k.maliat, k.image_kod, v.name AS vahed_name, v.name AS weight_name,
        g.name AS groh_kala_name, d.name AS dasteh_kala_name, an.name AS anbar_name,
