@@ -5,8 +5,8 @@ Imports Microsoft.SqlServer.TransactSql.ScriptDom
 ' A grid or combo box that a screen fills with "select [...,] * from dbo.<function or view>(...)"
 ' shows and reads only columns that the function returns: the FieldName, DisplayMember(Path) and
 ' ValueMember/SelectedValuePath of its view (matched as WPF does, with case, in every fill of the
-' control) and the code's GetCellValue / CurrentItem reads (a DataRowView, without case, in one of
-' its fills). Controls that some fill loads otherwise are left out.
+' control) and the code's GetCellValue / CurrentItem reads and jam_grid_control sums (a DataRowView,
+' without case, in one of its fills). Controls that some fill loads otherwise (not emptied) are left out.
 Public Class FunctionColumnsTests
 
     ' Left as they are: form_sakht_javaher's grid_joz keeps the first commit's ring-making columns,
@@ -111,14 +111,14 @@ Public Class FunctionColumnsTests
             ' one statement per logical line (continued after _, &, a comma, "(" or "=")
             For Each khat In Regex.Split(Regex.Replace(matn, "(\s_|[&,(=])[ \t]*\r?\n\s*|\r?\n\s*(?=&)", "$1 "), "\r?\n")
                 Dim fill = Regex.Match(khat, "(?:Me\.)?(\w+)\.ItemsSource\s*=\s*(.*)$")
-                If fill.Success AndAlso fill.Groups(2).Value.Trim() <> "Nothing" Then
+                If fill.Success AndAlso Not Regex.IsMatch(fill.Groups(2).Value, "^\s*(Nothing|"""")") Then
                     Dim sql = Regex.Match(fill.Groups(2).Value, "^(?:takdata_execute_table\.)?databasetable\((.*)\)(?:\.DefaultView)?\s*$", RegexOptions.IgnoreCase)
                     Dim az = If(sql.Success, Regex.Match(MatnSql(sql.Groups(1).Value), "^\s*select\s+((?:(?!\bfrom\b).)*?)\*\s*from\s+(?:\[?dbo\]?\.)?\[?(\w+)\]?(?![\w.])(?!.*\b(?:join|apply)\b)", RegexOptions.IgnoreCase Or RegexOptions.Singleline), Match.Empty)
                     If Not por(kelas).ContainsKey(fill.Groups(1).Value) Then por(kelas)(fill.Groups(1).Value) = New List(Of Tuple(Of String, String))
                     por(kelas)(fill.Groups(1).Value).Add(If(az.Success, Tuple.Create(az.Groups(2).Value, az.Groups(1).Value), Nothing))
                 End If
                 For Each r As Match In Regex.Matches(khat, "(?:Me\.)?(?<g>\w+)\.(?:[GS]etCellValue\([^,]*,\s*|CurrentItem\(\s*)""(?<c>\w+)""|" &
-                                                     "(?:CType|DirectCast)\(\s*(?:Me\.)?(?<g>\w+)\.CurrentItem\s*,\s*(?:System\.Data\.)?DataRowView\)\)?\s*(?:(?:\.Item)?\(\s*""(?<c>\w+)""|!(?<c>\w+))")
+                                                     "jam_grid_control\((?<g>\w+),\s*""(?<c>\w+)""|(?:CType|DirectCast)\(\s*(?:Me\.)?(?<g>\w+)\.CurrentItem\s*,\s*(?:System\.Data\.)?DataRowView\)\)?\s*(?:(?:\.Item)?\(\s*""(?<c>\w+)""|!(?<c>\w+))")
                     khandan.Add(Tuple.Create(kelas, r.Groups("g").Value, r.Groups("c").Value, False, Path.GetFileName(f)))
                 Next
             Next

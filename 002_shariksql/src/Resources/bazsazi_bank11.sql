@@ -1265,7 +1265,8 @@ RETURN
     GROUP BY j.kod_javaher, j.tarikh, j.shomareh_factor
 GO
 -- The parts of one piece on a jewellery-making invoice (31 gold, 32/35 stones, 33 labour), as the
--- parts grid of form_sakht_javaher reads them.
+-- parts grid of form_sakht_javaher reads them; vazn_garam = the part's standard weight in grams by
+-- the unit of its item (kod_payeh_ojrat), which the screen adds up for the piece's weight.
 IF OBJECT_ID(N'dbo.javaher_sakht', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht
 GO
 CREATE FUNCTION dbo.javaher_sakht (@shomareh bigint, @tarikh nvarchar(10), @kod_javaher nvarchar(16))
@@ -1276,10 +1277,12 @@ RETURN
            j.barcode_froshandeh, j.shomareh_factor_froshandeh, j.kod_anbar, j.vazn, j.standard_vazn, j.ayar_tala,
            j.tedad, j.ril, j.ojrat_ril, j.ojrat_darsad_tala, j.arzesh_roz_tala, j.kod_mekhrajkar,
            COALESCE(p.name, t.name) AS name_froshandeh, j.kod_payeh_ojrat, kp.name AS name_payeh_sang_ojrat,
-           j.kharid_ba_tala, j.sabt, j.id_kharid
+           j.kharid_ba_tala, j.sabt, j.id_kharid,
+           ISNULL(j.standard_vazn, 0) * ISNULL(v.zarib_tabdil_vazn_to_garam, 1) AS vazn_garam
     FROM dbo.javaher j
     LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
     LEFT JOIN dbo.kala kp ON kp.full_kod = j.kod_payeh_ojrat
+    LEFT JOIN dbo.vahed_meghdari v ON v.id = kp.vahed_meghdari
     LEFT JOIN dbo.ashkhas p ON p.id = j.kod_mekhrajkar
     LEFT JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
     WHERE j.shomareh_factor = @shomareh AND j.tarikh = @tarikh AND j.kod_javaher = @kod_javaher
