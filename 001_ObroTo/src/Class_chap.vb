@@ -474,9 +474,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 End Try
 
                 Dim Allrows_mande_takhfif As List(Of DataRow) = takdata_execute_table.databasetable("SELECT  SUM(arzesh_kol) AS arzesh_kol, SUM(takhfif) AS takhfif, SUM(mandeh) AS mandeh " & _
-                  "FROM  (SELECT 1 AS noe, CASE WHEN darsad_takhfif > 0 THEN arzesh_kol / (100 - darsad_takhfif) * 100 ELSE arzesh_kol END AS arzesh_kol, " & _
-                  " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.frosh " & _
-                  " WHERE noe_frosh=3 and  (tarikh_frosh = '" & faktor_tarikh & "' ) AND (frosh_shomareh_factor = '" & factor_shomareh & "')) AS a GROUP BY noe").Select().ToList()
+                  "FROM  (SELECT 1 AS noe, fi_frosh*tedad AS arzesh_kol, " & _
+                  " (fi_frosh*tedad)-arzesh_kol AS takhfif, arzesh_kol AS mandeh FROM dbo.view_frosh(@tarikh, @shomareh) " & _
+                  " WHERE noe_frosh=3) AS a GROUP BY noe", New SqlClient.SqlParameter("@tarikh", faktor_tarikh), New SqlClient.SqlParameter("@shomareh", factor_shomareh)).Select().ToList()
                 For Each row As DataRow In Allrows_mande_takhfif
                     .takhfif1.Text = format_ril(row.ItemArray.GetValue(1))
                     .mandeh1.Text = format_ril(row.ItemArray.GetValue(2))
@@ -557,9 +557,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 End Try
 
                 Dim Allrows_mande_takhfif As List(Of DataRow) = takdata_execute_table.databasetable("SELECT  SUM(arzesh_kol) AS arzesh_kol, SUM(takhfif) AS takhfif, SUM(mandeh) AS mandeh " & _
-                  "FROM  (SELECT 1 AS noe, CASE WHEN darsad_takhfif > 0 THEN arzesh_kol / (100 - darsad_takhfif) * 100 ELSE arzesh_kol END AS arzesh_kol, " & _
-                  " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.frosh " & _
-                  " WHERE noe_frosh=3 and  (tarikh_frosh = '" & faktor_tarikh & "' ) AND (frosh_shomareh_factor = '" & factor_shomareh & "')) AS a GROUP BY noe").Select().ToList()
+                  "FROM  (SELECT 1 AS noe, fi_frosh*tedad AS arzesh_kol, " & _
+                  " (fi_frosh*tedad)-arzesh_kol AS takhfif, arzesh_kol AS mandeh FROM dbo.view_frosh(@tarikh, @shomareh) " & _
+                  " WHERE noe_frosh=3) AS a GROUP BY noe", New SqlClient.SqlParameter("@tarikh", faktor_tarikh), New SqlClient.SqlParameter("@shomareh", factor_shomareh)).Select().ToList()
                 For Each row As DataRow In Allrows_mande_takhfif
                     .takhfif.Text = format_ril(row.ItemArray.GetValue(1))
                     .mandeh.Text = format_ril(row.ItemArray.GetValue(2))
@@ -695,9 +695,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 End Try
 
                 Dim Allrows_mande_takhfif As List(Of DataRow) = takdata_execute_table.databasetable("SELECT  SUM(arzesh_kol) AS arzesh_kol, SUM(takhfif) AS takhfif, SUM(mandeh) AS mandeh " & _
-                  "FROM  (SELECT 1 AS noe, CASE WHEN darsad_takhfif > 0 THEN arzesh_kol / (100 - darsad_takhfif) * 100 ELSE arzesh_kol END AS arzesh_kol, " & _
-                  " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.frosh " & _
-                  " WHERE noe_frosh=3 and  (tarikh_frosh = '" & faktor_tarikh & "' ) AND (frosh_shomareh_factor = '" & factor_shomareh & "')) AS a GROUP BY noe").Select().ToList()
+                  "FROM  (SELECT 1 AS noe, fi_frosh*tedad AS arzesh_kol, " & _
+                  " (fi_frosh*tedad)-arzesh_kol AS takhfif, arzesh_kol AS mandeh FROM dbo.view_frosh(@tarikh, @shomareh) " & _
+                  " WHERE noe_frosh=3) AS a GROUP BY noe", New SqlClient.SqlParameter("@tarikh", faktor_tarikh), New SqlClient.SqlParameter("@shomareh", factor_shomareh)).Select().ToList()
                 For Each row As DataRow In Allrows_mande_takhfif
                     .takhfif.Text = format_ril(row.ItemArray.GetValue(1))
                     .mandeh.Text = format_ril(row.ItemArray.GetValue(2))
@@ -846,9 +846,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 End Try
 
                 Dim Allrows_mande_takhfif As List(Of DataRow) = takdata_execute_table.databasetable("SELECT  SUM(arzesh_kol) AS arzesh_kol, SUM(takhfif) AS takhfif, SUM(mandeh) AS mandeh " & _
-                  "FROM  (SELECT 1 AS noe, CASE WHEN darsad_takhfif > 0 THEN arzesh_kol / (100 - darsad_takhfif) * 100 ELSE arzesh_kol END AS arzesh_kol, " & _
-                  " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.frosh " & _
-                  " WHERE noe_frosh=3 and  (tarikh_frosh = '" & faktor_tarikh & "' ) AND (frosh_shomareh_factor = '" & factor_shomareh & "')) AS a GROUP BY noe").Select().ToList()
+                  "FROM  (SELECT 1 AS noe, fi_frosh*tedad AS arzesh_kol, " & _
+                  " (fi_frosh*tedad)-arzesh_kol AS takhfif, arzesh_kol AS mandeh FROM dbo.view_frosh(@tarikh, @shomareh) " & _
+                  " WHERE noe_frosh=3) AS a GROUP BY noe", New SqlClient.SqlParameter("@tarikh", faktor_tarikh), New SqlClient.SqlParameter("@shomareh", factor_shomareh)).Select().ToList()
                 For Each row As DataRow In Allrows_mande_takhfif
                     .takhfif.Text = format_ril(row.ItemArray.GetValue(1))
                     .mandeh.Text = format_ril(row.ItemArray.GetValue(2))
