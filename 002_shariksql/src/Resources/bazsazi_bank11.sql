@@ -578,7 +578,8 @@ RETURN
     WHERE ISNULL(k.kala_active, 1) <> 0 AND ISNULL(b.barcode, N'') <> N''
 GO
 -- Lines of one sale invoice (number, date) with item, unit, warehouse and people names.
--- A service line (item code 999...) keeps its worker in kod_bed_bes_va_raygan: it has no free units.
+-- A service line (item code 999...) keeps its worker in kod_bed_bes_va_raygan, and a consumption or
+-- production line (noe_frosh 7) its project or cost centre: neither has free units.
 IF OBJECT_ID(N'dbo.frosh_faktor', N'IF') IS NOT NULL DROP FUNCTION dbo.frosh_faktor
 GO
 CREATE FUNCTION dbo.frosh_faktor (@shomareh bigint, @tarikh nvarchar(10))
@@ -592,10 +593,10 @@ RETURN
            f.arzesh_roz_tala, f.arzesh_kol, f.javaher_ril, f.darsad_arzesh_amani, f.darsad_takhfif, f.frosh_ba_tala,
            f.tarikh_bargasht, f.ghimat_tamam_shodeh_frosh, f.noe_ashkhas, f.kod_anbar, f.frosh_time AS time_sabt,
            f.kod_bed_bes_va_raygan, f.kod_bed_bes_va_raygan AS raygan, f.kod_bed_bes_va_raygan AS kod_bes,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_frosh,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_ghabl_takhfif,
-           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi,
-           CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad), 0)) AS jam_ghabl_az_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_frosh,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi_ghabl_takhfif,
+           CONVERT(money, dbo.fi_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad)) AS fi,
+           CONVERT(money, ISNULL(dbo.jam_ghabl_az_takhfif(f.arzesh_kol, f.darsad_takhfif, CASE WHEN LEFT(f.kod_kala, 3) = N'999' OR f.noe_frosh = 7 THEN 0 ELSE f.kod_bed_bes_va_raygan END, f.tedad), 0)) AS jam_ghabl_az_takhfif,
            a.name AS anbar_name, u1.acc_user_name AS anbarer_name, u2.acc_user_name AS hesaber_name, u3.acc_user_name AS bill_editor_name,
            ISNULL(p.name, t.name) AS kharidar_name,
            k.full_kod, k.barcode, k.name AS kala_name, k.name AS name_kala, k.moshakhasat, k.sharh, k.vahed_meghdari, k.ril, k.darsad_sood, k.kala_active,
@@ -1263,7 +1264,8 @@ RETURN
     GROUP BY j.kod_javaher, j.tarikh, j.shomareh_factor
 GO
 -- The parts of one piece on a jewellery-making invoice (31 gold, 32/35 stones, 33 labour), as the
--- parts grid of form_sakht_javaher reads them.
+-- parts grid of form_sakht_javaher reads them; vazn_garam = the part's standard weight in grams by
+-- the unit of its item (kod_payeh_ojrat), which the screen adds up for the piece's weight.
 IF OBJECT_ID(N'dbo.javaher_sakht', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht
 GO
 CREATE FUNCTION dbo.javaher_sakht (@shomareh bigint, @tarikh nvarchar(10), @kod_javaher nvarchar(16))
@@ -1274,10 +1276,12 @@ RETURN
            j.barcode_froshandeh, j.shomareh_factor_froshandeh, j.kod_anbar, j.vazn, j.standard_vazn, j.ayar_tala,
            j.tedad, j.ril, j.ojrat_ril, j.ojrat_darsad_tala, j.arzesh_roz_tala, j.kod_mekhrajkar,
            COALESCE(p.name, t.name) AS name_froshandeh, j.kod_payeh_ojrat, kp.name AS name_payeh_sang_ojrat,
-           j.kharid_ba_tala, j.sabt, j.id_kharid
+           j.kharid_ba_tala, j.sabt, j.id_kharid,
+           ISNULL(j.standard_vazn, 0) * ISNULL(v.zarib_tabdil_vazn_to_garam, 1) AS vazn_garam
     FROM dbo.javaher j
     LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
     LEFT JOIN dbo.kala kp ON kp.full_kod = j.kod_payeh_ojrat
+    LEFT JOIN dbo.vahed_meghdari v ON v.id = kp.vahed_meghdari
     LEFT JOIN dbo.ashkhas p ON p.id = j.kod_mekhrajkar
     LEFT JOIN dbo.tafzil t ON t.id = j.kod_mekhrajkar
     WHERE j.shomareh_factor = @shomareh AND j.tarikh = @tarikh AND j.kod_javaher = @kod_javaher
