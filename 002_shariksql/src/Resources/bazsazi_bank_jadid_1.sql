@@ -110,7 +110,7 @@ BEGIN
 END
 GO
 -- Rows the program reads before anything else; each is inserted only when missing, so the
--- procedure can run after every rebuild. No password and no licence value is written here.
+-- procedure can run after every rebuild. No licence value is written here.
 IF OBJECT_ID(N'dbo.insert_First_record', N'P') IS NOT NULL DROP PROCEDURE dbo.insert_First_record;
 GO
 CREATE PROCEDURE dbo.insert_First_record
@@ -127,11 +127,13 @@ BEGIN
     ELSE IF EXISTS (SELECT 1 FROM dbo.options WHERE ISNULL(virayesh, N'') = N'')
         UPDATE dbo.options SET virayesh = N'707' WHERE ISNULL(virayesh, N'') = N'';
 
-    -- the manager user 1002 (Module_dadeha.id_user default, the login login_to_data creates);
-    -- its password is set through the program, none is stored here
+    -- the manager user 1002 (Module_dadeha.id_user default, the login login_to_data creates with
+    -- password '1'); acc_user_pass holds that '1' as sql_user_add stores a password (elrivel with
+    -- Login's key), so the manager logs in with the password of the SQL login
     IF NOT EXISTS (SELECT 1 FROM dbo.acc_user WHERE id = 1002)
-        INSERT INTO dbo.acc_user (id, acc_user_name, user_login, user_noe, user_noe_chap_frosh)
-        VALUES (1002, N'مدیر سیستم', N'1002', 1, 0);
+        INSERT INTO dbo.acc_user (id, acc_user_name, acc_user_pass, user_login, user_noe, user_noe_chap_frosh)
+        VALUES (1002, N'مدیر سیستم', N'9Z1J+3XCyV8mKxAIyeoEtw==', N'1002', 1, 0);
+    ELSE UPDATE dbo.acc_user SET acc_user_pass = N'9Z1J+3XCyV8mKxAIyeoEtw==' WHERE id = 1002 AND ISNULL(acc_user_pass, N'') = N'';
 
     -- chart of accounts: groups (2 digits), general accounts (4), subsidiary accounts (7);
     -- type: 1 debit, 2 credit, 0 both (moein_form)
