@@ -18,11 +18,6 @@ Public Class Login
     ''' </summary>
     Public Shared payam_nasb As String = ""
 
-    ''' <summary>
-    ''' The key with which sql_user_add (module_ramz) stores acc_user_pass.
-    ''' </summary>
-    Private Const kelid_ramz As String = "YOUR_ENCRYPTION_KEY"
-
     Private vorod_ok As Boolean = False
 
     Public Sub New()
@@ -124,7 +119,8 @@ Public Class Login
                 Exit Sub
             End If
             Dim row As DataRow = table.Rows(0)
-            If Not ramz_dorost(Convert.ToString(row("acc_user_pass")), pass_user.Password) Then
+            Dim ramz As String = pass_user.Password
+            If Not ramz_dorost(Convert.ToString(row("acc_user_pass")), ramz) Then
                 msgbox1("کاربر گرامی نام کاربر یا رمز عبور اشتباه است", "ورود به برنامه", 1)
                 pass_user.Password = ""
                 pass_user.Focus()
@@ -133,8 +129,9 @@ Public Class Login
             id_user = Convert.ToInt32(row("id"))
             noe_user = If(IsDBNull(row("user_noe")), 1, Convert.ToInt32(row("user_noe")))
             name_user = Convert.ToString(row("name"))
-            ' As user_pass_chang: the user's own SQL login (made by sql_user_add) in the connection.
-            conent_user_to_data(id_user.ToString, pass_user.Password)
+            ' As user_pass_chang: the user's own SQL login (made by sql_user_add) in the connection,
+            ' with the password that was checked.
+            conent_user_to_data(id_user.ToString, ramz)
         End If
 
         ' The company database, which the backups and the restore name.
@@ -164,20 +161,6 @@ Public Class Login
             End Using
         End Using
         Return table
-    End Function
-
-    ''' <summary>
-    ''' sql_user_add stores New elrivel(key).EncryptData(password), and "1" for an empty password.
-    ''' </summary>
-    Private Shared Function ramz_dorost(ByVal ramz_zakhireh As String, ByVal ramz As String) As Boolean
-        If ramz = "" Then ramz = "1"
-        Try
-            Return New elrivel(kelid_ramz).DecryptData(ramz_zakhireh) = ramz
-        Catch ex As CryptographicException
-            Return False
-        Catch ex As FormatException
-            Return False
-        End Try
     End Function
 
     Private Sub button_cancel_Click(sender As Object, e As RoutedEventArgs) Handles button_cancel.Click

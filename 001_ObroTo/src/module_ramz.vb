@@ -412,6 +412,27 @@ Module module_ramz
 
     End Sub
 
+    ''' <summary>
+    ''' The key with which sql_user_add stores acc_user_pass.
+    ''' </summary>
+    Private Const kelid_ramz As String = "YOUR_ENCRYPTION_KEY"
+
+    ''' <summary>
+    ''' Login's check of the typed password. sql_user_add stores New elrivel(key).EncryptData(pass),
+    ''' and "1" for an empty password: an empty ramz comes back as "1", the password checked (and the
+    ''' one the SQL login has).
+    ''' </summary>
+    Public Function ramz_dorost(ByVal ramz_zakhireh As String, ByRef ramz As String) As Boolean
+        If ramz = "" Then ramz = "1"
+        Try
+            Return New elrivel(kelid_ramz).DecryptData(ramz_zakhireh) = ramz
+        Catch ex As CryptographicException
+            Return False
+        Catch ex As FormatException
+            Return False
+        End Try
+    End Function
+
     Public Sub conent_user_to_data(ByVal user As String, ByVal pass As String)
         Try
             Dim Database_Connection_pers = Replace(ConnectionString, "lanvatro\", "\______\")
