@@ -20,8 +20,8 @@ Module Module_execute
     Public Sub sqlExecute_super(ByVal Str__Sql As String)
         Dim cn As SqlConnection
         ' The connection string is read from server.txt, with its username and userpass markers
-        ' replaced by a fixed login.
-        Dim ConnectionString_left As String = Replace(Replace(My.Computer.FileSystem.ReadAllText(server_dir() + "\DataModel\server.txt"), "userpass", "<sql-password>"), "username", "lanvatro")
+        ' replaced by the shared login that test_database and login_to_data use.
+        Dim ConnectionString_left As String = Replace(Replace(My.Computer.FileSystem.ReadAllText(server_dir() + "\DataModel\server.txt"), "userpass", "DB_PASSWORD_PLACEHOLDER"), "username", "lanvatro")
         cn = New SqlConnection(ConnectionString_left)
         cn.Open()
         Try
