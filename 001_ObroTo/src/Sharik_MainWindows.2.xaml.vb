@@ -76,6 +76,9 @@ Partial Public Class Sharik_MainWindows
             ' non-numeric result makes Convert.ToInt32 throw into the outer catch.
             add_month = tak_data("select isnull(dbo.sal(),'" & Mid(tarikh_roz, 1, 4) & "')")
             sal_mali = Convert.ToInt32(add_month)
+            ' Stored for the user as F7 and the year label store it: dbo.sal_jari_user() reads it
+            ' under the user's login, so the server works in the screens' year.
+            takdata_execute_table.sqlExecute("update acc_user set user_sal_change=@sal where id=@id", New SqlParameter("@sal", CStr(sal_mali)), New SqlParameter("@id", CStr(id_user)))
 
             Try
                 ' On failure user_noe_chap_frosh keeps its previous value. A null column gives 2.
