@@ -79,7 +79,8 @@ Class oprator
         Dim sal As String
         sal = tak_Data("select top(1) user_sal_change  from acc_user    where  id ='" & id_user & "'")
 
-        ' CInt throws if user_sal_change is empty or not numeric.
+        ' No year stored for the user (no acc_user row yet, id 0): the session's year stays.
+        If sal = "" Then sal = sal_mali.ToString
         sal_mali = CInt(sal)
         list_salmali.SelectedValue = sal
         ' Snapshots are taken after loading so a later name or mobile change can be detected on
