@@ -403,6 +403,11 @@ Namespace DevExpress.Xpf.Editors
         End Sub
 
         Protected Overrides Sub OnDisplayFormatStringChanged(e As DependencyPropertyChangedEventArgs)
+            ShowEditValue()
+        End Sub
+
+        ''' The text shows the EditValue as the editor now displays it.
+        Protected Sub ShowEditValue()
             If Not _syncing AndAlso EditValue IsNot Nothing Then
                 _syncing = True
                 Try
@@ -836,6 +841,13 @@ Namespace DevExpress.Xpf.Editors
             Dim v As Object = NumberOf(text)
             Return If(TypeOf v Is Decimal, InRange(CDec(v)), v)
         End Function
+        ''' A number set as Text beyond the range (which could not be typed) shows the value kept within it.
+        Protected Overrides Sub OnTextChanged(e As DependencyPropertyChangedEventArgs)
+            MyBase.OnTextChanged(e)
+            Dim t As String = If(CStr(e.NewValue), "")
+            Dim v As Object = NumberOf(t)
+            If TypeOf v Is Decimal AndAlso InRange(CDec(v)) <> CDec(v) AndAlso Not IsTextAllowed(t) Then Text = GetDisplayText(EditValue)
+        End Sub
         ''' The typed text must fit a RegEx mask and give no number above MaxValue (nor a negative one below MinValue).
         Protected Overrides Function IsTextAllowed(text As String) As Boolean
             If MaskType = MaskType.RegEx AndAlso Not String.IsNullOrEmpty(Mask) Then
@@ -957,6 +969,7 @@ Namespace DevExpress.Xpf.Editors
         Public Event SelectedIndexChanged As RoutedEventHandler
         Private ReadOnly _items As New ObservableCollection(Of Object)
         Private _selecting As Boolean
+        Private _parsing As Boolean
         Private _combo As ComboBox
         Private _showing As Boolean
 
@@ -1098,13 +1111,32 @@ Namespace DevExpress.Xpf.Editors
             Return If(IsTextEditable, CObj(text), EditValue)
         End Function
 
+        ''' New rows take up the EditValue's row and show its text; rows refilled while the text is
+        ''' being parsed (the user typing) raise no SelectedIndexChanged.
         Protected Overridable Sub OnItemsSourceChanged(e As DependencyPropertyChangedEventArgs)
-            SyncSelectionFromValue()
+            SyncSelectionFromValue(Not _parsing)
+            ShowRowText()
         End Sub
         Protected Overridable Sub OnDisplayMemberChanged(e As DependencyPropertyChangedEventArgs)
+            ShowRowText()
         End Sub
         Protected Overridable Sub OnValueMemberChanged(e As DependencyPropertyChangedEventArgs)
             SyncSelectionFromValue()
+            ShowRowText()
+        End Sub
+
+        ''' The box shows the display text of the EditValue's row, once the rows hold it.
+        Private Sub ShowRowText()
+            If SelectedIndex >= 0 Then ShowEditValue()
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(e As DependencyPropertyChangedEventArgs)
+            _parsing = True
+            Try
+                MyBase.OnTextChanged(e)
+            Finally
+                _parsing = False
+            End Try
         End Sub
 
         Protected Overridable Sub OnSelectedIndexChanged(e As DependencyPropertyChangedEventArgs)
@@ -1118,7 +1150,7 @@ Namespace DevExpress.Xpf.Editors
             Finally
                 _selecting = False
             End Try
-            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs(Nothing, Me))
         End Sub
 
         Protected Overridable Sub OnSelectedItemChanged(e As DependencyPropertyChangedEventArgs)
@@ -1131,7 +1163,7 @@ Namespace DevExpress.Xpf.Editors
             Finally
                 _selecting = False
             End Try
-            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs(Nothing, Me))
         End Sub
 
         Protected Overrides Sub OnEditValueApplied(oldValue As Object, newValue As Object)
@@ -1139,7 +1171,7 @@ Namespace DevExpress.Xpf.Editors
             If Not _selecting Then SyncSelectionFromValue()
         End Sub
 
-        Private Sub SyncSelectionFromValue()
+        Private Sub SyncSelectionFromValue(Optional raise As Boolean = True)
             If _selecting Then Return
             Dim list As IList = GetItemList()
             Dim found As Integer = -1
@@ -1158,7 +1190,7 @@ Namespace DevExpress.Xpf.Editors
             Finally
                 _selecting = False
             End Try
-            If oldIndex <> found Then RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+            If raise AndAlso oldIndex <> found Then RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs(Nothing, Me))
         End Sub
     End Class
 
@@ -1173,6 +1205,11 @@ Namespace DevExpress.Xpf.Editors
                 Items.Add(f)
             Next
         End Sub
+        ''' Typed text gives the font of that name; text that names no font leaves the value as it is.
+        Protected Overrides Function ParseText(text As String) As Object
+            Dim v As Object = MyBase.ParseText(text)
+            Return If(TypeOf v Is FontFamily, v, EditValue)
+        End Function
     End Class
 
     Public Class ListBoxEdit
@@ -1285,6 +1322,13 @@ Namespace DevExpress.Xpf.Editors
             e.Handled = True
             If Not _showing Then SelectedIndex = _list.SelectedIndex
         End Sub
+        ''' Focus given to the editor goes on to its list, which takes the arrow keys.
+        Protected Overrides Sub OnGotKeyboardFocus(e As KeyboardFocusChangedEventArgs)
+            MyBase.OnGotKeyboardFocus(e)
+            If e.NewFocus IsNot Me Then Return
+            ApplyTemplate()
+            If _list IsNot Nothing Then _list.Focus()
+        End Sub
         ''' New rows come with no selection: the old row, index and value are dropped.
         Private Shared Sub ItemsSourceChangedCallback(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim edit As ListBoxEdit = CType(d, ListBoxEdit)
@@ -1309,7 +1353,7 @@ Namespace DevExpress.Xpf.Editors
             Finally
                 _selecting = False
             End Try
-            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs())
+            RaiseEvent SelectedIndexChanged(Me, New RoutedEventArgs(Nothing, Me))
         End Sub
         Protected Overridable Sub OnSelectedItemChanged(e As DependencyPropertyChangedEventArgs)
             If _selecting Then Return
