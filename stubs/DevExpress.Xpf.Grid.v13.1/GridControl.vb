@@ -346,10 +346,14 @@ Namespace DevExpress.Xpf.Grid
             Return GetFieldValue(src(listSourceRowIndex), fieldName)
         End Function
 
+        ''' Sets a cell and raises the view's CellValueChanged with the old value, as an edit does.
         Public Sub SetCellValue(rowHandle As Integer, fieldName As String, value As Object)
             Dim row As Object = GetRow(rowHandle)
             If row Is Nothing Then Return
+            Dim oldValue As Object = GetFieldValue(row, fieldName)
             SetFieldValue(row, fieldName, value)
+            Dim col As GridColumn = If(GetColumnList().FirstOrDefault(Function(c) c.FieldName = fieldName), New GridColumn() With {.FieldName = fieldName})
+            If View IsNot Nothing Then View.RaiseCellValueChanged(rowHandle, row, col, value, oldValue)
         End Sub
 
         Public Sub SetCellValue(rowHandle As Integer, column As GridColumn, value As Object)

@@ -92,9 +92,11 @@ Namespace DevExpress.Xpf.Grid
 
         ''' The drawn column for a grid column, by its template, binding or edit settings.
         Private Function MakeColumn(c As GridColumn) As DataGridColumn
-            Dim path As String = If(String.IsNullOrEmpty(c.FieldName), ".", "[" & c.FieldName & "]")
             If c.CellTemplate IsNot Nothing Then Return New DataGridTemplateColumn() With {.CellTemplate = c.CellTemplate}
             If TypeOf c.Binding Is Binding Then Return New DataGridTextColumn() With {.Binding = c.Binding}
+            ' A column with no field (and no binding or template) holds no value: its cells are empty.
+            If String.IsNullOrEmpty(c.FieldName) Then Return New DataGridTextColumn()
+            Dim path As String = "[" & c.FieldName & "]"
             ' A OneWay binding would make the DataGrid hold the column read-only: the check box and combo box
             ' bindings are two-way in form only (HeldValue sends nothing back), and the text column's display
             ' binding is one-way by TextBlock's own default.
@@ -200,10 +202,36 @@ Namespace DevExpress.Xpf.Grid
             If i >= 0 AndAlso i < shown.Count Then _grid.CurrentColumn = shown(i)
         End Sub
 
+        ''' The edit box of the cell open for editing (the view's ActiveEditor), Nothing while none is open.
+        Friend Property EditingElement As Control
+
+        Protected Overrides Sub OnPreparingCellForEdit(e As DataGridPreparingCellForEditEventArgs)
+            MyBase.OnPreparingCellForEdit(e)
+            EditingElement = TryCast(e.EditingElement, Control)
+        End Sub
+
+        ''' Opens the view's focused row in the grid's current column (else the first one that takes edits).
+        Friend Function OpenFocusedCell() As Boolean
+            If _grid Is Nothing OrElse _grid.View Is Nothing Then Return False
+            ShowRows()
+            Dim row As Object = _grid.GetRow(_grid.View.FocusedRowHandle)
+            Dim i As Integer = ShownColumns().IndexOf(_grid.CurrentColumn)
+            Dim col As DataGridColumn = If(i >= 0 AndAlso i < Columns.Count, Columns(i), Columns.FirstOrDefault(Function(x) Not x.IsReadOnly))
+            If row Is Nothing OrElse col Is Nothing Then Return False
+            ScrollIntoView(row, col)
+            CurrentCell = New DataGridCellInfo(row, col)
+            Return BeginEdit()
+        End Function
+
         ''' The edited value (a text box's text in the column's type, a check box's state, a combo box's
-        ''' chosen value) goes to the grid through CommitCellValue.
+        ''' chosen value) goes to the grid through CommitCellValue; the cell's edit box is then let go.
         Protected Overrides Sub OnCellEditEnding(e As DataGridCellEditEndingEventArgs)
             MyBase.OnCellEditEnding(e)
+            CommitCell(e)
+            If Not e.Cancel Then EditingElement = Nothing
+        End Sub
+
+        Private Sub CommitCell(e As DataGridCellEditEndingEventArgs)
             If e.EditAction <> DataGridEditAction.Commit OrElse _grid Is Nothing OrElse _grid.View Is Nothing Then Return
             Dim shown As List(Of GridColumn) = ShownColumns()
             Dim i As Integer = Columns.IndexOf(e.Column)

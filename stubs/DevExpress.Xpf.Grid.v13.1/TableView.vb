@@ -270,10 +270,11 @@ Namespace DevExpress.Xpf.Grid
             End Get
         End Property
 
-        ''' The editor of the focused cell while it is being edited; the stand-in edits in the grid's own cells.
-        Public ReadOnly Property ActiveEditor As DevExpress.Xpf.Editors.BaseEdit
+        ''' The editor of the cell open for editing (the drawn grid's edit box), Nothing while no cell is open.
+        Public ReadOnly Property ActiveEditor As Control
             Get
-                Return Nothing
+                If _grid Is Nothing OrElse _grid.Presenter Is Nothing Then Return Nothing
+                Return _grid.Presenter.EditingElement
             End Get
         End Property
 
@@ -323,6 +324,10 @@ Namespace DevExpress.Xpf.Grid
 
         Friend Sub RaiseCurrentColumnChanged(e As CurrentColumnChangedEventArgs)
             RaiseEvent CurrentColumnChanged(Me, e)
+        End Sub
+
+        Friend Sub RaiseCellValueChanged(rowHandle As Integer, row As Object, column As GridColumn, value As Object, oldValue As Object)
+            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(rowHandle, row, column, value, oldValue))
         End Sub
 
         Public Sub MoveFocusedRow(rowHandle As Integer)
@@ -406,23 +411,24 @@ Namespace DevExpress.Xpf.Grid
                 Return False
             End If
             Try
-                _grid.SetCellValue(rowHandle, column, v.Value)
+                DataControlBase.SetFieldValue(row, column.FieldName, v.Value)
             Catch ex As Exception
                 Dim inv As New InvalidRowExceptionEventArgs(rowHandle, row, ex.Message, ex)
                 RaiseEvent InvalidRowException(Me, inv)
                 If inv.ExceptionMode = ExceptionMode.ThrowException Then Throw
                 Return False
             End Try
-            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(rowHandle, row, column, v.Value, oldValue))
+            RaiseCellValueChanged(rowHandle, row, column, v.Value, oldValue)
             Dim rv As New GridRowValidationEventArgs(rowHandle, row)
             RaiseEvent ValidateRow(Me, rv)
             RaiseEvent RowUpdated(Me, New RowEventArgs(rowHandle, row))
             Return True
         End Function
 
+        ''' Opens the focused cell for typing, then raises ShownEditor.
         Public Sub ShowEditor()
-            If Not AllowEditing Then Return
-            RaiseEvent ShownEditor(Me, New RoutedEventArgs())
+            If Not AllowEditing OrElse _grid Is Nothing OrElse _grid.Presenter Is Nothing Then Return
+            If _grid.Presenter.OpenFocusedCell() Then RaiseEvent ShownEditor(Me, New RoutedEventArgs(Nothing, Me))
         End Sub
 
         Public Sub ShowEditor(selectAll As Boolean)
