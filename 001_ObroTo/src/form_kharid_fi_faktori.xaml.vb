@@ -14,6 +14,7 @@ Public Class form_kharid_fi_faktori
     ReadOnly _tarikh As String
     ReadOnly _shomareh As Integer
     Dim dt As DataTable
+    Dim _Changing As Boolean
 
     Sub New(ByVal tarikh As String, ByVal shomareh As Integer)
         InitializeComponent()
@@ -43,7 +44,10 @@ Public Class form_kharid_fi_faktori
     End Sub
 
     Private Sub view_CellValueChanged(sender As Object, e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view.CellValueChanged
-        ' A new margin gives the price; a new price gives the margin.
+        ' A new margin gives the price; a new price gives the margin. The cell set here raises
+        ' CellValueChanged in turn, which _Changing lets pass.
+        If _Changing Then Exit Sub
+        _Changing = True
         Try
             Dim fi_kharid As Double = num(grid.GetCellValue(e.RowHandle, "fi_kharid").ToString)
             If e.Column.FieldName = "darsad" Then
@@ -53,6 +57,7 @@ Public Class form_kharid_fi_faktori
             End If
         Catch ex As Exception
         End Try
+        _Changing = False
     End Sub
 
     Private Sub butt_emal_Click(sender As Object, e As RoutedEventArgs) Handles butt_emal.Click
