@@ -188,7 +188,7 @@ Public Class kol_form
     name = name_moein.Text.ToString
 
     Dim noe_hesab As String
-    noe_hesab = DirectCast(combo_1.EditValue, Integer).ToString
+    noe_hesab = CInt(combo_1.EditValue).ToString
     If StoredProcedures.hesab_kol__insert(kod_full, name, noe_hesab) = True Then
       grid.ItemsSource = databasetable("select * from dbo.View_koding_groh_kol")
       grid.ClearGrouping()

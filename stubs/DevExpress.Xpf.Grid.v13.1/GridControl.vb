@@ -450,7 +450,7 @@ Namespace DevExpress.Xpf.Grid
 
         Protected Overridable Sub OnCurrentItemChanged(e As DependencyPropertyChangedEventArgs)
             OnCurrentShown()
-            RaiseEvent CurrentItemChanged(Me, New CurrentItemChangedEventArgs(e.OldValue, e.NewValue))
+            RaiseEvent CurrentItemChanged(Me, New CurrentItemChangedEventArgs(e.OldValue, e.NewValue, Me))
             If _syncing Then Return
             _syncing = True
             Try
@@ -462,7 +462,7 @@ Namespace DevExpress.Xpf.Grid
         End Sub
 
         Protected Overridable Sub OnSelectedItemChanged(e As DependencyPropertyChangedEventArgs)
-            RaiseEvent SelectedItemChanged(Me, New SelectedItemChangedEventArgs(e.OldValue, e.NewValue))
+            RaiseEvent SelectedItemChanged(Me, New SelectedItemChangedEventArgs(e.OldValue, e.NewValue, Me))
             If _syncing Then Return
             _syncing = True
             Try

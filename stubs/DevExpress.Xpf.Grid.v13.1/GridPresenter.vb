@@ -205,10 +205,30 @@ Namespace DevExpress.Xpf.Grid
         ''' The edit box of the cell open for editing (the view's ActiveEditor), Nothing while none is open.
         Friend Property EditingElement As Control
 
+        ''' With the view's EnableImmediatePosting a check box cell posts its value at the click: the click that
+        ''' opened the cell has toggled it already, a later click or Space toggles it while open.
         Protected Overrides Sub OnPreparingCellForEdit(e As DataGridPreparingCellForEditEventArgs)
             MyBase.OnPreparingCellForEdit(e)
             EditingElement = TryCast(e.EditingElement, Control)
+            Dim box As CheckBox = TryCast(e.EditingElement, CheckBox)
+            If box Is Nothing OrElse _grid Is Nothing OrElse _grid.View Is Nothing OrElse Not _grid.View.EnableImmediatePosting Then Return
+            AddHandler box.Click, Sub(s, a) PostCell()
+            Dim i As Integer = Columns.IndexOf(e.Column)
+            Dim shown As List(Of GridColumn) = ShownColumns()
+            If i >= 0 AndAlso i < shown.Count AndAlso Not Unchanged(_grid.GetCellValue(_grid.FindRowHandle(e.Row.Item), shown(i)), box.IsChecked, True) Then PostCell()
         End Sub
+
+        Private Sub PostCell()
+            Dispatcher.BeginInvoke(New Action(Sub() CommitEdit(DataGridEditingUnit.Cell, True)))
+        End Sub
+
+        ''' A real grid posts no value that did not change: a check box's state as the cell showed it, else the
+        ''' same value (empty for empty).
+        Private Shared Function Unchanged(old As Object, value As Object, check As Boolean) As Boolean
+            If check Then Return Object.Equals(New HeldValue(True).ToShown(old, Nothing, Nothing, Nothing), value)
+            If old Is Nothing OrElse TypeOf old Is DBNull Then Return value Is Nothing OrElse TypeOf value Is DBNull OrElse Convert.ToString(value) = ""
+            Return old.Equals(value)
+        End Function
 
         ''' Opens the view's focused row in the grid's current column (else the first one that takes edits).
         Friend Function OpenFocusedCell() As Boolean
@@ -237,6 +257,7 @@ Namespace DevExpress.Xpf.Grid
             Dim i As Integer = Columns.IndexOf(e.Column)
             If i < 0 OrElse i >= shown.Count Then Return
             Dim h As Integer = _grid.FindRowHandle(e.Row.Item)
+            Dim old As Object = _grid.GetCellValue(h, shown(i))
             Dim value As Object
             If TypeOf e.EditingElement Is CheckBox Then
                 value = CType(e.EditingElement, CheckBox).IsChecked
@@ -245,7 +266,6 @@ Namespace DevExpress.Xpf.Grid
             ElseIf TypeOf e.EditingElement Is TextBox Then
                 Dim box As TextBox = CType(e.EditingElement, TextBox)
                 value = box.Text
-                Dim old As Object = _grid.GetCellValue(h, shown(i))
                 If old IsNot Nothing AndAlso Not TypeOf old Is DBNull AndAlso Not TypeOf old Is String Then
                     Try
                         value = Convert.ChangeType(box.Text, old.GetType(), CultureInfo.CurrentCulture)
@@ -255,6 +275,7 @@ Namespace DevExpress.Xpf.Grid
             Else
                 Return
             End If
+            If Unchanged(old, value, TypeOf e.EditingElement Is CheckBox) Then Return
             If Not _grid.View.CommitCellValue(h, shown(i), value) Then e.Cancel = True
         End Sub
 

@@ -178,7 +178,8 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class CurrentItemChangedEventArgs
         Inherits RoutedEventArgs
-        Public Sub New(oldItem As Object, newItem As Object)
+        Public Sub New(oldItem As Object, newItem As Object, Optional source As Object = Nothing)
+            MyBase.New(Nothing, source)
             Me.OldItem = oldItem
             Me.NewItem = newItem
         End Sub
@@ -188,8 +189,8 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class SelectedItemChangedEventArgs
         Inherits CurrentItemChangedEventArgs
-        Public Sub New(oldItem As Object, newItem As Object)
-            MyBase.New(oldItem, newItem)
+        Public Sub New(oldItem As Object, newItem As Object, Optional source As Object = Nothing)
+            MyBase.New(oldItem, newItem, source)
         End Sub
     End Class
 
