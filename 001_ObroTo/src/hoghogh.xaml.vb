@@ -393,7 +393,7 @@ Public Class hoghogh
                 payam_msgbox("ابتدا لیست را انتخاب کنید . سپس این قسمت را اجرا کنید")
             Else
 
-                Dim prprt As New print_fish(Convert.ToInt32(DirectCast(grid.CurrentItem, DataRowView)("kod_groh").ToString), 0)
+                Dim prprt As New print_fish(Convert.ToInt32(DirectCast(grid.CurrentItem, DataRowView)("kod_groh").ToString), Convert.ToInt32(DirectCast(grid.CurrentItem, DataRowView)("mah")))
 
             End If
         Catch ex As Exception

@@ -15,7 +15,7 @@ Public Class SefareshEnteghalTests
     End Class
 
     ' The parts of type T of the function or procedure nam in the script.
-    Private Shared Function ajza(Of T As TSqlFragment)(script As String, nam As String) As List(Of T)
+    Friend Shared Function ajza(Of T As TSqlFragment)(script As String, nam As String) As List(Of T)
         Dim v As New hameh(Of T)
         For Each batch In Regex.Split(New sharik_sql.sql_file().resors_file_to_string(script).Replace(vbCr, ""), "^GO$", RegexOptions.Multiline)
             Dim errors As IList(Of ParseError) = Nothing

@@ -650,7 +650,9 @@ RETURN
 GO
 -- Purchase invoices of a supplier in a year with the payments settled against them (tasvihe):
 -- ril_pardakht = the payment, ril_manzor_shodeh = its part set against this invoice,
--- ezafeh_kasr_manzori = what of the payment is not yet set against any invoice.
+-- ezafeh_kasr_manzori = what of the payment is not yet set against any invoice,
+-- mandeh_factor = what of the invoice is unpaid, on its first row only (0 on its other payments' rows),
+-- so that its sum per invoice is the remainder and a list of rows with a remainder names the invoice once.
 IF OBJECT_ID(N'dbo.tasvieh_kharid', N'IF') IS NOT NULL DROP FUNCTION dbo.tasvieh_kharid
 GO
 CREATE FUNCTION dbo.tasvieh_kharid (@kod_froshandeh nvarchar(20), @sal nvarchar(4))
@@ -660,8 +662,10 @@ RETURN
     SELECT fa.shomareh_factor, fa.shomareh_factor_froshandeh, fa.tarikh, fa.ril_factor,
            ts.id_pardakht, pd.mablagh AS ril_pardakht, ts.ril AS ril_manzor_shodeh, pd.shomareh AS shomareh_pardakht, pd.tarikh AS tarikh_pardakht,
            CONVERT(money, ISNULL(pd.mablagh, 0) - ISNULL((SELECT SUM(y.ril) FROM dbo.tasvihe y WHERE y.id_pardakht = ts.id_pardakht), 0)) AS ezafeh_kasr_manzori,
-           fa.ril_factor - ISNULL((SELECT SUM(x.ril) FROM dbo.tasvihe x
-                                   WHERE x.bayegani = @sal AND x.shomareh_froshandeh = fa.shomareh_factor), 0) AS mandeh_factor
+           CASE WHEN ROW_NUMBER() OVER (PARTITION BY fa.shomareh_factor ORDER BY ts.id) = 1
+                THEN fa.ril_factor - ISNULL((SELECT SUM(x.ril) FROM dbo.tasvihe x
+                                             WHERE x.bayegani = @sal AND x.shomareh_froshandeh = fa.shomareh_factor), 0)
+                ELSE 0 END AS mandeh_factor
     FROM (SELECT shomareh_factor, MAX(shomareh_factor_froshandeh) AS shomareh_factor_froshandeh, MIN(tarikh) AS tarikh,
                  SUM(ISNULL(arzesh_kol, 0)) AS ril_factor
           FROM dbo.kharid
@@ -1265,7 +1269,8 @@ RETURN
 GO
 -- The parts of one piece on a jewellery-making invoice (31 gold, 32/35 stones, 33 labour), as the
 -- parts grid of form_sakht_javaher reads them; vazn_garam = the part's standard weight in grams by
--- the unit of its item (kod_payeh_ojrat), which the screen adds up for the piece's weight.
+-- the unit of its item (kod_payeh_ojrat), which the screen adds up for the piece's weight; a gold
+-- part (31) is weighed in grams already.
 IF OBJECT_ID(N'dbo.javaher_sakht', N'IF') IS NOT NULL DROP FUNCTION dbo.javaher_sakht
 GO
 CREATE FUNCTION dbo.javaher_sakht (@shomareh bigint, @tarikh nvarchar(10), @kod_javaher nvarchar(16))
@@ -1277,7 +1282,7 @@ RETURN
            j.tedad, j.ril, j.ojrat_ril, j.ojrat_darsad_tala, j.arzesh_roz_tala, j.kod_mekhrajkar,
            COALESCE(p.name, t.name) AS name_froshandeh, j.kod_payeh_ojrat, kp.name AS name_payeh_sang_ojrat,
            j.kharid_ba_tala, j.sabt, j.id_kharid,
-           ISNULL(j.standard_vazn, 0) * ISNULL(v.zarib_tabdil_vazn_to_garam, 1) AS vazn_garam
+           ISNULL(j.standard_vazn, 0) * CASE WHEN j.kod_noe_kharid = 31 THEN 1 ELSE ISNULL(v.zarib_tabdil_vazn_to_garam, 1) END AS vazn_garam
     FROM dbo.javaher j
     LEFT JOIN dbo.kala k ON k.full_kod = j.kod_javaher
     LEFT JOIN dbo.kala kp ON kp.full_kod = j.kod_payeh_ojrat
