@@ -205,21 +205,14 @@ Namespace DevExpress.Xpf.Grid
         ''' The edit box of the cell open for editing (the view's ActiveEditor), Nothing while none is open.
         Friend Property EditingElement As Control
 
-        ''' With the view's EnableImmediatePosting a check box cell posts its value at the click: the click that
-        ''' opened the cell has toggled it already, a later click or Space toggles it while open.
+        ''' With the view's EnableImmediatePosting a check box cell's edit ends as it opens: the click or Space
+        ''' that opened it has toggled it, and CommitCell posts the value only when it changed.
         Protected Overrides Sub OnPreparingCellForEdit(e As DataGridPreparingCellForEditEventArgs)
             MyBase.OnPreparingCellForEdit(e)
             EditingElement = TryCast(e.EditingElement, Control)
-            Dim box As CheckBox = TryCast(e.EditingElement, CheckBox)
-            If box Is Nothing OrElse _grid Is Nothing OrElse _grid.View Is Nothing OrElse Not _grid.View.EnableImmediatePosting Then Return
-            AddHandler box.Click, Sub(s, a) PostCell()
-            Dim i As Integer = Columns.IndexOf(e.Column)
-            Dim shown As List(Of GridColumn) = ShownColumns()
-            If i >= 0 AndAlso i < shown.Count AndAlso Not Unchanged(_grid.GetCellValue(_grid.FindRowHandle(e.Row.Item), shown(i)), box.IsChecked, True) Then PostCell()
-        End Sub
-
-        Private Sub PostCell()
-            Dispatcher.BeginInvoke(New Action(Sub() CommitEdit(DataGridEditingUnit.Cell, True)))
+            If TypeOf e.EditingElement Is CheckBox AndAlso _grid IsNot Nothing AndAlso _grid.View IsNot Nothing AndAlso _grid.View.EnableImmediatePosting Then
+                Dispatcher.BeginInvoke(New Action(Sub() CommitEdit(DataGridEditingUnit.Cell, True)))
+            End If
         End Sub
 
         ''' A real grid posts no value that did not change: a check box's state as the cell showed it, else the
