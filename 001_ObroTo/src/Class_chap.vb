@@ -70,7 +70,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 ClassDate = New Class_date
@@ -136,6 +138,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                     payam_ersal(faktor_tarikh, factor_shomareh, factor_name_kharidar, factor_kod_kharidar)
                 Finally
                     If printTool IsNot Nothing Then printTool.Dispose()
+                    If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
                 End Try
 
             End With
@@ -203,7 +206,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where noe_frosh=3 "))
@@ -261,6 +266,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .PrinterName = Module_dadeha.name_printer_for_faktor
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
         ElseIf Module_dadeha.user_noe_chap_frosh = 12 Then
             Dim report As New print_faktor_a5_ofoghi_trol
@@ -285,7 +291,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where noe_frosh=3 "))
@@ -342,6 +350,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .PrinterName = Module_dadeha.name_printer_for_faktor
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
         ElseIf Module_dadeha.user_noe_chap_frosh = 13 Then
             Dim report As New print_faktor_va_daryaft
@@ -366,7 +375,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')   where  noe_frosh=3 "))
@@ -452,6 +463,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .PrinterName = Module_dadeha.name_printer_for_faktor
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
             '------------------------------------------------14
         ElseIf Module_dadeha.user_noe_chap_frosh = 14 Then
@@ -499,7 +511,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -511,7 +525,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .tozihat.Text = sharh_kala_dar_in_kharid
 
-                Dim mande_hesab As Integer = Replace(.mandeh1.Text, ",", "")
+                Dim mande_hesab As Double = Val(Replace(.mandeh1.Text, ",", ""))
 
                 If mande_hesab < 0 Then
                     mande_hesab = mande_hesab * -1
@@ -524,6 +538,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .PrinterName = Module_dadeha.name_printer_for_faktor
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
         ElseIf Module_dadeha.user_noe_chap_frosh = 15 Then
             Dim sel_vahed As String = "SELECT ROW_NUMBER() OVER (ORDER BY id ) AS row,id, noe_frosh, tarikh_frosh, kod_kharidar, frosh_shomareh_factor, vaziat_tasvieh, shomareh_sanad, sabt_hesabdari, bayegani, kod_anbardar, kod_sandoghdar, kod_hesabdar, tarikh_eslah,   kod_kala,  case when left(kod_kala,3)='999' then '' else  convert(char,vazn) end  as vazn,   " & _
@@ -582,7 +597,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -659,6 +676,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 .PrinterName = Module_dadeha.name_printer_for_faktor
 
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
             '------------------------------------------------16
         ElseIf Module_dadeha.user_noe_chap_frosh = 16 Then
@@ -718,7 +736,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -796,6 +816,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 .PrinterName = Module_dadeha.name_printer_for_faktor
 
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
             '------------------------------------------------17
         ElseIf Module_dadeha.user_noe_chap_frosh = 17 Then
@@ -867,7 +888,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where  noe_frosh=3 "))
@@ -954,6 +977,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 .PrinterName = Module_dadeha.name_printer_for_faktor
 
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
             End With
 
         ElseIf Module_dadeha.user_noe_chap_frosh = 18 Then
@@ -1128,7 +1152,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    .arm.Image = New Bitmap(logo)
+                    Using bmp As New Bitmap(logo)
+                        .arm.Image = New Bitmap(bmp)
+                    End Using
                 End If
 
                 Dim arzesh_kol As Double
@@ -1175,7 +1201,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 .tozihat.Text = tozihat1
 
                 .jam_horof.Text = " " & Module_payamha.GetNumber(arzesh_kol.ToString) & " ریال"
-                If arzesh_kol = 99999999 Then
+                If arzesh_kol >= 99999999 Then
                     .jam.Font = New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point, 178)
                     .jam_khales.Font = New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point, 178)
                     .jam_kol.Font = New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point, 178)
@@ -1192,6 +1218,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
                 .PrinterName = Module_dadeha.name_printer_for_faktor
                 chap_reprt(report)
+                If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
 
             End With
         ElseIf Module_dadeha.user_noe_chap_frosh = 31 Then
@@ -1298,8 +1325,8 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
 
             Dim Allrows_mande_takhfif As List(Of DataRow) = takdata_execute_table.databasetable("SELECT  SUM(arzesh_kol) AS arzesh_kol, SUM(takhfif) AS takhfif, SUM(mandeh) AS mandeh " & _
               "FROM  (SELECT 1 AS noe, CASE WHEN darsad_takhfif > 0 THEN arzesh_kol / (100 - darsad_takhfif) * 100 ELSE arzesh_kol END AS arzesh_kol, " & _
-              " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.frosh " & _
-              " WHERE noe_frosh=3 and  (tarikh_frosh = '" & faktor_tarikh & "' ) AND (frosh_shomareh_factor = '" & factor_shomareh & "')) AS a GROUP BY noe").Select().ToList()
+              " CASE WHEN darsad_takhfif > 0 THEN (arzesh_kol / (100 - darsad_takhfif)) * darsad_takhfif ELSE 0 END AS takhfif, arzesh_kol AS mandeh FROM dbo.kharid_faktor(@shomareh, @tarikh, '1') " & _
+              " WHERE kod_noe_kharid=3) AS a GROUP BY noe", New SqlClient.SqlParameter("@tarikh", faktor_tarikh), New SqlClient.SqlParameter("@shomareh", factor_shomareh)).Select().ToList()
             For Each row As DataRow In Allrows_mande_takhfif
                 .takhfif.Text = format_ril(row.ItemArray.GetValue(1))
                 .mandeh.Text = format_ril(row.ItemArray.GetValue(2))
@@ -1318,7 +1345,9 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
             'logo
             Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
             If File.Exists(logo) Then
-                .arm.Image = New Bitmap(logo)
+                Using bmp As New Bitmap(logo)
+                    .arm.Image = New Bitmap(bmp)
+                End Using
             End If
 
             Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from dbo.kharid_faktor('" & factor_shomareh & "','" & faktor_tarikh & "','1')   where kod_noe_kharid=3 "))
@@ -1399,6 +1428,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
             .row_text.DataBindings.AddRange(New XRBinding() {New XRBinding("Text", Nothing, "View_frosh().row")})
             .PrinterName = Module_dadeha.name_printer_for_faktor
             chap_reprt_kharid(report)
+            If .arm.Image IsNot Nothing Then .arm.Image.Dispose()
         End With
     End Sub
     Private Sub payam_ersal(faktor_tarikh As String, factor_shomareh As String, factor_name_kharidar As String, factor_kod_kharidar As String)
@@ -1468,7 +1498,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
             report.Landscape = False
         End If
         report.PrintingSystem.Document.AutoFitToPagesWidth = 1
-        payam_ersal(faktor_tarikh, factor_shomareh, factor_name_kharidar, factor_kod_kharidar)
+        If Not ersal_imail Then payam_ersal(faktor_tarikh, factor_shomareh, factor_name_kharidar, factor_kod_kharidar)
         If ersal_imail Then
             report.CreateDocument(False)
             Try
