@@ -151,10 +151,11 @@ Public Class Class_date
     Public Function far_now()
         Try
             ' The year is not zero-padded; the month and day are.
-            fary = far30.GetYear(Now())
-            farm = Format(far30.GetMonth(Now()), "00")
-            fard = Format(far30.GetDayOfMonth(Now()), "00")
-            fardw = far30.GetDayOfWeek(Now())
+            Dim nowDate As Date = Now()
+            fary = far30.GetYear(nowDate)
+            farm = Format(far30.GetMonth(nowDate), "00")
+            fard = Format(far30.GetDayOfMonth(nowDate), "00")
+            fardw = far30.GetDayOfWeek(nowDate)
             Return (fary & "/" & farm & "/" & fard)
         Catch ex As Exception
             Return "    /  /  "
@@ -223,7 +224,7 @@ Public Class Class_date
                         sal = Val(Mid(fardate, 1, k - 1))
                     End If
                     If count = 2 Then
-                        mah = Val(Mid(fardate, Len(sal) + 2, k - 2 - Len(sal)))
+                        mah = Val(Mid(fardate, Len(CStr(sal)) + 2, k - 2 - Len(CStr(sal))))
                         Exit For
                     End If
                 End If
@@ -241,7 +242,7 @@ Public Class Class_date
             If rooz > 29 And mah = 12 And (sal - 1 + 622) / 4 <> Int((sal - 1 + 622) / 4) Then
                 Return "    /  /  "
             End If
-            If Len(sal) = 2 Then
+            If Len(CStr(sal)) = 2 Then
                 sal = sal + 1300
             End If
 
@@ -388,7 +389,7 @@ Public Class Class_date
             End While
             Return (engdate)
         Catch ex As Exception
-            Return "    /  /  "
+            Return Nothing
         End Try
     End Function
     Public Function ENGDATE(ByVal fardate As String) As String
@@ -791,9 +792,8 @@ Err:
                 If c_amoodi_2 >= "0" And c_amoodi_2 <= "9" Then
                     k = k + c_amoodi_2
                 Else
-                    ' Whenever the running total is 0, the next number replaces it instead of
-                    ' combining with it, so "5-5*3=" gives 3 and a leading minus sign is lost.
-                    If jd = 0 Then
+                    ' Before any operator is set, the first number becomes the running total.
+                    If jd = 0 And Not (joma Or menha Or zarb Or taghsim) Then
                         jd = Val(k)
                         k = ""
                     Else
@@ -849,9 +849,8 @@ Err:
     End Function
     Public Function tak_Data_server(ByVal selectCommand As String, ByVal connection_String As String)
         Dim d As Object = 0
+        Dim Connection2 As New SqlClient.SqlConnection(connection_String)
         Try
-
-            Dim Connection2 As New SqlClient.SqlConnection(connection_String)
             If Connection2.State <> ConnectionState.Open Then Connection2.Open()
             '---[ بازیابی اطلاعات ]---------------------------------
             Dim Command2 As New SqlClient.SqlCommand(selectCommand, Connection2)
@@ -874,6 +873,8 @@ Err:
             DataReader = Nothing
         Catch myerror As SqlClient.SqlException
             d = 0
+        Finally
+            Connection2.Dispose()
         End Try
         Return d
     End Function
