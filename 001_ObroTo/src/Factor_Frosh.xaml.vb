@@ -55,10 +55,9 @@ Partial Public Class frosh_form
                 value_noe = 2
                 combokala.Text = (CType(grid.CurrentItem, DataRowView))("kala_name").ToString
                 ' Single quotes are doubled so the values stay inside the SQL literals. The date
-                ' sent here is the picker's text before this row's tarikh_frosh is written below,
-                ' so moving that assignment above this call changes the share shown.
+                ' sent here is this row's tarikh_frosh, not the picker's earlier text.
                 mandeh_mojodi.value_dravirix = takdata_execute_table.tak_Data(" select dbo.darsad_frosh_rozaneh('" &
-                                        (combokala.value_combo & "").Replace("'", "''") & "','" & (combo_noe_anbar.SelectedValue & "").Replace("'", "''") & "','" & sal_mali & "','" & (tarikh_persianDatePicker.text & "").Replace("'", "''") & "',  0, 0)")
+                                        (combokala.value_combo & "").Replace("'", "''") & "','" & (combo_noe_anbar.SelectedValue & "").Replace("'", "''") & "','" & sal_mali & "','" & ((CType(grid.CurrentItem, DataRowView))("tarikh_frosh") & "").Replace("'", "''") & "',  0, 0)")
                 shomareh.Text = (CType(grid.CurrentItem, DataRowView))("frosh_shomareh_factor").ToString
                 tarikh_persianDatePicker.text = (CType(grid.CurrentItem, DataRowView))("tarikh_frosh").ToString
                 tedad.kod_kala = (CType(grid.CurrentItem, DataRowView))("kod_kala").ToString
