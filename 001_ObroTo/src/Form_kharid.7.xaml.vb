@@ -28,7 +28,7 @@ Partial Public Class form_kharid
                 ' updates below follow the same split.
                 Dim sql As String = "select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid " & _
             " where  bayegani='" & sal_mali & "' and isnull(nahveh_tasvieh,0)<>13  and  kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'" & _
-               " and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'"
+               " and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 "
                 Dim moblagh_kol_kharid As Double = tak_Data(sql)
 
                 Dim pyam As String = "آیا مایلید مبلغ فاکتور به  " & String.Format("{0:#,#}", moblagh_kol_kharid + moblagh_kol_takhfif) & " ریال تغییر کند و مبلغ " & String.Format("{0:#,#}", moblagh_kol_takhfif) & " ریال به تمام اقلام خریداری این فاکتور سرشکن شود ؟"
@@ -45,15 +45,15 @@ Partial Public Class form_kharid
 
                 ' convert(int) truncates each line toward zero, so the new sum can fall short of
                 ' the target by up to about one rial per line.
-                sql = "update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & ratio & " * ojrat_ril))" & _
-                " where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' " & _
-                " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103  and isnull(nahveh_tasvieh,0)<>13 "
-                sqlExecute(sql)
-                ' This runs after the ojrat_ril update, so a line whose ojrat_ril was truncated to
-                ' 0 there is also scaled here on arzesh_kol.
+                ' This runs before the ojrat_ril update, so a line whose ojrat_ril is truncated to
+                ' 0 there is not also scaled here on arzesh_kol.
                 sql = "update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & ratio & " * arzesh_kol))" & _
                 " where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' " & _
                 " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13  "
+                sqlExecute(sql)
+                sql = "update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & ratio & " * ojrat_ril))" & _
+                " where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' " & _
+                " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103  and isnull(nahveh_tasvieh,0)<>13 "
                 sqlExecute(sql)
                 sql = "select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid " & _
             " where  bayegani='" & sal_mali & "' and isnull(nahveh_tasvieh,0)<>13  and  kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'" & _
@@ -63,9 +63,9 @@ Partial Public Class form_kharid
                 ' Example: a target of 1,050,000 and a rescaled sum of 1,049,997 give a difference
                 ' of 3.
                 Dim tafazol As Double = ((moblagh_kol_kharid + moblagh_kol_takhfif) - moblagh_jadid)
-                ' top(1) without an order puts the whole difference on one arbitrary arzesh_kol
-                ' line. If no line has ojrat_ril = 0, no row receives it.
-                sql = "update top(1)  kharid  set arzesh_kol =arzesh_kol + " & tafazol & "  where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3)" & _
+                ' top(1) without an order puts the whole difference on one arbitrary line, on the
+                ' column that holds its value.
+                sql = "update top(1)  kharid  set arzesh_kol =case when ojrat_ril>0 then arzesh_kol else arzesh_kol + " & tafazol & " end, ojrat_ril =case when ojrat_ril>0 then ojrat_ril + " & tafazol & " else ojrat_ril end  where kod_noe_kharid in(0,1,2,3)" & _
                 " and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'" & _
                 " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
                 sqlExecute(sql)
