@@ -67,7 +67,7 @@ Partial Public Class form_kharid_tala
         Try
             view.ExportToXls(CurDir() & "\kharid.xls")
             Process.Start(CurDir() & "\kharid.xls")
-        Catch ex As Exception
+        Catch ex As Exception : msgbox1(ex.Message, "پیام سیستم", 1)
         End Try
     End Sub
 
@@ -109,7 +109,7 @@ Partial Public Class form_kharid_tala
             col_chang_name = "darsad_arzesh_amani"
             Me.new_value = darsad_amani.Text
             Me._id = CType(grid.CurrentItem, System.Data.DataRowView)("id").ToString
-            Dim s As String = "update kharid set " & col_chang_name & "='" & new_value & "' ,kharid_ba_tala='False' where    kod_noe_kharid in(2,3) and  id = " & _id
+            Dim s As String = "update kharid set " & col_chang_name & "='" & CStr(new_value).Replace("'", "''") & "' ,kharid_ba_tala='False' where    kod_noe_kharid in(2,3) and  id = " & _id
             Try
                 sqlExecute(s)
             Catch ex As Exception : msgbox1(ex.Message, "پیام 24 سیستم", 1)
@@ -117,7 +117,7 @@ Partial Public Class form_kharid_tala
             grid.ItemsSource = databasetable(" select * from  dbo.kharid_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & tarikh_persianDatePicker.text & "', 1)")
         End If
         If secl = 2 Then
-            Dim ss As String = "update  kharid  set darsad_arzesh_amani='" & darsad_amani.Text & "' ,kharid_ba_tala='False'  where  kod_noe_kharid in(2,3) and  tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
+            Dim ss As String = "update  kharid  set darsad_arzesh_amani='" & darsad_amani.Text.Replace("'", "''") & "' ,kharid_ba_tala='False'  where  kod_noe_kharid in(2,3) and  tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
             Try
                 sqlExecute(ss)
             Catch ex As Exception : msgbox1(ex.Message, "پیام 23 سیستم", 1)
@@ -141,8 +141,8 @@ Partial Public Class form_kharid_tala
         If tarikh_persianDatePicker.text < "1300/01/01" Or shomareh.Text = "" Or grid.VisibleRowCount = 0 Then Exit Sub
         Try
             Dim anbar As Integer
-            sqlExecute("exec dbo.update_asnad_kharid_kol 2,'" & tarikh_persianDatePicker.text & "','" & shomareh.Text & "'")
-            Dim sql As String = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where kod_noe_kharid in(0,1,2,3,9) and tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
+            sqlExecute("exec dbo.update_asnad_kharid_kol 2,'" & tarikh_persianDatePicker.text.Replace("'", "''") & "','" & shomareh.Text.Replace("'", "''") & "'")
+            Dim sql As String = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where kod_noe_kharid in(0,1,2,3,9) and tarikh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
             sqlExecute(sql)
             If msgbox_sabt Then payam_msgbox("فاکتور ثبت شد")
         Catch ex As Exception : msgbox1(ex.Message, "پیام 25 سیستم", 1) : End Try
@@ -156,7 +156,7 @@ Partial Public Class form_kharid_tala
         If chek_eslah_delete(tarikh_persianDatePicker.text) = False Then payam_msgbox("امکان برگشت ثبت برای روزهای قبل برای شما تعریف نشده") : sabt.ischecked = Not sabt.ischecked : Exit Sub
 
         Try
-            If CType(grid.CurrentItem, System.Data.DataRowView)("mojodi_aval_doreh") = True Then payam_msgbox("این کالا مربوط به اول دوره است بایستی در اول دوره  برگشت یا سند صادر شود") : sabt.ischecked = True : Exit Sub
+            If CType(grid.CurrentItem, System.Data.DataRowView)("mojodi_aval_doreh") = True Then payam_msgbox("این کالا مربوط به اول دوره است بایستی در اول دوره  برگشت یا سند صادر شود") : sabt.ischecked = Not sabt.ischecked : Exit Sub
         Catch ex As Exception : End Try
 
 
@@ -179,6 +179,7 @@ Partial Public Class form_kharid_tala
         End If
 
         If sabt.ischecked = False Then
+            If msgbox_hazf(msg_box_text, MessageBoxButton.YesNo, "پیام سیستم") <> MessageBoxResult.Yes Then sabt.ischecked = True : Exit Sub
             Dim sql As String = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where kod_noe_kharid in(0,1,2,3,9) and tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
             sqlExecute(sql)
             Try
