@@ -29,10 +29,11 @@ Partial Public Class form_kharid_tala
         Try
             Dim mablagh_nahaei As Double
             Dim dastoor_sql As String
-            dastoor_sql = "select sum(ojrat_ril) from  kharid  where   tarikh='" & tarikh_persianDatePicker.text & "'  and shomareh_factor= '" & shomareh.Text & "'  and  kod_noe_kharid in(0,1,2,3)  "
+            dastoor_sql = "select sum(ojrat_ril) from  kharid  where   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'  and  kod_noe_kharid in(0,1,2,3)  "
             mablagh_nahaei = tak_Data(dastoor_sql)
             Dim a1 As New talaei_kardan_faktor(1, mablagh_nahaei, comboashkhas.Text, tarikh_persianDatePicker.text)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub tab_control_1_SelectionChanging(sender As Object, e As DevExpress.Xpf.Core.TabControlSelectionChangingEventArgs) Handles tab_control_1.SelectionChanging
@@ -98,7 +99,7 @@ Partial Public Class form_kharid_tala
     End Sub
     Private Sub fi_GotFocus(sender As Object, e As RoutedEventArgs) Handles fi.GotFocus
         box_name = "fi"
-        fi.Text = tak_Data("SELECT TOP (1) CASE WHEN standard_vazn > 0 AND ojrat_ril > 0 THEN ojrat_ril / standard_vazn ELSE arzesh_kol / isnull(tedad, 0) END AS fi_kala " & _
+        fi.Text = tak_Data("SELECT TOP (1) CASE WHEN standard_vazn > 0 AND ojrat_ril > 0 THEN ojrat_ril / standard_vazn ELSE isnull(arzesh_kol / nullif(tedad, 0), 0) END AS fi_kala " & _
                     " FROM dbo.kharid WHERE (kod_kala = '" & combokala.value_combo & "') ORDER BY id DESC")
     End Sub
     Private Sub mablagh_sarshekan_MouseDoubleClick(sender As Object, e As Windows.Input.MouseButtonEventArgs) Handles mablagh_sarshekan.MouseDoubleClick
@@ -107,17 +108,18 @@ Partial Public Class form_kharid_tala
             If mablagh_sarshekan.Value <> 0 And sabt.ischecked = False Then
 
                 Dim arzesh_ghabli As Double
-                arzesh_ghabli = tak_Data("select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid  where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_persianDatePicker.text & "' and shomareh_factor= '" & shomareh.Text & "'")
+                arzesh_ghabli = tak_Data("select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid  where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
                 If msgbox_hazf("آیا مایلید مبلغ فاکتور به  " & String.Format("{0:#,#}", arzesh_ghabli + mablagh_sarshekan.Value) & " ریال تغییر کند و مبلغ " & String.Format("{0:#,#}", mablagh_sarshekan.Value) & " ریال به تمام اقلام خریداری این فاکتور سرشکن شود ؟", 4, "تخفیفات و اضافات کلی فاکتور") <> 6 Then Exit Sub
+                If arzesh_ghabli = 0 Then Exit Sub
                 Dim nesbat_sarshekan As Double = mablagh_sarshekan.Value / arzesh_ghabli
-                sqlExecute("update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & nesbat_sarshekan & " * ojrat_ril)) where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_persianDatePicker.text & "' and shomareh_factor= '" & shomareh.Text & "'")
-                sqlExecute("update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & nesbat_sarshekan & " * arzesh_kol)) where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_persianDatePicker.text & "' and shomareh_factor= '" & shomareh.Text & "'")
+                sqlExecute("update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & nesbat_sarshekan & " * arzesh_kol)) where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
+                sqlExecute("update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & nesbat_sarshekan & " * ojrat_ril)) where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
-                Dim arzesh_baadi As Double = tak_Data("select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid  where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_persianDatePicker.text & "' and shomareh_factor= '" & shomareh.Text & "'")
+                Dim arzesh_baadi As Double = tak_Data("select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid  where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
                 Dim mablagh_sarshekan_dar_yek_kala As Double = (arzesh_ghabli + mablagh_sarshekan.Value) - arzesh_baadi
 
-                sqlExecute("update top(1)  kharid  set arzesh_kol =arzesh_kol + " & mablagh_sarshekan_dar_yek_kala & "  where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_persianDatePicker.text & "' and shomareh_factor= '" & shomareh.Text & "'")
+                sqlExecute("update top(1)  kharid  set arzesh_kol =case when ojrat_ril>0 then arzesh_kol else arzesh_kol + " & mablagh_sarshekan_dar_yek_kala & " end, ojrat_ril =case when ojrat_ril>0 then ojrat_ril + " & mablagh_sarshekan_dar_yek_kala & " else ojrat_ril end  where kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
                 Me.grid.ItemsSource = databasetable(" select * from  dbo.kharid_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & tarikh_persianDatePicker.text & "', 1)")
                 payam_msgbox("مبلغ فوق به تمامی اقلام خرید سرشکن و اصلاح شد")
@@ -125,6 +127,7 @@ Partial Public Class form_kharid_tala
                 mablagh_sarshekan.Text = "0"
             End If
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
