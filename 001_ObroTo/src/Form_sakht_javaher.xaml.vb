@@ -49,6 +49,7 @@ Partial Public Class form_sakht_javaher
 
     Private Sub page_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' The month box uses the same KeyDown handler as the year box.
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         tarikh_persianDatePicker.mah_roz = True
         ' The first part lists only active items (a null kala_active counts as active), each
@@ -76,6 +77,10 @@ Partial Public Class form_sakht_javaher
 
         ' Checking and unchecking both go to one handler. Clicking the box or pressing on its
         ' label both go to sabt_Click, so the label acts as part of the control.
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
@@ -132,6 +137,7 @@ Partial Public Class form_sakht_javaher
             ElseIf dasrasi_sabt_eslah(Me.Uid, grid_kol.CurrentItem("tarikh"), grid_kol.CurrentItem("kod_anbardar")) = False Then
                 msgbox1("امکان اصلاح در این تاریخ برای شما تعریف نشده", , 1)
                 checbox_eslah.IsChecked = False
+                Me._eslah = False
 
             End If
         Catch ex As Exception
