@@ -176,9 +176,11 @@ Namespace GridDemo
         Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
 
 
-            ' There is no empty-string guard here, so the first numeric comparison sees whatever
-            ' the binding supplies.
-            If value = 11 Or value = 31 Then
+            ' Nothing, a database null and empty text are caught first, so the numeric comparisons
+            ' below only see other values.
+            If value Is Nothing OrElse value.ToString = "" Then
+                Return "/ObroTo;component/Assets/Pic/payeh3.jpg"
+            ElseIf value = 11 Or value = 31 Then
                 Return "/ObroTo;component/Assets/Pic/payeh3.png"
             ElseIf value = 12 Or value = 32 Or value = 35 Then
                 Return "/ObroTo;component/Assets/Pic/sang2.jpg"
@@ -345,18 +347,18 @@ Namespace GridDemo
             If value.ToString = "" Then
                 Return "0"
             Else
-                Return String.Format("{0:N0}", (value * 10).ToString())
+                Return String.Format("{0:N0}", value * 10)
             End If
 
         End Function
 
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
-            ' Returns the edited text as it was typed, without dividing by ten. Empty text goes
+            ' Returns the edited figure divided by ten. Empty text goes
             ' back as "0".
             If value.ToString = "" Then
                 Return "0"
             Else
-                Return String.Format("{0:N0}", value.ToString())
+                Return value / 10
             End If
         End Function
     End Class
