@@ -7,7 +7,6 @@ Public Class IsAllRecordsConverter
 
 	Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
 
-		Stop
         ' Null or empty text yields False.
         If value Is Nothing OrElse String.IsNullOrEmpty(value.ToString()) = True Then
             Return False
