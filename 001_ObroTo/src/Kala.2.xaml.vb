@@ -7,6 +7,7 @@ Imports System.Windows.Media.Effects
 
 Public Class kala_table
     Private Const VK_TAB As Byte = &H9
+    Private Const KEYEVENTF_KEYUP As Byte = &H2
 
     Dim _eslah, _Changing As Boolean
     Dim old_value, new_value, col_chang_name As String
@@ -85,6 +86,7 @@ Public Class kala_table
         If e.Key = System.Windows.Input.Key.Return And new_record = False Then ''' enter st
 
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, KEYEVENTF_KEYUP, 0)
 
         End If
 
@@ -94,6 +96,7 @@ Public Class kala_table
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = System.Windows.Input.Key.Return And new_record = False Then ''' enter st
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, KEYEVENTF_KEYUP, 0)
 
         End If
 
@@ -109,6 +112,10 @@ Public Class kala_table
     Private Sub afzodan_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles afzodan.Click
         If dasrasi_user.dasrasi_sabt_save(Uid, tarikh_roz) = False Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            Exit Sub
+        End If
+        If ComboBoxEdit_groh.SelectedItemValue Is Nothing OrElse ComboBoxEdit_dasteh.SelectedItemValue Is Nothing Then
+            payam_msgbox("گروه یا دسته انتخاب نشده است")
             Exit Sub
         End If
         If titl_no = True Then
@@ -196,13 +203,13 @@ Public Class kala_table
         _id = e.Row("id").ToString
 
         Try
-            old_value = e.OldValue.ToString
-            new_value = e.Value.ToString
+            old_value = Convert.ToString(e.OldValue)
+            new_value = Convert.ToString(e.Value)
             col_chang_name = e.Column.FieldName
             row_chang = e.RowHandle
             save_chang()
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -225,7 +232,7 @@ Public Class kala_table
                 If new_value = "" Then
                     new_value = "0"
                 End If
-                If tak_Data("select sum(1) from dbo.kala_search()  where  '" & sql_text(new_value) & "'>'0' and ( barcode  like N'%" & sql_text(new_value) & "%'   or  full_kod  like N'%" & sql_text(new_value) & "%' ) ") > "0" Then
+                If tak_Data("select sum(1) from dbo.kala_search()  where  '" & sql_text(new_value) & "'>'0' and ( barcode = N'" & sql_text(new_value) & "'   or  full_kod = N'" & sql_text(new_value) & "' ) ") > "0" Then
                     payam_msgbox("بارکد تکراری")
                     _Changing = True
                     grid.SetCellValue(row_chang, col_chang_name, "")
@@ -318,8 +325,8 @@ Public Class kala_table
     End Sub
     
     Private Sub ww_close()
-        Me.combo_2.ItemsSource = ComboBoxEdit_vahed.ItemsSource
         update_combo_vahed()
+        Me.combo_2.ItemsSource = ComboBoxEdit_vahed.ItemsSource
         Me.combo_3.ItemsSource = takdata_execute_table.databasetable("SELECT case when isnull(tedad_kol,0)=0 or isnull(name_kol,'')='' then name else name +' / '+ name_kol + ' ' + dbo.format_number(tedad_kol) +' '+  name end as name_v2,  id as id_v2 FROM  vahed_meghdari union all select 'ندارد',null ")
     End Sub
     
