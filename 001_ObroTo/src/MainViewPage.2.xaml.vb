@@ -194,8 +194,10 @@ Partial Public Class MainViewPage
 
 
     ''' <summary>
-    ''' An exception in InitializeComponent or MainViewPage_Initialized shows a message box and is
-    ''' not rethrown. The page is still created, possibly only half set up.
+    ''' An exception in InitializeComponent or MainViewPage_Initialized shows a message box with
+    ''' its text and is not rethrown: the callers (Sharik_MainWindows me_show, new_menu_main)
+    ''' swallow it and would be left with no menu page. The page is still created, possibly only
+    ''' half set up.
     ''' </summary>
     Public Sub New()
         ' This call is required by the designer.
@@ -204,7 +206,7 @@ Partial Public Class MainViewPage
             ' Add any initialization after the InitializeComponent() call.
             MainViewPage_Initialized()
         Catch ex As Exception
-            MsgBox("error")
+            MsgBox("error" & vbCrLf & ex.Message)
         End Try
 
     End Sub
