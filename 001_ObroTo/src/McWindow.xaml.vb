@@ -48,6 +48,16 @@ Public Class traz_moein_tafzili
         Return Replace(CStr(value), "'", "''")
     End Function
 
+    ''' <summary>
+    ''' Builds a condition for one column: for a NULL value (a summary row with no such detail)
+    ''' the column must hold 0 or NULL, the two ways a voucher line stores "no detail";
+    ''' otherwise an equality with a quoted literal.
+    ''' </summary>
+    Private Function sql_barabar(ByVal sotun As String, ByVal value As Object) As String
+        If value Is Nothing OrElse IsDBNull(value) Then Return "isnull(" & sotun & ", 0) = 0"
+        Return sotun & " ='" & sql_matn(value) & "'"
+    End Function
+
     Private Sub namayesh()
         Try
             Dim sql As String
@@ -82,13 +92,14 @@ Public Class traz_moein_tafzili
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
     Private Sub namayeshdaftar()
         Dim sql As String
         Dim dt_sum As Double
+        If Me.grid.CurrentItem Is Nothing Then Exit Sub
         ' With chek_kol_rec unchecked the journal is capped at 1000 rows; checked, every row in
         ' the range is loaded.
         If Me.chek_kol_rec.IsChecked = False Then
@@ -98,13 +109,13 @@ Public Class traz_moein_tafzili
                     ' The journal filter must match the summary grouping: with chek_kol checked, a
                     ' summary row is keyed by all three detail ids, so all three are matched here.
                     sql = "SELECT top(1000) ROW_NUMBER() OVER (ORDER BY tarikh, shomareh_update, debit DESC, credit DESC) AS radif,tarikh,convert(char(10),shomareh_update) as shomareh ,sharh,debit,credit,convert(money,0) as mandeh " & _
-                    " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' and tafzil_2 ='" & sql_matn(Me.grid.CurrentItem("kod_tafzil_2").ToString()) & "' and tafzil_3 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_3").ToString()) & "'"
+                    " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' and " & sql_barabar("tafzil_2", Me.grid.CurrentItem("kod_tafzil_2")) & " and " & sql_barabar("tafzil_3", Me.grid.CurrentItem("kod_tafil_3")) & " order by radif"
                     grid1.ItemsSource = takdata_execute_table.databasetable(sql)
                 Else
                     ' Without chek_kol, kod_tafzil_2 and kod_tafil_3 are only MAX values and not
                     ' part of the group key, so only tafzil_1 is matched.
                     sql = "SELECT top(1000) ROW_NUMBER() OVER (ORDER BY tarikh, shomareh_update, debit DESC, credit DESC) AS radif,tarikh,convert(char(10),shomareh_update) as shomareh ,sharh,debit,credit,convert(money,0) as mandeh " & _
-                   " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "'"
+                   " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' order by radif"
 
                     grid1.ItemsSource = takdata_execute_table.databasetable(sql)
                 End If
@@ -120,18 +131,19 @@ Public Class traz_moein_tafzili
                 Next
                 Me.grid1.RefreshRow(Me.view1.FocusedRowHandle)
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         Else
             Try
                 Dim k_tafzil As Boolean = True
                 If Me.chek_kol.IsChecked = k_tafzil Then
                     sql = "SELECT  ROW_NUMBER() OVER (ORDER BY tarikh, shomareh_update, debit DESC, credit DESC) AS radif,tarikh,convert(char(10),shomareh_update) as shomareh ,sharh,debit,credit,convert(money,0) as mandeh " & _
-                   " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' and tafzil_2 ='" & sql_matn(Me.grid.CurrentItem("kod_tafzil_2").ToString()) & "' and tafzil_3 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_3").ToString()) & "'"
+                   " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' and " & sql_barabar("tafzil_2", Me.grid.CurrentItem("kod_tafzil_2")) & " and " & sql_barabar("tafzil_3", Me.grid.CurrentItem("kod_tafil_3")) & " order by radif"
 
                     grid1.ItemsSource = takdata_execute_table.databasetable(sql)
                 Else
                     sql = "SELECT  ROW_NUMBER() OVER (ORDER BY tarikh, shomareh_update, debit DESC, credit DESC) AS radif,tarikh,convert(char(10),shomareh_update) as shomareh ,sharh,debit,credit,convert(money,0) as mandeh " & _
-                    " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "'"
+                    " FROM dbo.hesab_asnad_auto where bayegani ='" & sql_matn(sal_mali) & "' and tarikh BETWEEN '" & sql_matn(Me.tarikh_az.Text) & "' AND '" & sql_matn(Me.tarikh_ta.Text) & "' and moi_id ='" & sql_matn(Me.grid.CurrentItem("id").ToString()) & "' and tafzil_1 ='" & sql_matn(Me.grid.CurrentItem("kod_tafil_1").ToString()) & "' order by radif"
                     grid1.ItemsSource = takdata_execute_table.databasetable(sql)
                 End If
                 dt_sum = 0
@@ -141,6 +153,7 @@ Public Class traz_moein_tafzili
                 Next
                 Me.grid1.RefreshRow(Me.view1.FocusedRowHandle)
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         End If
 
@@ -160,7 +173,7 @@ Public Class traz_moein_tafzili
             namayesh_nemodar(sql)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -181,8 +194,8 @@ Public Class traz_moein_tafzili
             ' Reads by position: column 1 is the label and column 0 is the value, matching the
             ' SELECT order in nemodar.
             Dim argument As String = row.ItemArray(1).ToString()
-            ' A NULL sum becomes an empty string, which fails conversion; the exception ends the
-            ' loop and is swallowed in nemodar.
+            ' A NULL sum has no value to plot, so that row is skipped.
+            If IsDBNull(row.ItemArray(0)) Then Continue For
             Dim value As Double = Convert.ToDouble(row.ItemArray(0).ToString())
             bar.Points.Add(New SeriesPoint(argument, value))
         Next
