@@ -351,7 +351,7 @@ Module Module1
 
         AttachmentDialog.InitialDirectory = serverdir.server_dir() & "\backup"
 
-        AttachmentDialog.Filter = "database backup file *.bak & *.bak"
+        AttachmentDialog.Filter = "database backup file (*.bak)|*.bak"
         AttachmentDialog.FilterIndex = 2
         AttachmentDialog.RestoreDirectory = True
         If AttachmentDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -390,7 +390,9 @@ Module Module1
 
             If rowsCopied.HasRows Then
                 While rowsCopied.Read
-                    Return Convert.ToInt32(rowsCopied(0))
+                    Dim value As Integer = Convert.ToInt32(rowsCopied(0))
+                    rowsCopied.Close()
+                    Return value
                 End While
             End If
             rowsCopied.Close()
@@ -406,8 +408,8 @@ Module Module1
     Public Function tak_Data_chek(ByVal selectCommand As String) As String
         Dim g_p As String = ""
 
+        Dim connection As New SqlConnection(ConnectionString)
         Try
-            Dim connection As New SqlConnection(ConnectionString)
             If connection.State <> ConnectionState.Open Then connection.Open()
             Dim command As SqlCommand = New SqlCommand(selectCommand, connection)
             Dim rowsCopied As SqlDataReader = command.ExecuteReader(CommandBehavior.CloseConnection)
@@ -422,7 +424,7 @@ Module Module1
             rowsCopied.Close()
             rowsCopied = Nothing
         Catch ex As SqlException
-
+            connection.Close()
         End Try
         Return g_p
     End Function
