@@ -66,7 +66,11 @@ Module Module_email
             End If
 
 
-            smtp_Client.Send(message)
+            Try
+                smtp_Client.Send(message)
+            Finally
+                message.Dispose()
+            End Try
             If (output_from_phototytre = False) Then
                 msgbox1("ایمیل ارسال شد", "", 0)
             Else
