@@ -15,6 +15,7 @@ Module Module_execute
                 cmd.ExecuteNonQuery()
             End Using
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Public Sub sqlExecute_super(ByVal Str__Sql As String)
@@ -29,7 +30,7 @@ Module Module_execute
             cm.ExecuteNonQuery()
         Catch ex As Exception
             cn.Close()
-
+            Throw
         End Try
         cn.Close()
     End Sub
@@ -39,12 +40,12 @@ Module Module_execute
     ''' </summary>
     Public Sub sqlExecute_not_error(ByVal Str__Sql As String)
         Try
-            Dim cn As SqlConnection
-            cn = New SqlConnection(ConnectionString)
+            Using cn As New SqlConnection(ConnectionString)
             cn.Open()
             Dim cm As New SqlCommand(Str__Sql, cn)
             cm.ExecuteNonQuery()
             cn.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -56,7 +57,7 @@ Module Module_execute
             Dim strLine1 As String
             Dim str_table As String
             Dim i As Integer = 0
-            Dim myFile As New System.IO.StreamWriter(path_file)
+            Using myFile As New System.IO.StreamWriter(path_file)
             Dim Rowtahsilkonandegan As List(Of DataRow) = databasetable(Str_Sql).Select.ToList
             Dim count As Integer = Rowtahsilkonandegan.Count
             For Each Row In Rowtahsilkonandegan
@@ -82,6 +83,7 @@ Module Module_execute
 
             Next
             myFile.Close()
+            End Using
         Catch ex As Exception
             payam_msgbox(ex.Message)
         End Try
