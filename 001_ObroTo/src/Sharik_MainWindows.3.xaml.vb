@@ -570,9 +570,10 @@ Partial Public Class Sharik_MainWindows
             End Select
             ' old_form changes only when the Select finishes without an exception. The early exits
             ' for an empty name, the four excluded names and a denied access leave it unchanged.
-            ' So does any exception above, which the empty Catch ends with no message.
+            ' So does any exception above, which the Catch reports with a message.
             old_form = name_form
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 End Class
