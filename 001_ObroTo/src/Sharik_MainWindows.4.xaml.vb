@@ -182,7 +182,7 @@ Partial Public Class Sharik_MainWindows
             LayoutPanel_itemha.FocusContentOnActivating = True
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -277,7 +277,7 @@ Partial Public Class Sharik_MainWindows
         Try
             ' The 18k price is derived from the typed mithqal value, and the mithqal value itself
             ' is kept as entered in mazaneh_tala_frosh.
-            Dim rooz As Double = Convert.ToInt64(e.NewValue) / 4.3743
+            Dim rooz As Double = Convert.ToInt64(e.NewValue) / 4.33152
             mazaneh_tala_frosh = CDbl(e.NewValue)
             arzesh_roz_tala = Convert.ToInt32(rooz)
 
@@ -313,12 +313,12 @@ Partial Public Class Sharik_MainWindows
             Exit Sub
         End If
         Try
-            ' Ounce times dollar rate is divided by 9.5742 and then by 4.3743 to reach the 18k
+            ' Ounce times dollar rate is divided by 9.5742 and then by 4.33152 to reach the 18k
             ' gram price. The mithqal is then rebuilt from that rounded 18k value.
             Dim rooz As Double = Convert.ToInt64(e.NewValue) * Convert.ToInt64(dolar.Text)
 
             Dim Ray As Double = CDbl(rooz) / 9.5742
-            Dim rial As Double = (CDbl(Ray) / 4.3743)
+            Dim rial As Double = (CDbl(Ray) / 4.33152)
             arzesh_roz_tala = Convert.ToInt32(rial)
 
             mazaneh.Text = Convert.ToString(Convert.ToInt64(CDbl(arzesh_roz_tala) * 4.33152))
