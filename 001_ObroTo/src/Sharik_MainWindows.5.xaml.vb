@@ -166,7 +166,7 @@ Partial Public Class Sharik_MainWindows
             ' value.
             old_key = e.Key
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
