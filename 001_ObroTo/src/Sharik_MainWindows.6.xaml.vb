@@ -84,6 +84,9 @@ Partial Public Class Sharik_MainWindows
 
         Catch ex As Exception
 
+            payam_msgbox(ex.Message)
+            Return False
+
         End Try
 
 
