@@ -41,14 +41,19 @@ Partial Public Class Sharik_MainWindows
     End Sub
 
     Private Sub MainWindow_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+        Dim logi As Login = Nothing
         Try
             ' The window stays hidden while the modal login runs. It is shown again only from
             ' me_show, which runs when the login raises menuEvent.
             Hide()
-            Dim logi As New Login
+            logi = New Login
             AddHandler logi.menuEvent, AddressOf me_show
             logi.ShowDialog()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            ' A login still open (the error came from inside it) can be tried again and show this
+            ' window; with none, the hidden window would keep the program running unseen.
+            If logi Is Nothing OrElse Not logi.IsVisible Then Close()
         End Try
 
 
