@@ -8,6 +8,9 @@ Public Class WaitWind
     End Sub
     Private Sub dispatcherTimer_Tick(ByVal sender As Object, _
                                  ByVal e As System.EventArgs)
+        Dim timer As DispatcherTimer = CType(sender, DispatcherTimer)
+        timer.Stop()
+        RemoveHandler timer.Tick, AddressOf dispatcherTimer_Tick
         Me.Close()
     End Sub
 
