@@ -18,10 +18,12 @@ Public Class Win_Nemoneh
         End Get
         Set(ByVal value As UserControl)
             _user_control = value
-            ' Any exception raised while the dialog runs is discarded here.
+            ' Any exception raised while the dialog runs is shown to the user; it is not passed
+            ' on, because most callers catch nothing and the program has no global handler.
             Try
                 Me.ShowDialog()
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
         End Set
     End Property
