@@ -122,6 +122,7 @@ Public Class aghsati
     ''' </summary>
     Private Sub mohasebeh()
         Try
+            save_ok = False
             If start = False Then Return
             Dim dat As New Class_date
             Dim mablagh As Double
@@ -133,7 +134,7 @@ Public Class aghsati
             tarikh_akhar = tarikh_roz
             Dim i As Integer
             Try
-                For i = 0 To grid1.VisibleRowCount - 2
+                For i = 0 To grid1.VisibleRowCount - 1
                     If Not chek_tarikh(grid1.GetCellValue(i, "tarikh_sarresid")) Then
                         payam_msgbox("تاریخ اشتباه است")
                         Return
@@ -144,8 +145,7 @@ Public Class aghsati
             Catch ex As Exception
             End Try
             If tarikh_akhar = "" Then tarikh_akhar = tarikh_roz
-            ' The last visible row is left out of these sums.
-            For i = 0 To grid.VisibleRowCount - 2
+            For i = 0 To grid.VisibleRowCount - 1
 
 
                 Dim rooz As Int32
@@ -161,7 +161,7 @@ Public Class aghsati
             Next
             Dim mablagh_ghest As Double
             Dim rooz1 As Int32
-            For i = 0 To grid1.VisibleRowCount - 2
+            For i = 0 To grid1.VisibleRowCount - 1
                 Try
 
                     rooz1 = Convert.ToInt32(dat.date_dif(CType(grid1.GetCellValue(i, "tarikh_sarresid"), Object).ToString,
@@ -274,13 +274,17 @@ Public Class aghsati
         mohasebeh()
     End Sub
 
+    Private Sub view1_CellValueChanged(sender As Object, e As CellValueChangedEventArgs) Handles view1.CellValueChanged
+        save_ok = False
+    End Sub
+
 
     Private Sub text_darsad_EditValueChanging(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangingEventArgs) Handles text_darsad.EditValueChanging
         Try
             ' This works from the rounded N0 figures shown in the labels, not the exact sums. A
             ' parse failure leaves the previous value.
             text_jarimeh.EditValue = ((Convert.ToDouble(pol_ma.Content) - Convert.ToDouble(pol_kharidar.Content)) / 30) *
-                                     (text_darsad.EditValue / 100)
+                                     (e.NewValue / 100)
         Catch ex As Exception
         End Try
     End Sub
