@@ -44,7 +44,7 @@ Public Class aghsati_tala
 
     ''' <summary>
     ''' Closing without pressing save still replaces the stored plan with the grid contents. save_ok
-    ''' is set only by the save button, to stop a second write here.
+    ''' is set only by the save button, to stop a second write here; any later change clears it.
     ''' </summary>
     Private Sub aghsati_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         If save_ok Then Return
@@ -87,6 +87,7 @@ Public Class aghsati_tala
     ''' </summary>
     Private Sub mohasebeh()
         Try
+            save_ok = False
             Dim i As Integer
             If start = False Then Return
 
@@ -96,7 +97,7 @@ Public Class aghsati_tala
             Dim date_kom_tarin As String = tarikh_roz
 
             Try
-                For i = 0 To grid1.VisibleRowCount - 2
+                For i = 0 To grid1.VisibleRowCount - 1
                     If chek_tarikh(grid1.GetCellValue(i, "tarikh_sarresid")) = False Then
                         payam_msgbox("تاریخ اشتباه است")
                         Return
@@ -110,7 +111,7 @@ Public Class aghsati_tala
             End Try
 
             If date_kom_tarin = "" Then date_kom_tarin = tarikh_roz
-            For i = 0 To grid.VisibleRowCount - 2
+            For i = 0 To grid.VisibleRowCount - 1
                 Dim tedad_roz As Integer
                 Try
                     ' Days from each ledger row to the reference date. A debit of 2.5 held for 40
@@ -125,7 +126,7 @@ Public Class aghsati_tala
                 mandeh_hesab_kol = CType(mandeh_hesab_kol, Double) + CType(CType(grid.GetCellValue(i, "bedehi_talaei1"), Double), Double) - CType(CType(grid.GetCellValue(i, "talab_talaei1"), Double), Double)
             Next
             Dim jam_girandegan As Double = 0
-            For i = 0 To grid1.VisibleRowCount - 2
+            For i = 0 To grid1.VisibleRowCount - 1
                 Dim tedad_roz As Integer
                 Try
                     tedad_roz = Cls_date.date_dif(CType(grid1.GetCellValue(i, "tarikh_sarresid"), Object).ToString, date_kom_tarin.ToString)
@@ -284,11 +285,15 @@ Public Class aghsati_tala
         mohasebeh()
     End Sub
 
+    Private Sub view1_CellValueChanged(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view1.CellValueChanged
+        save_ok = False
+    End Sub
+
     Private Sub text_darsad_EditValueChanging(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Editors.EditValueChangingEventArgs) Handles text_darsad.EditValueChanging
         Try
             ' This converts the N3-formatted label text back to Double and updates only
             ' text_jarimeh; the caption is left unchanged.
-            text_jarimeh.EditValue = ((CType(pol_ma.Content, Double) - CType(pol_kharidar.Content, Double)) / 30) * (text_darsad.EditValue / 100)
+            text_jarimeh.EditValue = ((CType(pol_ma.Content, Double) - CType(pol_kharidar.Content, Double)) / 30) * (e.NewValue / 100)
         Catch ex As Exception
         End Try
 
