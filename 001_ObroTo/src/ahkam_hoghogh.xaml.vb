@@ -363,10 +363,10 @@ Public Class ahkam_hoghogh
             If ril = 0 Then Exit Sub
             Dim sql As String = ""
             If noe = 1 Then
-                sql = "update  hoghogh_ahkam  set " & nam_fild & " = " & CType(grid.CurrentItem, DataRowView)(nam_fild) & " + " & ril & "  where bayegani ='" & sql_text(sal_mali) & "' and kod_groh ='" & sql_text(CType(grid.CurrentItem, DataRowView)("kod_groh")) & "' and tarikh_shoroe='" & sql_text(CType(grid.CurrentItem, DataRowView)("tarikh_shoroe")) & "'"
+                sql = "update  hoghogh_ahkam  set " & nam_fild & " = isnull(" & nam_fild & ",0) + " & ril & "  where bayegani ='" & sql_text(sal_mali) & "' and kod_groh ='" & sql_text(CType(grid.CurrentItem, DataRowView)("kod_groh")) & "' and tarikh_shoroe='" & sql_text(CType(grid.CurrentItem, DataRowView)("tarikh_shoroe")) & "'"
             End If
             If noe = 2 Then
-                sql = "update  hoghogh_ahkam  set " & nam_fild & " = " & CType(grid.CurrentItem, DataRowView)(nam_fild) & " * (" & (100 + ril) / 100 & ")  where bayegani ='" & sql_text(sal_mali) & "' and kod_groh ='" & sql_text(CType(grid.CurrentItem, DataRowView)("kod_groh")) & "' and tarikh_shoroe='" & sql_text(CType(grid.CurrentItem, DataRowView)("tarikh_shoroe")) & "'"
+                sql = "update  hoghogh_ahkam  set " & nam_fild & " = isnull(" & nam_fild & ",0) * (100 + " & ril & ") / 100.0  where bayegani ='" & sql_text(sal_mali) & "' and kod_groh ='" & sql_text(CType(grid.CurrentItem, DataRowView)("kod_groh")) & "' and tarikh_shoroe='" & sql_text(CType(grid.CurrentItem, DataRowView)("tarikh_shoroe")) & "'"
             End If
             If noe = 3 Then
                 sql = "update  hoghogh_ahkam  set " & nam_fild & " =  " & ril & "  where bayegani ='" & sql_text(sal_mali) & "' and kod_groh ='" & sql_text(CType(grid.CurrentItem, DataRowView)("kod_groh")) & "' and tarikh_shoroe='" & sql_text(CType(grid.CurrentItem, DataRowView)("tarikh_shoroe")) & "'"
@@ -375,7 +375,7 @@ Public Class ahkam_hoghogh
             sqlExecute(sql)
             grid.ItemsSource = databasetable("SELECT dbo.hoghogh_ahkam.*, dbo.ashkhas.name,isnull( item1,0)+isnull( item2,0)+isnull( item3,0)+isnull( item4,0)+isnull( item5,0)+ isnull(item6,0)+isnull( item7,0)+isnull( item8,0)+isnull( item9,0)+isnull( item10,0)+isnull( item11,0)+isnull( item12,0)+isnull( item13,0)+isnull( item14,0)+isnull( item15,0) as jam FROM  dbo.hoghogh_ahkam LEFT OUTER JOIN   dbo.ashkhas ON dbo.hoghogh_ahkam.id_ashkhas = dbo.ashkhas.id  WHERE dbo.hoghogh_ahkam.bayegani = '" & sal_mali & "'")
         Catch ex As Exception
-            payam_msgbox("گروه کارکنان تعریف نشده")
+            msgbox1(ex.Message, "پیام سیستم", 0)
 
         End Try
     End Sub
