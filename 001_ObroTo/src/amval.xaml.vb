@@ -70,7 +70,7 @@ Partial Public Class amval
         __id = dv.Item("id")
         Try
             If e.OldValue.ToString > "" Then
-                If e.Value.ToString = "" Then
+                If Convert.ToString(e.Value) = "" Then
                     new_value = ""
                 Else
                     new_value = e.Value.ToString
@@ -151,8 +151,8 @@ Partial Public Class amval
                 tarikh_sanad_hesabdari = tarikh_persianDatePicker.text
                 wind_nemoneh_box.Text = "اسناد حسابداری"
 
+                payam_msgbox("سند استهلاک تا تاریخ " & tarikh_persianDatePicker.text & " صادر شد")
             End If
-            payam_msgbox("سند استهلاک تا تاریخ " & tarikh_persianDatePicker.text & " صادر شد")
             grid_data()
         Catch ex As Exception
             payam_msgbox("مشکل در صدور سند استهلاک")
@@ -188,14 +188,18 @@ Partial Public Class amval
                 sqlExecute(my_sql)
                 sqlExecute("exec dbo.asnad_shomareh_sanad_update 1")
                 shomareh_sanad_namayesh = str_num(tak_Data("select isnull(shomareh_update ,0) from hesab_asnad_auto  where noe=0 and tarikh ='" & sql_text(tarikh_frosh_amval.text) & "' and atf= 71"))
-                tarikh_sanad_hesabdari = tarikh_persianDatePicker.text
+                tarikh_sanad_hesabdari = tarikh_frosh_amval.text
                 wind_nemoneh_box.Text = "اسناد حسابداری"
 
             End If
             grid_data()
         Catch ex As Exception
 
-            payam_msgbox("دارائی را در جدول انتخاب کنید")
+            If grid.CurrentItem Is Nothing Then
+                payam_msgbox("دارائی را در جدول انتخاب کنید")
+            Else
+                payam_msgbox(ex.Message)
+            End If
         End Try
     End Sub
 
