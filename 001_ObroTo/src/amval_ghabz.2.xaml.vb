@@ -24,7 +24,7 @@ Partial Public Class amval_ghabz
             If e.RowHandle < 0 Then Exit Sub
             __id = e.Row("id").ToString
             If e.Column.FieldName = "darsad_takhfif" Then
-                If e.Value < 100 And sabt.ischecked = False And Left(grid.CurrentItem("kod_kala"), 3) < "999" Then
+                If e.Value < 100 And sabt.ischecked = False And Left(grid.CurrentItem("kod_kala"), 3) < "999" And grid.CurrentItem("tedad") <> 0 Then
                     Dim jam_ghabl_az_takhfif, raygan, tedad, arzesh_kol As Double
                     jam_ghabl_az_takhfif = grid.CurrentItem("jam_ghabl_az_takhfif")
                     raygan = grid.CurrentItem("raygan")
@@ -90,7 +90,7 @@ Partial Public Class amval_ghabz
                 End If
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -131,7 +131,7 @@ Partial Public Class amval_ghabz
             If grid.CurrentItem("arzesh_roz_tala") > 0 Then noe_fee = 1
             If grid.CurrentItem("arzesh_roz_tala") = 0 And grid.CurrentItem("tedad") > 0 Then noe_fee = 2
             combokala.Text = grid.CurrentItem("kala_name").ToString
-            mandeh_mojodi.value_dravirix = takdata_execute_table.tak_Data(" select dbo.darsad_frosh_rozaneh('" & Replace(combokala.value_combo & "", "'", "''") & "','" & Replace(combo_noe_anbar.SelectedValue & "", "'", "''") & "','" & Replace(sal_mali & "", "'", "''") & "','" & Replace(tarikh_persianDatePicker.text & "", "'", "''") & "',  0, 0)")
+            mandeh_mojodi.value_dravirix = takdata_execute_table.tak_Data(" select dbo.darsad_frosh_rozaneh('" & Replace(combokala.value_combo & "", "'", "''") & "','" & Replace(combo_noe_anbar.SelectedValue & "", "'", "''") & "','" & Replace(sal_mali & "", "'", "''") & "','" & Replace(grid.CurrentItem("tarikh_frosh").ToString & "", "'", "''") & "',  0, 0)")
             shomareh.Text = grid.CurrentItem("frosh_shomareh_factor").ToString
             tarikh_persianDatePicker.text = grid.CurrentItem("tarikh_frosh").ToString
             tedad.Text = grid.CurrentItem("tedad")
