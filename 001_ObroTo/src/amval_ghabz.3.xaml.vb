@@ -1,5 +1,6 @@
 Imports System.Data
 Imports System.Data.SqlClient
+Imports System.Collections.Generic
 Imports DevExpress.Xpf.Grid
 Imports DevExpress.Xpf
 
@@ -8,6 +9,7 @@ Partial Public Class amval_ghabz
 
     Function save_insert() As Boolean
         Dim eslah As Boolean
+        Dim taghir_noe_frosh As Boolean = False
         _text = ""
         If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_persianDatePicker.text) = False Then
             payam_msgbox("این امکان  برای شما تعریف نشده")
@@ -38,7 +40,7 @@ Partial Public Class amval_ghabz
                     Return False
                 End If
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
                 Return False
             End Try
 
@@ -78,7 +80,7 @@ Partial Public Class amval_ghabz
 
                 If checbox_eslah.IsChecked = True And noe_frosh_old <> tab_index And noe_hesabdari = 0 Then
                     If msgbox_hazf("نوع  فروش تغییر کرده 0 آيا مايليد نوع فروش را هم تغییر دهید", 4, "اصلاح نوع فروش") = 6 Then
-
+                        taghir_noe_frosh = True
                     Else
                         msgbox1("هیچ تغییری در این رکورد انجام نشد", "پیام سیستم", 0)
                         Return False
@@ -123,7 +125,7 @@ Partial Public Class amval_ghabz
             'koliyeh
             If noe_faktor >= 3 Then
                 If tab_index = 3 Then
-                    tedad_label = vazn_kol
+                    vazn_kol = 0
                     vazn_har_adad = vazn_kol
                     kol_adad_sh = 0
                     tedad_dar_koliyeh = 0
@@ -183,6 +185,7 @@ Partial Public Class amval_ghabz
             End If
 
             'حذف کالا از لیست در فاکتور اصلاح فاکتور
+            Dim ids_hazf As New List(Of Integer)
             If noe_faktor = 3 And eslah = False And _noe_daraei = 0 And Left(code_kala, 3) <> "999" Then
                 For i = 0 To grid.VisibleRowCount - 1
                     If grid.GetCellValue(i, "kod_kala") = code_kala And grid.GetCellValue(i, "kod_anbar") = code_anbar Then
@@ -190,11 +193,13 @@ Partial Public Class amval_ghabz
                         arzesh_kol = arzesh_kol + grid.GetCellValue(i, "arzesh_kol")
                         Dim id_frosh As Integer = grid.GetCellValue(i, "id")
 
-                        Dim sqlstr As String = "delete  frosh  where id = " & id_frosh.ToString
-                        sqlExecute(sqlstr)
+                        ids_hazf.Add(id_frosh)
                     End If
                 Next i
                 If tedad_label <= 0 Then
+                    For Each id_hazf As Integer In ids_hazf
+                        sqlExecute("delete  frosh  where id = " & id_hazf.ToString)
+                    Next
                     grid_update()
                     save_insert = False
                     Exit Function
@@ -216,7 +221,7 @@ Partial Public Class amval_ghabz
                 If eslah = True Then
                     Dim str As String =
                     "update frosh set  kod_anbar='" & code_anbar.ToString() & "',kod_kala='" & code_kala.ToString() & "',sharh_kala_dar_in_kharid='" & Replace(sharh_factor, "'", "''") & "',tedad='" & tedad_label.ToString() &
-                      "',arzesh_kol='" & arzesh_kol.ToString() & "' where id=" & CType(grid.CurrentItem, System.Data.DataRowView).Item("id").ToString()
+                      "',arzesh_kol='" & arzesh_kol.ToString() & "'" & If(taghir_noe_frosh, ",noe_frosh='" & noe_frosh & "'", "") & " where id=" & CType(grid.CurrentItem, System.Data.DataRowView).Item("id").ToString()
 
 
                     sqlExecute(str)
@@ -241,6 +246,9 @@ Partial Public Class amval_ghabz
             End Try
 
             If natijeh_insert = True Then
+                For Each id_hazf As Integer In ids_hazf
+                    sqlExecute("delete  frosh  where id = " & id_hazf.ToString)
+                Next
                 If factor_new = False Then
                     sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_persianDatePicker.text & "'  and (noe IN (2, 88)) ")
                     factor_new = True
@@ -255,9 +263,11 @@ Partial Public Class amval_ghabz
                 Return True
             End If
 
-            Return True
+            Return False
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
         Return True
     End Function
@@ -272,6 +282,8 @@ Partial Public Class amval_ghabz
         Try
             sqlExecute(sqlstr)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
         grid_update()
         Return True
