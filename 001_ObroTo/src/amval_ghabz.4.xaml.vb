@@ -21,6 +21,9 @@ Partial Public Class amval_ghabz
 
     Private Sub _delete_kol_factor()
 
+        If grid.CurrentItem Is Nothing Then
+            Exit Sub
+        End If
         If dasrasi_user.dasrasi_sabt_delete(Me.Uid, grid.CurrentItem("tarikh_frosh"), num(grid.CurrentItem("kod_hesabdar").ToString)) = False Then
             payam_msgbox("امکان حذف برای شما تعریف نشده")
             Exit Sub
@@ -35,14 +38,14 @@ Partial Public Class amval_ghabz
         Dim tedad As Integer
 
 
-        tedad = tak_Data("select isnull(sum(1),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text + "'")
+        tedad = tak_Data("select isnull(sum(1),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text.Replace("'", "''") + "'")
         Dim tedad_da As Integer
         Dim msg_da, msg2_da As String
         If tedad > 0 Then
-            msg_da = tak_Data("select 'طی قبض شماره '+convert(char(10),shomareh_ghabz_daryaft ) +' تاریخ '+ tarikh_ghabz_daryaft +' دریافتی ثبت شده است . ابتدا دریافتی حذف شود . سپس اقدام به حذف یا اصلاح گردد.'  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text + "'")
+            msg_da = tak_Data("select 'طی قبض شماره '+convert(char(10),shomareh_ghabz_daryaft ) +' تاریخ '+ tarikh_ghabz_daryaft +' دریافتی ثبت شده است . ابتدا دریافتی حذف شود . سپس اقدام به حذف یا اصلاح گردد.'  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text.Replace("'", "''") + "'")
             payam_msgbox(msg_da)
-            shomareh_factor_daryaft = tak_Data("select shomareh_ghabz_daryaft  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text + "'")
-            tarikh_factor_daryaft = tak_Data("select tarikh_ghabz_daryaft  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text + "'")
+            shomareh_factor_daryaft = tak_Data("select shomareh_ghabz_daryaft  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text.Replace("'", "''") + "'")
+            tarikh_factor_daryaft = tak_Data("select tarikh_ghabz_daryaft  from daryaft where  bayegani='" & sal_mali & "' and tarikh='" + tarikh_persianDatePicker.text + "' and shomareh_frosh ='" + shomareh.Text.Replace("'", "''") + "'")
 
             Exit Sub
         End If
@@ -190,11 +193,12 @@ Partial Public Class amval_ghabz
             _id = grid.CurrentItem("id").ToString
             __id = _id
             Dim sql As String
-            sql = "update frosh set " + col_chang_name + "='" + new_value + "' ,frosh_ba_tala='False' where  noe_frosh>1 and  id = " + _id
+            sql = "update frosh set " + col_chang_name + "='" + darsad_amani.Text.Replace("'", "''") + "' ,frosh_ba_tala='False' where  noe_frosh>1 and  id = " + _id
 
             Try
                 sqlExecute(sql)
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
             grid_update()
         End If
@@ -203,8 +207,9 @@ Partial Public Class amval_ghabz
         If y = 2 Then
 
             Try
-                sqlExecute("update  frosh  set darsad_arzesh_amani='" + darsad_amani.Text + "'   where     noe_frosh<>8   and  noe_frosh>1  and  tarikh_frosh ='" + tarikh_persianDatePicker.text + "' and  frosh_shomareh_factor  = " + Convert.ToInt32(shomareh.Text).ToString)
+                sqlExecute("update  frosh  set darsad_arzesh_amani='" + darsad_amani.Text.Replace("'", "''") + "'   where     noe_frosh<>8   and  noe_frosh>1  and  tarikh_frosh ='" + tarikh_persianDatePicker.text + "' and  frosh_shomareh_factor  = " + Convert.ToInt32(shomareh.Text).ToString)
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
             grid_update()
         End If
@@ -278,7 +283,11 @@ Partial Public Class amval_ghabz
         Else
             y = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
-        If sabt.ischecked = False Then
+        ' Only the user's click asks; posting or unposting started by code
+        ' (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(y, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
         End If
         If sabt.ischecked = True Then
             If afzodani = True Then
