@@ -100,12 +100,12 @@ Partial Public Class amval_ghabz
     Private Sub faktor_ghabli()
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
         Dim tarikh_frosh As String = shomareh.Text
-        shomareh.Text = takdata_execute_table.tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71   and ((tarikh_frosh ='" & tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor <'" & shomareh.Text & "' ) or (tarikh_frosh <'" & tarikh_persianDatePicker.text & "' )) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
+        shomareh.Text = takdata_execute_table.tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71   and ((tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and frosh_shomareh_factor <'" & shomareh.Text.Replace("'", "''") & "' ) or (tarikh_frosh <'" & tarikh_persianDatePicker.text.Replace("'", "''") & "' )) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             avalin_faktor()
             Exit Sub
         End If
-        tarikh_persianDatePicker.text = takdata_execute_table.tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71   and ((tarikh_frosh ='" & tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor <'" & tarikh_frosh & "' ) or (tarikh_frosh <'" & tarikh_persianDatePicker.text & "' )) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
+        tarikh_persianDatePicker.text = takdata_execute_table.tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71   and ((tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and frosh_shomareh_factor <'" & tarikh_frosh.Replace("'", "''") & "' ) or (tarikh_frosh <'" & tarikh_persianDatePicker.text.Replace("'", "''") & "' )) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
 
         combo_shomareh_SelectionChanged()
         dayaft_shodeh()
@@ -113,12 +113,12 @@ Partial Public Class amval_ghabz
     Private Sub faktor_badi()
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
         Dim tarikh_frosh As String = shomareh.Text
-        shomareh.Text = takdata_execute_table.tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    and ((tarikh_frosh ='" & tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor >'" & shomareh.Text & "' ) or (tarikh_frosh >'" & tarikh_persianDatePicker.text & "' )) order by tarikh_frosh,frosh_shomareh_factor  ")
+        shomareh.Text = takdata_execute_table.tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    and ((tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and frosh_shomareh_factor >'" & shomareh.Text.Replace("'", "''") & "' ) or (tarikh_frosh >'" & tarikh_persianDatePicker.text.Replace("'", "''") & "' )) order by tarikh_frosh,frosh_shomareh_factor  ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             akharin_faktor()
             Exit Sub
         End If
-        tarikh_persianDatePicker.text = takdata_execute_table.tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    and ((tarikh_frosh ='" & tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor >'" & tarikh_frosh & "' ) or (tarikh_frosh >'" & tarikh_persianDatePicker.text & "' )) order by tarikh_frosh,frosh_shomareh_factor  ")
+        tarikh_persianDatePicker.text = takdata_execute_table.tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "'  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    and ((tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and frosh_shomareh_factor >'" & tarikh_frosh.Replace("'", "''") & "' ) or (tarikh_frosh >'" & tarikh_persianDatePicker.text.Replace("'", "''") & "' )) order by tarikh_frosh,frosh_shomareh_factor  ")
 
         combo_shomareh_SelectionChanged()
         dayaft_shodeh()
@@ -243,7 +243,7 @@ Partial Public Class amval_ghabz
         If e.Key = Key.Enter = True Then
 
             If new_record = False Then Me.tarikh_persianDatePicker.Focus()
-            Dim tarikh_factor As String = takdata_execute_table.tak_Data(" select top(1)  tarikh_frosh  from frosh  where  bayegani='" & sal_mali & "' and  frosh_shomareh_factor ='" & shomareh.Text & "' ")
+            Dim tarikh_factor As String = takdata_execute_table.tak_Data(" select top(1)  tarikh_frosh  from frosh  where  bayegani='" & sal_mali & "' and  frosh_shomareh_factor ='" & shomareh.Text.Replace("'", "''") & "' ")
             If tarikh_factor > "" Then
                 shomareh_factor_frosh = Me.shomareh.Text
                 Me.tarikh_persianDatePicker.text = tarikh_factor
@@ -303,8 +303,8 @@ Partial Public Class amval_ghabz
             Dim vorod As Double
             Dim khorooj As Double
             tarikh_shomareh_old = tarikh_persianDatePicker.text & shomareh.Text
-            vorod = takdata_execute_table.tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" & Me.tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor ='" & Me.shomareh.Text & "'  and   noe_frosh in (3,9)  ")
-            khorooj = takdata_execute_table.tak_Data("select isnull(sum(ril),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" & Me.tarikh_persianDatePicker.text & "' and shomareh_frosh ='" & shomareh.Text & "'")
+            vorod = takdata_execute_table.tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" & Me.tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor ='" & Me.shomareh.Text.Replace("'", "''") & "'  and   noe_frosh in (3,9)  ")
+            khorooj = takdata_execute_table.tak_Data("select isnull(sum(ril),0) from daryaft where  bayegani='" & sal_mali & "' and tarikh='" & Me.tarikh_persianDatePicker.text & "' and shomareh_frosh ='" & shomareh.Text.Replace("'", "''") & "'")
             Dim nagdi_code As Integer = takdata_execute_table.tak_Data("SELECT noe  from ashkhas  where id ='" & comboashkhas.value_combo & "'")
             Dim mycolor As New SolidColorBrush
             mycolor.Color = Colors.LightPink
@@ -335,6 +335,7 @@ Partial Public Class amval_ghabz
 
         If sabt.ischecked = True Then
             msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+            Exit Sub
         End If
         If module_payamha.msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") <> MessageBoxResult.Yes Then
             Exit Sub
@@ -344,10 +345,12 @@ Partial Public Class amval_ghabz
         tarikh_frosh = CType(grid.CurrentItem, DataRowView).Item("tarikh_frosh")
         shomarehh = CType(grid.CurrentItem, DataRowView).Item("frosh_shomareh_factor")
         Dim qwery As String
-        qwery = "update frosh set tarikh_frosh='" & tarikh_persianDatePicker.text & "',frosh_shomareh_factor= '" & shomareh.Text & "'  where tarikh_frosh='" & tarikh_frosh & "' and frosh_shomareh_factor= '" & shomarehh & "'    and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    "
+        qwery = "update frosh set tarikh_frosh='" & tarikh_persianDatePicker.text.Replace("'", "''") & "',frosh_shomareh_factor= '" & shomareh.Text.Replace("'", "''") & "'  where tarikh_frosh='" & tarikh_frosh & "' and frosh_shomareh_factor= '" & shomarehh & "'    and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    "
         Try
             takdata_execute_table.sqlExecute(qwery)
         Catch exp As Exception
+            msgbox1(exp.Message, "پیام سیستم", 1)
+            Exit Sub
         End Try
         tarikh_shomareh_old = ""
         msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
