@@ -46,7 +46,7 @@ Partial Public Class amval_ghabz
                     End If
                 End If
             Catch ex As Exception
-
+                module_payamha.payam_msgbox(ex.Message)
             End Try
 
         End If
@@ -138,7 +138,7 @@ Partial Public Class amval_ghabz
 
     End Sub
     Private Sub frosh_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then faktor_badi() : Exit Sub
             If e.Key = Key.Right Then faktor_ghabli() : Exit Sub
             If e.Key = Key.Home Then avalin_faktor() : Exit Sub
@@ -201,7 +201,7 @@ Partial Public Class amval_ghabz
         End If
         Try
 
-            tedad_barkod_khan.Visibility = IIf(chekbox_tak_vahed.IsChecked = Not True, True, False)
+            tedad_barkod_khan.Visibility = IIf(chekbox_tak_vahed.IsChecked = Not True, Visibility.Collapsed, Visibility.Visible)
             tedad_barkod_khan.Text = 1
             grid.Focus()
         Catch ex As Exception
@@ -349,7 +349,7 @@ Partial Public Class amval_ghabz
 
             End If
         Catch ex As Exception
-
+            module_payamha.payam_msgbox(ex.Message)
         End Try
 
     End Sub
