@@ -55,6 +55,7 @@ Partial Public Class amval_ghabz
             End If
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
 
         End Try
 
@@ -67,6 +68,7 @@ Partial Public Class amval_ghabz
             ' counts as 0, so those rows are left out.
             grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.frosh_faktor('" & StoredProcedures.num_Integer(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')   where  isnull(noe_ashkhas,0) =71 ")
         Catch ex As Exception
+            payam_msgbox(ex.Message)
 
         End Try
 
