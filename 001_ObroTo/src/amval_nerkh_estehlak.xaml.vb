@@ -113,6 +113,9 @@ Public Class amval_nerkh_estehlak
     Private Sub save_chang()
         If Not dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            item_chang = True
+            grid.SetCellValue(row_chang, col_chang_name, If(old_value = "", Nothing, old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
 
