@@ -190,16 +190,17 @@ Partial Public Class anbar_gardani
         Try
             Dim safe_value As String = Replace(new_value, "'", "''")
             Dim safe_id As String = Replace(_id, "'", "''")
+            Dim safe_anbar As String = Replace(grid.GetCellValue(row_chang, "kod_anbar").ToString, "'", "''")
 
             If col_chang_name = "shomaresh_tedad" Then
                 ' The difference is counted minus balance, so a positive value is a surplus and a
                 ' negative one a shortage. Single quotes are doubled before being placed in the
-                ' SQL text. The row is matched by kod_kala alone, so every row with that item code
-                ' receives the same count.
-                query = "update _anbar_gardani set shomaresh_tedad='" & safe_value & "', ekhtelaf_tedad=convert(money,'" & safe_value & "')-mandeh_tedad" & "  where kod_kala = '" & safe_id & "'"
+                ' SQL text. The row is matched by kod_kala and kod_anbar, so only the edited
+                ' warehouse row receives the count.
+                query = "update _anbar_gardani set shomaresh_tedad='" & safe_value & "', ekhtelaf_tedad=convert(money,'" & safe_value & "')-mandeh_tedad" & "  where kod_kala = '" & safe_id & "' and kod_anbar = '" & safe_anbar & "'"
             End If
             If col_chang_name = "shomaresh_vazn" Then
-                query = "update _anbar_gardani set shomaresh_vazn='" & safe_value & "', ekhtelaf_vazn= convert(money,'" & safe_value & "')-mandeh_vazn" & "  where kod_kala = '" & safe_id & "'"
+                query = "update _anbar_gardani set shomaresh_vazn='" & safe_value & "', ekhtelaf_vazn= convert(money,'" & safe_value & "')-mandeh_vazn" & "  where kod_kala = '" & safe_id & "' and kod_anbar = '" & safe_anbar & "'"
             End If
             sqlExecute(query)
 
@@ -207,6 +208,9 @@ Partial Public Class anbar_gardani
 
         End Try
         grid.RefreshRow(row_chang)
+        If col_chang_name = "shomaresh_vazn" Then
+            grid.SetCellValue(row_chang, "ekhtelaf_vazn", grid.GetCellValue(row_chang, "shomaresh_vazn") - grid.GetCellValue(row_chang, "mandeh_vazn"))
+        End If
         ' The server already stored the difference, but the grid row is refreshed and its
         ' difference recomputed locally, so the screen matches without reloading. For example,
         ' counted 12 against a balance of 10 shows 2.
@@ -386,7 +390,8 @@ Partial Public Class anbar_gardani
                                                            moadel_user_raw.ToString, mahsoul_kar_shodeh_raw.ToString, mablagh_user_raw.ToString, "0", arzesh_kol_raw.ToString, "0", factor_dar_daste_bargashati.ToString, "0", "25")
                 Next
             Catch ex As Exception
-
+                payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
+                Exit Sub
             End Try
             ' hasel_fact_html holds only the result of the last insert. When it is True, automatic
             ' document rows of type 2 or 88 for this year and date are deleted.
