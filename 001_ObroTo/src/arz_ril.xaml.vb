@@ -108,6 +108,9 @@ Public Class arz_ril
         ' Rewriting text_arz below must not push a value back into the rial box.
         chang_nerkh = True
         text_arz.EditValue = textbox_asli.EditValue / text_nerkh.EditValue
+        chang_nerkh = True
+        text_arz_kol.EditValue = textbox_kol.EditValue / text_nerkh.EditValue
+        chang_nerkh = False
         _nerkh_arz = text_nerkh.EditValue
         format_number()
     End Sub
@@ -121,7 +124,9 @@ Public Class arz_ril
                 ' Stops handles_asli from recomputing text_arz from the rial value just written.
                 chang_arz = True
                 textbox_asli.EditValue = text_arz.EditValue * text_nerkh.EditValue
+                chang_ril = True
                 text_arz_kol.EditValue = textbox_kol.EditValue / text_nerkh.EditValue
+                chang_ril = False
             End If
         End If
     End Sub
