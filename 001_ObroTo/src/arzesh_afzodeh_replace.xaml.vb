@@ -71,7 +71,10 @@ Public Class arzesh_afzodeh_replace
     End Sub
     Private Sub bott_sanad_Click(sender As Object, e As RoutedEventArgs) Handles bott_sanad.Click
         'jadid
-        _ril = Convert.ToDouble(text_arzesh_afzodeh.Text)
+        If Not Double.TryParse(text_arzesh_afzodeh.Text, _ril) Then
+            payam_msgbox("مبلغ وارد شده معتبر نیست")
+            Return
+        End If
         'تمام
 
         Try
@@ -119,6 +122,7 @@ Public Class arzesh_afzodeh_replace
                 Dim win As New Win_Nemoneh()
                 win.user_control = daraei
             Catch ex As Exception
+                payam_msgbox(ex.Message)
 
             End Try
         End If
@@ -166,7 +170,7 @@ Public Class arzesh_afzodeh_replace
             Dim win As New Win_Nemoneh()
             win.user_control = daraei
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 End Class
