@@ -152,7 +152,7 @@ Private old_text As String
 
                 Next
 
-                If Not text_box_name_ashkhas.Text = kod_ashkhas.ToString And Not numer_or_string(textjostejo) Then
+                If ax > grid.VisibleRowCount - 1 Then
                     win_new_akhkhas.textbox_name.Text = text_box_jostejo.Text
 
                     Exit Sub
@@ -320,12 +320,15 @@ Private old_text As String
     End Sub
 
     Private Sub grid_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles grid.MouseDown
+        Try
+            _kod_ashkhas = grid.GetCellValue(view.FocusedRowHandle, "id").ToString
+            _name_ashkhas = grid.GetCellValue(view.FocusedRowHandle, "name").ToString
+            text_box_name_ashkhas.Text = _name_ashkhas
+            text_box_jostejo.Text = _name_ashkhas
+            text_box_jostejo.Focus()
+        Catch ex As Exception
 
-        _kod_ashkhas = grid.GetCellValue(view.FocusedRowHandle, "id").ToString
-        _name_ashkhas = grid.GetCellValue(view.FocusedRowHandle, "name").ToString
-        text_box_name_ashkhas.Text = _name_ashkhas
-        text_box_jostejo.Text = _name_ashkhas
-        text_box_jostejo.Focus()
+        End Try
     End Sub
 
     Private Sub grid_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
