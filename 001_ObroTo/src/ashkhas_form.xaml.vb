@@ -187,7 +187,7 @@ Partial Public Class ashkhas_form
         _id = e.Row("id").ToString
         row_chang = e.RowHandle
         Try
-            old_value = e.OldValue.ToString
+            old_value = Convert.ToString(e.OldValue)
             new_value = e.Value.ToString
             col_chang_name = e.Column.FieldName
 
@@ -209,7 +209,7 @@ Partial Public Class ashkhas_form
             save_chang()
 
         Catch ex As System.Exception
-
+            msgbox1(ex.Message, "", 0)
         End Try
 
     End Sub
@@ -391,6 +391,7 @@ Partial Public Class ashkhas_form
 
                 Dim res As String
                 noe = StoredProcedures.num(grid.GetCellValue(i, "noe_ashkhas").ToString)
+                If noe >= 0 Then noe = noe + 1
                 kod_melli = StoredProcedures.str_num(grid.GetCellValue(i, "sh_sabt_meli").ToString)
                 kod_eghtesadi = StoredProcedures.str_num(grid.GetCellValue(i, "sh_eghtesadi").ToString)
                 ' A cleaned economic code longer than 10 digits is checked on its own and the
@@ -457,7 +458,7 @@ Partial Public Class ashkhas_form
                     grid.SetCellValue(k1, "sh_sabt_meli", k2.ToString)
                     k1 = k1 + 1
                     rec_az = k2 + 1
-                    If k1 = grid.VisibleRowCount - 1 Then Exit For
+                    If k1 >= grid.VisibleRowCount Then Exit For
                 End If
             Next
         Catch ex As Exception
