@@ -100,7 +100,7 @@ Public Class ashkhas_jadid
         texbox_tel.SelectionLength = texbox_tel.Text.Length + 3
     End Sub
     Private Sub kod_moshtari()
-        lab_kod_moshtari.Content = tak_Data("select max(id)+1 from ashkhas")
+        lab_kod_moshtari.Content = tak_Data("select isnull((select max(convert(int,id))+1 from ashkhas where  id>1000),1001)")
     End Sub
 
     Private Sub TextBox_name_khanevadeh_LostFocus(sender As Object, e As RoutedEventArgs) Handles TextBox_name_khanevadeh.LostFocus
