@@ -30,10 +30,12 @@ Public Class asnad_mandehdar
                     Else
                         If dasrasi_sabt_save(Me.Uid, new_value) = False Then
                             payam_msgbox("این امکان  برای شما تعریف نشده")
+                            CType(e.Row, System.Data.DataRowView).Item("tarikh") = old_value
                             Exit Sub
                         End If
                         If kontrol_tarikh_salmali(new_value) = False Then
                             msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 1)
+                            CType(e.Row, System.Data.DataRowView).Item("tarikh") = old_value
                             Exit Sub
                         End If
 
@@ -43,6 +45,7 @@ Public Class asnad_mandehdar
                             If CType(grid.CurrentItem, System.Data.DataRowView).Item("noe") <> 0 Then
 
                                 payam_msgbox("فقط اسناد دستی را میتوانید را تغییر تاریخ دهید . برای تغییر اسناد اتومات میتوانید تاریخ فاکتور های  فروش یا خرید یا دریافت و پرداخت را تغییر دهید. ")
+                                CType(e.Row, System.Data.DataRowView).Item("tarikh") = old_value
                                 Exit Sub
                             End If
                             ' The id is taken before the reload because renumbering can change the
@@ -64,7 +67,7 @@ Public Class asnad_mandehdar
                                 ' it.
                                 For index6 As Integer = 0 To grid.VisibleRowCount - 1
                                     If _id1 = grid.GetCellValue(index6, "id") Then
-                                        view.MoveFocusedRow(index6)
+                                        view.FocusedRowHandle = index6
                                         Exit For
                                     End If
 
@@ -76,6 +79,8 @@ Public Class asnad_mandehdar
                             Catch ex As Exception
                                 payam_msgbox("مشکل در تاریخ")
                             End Try
+                        Else
+                            CType(e.Row, System.Data.DataRowView).Item("tarikh") = old_value
                         End If
                     End If
                 End If
