@@ -28,6 +28,7 @@ Public Class asnad_tabdili_tala_ba_ril
     Dim tarikh_shomareh_old As String
     Dim _Content As Object
     Dim old_key As Key
+    Dim handlers_added As Boolean
 
     Public Sub New( )
         InitializeComponent()
@@ -35,12 +36,17 @@ Public Class asnad_tabdili_tala_ba_ril
     End Sub
 
     Private Sub page_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
-        AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
-        AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
-        AddHandler sabt.checbax1.Click, AddressOf sabt_Click
-        AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+        If Not handlers_added Then
+            AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            AddHandler sabt.checbax1.Click, AddressOf sabt_Click
+            AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+        End If
         shomareh.Focus()
-        AddHandler combo_tafzil1.SelectedIndexChanged, AddressOf ashkhas_SelectedIndexChanged
+        If Not handlers_added Then
+            AddHandler combo_tafzil1.SelectedIndexChanged, AddressOf ashkhas_SelectedIndexChanged
+            handlers_added = True
+        End If
         textbox_nerkh_roz_tala.Value = mazaneh_tala
 
 
@@ -123,6 +129,11 @@ Public Class asnad_tabdili_tala_ba_ril
             old_value = e.OldValue.ToString
             new_value = e.Value.ToString
             col_chang_name = e.Column.FieldName
+        ElseIf DBNull.Value.Equals(e.Value) = False Then
+            _Changing = True
+            old_value = ""
+            new_value = e.Value.ToString
+            col_chang_name = e.Column.FieldName
         End If
         Exit Sub
 NewRecord:
@@ -188,12 +199,12 @@ NewRecord:
             row_chang = view.FocusedRowHandle
 
             sabt.ischecked = CType(grid.CurrentItem, DataRowView)("sabt")
-            tarikh_persianDatePicker.Text = CType(grid.CurrentItem, DataRowView)("tarikh")
-            combo_moein.Text = CType(grid.CurrentItem, DataRowView)("moi_title")
-            combo_tafzil.Text = CType(grid.CurrentItem, DataRowView)("tafzil_1_name")
-            combo_sathe5.Text = CType(grid.CurrentItem, DataRowView)("tafzil_2_name")
-            combo_sathe6.Text = CType(grid.CurrentItem, DataRowView)("tafzil_3_name")
-            textbox_sharh.Text = CType(grid.CurrentItem, DataRowView)("sharh")
+            tarikh_persianDatePicker.Text = CType(grid.CurrentItem, DataRowView)("tarikh").ToString
+            combo_moein.Text = CType(grid.CurrentItem, DataRowView)("moi_title").ToString
+            combo_tafzil.Text = CType(grid.CurrentItem, DataRowView)("tafzil_1_name").ToString
+            combo_sathe5.Text = CType(grid.CurrentItem, DataRowView)("tafzil_2_name").ToString
+            combo_sathe6.Text = CType(grid.CurrentItem, DataRowView)("tafzil_3_name").ToString
+            textbox_sharh.Text = CType(grid.CurrentItem, DataRowView)("sharh").ToString
             textbox_debit.Text = CType(grid.CurrentItem, DataRowView)("debit").ToString
             textbox_credit.Text = CType(grid.CurrentItem, DataRowView)("credit").ToString
             shomareh_farei.Text = CType(grid.CurrentItem, DataRowView)("shomareh_sanad").ToString
@@ -203,7 +214,7 @@ NewRecord:
                 shomareh_farei.Text = CType(grid.CurrentItem, DataRowView)("shomareh").ToString
             End If
             shomareh_farei_old = Convert.ToInt32(shomareh_farei.Text)
-            tarikh_old = CType(grid.CurrentItem, DataRowView)("tarikh")
+            tarikh_old = CType(grid.CurrentItem, DataRowView)("tarikh").ToString
             Dim asnad_pish_namayesh_tree As Object
             asnad_pish_namayesh_tree = CType(grid.CurrentItem, DataRowView)("noe")
             If asnad_pish_namayesh_tree = 10 Or asnad_pish_namayesh_tree = 0 Or asnad_pish_namayesh_tree > 1000 Then
@@ -255,6 +266,7 @@ NewRecord:
     End Sub
 
     Private Sub _delete_kol_sanad()
+        If grid.CurrentItem Is Nothing Then Exit Sub
         If Not dasrasi_sabt_delete(Me.Uid, CType(grid.CurrentItem, DataRowView)("tarikh"), CType(grid.CurrentItem, DataRowView)("kod_hesabdar")) Then
             payam_msgbox("امکان حذف برای شما تعریف نشده")
             Exit Sub
@@ -326,7 +338,7 @@ NewRecord:
             End Using
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -882,7 +894,7 @@ NewRecord:
     End Sub
 
     Private Sub stack_vorod_data_1_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
                 faktor_badi()
                 Exit Sub
