@@ -93,11 +93,13 @@ Partial Public Class aval_doreh_bed_bes
         afzodan_record = True
         Try
             takdata_execute_table.sqlExecute(sql)
+            old_value = new_value
             ' The list is reloaded so debit and credit are recomputed from the stored bed_bes.
             grid.ItemsSource = takdata_execute_table.databasetable("select  case when bed_bes>0 then bed_bes else 0 end as debit ,case when bed_bes<=0 then abs(bed_bes) else 0 end as credit,* from  _avaldoreh_ashkhas_and_sayer ")
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)
+            new_value = old_value
         End Try
         ' Replacing ItemsSource loses the focused row, so the row focused before the save is
         ' focused again.
@@ -121,12 +123,16 @@ Partial Public Class aval_doreh_bed_bes
             Catch ex As Exception
                 _old_kod = "00"
             End Try
+            row_chang = e.RowHandle
+            old_value = Convert.ToString(e.OldValue)
             _id = CType(e.Row, DataRowView).Item("id")
             new_value = e.Value.ToString
             col_chang_name = e.Column.FieldName
             save_chang()
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
+            grid.SetCellValue(e.RowHandle, e.Column.FieldName, e.OldValue)
+            new_value = old_value
         End Try
     End Sub
 #Region "spin edit with keyboard"
