@@ -129,6 +129,8 @@ Public Class aval_doreh_bed_bes_tala
             End Try
             ' The id comes from the * part of the load query.
             _id = CType(e.Row, DataRowView).Item("id")
+            row_chang = e.RowHandle
+            old_value = Convert.ToString(e.OldValue)
             ' If the value is Nothing, this throws and the outer Catch skips the save.
             new_value = e.Value.ToString
             col_chang_name = e.Column.FieldName
