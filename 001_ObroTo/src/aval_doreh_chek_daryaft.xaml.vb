@@ -107,7 +107,7 @@ lablm:
 
     Private Sub grid_CurrentItemChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked = False Then
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
                 new_value = old_value
@@ -121,7 +121,7 @@ lablm:
 
     Private Sub grid_CurrentColumnChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked = False Then
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
                 new_value = old_value
@@ -156,12 +156,12 @@ lablm:
 
         Try
             Dim ii As Object = TryCast(grid.CurrentItem, DataRowView).Item("noe_daryaft")
-            Me.tarikhchek.Text = TryCast(grid.CurrentItem, DataRowView).Item("tarikh_ghabz_daryaft")
-            Me.sh_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("shomareh_chek")
-            Me.sh_jari_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("shomareh_jari")
-            Me.name_bank_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("bank_name")
-            Me.ril_chek.Text = Convert.ToDouble(TryCast(grid.CurrentItem, DataRowView).Item("ril"))
-            Me.tarikhchek.Text = TryCast(grid.CurrentItem, DataRowView).Item("tarikh_chek")
+            Me.tarikhchek.Text = TryCast(grid.CurrentItem, DataRowView).Item("tarikh_ghabz_daryaft").ToString()
+            Me.sh_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("shomareh_chek").ToString()
+            Me.sh_jari_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("shomareh_jari").ToString()
+            Me.name_bank_chek.Text = TryCast(grid.CurrentItem, DataRowView).Item("bank_name").ToString()
+            Me.ril_chek.Text = Convert.ToDouble(If(IsDBNull(TryCast(grid.CurrentItem, DataRowView).Item("ril")), 0, TryCast(grid.CurrentItem, DataRowView).Item("ril")))
+            Me.tarikhchek.Text = TryCast(grid.CurrentItem, DataRowView).Item("tarikh_chek").ToString()
         Catch ex As Exception
 
         End Try
@@ -271,7 +271,8 @@ lablm:
                 save_insert = True
 
             Else
-                save_insert = True
+                payam_msgbox("اطلاعات ذخیره نشد")
+                save_insert = False
             End If
         Catch ex As Exception
             payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
