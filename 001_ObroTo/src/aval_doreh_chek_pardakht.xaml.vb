@@ -112,7 +112,7 @@ x1:
     Private Sub grid_CurrentItemChanged(sender As System.Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+            If row_chang >= 0 And Not checbox_eslah.IsChecked.Value Then
 
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -127,7 +127,7 @@ x1:
     Private Sub grid_CurrentColumnChanged(sender As System.Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+            If view.FocusedRowHandle >= 0 And Not checbox_eslah.IsChecked.Value Then
 
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -258,6 +258,10 @@ x1:
             msgbox1("تاریخ چک بایستی بزرگتر از تاریخ شروع سال باشد", "", 0)
             Return False
         End If
+        If combo_pardakhtkonandeh2.SelectedValue Is Nothing Then
+            payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
+            Return False
+        End If
         bank = combo_pardakhtkonandeh2.SelectedValue.ToString
         kod_daryaft_konandeh = "999999"
 
@@ -314,7 +318,7 @@ x1:
             Return (True)
 
         Else
-            Return (True)
+            Return (False)
 
         End If
 
