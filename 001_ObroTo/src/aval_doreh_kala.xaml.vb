@@ -408,7 +408,7 @@ Partial Public Class aval_doreh_kala
             grid.ItemsSource = databasetable("select top(10) * from view_kharid() where  mojodi_aval_doreh=1 ORDER BY id DESC")
             Return True
         Else
-            Return True
+            Return False
         End If
     End Function
 
@@ -605,6 +605,7 @@ Partial Public Class aval_doreh_kala
         tabControl2.Content = Nothing
 
         tabControl4.Content = Nothing
+        tabControl5.Content = Nothing
         If tab_index = 0 Then
             tabControl1.Content = group_vorod
             group_fi.Visibility = Windows.Visibility.Collapsed
@@ -882,7 +883,7 @@ Partial Public Class aval_doreh_kala
     End Sub
 
     Private Sub GridView1_CustomColumnDisplayText(sender As Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If CType(e.Column, GridColumn).FieldName = "standard_vazn" Then
+        If CType(e.Column, GridColumn).FieldName = "standard_vazn" AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
     End Sub
@@ -987,9 +988,8 @@ Partial Public Class aval_doreh_kala
             End If
 
 
-            sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   " & _
-                       "('" & _codjavaher & "',1,0,0,0," & CType(grid.CurrentItem, DataRowView)("id") & ") ")
-            Dim id = tak_Data("select max(id) from javaher_sang").ToString
+            Dim id = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   " & _
+                       "('" & _codjavaher & "',1,0,0,0," & CType(grid.CurrentItem, DataRowView)("id") & ") ; select SCOPE_IDENTITY()").ToString
             chang_tekrar = True
             grid_sang.SetCellValue(rowhandle, "id", id)
             chang_tekrar = False
@@ -999,8 +999,13 @@ Partial Public Class aval_doreh_kala
                             CType(grid_sang.CurrentItem, DataRowView)("id").ToString
 
         Try
-            sqlExecute(strsvl)
+            tak_Data(strsvl)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            chang_tekrar = True
+            grid_sang.SetCellValue(rowhandle, CType(e.Column, GridColumn).FieldName, e.OldValue)
+            chang_tekrar = False
+            Return
         End Try
         If CType(e.Column, GridColumn).FieldName = "name_sang" Then
 
@@ -1035,9 +1040,8 @@ Partial Public Class aval_doreh_kala
             End If
 
 
-            sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   " & _
-                       "('" & _codjavaher & "',2,0,0,0," & CType(grid.CurrentItem, DataRowView)("id") & ") ")
-            Dim id = tak_Data("select max(id) from javaher_sang").ToString
+            Dim id = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   " & _
+                       "('" & _codjavaher & "',2,0,0,0," & CType(grid.CurrentItem, DataRowView)("id") & ") ; select SCOPE_IDENTITY()").ToString
             chang_tekrar = True
             grid_ojrat.SetCellValue(rowhandle, "id", id)
             chang_tekrar = False
@@ -1047,14 +1051,18 @@ Partial Public Class aval_doreh_kala
                             CType(grid_ojrat.CurrentItem, DataRowView)("id").ToString
 
         Try
-            sqlExecute(strsvl)
+            tak_Data(strsvl)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            chang_tekrar = True
+            grid_ojrat.SetCellValue(rowhandle, CType(e.Column, GridColumn).FieldName, e.OldValue)
+            chang_tekrar = False
             Return
         End Try
     End Sub
     Private Sub textbox_sharh_javaher_LostFocus(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
 
-        sqlExecute("update kala set sharh = N'" & Replace(Right(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  full_kod= '" & _codjavaher & "'  ")
+        sqlExecute("update kala set sharh = N'" & Replace(Left(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  full_kod= '" & _codjavaher & "'  ")
 
     End Sub
     Private Sub namayesh_javaher_form()
@@ -1147,10 +1155,11 @@ Partial Public Class aval_doreh_kala
             " dasteh_kala_id ='" & Right(Left(kod_groh_new_kala, 6), 3) & "' ),1))" & _
                    " ,'" & vahed_meghdari & "',N'" & Replace(name_kala, "'", "''") & "')"
             Try
-                sqlExecute(str_sql)
-                sqlExecute("update kala  set full_kod= (CONVERT([nvarchar](16),(format(CONVERT([int],[groh_kala_id]),'000')+format(CONVERT([int],[dasteh_kala_id]),'000'))+format(CONVERT([int],[kala_id]),'0000000000'))) where  isnull(full_kod,'')=''")
+                tak_Data(str_sql)
+                tak_Data("update kala  set full_kod= (CONVERT([nvarchar](16),(format(CONVERT([int],[groh_kala_id]),'000')+format(CONVERT([int],[dasteh_kala_id]),'000'))+format(CONVERT([int],[kala_id]),'0000000000'))) where  isnull(full_kod,'')=''")
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
             StackPanel_new_kala.Visibility = Windows.Visibility.Collapsed
             TextBox_new_kala.Text = ""
