@@ -21,9 +21,9 @@ Public Class aval_doreh_mojodi_bank
         Me.Uid = "موجودی اول دوره"
         ' Lists every bank (tafzil rows with tepe = 1) once, at 0, so banks with no opening
         ' voucher still appear. It adds each bank's net amount from the current year's opening
-        ' voucher, which is debit minus credit with a null credit counted as 0. For example,
+        ' voucher, which is debit minus credit with a null debit or credit counted as 0. For example,
         ' voucher rows of 500/null and 200/50 plus the 0 row give 650.
-        grid.ItemsSource = takdata_execute_table.databasetable("select kod,name,sum(debit) as debit  from ( SELECT dbo.tafzil.id as kod ,dbo.tafzil.name as name ,dbo.hesab_asnad_auto.debit-isnull(dbo.hesab_asnad_auto.credit,0) as debit FROM  dbo.hesab_asnad_auto LEFT OUTER JOIN  dbo.tafzil ON dbo.hesab_asnad_auto.tafzil_1 = dbo.tafzil.id  WHERE   (dbo.hesab_asnad_auto.moi_id = (SELECT        TOP (1) id  FROM  dbo.hesab_moi  WHERE  (sanad_auto = '241'))) AND (dbo.hesab_asnad_auto.noe = 10) AND  (dbo.hesab_asnad_auto.bayegani = '" & sal_mali & "')  union SELECT id,name,0 as debit FROM tafzil  where tepe =1  ) a group by name,kod  ")
+        grid.ItemsSource = takdata_execute_table.databasetable("select kod,name,sum(debit) as debit  from ( SELECT dbo.tafzil.id as kod ,dbo.tafzil.name as name ,isnull(dbo.hesab_asnad_auto.debit,0)-isnull(dbo.hesab_asnad_auto.credit,0) as debit FROM  dbo.hesab_asnad_auto LEFT OUTER JOIN  dbo.tafzil ON dbo.hesab_asnad_auto.tafzil_1 = dbo.tafzil.id  WHERE   (dbo.hesab_asnad_auto.moi_id = (SELECT        TOP (1) id  FROM  dbo.hesab_moi  WHERE  (sanad_auto = '241'))) AND (dbo.hesab_asnad_auto.noe = 10) AND  (dbo.hesab_asnad_auto.bayegani = '" & sal_mali & "')  union all SELECT id,name,0 as debit FROM tafzil  where tepe =1  ) a group by name,kod  ")
 
     End Sub
 
@@ -118,7 +118,9 @@ Public Class aval_doreh_mojodi_bank
                 _old_kod = "00"
             End Try
 
-            _id = CStr(CType(e.Row, DataRowView)("id"))
+            _id = CStr(CType(e.Row, DataRowView)("kod"))
+            row_chang = e.RowHandle
+            old_value = Convert.ToString(e.OldValue)
 
 
             ' A null value throws here and the outer handler drops the edit, so save_chang is not
