@@ -56,7 +56,7 @@ Public Class avaldoreh_ezafat_kosorat
         mojodi_asli = num(tak_Data(" select dbo.mojodi_kala('" & Replace(kodkala, "'", "''") & "','" & Replace(kodanbar, "'", "''") & "','" & sal_mali & "')").ToString)
         ' The default unit price is taken from the newest purchase of this item in the fiscal
         ' year.
-        ril.EditValue = tak_Data("select top 1 convert(money,isnull(arzesh_kol /isnull(tedad,0),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kodkala, "'", "''") & "' order by tarikh DESC ")
+        ril.EditValue = tak_Data("select top 1 convert(money,isnull(arzesh_kol /nullif(tedad,0),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kodkala, "'", "''") & "' order by tarikh DESC ")
 
         tedad.kod_kala = kodkala
         If vahed_andazeh_giri_dovom = True Then tedad_farei.kod_kala = tedad.kod_kala
@@ -227,7 +227,7 @@ Public Class avaldoreh_ezafat_kosorat
         End If
         Try
             cheng = True
-            mojodi.EditValue = tedad.EditValue + mojodi_asli
+            mojodi.EditValue = num(Convert.ToString(e.NewValue)) + mojodi_asli
         Catch ex As Exception
 
         End Try
@@ -409,6 +409,7 @@ Public Class avaldoreh_ezafat_kosorat
             End If
             Return True
         Catch ex As Exception
+            payam_msgbox("یکی از فیلد ها  تکمیل  نشده است") : Return False
         End Try
         Return True
     End Function
