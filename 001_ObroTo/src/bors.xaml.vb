@@ -170,6 +170,7 @@ Partial Public Class bors
             chart_taghir_rozareh()
             payam_msgbox(" سود سهامداران تا تاریخ" & tarikh & "  محاسبه گردید و سند تعدیلات سود و زیان سرمایه صادر شد .تاریخ های بعدی هم آپدیت شد")
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub afzodan_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan.Click
@@ -376,6 +377,7 @@ Partial Public Class bors
                     CType(printTool, IDisposable).Dispose()
 
                 End If
+                rprt.pic.Image.Dispose()
             End Try
         Catch ex As Exception
             payam_msgbox("برای چاپ لطفا از داخل گروه انتخاب بفرمایید")
