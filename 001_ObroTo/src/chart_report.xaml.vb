@@ -54,9 +54,9 @@ Public Class chart_report
             ' Shown only after every row is added; a failure above keeps it hidden.
             Me.chart1.Visibility = Windows.Visibility.Visible
         Catch x As Exception
-
+            msgbox1(x.Message, "پیام سیستم", 0)
         End Try
-        e.Handled = True
+        If e IsNot Nothing Then e.Handled = True
     End Sub
 
     Private Sub Button_Click_2(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
