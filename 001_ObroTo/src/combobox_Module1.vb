@@ -54,10 +54,10 @@ Module combobox_Module1
                         If s = " " Then
                             s_input = Replace(s_input, " ", "")
                             ' count_tekrar counts spaces seen, runs of spaces included, not words
-                            ' found. The opening bracket is written when it is 1.
+                            ' found. The opening bracket is written with the first word found.
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
@@ -95,7 +95,7 @@ Module combobox_Module1
                             s_input = Replace(s_input, " ", "")
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
@@ -128,7 +128,7 @@ Module combobox_Module1
                             s_input = Replace(s_input, " ", "")
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
@@ -161,7 +161,7 @@ Module combobox_Module1
                             s_input = Replace(s_input, " ", "")
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
@@ -195,7 +195,7 @@ Module combobox_Module1
                             s_input = Replace(s_input, " ", "")
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
@@ -225,7 +225,7 @@ Module combobox_Module1
                             s_input = Replace(s_input, " ", "")
                             count_tekrar += 1
                             If s_input > "" And Len(s_input) > 0 Then
-                                If count_tekrar = 1 Then
+                                If where = "" Then
                                     where = " ( name like  N'%" & s_input & "%'  "
                                 Else
                                     where = where & "   and  name like  N'%" & s_input & "%'   "
