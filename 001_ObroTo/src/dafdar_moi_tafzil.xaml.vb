@@ -37,7 +37,6 @@ Public Class dafdar_moi_tafzil
         ' Add any initialization after the InitializeComponent() call.
         Me.Uid = "دفاتر حساب"
         grid_jostejo.Width = 0
-        Call jostejo_name(name_hesab_daftar)
 
     End Sub
 
@@ -58,6 +57,7 @@ Public Class dafdar_moi_tafzil
         hesabha_shish_sathi.IsChecked = Convert.ToBoolean(takdata_execute_table.tak_Data("select top(1) hesabha_panj_sathi  from options "))
         hesabha_shish_sathi_Checked(Nothing, Nothing)
         Call data_treeview()
+        Call jostejo_name(name_hesab_daftar)
 
         start = False
     End Sub
@@ -523,8 +523,10 @@ Public Class dafdar_moi_tafzil
                 printTool.ShowRibbonPreviewDialog()
 
             End Using
+            report_hesab.XrPictureBox1.Image.Dispose()
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
 
         End Try
 
@@ -662,6 +664,7 @@ Public Class dafdar_moi_tafzil
             End If
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
 
         End Try
 
