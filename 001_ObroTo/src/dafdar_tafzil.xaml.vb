@@ -34,12 +34,13 @@ Public Class dafdar_tafzil
         Try
             ' Quotes are doubled so the name stays inside the SQL string literal.
             combo_tafzil.ItemsSource = takdata_execute_table.databasetable("Select  moi_title  as name  from  dbo.moinhaye_tafzili_moshakhas (N'" & Replace(name_hesab_daftar, "'", "''") & "' ) ").DefaultView
+            ' An account with no entries this year gives an empty list and an empty ledger.
+            If combo_tafzil.Items.Count = 0 Then Exit Try
             If name_hesab_moein > "" Then
                 combo_tafzil.SelectedValue = name_hesab_moein
                 namayesh(name_hesab_moein, name_hesab_daftar)
             Else
-                ' With no preset, the first entry is shown. An empty list makes SelectedValue
-                ' throw, and the Try above catches it.
+                ' With no preset, the first entry is shown.
                 combo_tafzil.SelectedIndex = 0
                 Dim moein As String = combo_tafzil.SelectedValue.ToString
                 namayesh(moein, name_hesab_daftar)
@@ -47,7 +48,7 @@ Public Class dafdar_tafzil
 
 
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -180,8 +181,10 @@ Public Class dafdar_tafzil
                 tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
                 tool.ShowRibbonPreviewDialog()
             End Using
+            rep.XrPictureBox1.Image.Dispose()
+            rep.Dispose()
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
