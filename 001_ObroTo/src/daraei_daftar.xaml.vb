@@ -28,7 +28,7 @@ Class daraei_daftar
             Dim soni = Mid(tarikh_roz_sal(), 6, 2)
             grid.FilterString = "mah='" & soni & "'"
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
