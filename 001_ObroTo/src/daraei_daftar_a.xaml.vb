@@ -28,9 +28,11 @@ Class daraei_daftar_a
         sqll = Replace(sqll, "sal_bayegani", sal_mali.ToString)
         sqll = Replace(sqll, "mah_bayegani", combo_mah.EditValue.ToString)
         Try
-            ' If the query fails, the grid keeps its previous rows and no message is shown.
+            ' If the query fails, the grid is cleared and the error message is shown.
             grid.ItemsSource = takdata_execute_table.databasetable(sqll).DefaultView
         Catch ex As Exception
+            grid.ItemsSource = Nothing
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
