@@ -70,7 +70,8 @@ Partial Public Class daraei_daftar_roznameh
                 grid.ItemsSource = databasetable(strsql).DefaultView
 
             Catch ex As Exception
-
+                grid.ItemsSource = Nothing
+                payam_msgbox(ex.Message)
             End Try
         End If
        
@@ -100,7 +101,8 @@ Partial Public Class daraei_daftar_roznameh
                 grid.ItemsSource = databasetable(strsql).DefaultView
 
             Catch ex As Exception
-
+                grid.ItemsSource = Nothing
+                payam_msgbox(ex.Message)
             End Try
         End If
 
@@ -129,7 +131,8 @@ Partial Public Class daraei_daftar_roznameh
                 grid.ItemsSource = databasetable(strsql).DefaultView
 
             Catch ex As Exception
-
+                grid.ItemsSource = Nothing
+                payam_msgbox(ex.Message)
             End Try
         End If
     End Sub
@@ -165,9 +168,13 @@ Partial Public Class daraei_daftar_roznameh
             ' The password is asked only once for the life of this control.
             ok_ramz = True
 
+            ' In the ledger views the row is a sum over several records, so only the journal view
+            ' is edited.
+            If noe <> 0 Then
+                payam_msgbox("اصلاح مبلغ فقط در دفتر روزنامه امکان پذیر است")
+                Exit Sub
+            End If
             id_rord = CType(grid.CurrentItem, DataRowView)("id").ToString
-            ' In the ledger views the row is a sum, so the edit or delete reaches only the record
-            ' with the largest id.
             bedehkar = CDbl(CType(grid.CurrentItem, DataRowView)("debit"))
             bestankar = CDbl(CType(grid.CurrentItem, DataRowView)("credit"))
             ' A row with a credit amount edits credit; any other row, including one with both
@@ -205,6 +212,7 @@ Partial Public Class daraei_daftar_roznameh
 
             grid.RefreshRow(view.FocusedRowHandle)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
