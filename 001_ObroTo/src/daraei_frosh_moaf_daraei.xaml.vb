@@ -46,6 +46,7 @@ Public Class daraei_frosh_moaf_daraei
         Dim row1 As System.Data.DataRowView
         Dim row_name1 As String
         row1 = CType(grid.CurrentItem, System.Data.DataRowView)
+        If row1 Is Nothing Then Exit Sub
         ' Requires a current row and a tafzil_1_name column in the prepared table.
         row_name1 = row1("tafzil_1_name").ToString
 
