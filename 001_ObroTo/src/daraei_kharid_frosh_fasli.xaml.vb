@@ -153,18 +153,21 @@ Public Class daraei_kharid_frosh_fasli
     ''' purchase values. The box text records which kind it was. Quarter rows carry no invoice, so
     ''' mode 0 does nothing.
     ''' </summary>
-    Private Sub grid_PreviewMouseDown(sender As Object, e As Input.MouseButtonEventArgs) Handles grid.PreviewMouseDown
+    Private Sub grid_PreviewMouseUp(sender As Object, e As Input.MouseButtonEventArgs) Handles grid.PreviewMouseUp
         If noe = 0 Then
         Else
 
 
-            If CType(grid.CurrentItem, DataRowView)("noe").ToString = "فروش" Then
-                shomareh_factor_frosh = CType(grid.CurrentItem, DataRowView)("fasl")
+            ' On mouse-up the grid has already moved to the clicked row, so CurrentItem is that row.
+            Dim satr As DataRowView = TryCast(grid.CurrentItem, DataRowView)
+            If satr Is Nothing Then Exit Sub
+            If satr("noe").ToString = "فروش" Then
+                shomareh_factor_frosh = satr("fasl")
                 ' An invoice spans several rows, and the date is taken from one of them.
                 tarikh_factor_frosh = tak_Data("select top(1) tarikh_frosh from frosh where  bayegani='" & sql_matn(sal_mali) & "' and frosh_shomareh_factor='" & sql_matn(shomareh_factor_frosh) & "'")
                 wind_nemoneh_box.Text = "فروش"
             Else
-                shomareh_factor_kharid = CType(grid.CurrentItem, DataRowView)("fasl")
+                shomareh_factor_kharid = satr("fasl")
                 tarikh_factor_kharid = tak_Data("select top(1) tarikh from kharid where  bayegani='" & sql_matn(sal_mali) & "' and shomareh_factor='" & sql_matn(shomareh_factor_kharid) & "'")
                 wind_nemoneh_box.Text = "خرید"
             End If
