@@ -125,7 +125,9 @@ Partial Public Class daryaft_form
 
 
         Catch ex As Exception
-            ' Any failure stops the update, so fields not yet reached still show the previous row.
+            ' Any failure stops the update, so fields not yet reached still show the previous row;
+            ' the user is told. With no current row (empty or cleared grid) there is nothing to show.
+            If grid.CurrentItem IsNot Nothing Then payam_msgbox("اطلاعات ردیف انتخاب شده کامل نمایش داده نشد : " & ex.Message)
             Exit Sub
         End Try
     End Sub
