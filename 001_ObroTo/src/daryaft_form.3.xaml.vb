@@ -48,7 +48,7 @@ Partial Public Class daryaft_form
         Dim mablagh_takhfif_ezafeh As Double
         Dim soal_takhfif As String
 
-        If ril_takhfif.Text > ril_ezafeh.Text Then takhfif = True
+        If StoredProcedures.num(ril_takhfif.Text) > StoredProcedures.num(ril_ezafeh.Text) Then takhfif = True
         If RTrim(Trim(ril_ezafeh.Text)) = "" Then ril_ezafeh.Text = "0"
         If takhfif = True Then
             mablagh_takhfif_ezafeh = -CDbl(ril_takhfif.Text)
@@ -332,7 +332,7 @@ Partial Public Class daryaft_form
             Return True
         End If
 
-        Return True
+        Return False
 
     End Function
 
@@ -394,7 +394,7 @@ Partial Public Class daryaft_form
             Exit Sub
         End Try
 
-        msgbox1("", "امکان حذف کلی وجود ندارد . برای حذف رکورد ها  به صورت حذف  تک به تک  رکوردها اقدام  شود ", 1)
+        msgbox1("امکان حذف کلی وجود ندارد . برای حذف رکورد ها  به صورت حذف  تک به تک  رکوردها اقدام  شود ", "", 1)
 
 
     End Sub
