@@ -113,13 +113,13 @@ Partial Public Class daryaft_form
 
     Private Sub ril_varizi_KeyDown(sender As Object, e As KeyEventArgs) Handles ril_varizi.KeyDown
         If e.Key = Input.Key.Return Then
-            afzodan.Focus()
+            afzodan1.Focus()
         End If
     End Sub
 
     Private Sub ril_chek_KeyDown(sender As Object, e As KeyEventArgs) Handles ril_chek.KeyDown
         If e.Key = Input.Key.Return Then
-            afzodan.Focus()
+            afzodan2.Focus()
         End If
     End Sub
 
@@ -384,7 +384,11 @@ Partial Public Class daryaft_form
         Else
             hm = "آيا مايليد دریافتها ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
-        If Not sabt.ischecked Then
+        ' Only the user's click asks; the posting that runs when the receipt is left
+        ' (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso MessageBox.Show(hm, "پیام سیستم", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
         End If
 
         Dim sql As String
@@ -455,6 +459,9 @@ Partial Public Class daryaft_form
     Private Sub namayesh_motalebat_tala_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles namayesh_motalebat_tala.MouseDown
 
         Dim s_h As String = payam_kod_bedehkaran_tala()
+        If s_h > "" Then
+            combo_ashkhas1.value_combo = s_h
+        End If
 
     End Sub
 
