@@ -267,7 +267,7 @@ Partial Public Class daryaft_form
         If e.Key = Key.Enter And new_record = False Then
             keybd_event(9, 0, 0, 0)
         End If
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
 
             If e.Key = Key.Left Then
                 faktor_badi()
