@@ -167,6 +167,11 @@ Partial Public Class daryaft_form
         ' returns to the first invoice.
         Me.combo_shomareh.SelectedIndex = 0
 
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
