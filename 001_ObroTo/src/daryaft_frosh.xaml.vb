@@ -82,6 +82,7 @@ Public Class daryaft_frosh
             jam_factor = item.ItemArray(4)
 
         Next
+        rilnaghdi_EditValueChanged(rilnaghdi, Nothing)
 
     End Sub
     Private Sub select_factor()
@@ -149,7 +150,7 @@ Public Class daryaft_frosh
             Else
 
                 ' If the next number is missing, this falls back to the nearest higher number in
-                ' the fiscal year. If none exists, the date stays empty and nothing reloads.
+                ' the fiscal year. If none exists, the last loaded pair is restored and nothing reloads.
                 shomareh_factor.Text = tak_Data("select frosh_shomareh_factor from frosh where bayegani='" & sal_mali & "' and frosh_shomareh_factor>'" & sql_text(shomareh_factor.Text) & "' order by frosh_shomareh_factor  ")
 
                 tarikh1.text = tak_Data("select tarikh_frosh from frosh where bayegani='" & sal_mali & "' and frosh_shomareh_factor='" & sql_text(shomareh_factor.Text) & "'")
@@ -160,6 +161,9 @@ Public Class daryaft_frosh
                     select_factor()
                     sh = shomareh_factor.Text
                     tar = tarikh1.text
+                Else
+                    shomareh_factor.Text = sh
+                    tarikh1.text = tar
                 End If
             End If
         Catch ex As Exception
@@ -193,6 +197,9 @@ Public Class daryaft_frosh
                     select_factor()
                     sh = shomareh_factor.Text
                     tar = tarikh1.text
+                Else
+                    shomareh_factor.Text = sh
+                    tarikh1.text = tar
                 End If
             End If
         Catch ex As Exception
@@ -233,11 +240,18 @@ Public Class daryaft_frosh
     End Sub
 
     Private Sub butt_eslah_Click(sender As Object, e As RoutedEventArgs) Handles butt_eslah.Click
-        ' tar is the date the invoice was loaded with. The procedure runs only when the user
+        ' tar is the date the invoice was loaded or last saved with. The procedure runs only when the user
         ' changed it, and it receives both the old and new dates.
         If Not (tarikh1.text = tar) Then
 
             sqlExecute_output("exec dbo.taghir_tarikh_frosh '" & sal_mali & "','" & sh & "','" & sql_text(tar) & "','" & sql_text(tarikh1.text) & "'")
+            ' The procedure may refuse the date (its error is only shown), so tar follows only when
+            ' the invoice is no longer under the old date.
+            Try
+                If tak_Data("select count(*) from frosh where bayegani=@sal and frosh_shomareh_factor=@sh and tarikh_frosh=@tar", New SqlClient.SqlParameter("@sal", sal_mali), New SqlClient.SqlParameter("@sh", sh), New SqlClient.SqlParameter("@tar", tar)) = "0" Then tar = tarikh1.text
+            Catch ex As Exception
+                payam_msgbox(ex.Message)
+            End Try
 
         End If
 
