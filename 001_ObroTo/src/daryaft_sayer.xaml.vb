@@ -99,7 +99,7 @@ Partial Public Class daryaft_sayer
                 group_combo33.Visibility = Windows.Visibility.Collapsed
 
 
-                noe_enteghal = TabControl1.SelectedIndex
+                noe_enteghal = k
 
                 combo_hesab_parkhat_konandeh_SelectedIndexChanged1(Nothing, Nothing)
 
@@ -616,6 +616,11 @@ Partial Public Class daryaft_sayer
         End Try
 
 
+        If sabt_mojaz() = False Then
+            button_enteghal_Click(Nothing, Nothing)
+            Return
+        End If
+
         takdata_execute_table.sqlExecute("delete hesab_asnad_auto where tarikh ='" & tarikh_ & "' and shomareh_update ='" & shomareh_ & "' and atf=6313999 " _
                         & "and (id =" & bed_ & " or id=" & bes_ & ")")
 
@@ -626,6 +631,15 @@ Partial Public Class daryaft_sayer
         data_grid()
 
     End Sub
+
+    Private Function sabt_mojaz() As Boolean
+        If dasrasi_user.dasrasi_sabt_save(Uid, tarikh_persianDatePicker.text) = False Then Return False
+        If combo_name_daryaft_konandeh.Text = "" Or combo_name_pardakht_konandeh.Text = "" Then Return False
+        If kontrol_tarikh_salmali(tarikh_persianDatePicker.text) = False Then Return False
+        If mablagh_enteghal.EditValue <= 0 Then Return False
+        If tarikh_persianDatePicker.text < "0001/01/01" Then Return False
+        Return True
+    End Function
 
     Private Sub combo_name_daryaft_konandeh_LostFocus(sender As Object, e As RoutedEventArgs) Handles combo_name_daryaft_konandeh.LostFocus
         sharh_saz()
@@ -662,9 +676,9 @@ Partial Public Class daryaft_sayer
                 combo_name_daryaft_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bed").ToString
                 combo_name_pardakht_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bes").ToString
 
-                sharh_sanad.Text = CType(e.NewItem, DataRowView)("sharh")
+                sharh_sanad.Text = grid.GetCellValue(view.FocusedRowHandle, "sharh")
 
-                mablagh_enteghal.EditValue = CType(e.NewItem, DataRowView)("jam")
+                mablagh_enteghal.EditValue = grid.GetCellValue(view.FocusedRowHandle, "jam")
 
                 tarikh_persianDatePicker.text = tarikh_bed
                 button_eslah.IsEnabled = True
@@ -684,9 +698,9 @@ Partial Public Class daryaft_sayer
                 combo_name_daryaft_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_2_bed").ToString
                 combo_name_pardakht_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bes").ToString
 
-                sharh_sanad.Text = CType(e.NewItem, DataRowView)("sharh")
+                sharh_sanad.Text = grid.GetCellValue(view.FocusedRowHandle, "sharh")
 
-                mablagh_enteghal.EditValue = CType(e.NewItem, DataRowView)("jam")
+                mablagh_enteghal.EditValue = grid.GetCellValue(view.FocusedRowHandle, "jam")
 
                 tarikh_persianDatePicker.text = tarikh_bed
                 button_eslah.IsEnabled = True
@@ -708,9 +722,9 @@ Partial Public Class daryaft_sayer
                 combo_name_daryaft_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bed").ToString
                 combo_name_pardakht_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bes").ToString
 
-                sharh_sanad.Text = CType(e.NewItem, DataRowView)("sharh")
+                sharh_sanad.Text = grid.GetCellValue(view.FocusedRowHandle, "sharh")
 
-                mablagh_enteghal.EditValue = CType(e.NewItem, DataRowView)("jam")
+                mablagh_enteghal.EditValue = grid.GetCellValue(view.FocusedRowHandle, "jam")
 
                 tarikh_persianDatePicker.text = tarikh_bed
                 button_eslah.IsEnabled = True
@@ -737,9 +751,9 @@ Partial Public Class daryaft_sayer
             combo_name_pardakht_konandeh.value_combo = grid.GetCellValue(view.FocusedRowHandle, "tafzil_1_bes").ToString
 
 
-            sharh_sanad.Text = CType(e.NewItem, DataRowView)("sharh")
+            sharh_sanad.Text = grid.GetCellValue(view.FocusedRowHandle, "sharh")
 
-            mablagh_enteghal.EditValue = CType(e.NewItem, DataRowView)("jam")
+            mablagh_enteghal.EditValue = grid.GetCellValue(view.FocusedRowHandle, "jam")
         Catch ex As Exception
         End Try
 
@@ -885,7 +899,7 @@ Partial Public Class daryaft_sayer
                 Dim daraei_maliat_ As Double = tak_Data("select  isnull(daraei_maliat,0.06) FROM options")
                 Dim daraei_avarez_ As Double = tak_Data("select  isnull(daraei_avarez,0.3) FROM options")
                 ghardad_pardakht_form_.ril_na_khales = round_adad((maloo_) / ((100 + (daraei_maliat_ * 100) + (daraei_avarez_ * 100))) * 100)
-                ghardad_pardakht_form_.tarikhpardakht = _tarikh
+                ghardad_pardakht_form_.tarikhpardakht = tarikh_persianDatePicker.text
                 ghardad_pardakht_form_.sharh_pardakht = CType(grid.CurrentItem, DataRowView)("sharh")
                 Dim NewIsoWind_ As New Win_Nemoneh
                 NewIsoWind_.user_control = ghardad_pardakht_form_
