@@ -64,10 +64,10 @@ Partial Public Class data_navigator
             ' Acts only on Enter with non-empty text. Non-numeric input makes Convert throw, and
             ' the empty Catch leaves focus unchanged.
             If e.Key = System.Windows.Input.Key.Enter And goTextBox.Text > "" Then
-                ' The box holds a 1-based row number. Values above VisibleRowCount - 1 are
+                ' The box holds a 1-based row number. Values above VisibleRowCount are
                 ' rewritten to that value before the -1 below.
-                If Convert.ToInt32(goTextBox.Text) > grid_name.VisibleRowCount - 1 Then
-                    goTextBox.Text = (Convert.ToInt32(grid_name.VisibleRowCount) - 1).ToString
+                If Convert.ToInt32(goTextBox.Text) > grid_name.VisibleRowCount Then
+                    goTextBox.Text = Convert.ToInt32(grid_name.VisibleRowCount).ToString
                 End If
                 view_name.MoveFocusedRow(Convert.ToInt32(goTextBox.Text) - 1)
                 select_recoed()
@@ -123,20 +123,26 @@ Partial Public Class data_navigator
     End Sub
 
     Private Sub data_navigator_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
-        ' These handlers take no parameters. VB relaxed delegate conversion lets them match the
-        ' event signatures.
+        ' The handlers match the event signatures exactly, so that Unloaded can remove them.
         AddHandler _grid_name.SelectedItemChanged, AddressOf _grid_name_SelectedItemChanged
         AddHandler _grid_name.ItemsSourceChanged, AddressOf _grid_name_ItemsSourceChanged
     End Sub
 
+    Private Sub data_navigator_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+        If _grid_name IsNot Nothing Then
+            RemoveHandler _grid_name.SelectedItemChanged, AddressOf _grid_name_SelectedItemChanged
+            RemoveHandler _grid_name.ItemsSourceChanged, AddressOf _grid_name_ItemsSourceChanged
+        End If
+    End Sub
 
-    Private Sub _grid_name_ItemsSourceChanged()
+
+    Private Sub _grid_name_ItemsSourceChanged(ByVal sender As Object, ByVal e As ItemsSourceChangedEventArgs)
         ' When a new data source is bound, the last row gets focus and the buttons are recomputed.
         view_name.MoveLastRow()
         select_recoed()
     End Sub
 
-    Private Sub _grid_name_SelectedItemChanged()
+    Private Sub _grid_name_SelectedItemChanged(ByVal sender As Object, ByVal e As SelectedItemChangedEventArgs)
         Try
             Dim selectedIndex As Integer = view_name.FocusedRowHandle
             Dim res As Integer = grid_name.VisibleRowCount
