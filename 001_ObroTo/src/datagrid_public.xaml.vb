@@ -29,7 +29,7 @@ Public Class datagrid_public
         End If
     End Sub
     Private Sub grid_CustomColumnDisplayText(sender As Object, e As CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If e.Column.FieldType.Name = "Decimal" Then
+        If e.Column.FieldType.Name = "Decimal" AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
         grid.Visibility = Windows.Visibility.Visible
