@@ -77,6 +77,7 @@ Public Class eslah_kharid_frosh
 
             End If
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -159,8 +160,9 @@ Public Class eslah_kharid_frosh
                 'frosh
                 Dim b As String = tak_Data("select arzesh_roz_tala from frosh where id='" & _id & "'")
                 If b > 0 Then
-                    If _name_fild = "tedad" Then sqlExecute("update frosh set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
-                    If _name_fild = "vazn" Then
+                    If _name_fild = "tedad" Then
+                        sqlExecute("update frosh set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                    ElseIf _name_fild = "vazn" Then
                         sqlExecute("update frosh set arzesh_kol=(((arzesh_kol-ojrat_ril)/vazn)*" & ril.EditValue & ")+((ojrat_ril/vazn) * " & ril.EditValue & ")  " & " , ojrat_ril = ((ojrat_ril/vazn) * " & ril.EditValue & ") ,standard_vazn= standard_vazn/vazn*" & ril.EditValue & ", vazn=" & ril.EditValue & "  where id='" & _id & "'")
                     ElseIf _name_fild = "ojrat_ril" Then
                         sqlExecute("update frosh set arzesh_kol=arzesh_kol-ojrat_ril + " & ril.EditValue & ", ojrat_ril = " & ril.EditValue & "  where id='" & _id & "'")
