@@ -29,6 +29,7 @@ Partial Public Class form_asnad
     Dim _Content As Object
     Private old_key As Key
     Private eslah_ejbari As Integer = 0
+    Private handlers_added As Boolean = False
 
     Public Sub New()
 
@@ -41,14 +42,19 @@ Partial Public Class form_asnad
     End Sub
 
     Private Sub page_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
-        AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
-        AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
-        AddHandler sabt.checbax1.Click, AddressOf sabt_Click
-        AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
-        AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
+        If Not handlers_added Then
+            AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            AddHandler sabt.checbax1.Click, AddressOf sabt_Click
+            AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+            AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
+        End If
         tarikh_persianDatePicker.mah_roz = True
         shomareh.Focus()
-        AddHandler combo_tafzil.SelectedIndexChanged, AddressOf ashkhas_SelectedIndexChanged
+        If Not handlers_added Then
+            AddHandler combo_tafzil.SelectedIndexChanged, AddressOf ashkhas_SelectedIndexChanged
+            handlers_added = True
+        End If
         combo_kol.noe_tafzil = 1
         combo_kol.sql_data_String = "SELECT  dbo.hesab_kol.id + '>' + dbo.hesab_kol.kol_title AS name, dbo.hesab_kol.id FROM  dbo.hesab_kol  "
         combo_kol.SelectedIndex = 0
@@ -241,6 +247,7 @@ Partial Public Class form_asnad
             End If
             If bedehkar = bestankar Then
                 bedehkar = 0
+                bestankar = 0
             End If
             Dim shomareh_muqat As Integer = num_Integer(shomareh_farei.Text)
 
@@ -348,7 +355,7 @@ Partial Public Class form_asnad
 
             End If
         Catch ex As Exception
-
+            Exit Sub
 
         End Try
 
@@ -412,7 +419,7 @@ Partial Public Class form_asnad
 
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -962,7 +969,7 @@ Partial Public Class form_asnad
             keybd_event(VK_TAB, 0, 0, 0)
         End If
 
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
                 faktor_badi()
                 Exit Sub
@@ -1369,6 +1376,8 @@ Partial Public Class form_asnad
                                                                Try
                                                                    sqlExecute(ss)
                                                                Catch ex As Exception
+                                                                   payam_msgbox(ex.Message)
+                                                                   Exit Sub
                                                                End Try
 
                                                                sqlExecute(
