@@ -74,15 +74,16 @@ Partial Public Class form_asnad_pardakhtani
             Dim sqll As String
 
             ' The update and the procedure share one Try, so if the update throws the procedure is
-            ' skipped, and neither error is shown.
+            ' skipped, and the error is shown. The update runs through tak_Data, which passes the
+            ' error on; sqlExecute would swallow it.
             sqll = "update pardakht set tarikh_pass_chek= ''  where id = " & kodd
             Try
-                sqlExecute(sqll)
+                tak_Data(sqll)
 
                 sqll = "exec dbo.update_asnad_pardakhtani_pass_shodeh 3," & kodd
                 sqlExecute(sqll)
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
             End Try
 
             If noe = 0 Then grid.ItemsSource = databasetable("select * from dbo.asnad_pardakhtani()")
@@ -244,9 +245,10 @@ Partial Public Class form_asnad_pardakhtani
             sqll = "update pardakht set tarikh_pass_chek= '" & tarikh.Replace("'", "''") & "',sharh='برگشت '+sharh   where id = " & kodd
             Try
 
-                sqlExecute(sqll)
+                tak_Data(sqll)
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
 
             If noe = 0 Then
@@ -306,9 +308,10 @@ Partial Public Class form_asnad_pardakhtani
             sqll = "update pardakht set tarikh_pass_chek= '" & tarikh.Replace("'", "''") & "'   where id = " & kodd
             Try
 
-                sqlExecute(sqll)
+                tak_Data(sqll)
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
 
 
