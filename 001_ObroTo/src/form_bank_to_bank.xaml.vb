@@ -72,7 +72,7 @@ Public Class form_bank_to_bank
             payam_msgbox("اطلاعات از بانک " & bank_az.Text & " به بانک  " & bank_to.Text & "منتقل گردید")
 
         Catch ex As Exception
-            payam_msgbox(ex.Message)
+            Throw
         End Try
 
     End Sub
