@@ -30,6 +30,8 @@ Partial Public Class frosh_form_tala
         Try
             takdata_execute_table.sqlExecute(str)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
         ' Removes only rows of this invoice whose total is exactly 0; this runs before rounding,
         ' so a total such as 0.4 is kept and then rounded to 0.
@@ -37,6 +39,8 @@ Partial Public Class frosh_form_tala
         Try
             takdata_execute_table.sqlExecute(str)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
 
 
@@ -45,6 +49,8 @@ Partial Public Class frosh_form_tala
         Try
             takdata_execute_table.sqlExecute(str)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
 
 
@@ -160,8 +166,9 @@ Partial Public Class frosh_form_tala
     End Sub
     Private Sub _delete_kol_factor()
         Dim y, valuefield As String
-        ' Unlike the single-line delete, this check is not wrapped, so it needs a current grid
-        ' row.
+        ' Unlike the single-line delete, this check is not wrapped; without a current grid row
+        ' it leaves silently.
+        If grid.CurrentItem Is Nothing Then Exit Sub
         If dasrasi_user.dasrasi_sabt_delete(Uid, CStr(CType(grid.CurrentItem, DataRowView).Item("tarikh_frosh")), CStr(StoredProcedures.num(CType(grid.CurrentItem, DataRowView).Item("kod_hesabdar").ToString()))) = False Then
             payam_msgbox("امکان حذف برای شما تعریف نشده")
             Exit Sub
@@ -190,8 +197,11 @@ Partial Public Class frosh_form_tala
                     Dim i As Integer, j As String
                     Dim str As String
                     ' The grid still shows the deleted lines until the reload below, so their gold
-                    ' items are read from it here.
+                    ' items are read from it here; lines with noe_frosh 7, 8 or none (NULL fails the
+                    ' NOT IN) were kept and are skipped.
                     For i = 0 To grid.VisibleRowCount - 1
+                        Dim noe_frosh_satr As String = System.Convert.ToString(grid.GetCellValue(i, "noe_frosh")).Trim()
+                        If noe_frosh_satr = "7" Or noe_frosh_satr = "8" Or noe_frosh_satr = "" Then Continue For
                         If grid.GetCellValue(i, "arzesh_roz_tala").ToString > "" And grid.GetCellValue(i, "sharh_kala_dar_in_kharid").ToString > "" Then
 
                             str = "select top(1) id  FROM  dbo.kharid " _
