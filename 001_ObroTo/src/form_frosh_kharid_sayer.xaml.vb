@@ -107,7 +107,7 @@ Public Class form_frosh_kharid_sayer
                 Exit Sub
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
             Exit Sub
         End Try
 
@@ -120,6 +120,7 @@ Public Class form_frosh_kharid_sayer
                     takdata_execute_table.sqlExecute("update frosh_kharid_sayer set sharh= '" & Replace(sharh1, "'", "''") & "' where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=1 ")
                 Else
                     sharh1 = ComboBox_1.Text
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=1 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
                                                  " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 1 & "','" & Replace(sharh1, "'", "''") & "')")
                 End If
@@ -132,6 +133,7 @@ Public Class form_frosh_kharid_sayer
 
 
                     sharh2 = ComboBox_2.Text
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=2 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
             " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 2 & "','" & Replace(sharh2, "'", "''") & "')")
                 End If
@@ -144,6 +146,7 @@ Public Class form_frosh_kharid_sayer
                 Else
                     sharh3 = ComboBox_3.Text
 
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=3 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
              " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 3 & "','" & Replace(sharh3, "'", "''") & "')")
                 End If
@@ -156,6 +159,7 @@ Public Class form_frosh_kharid_sayer
                 Else
                     sharh4 = ComboBox_4.Text
 
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=4 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
              " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 4 & "','" & Replace(sharh4, "'", "''") & "')")
                 End If
@@ -168,6 +172,7 @@ Public Class form_frosh_kharid_sayer
                 Else
                     sharh5 = ComboBox_5.Text
 
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=5 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
          " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 5 & "','" & Replace(sharh5, "'", "''") & "')")
                 End If
@@ -180,6 +185,7 @@ Public Class form_frosh_kharid_sayer
                 Else
                     sharh6 = darsad.Text
 
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=6 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
                    " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 6 & "','" & Replace(sharh6, "'", "''") & "')")
                 End If
@@ -192,6 +198,7 @@ Public Class form_frosh_kharid_sayer
                 Else
                     sharh7 = ril.Text
 
+                    takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and shomareh='" & shomareh_sanad & "'  and noe_form='" & noe_form & "' and noe_groh=7 ")
                     takdata_execute_table.sqlExecute("insert into frosh_kharid_sayer (bayegani,shomareh,noe_form,noe_groh,sharh) " & _
          " VALUES ('" & sal_mali & "','" & shomareh_sanad & "','" & noe_form & "','" & 7 & "','" & Replace(sharh7, "'", "''") & "')")
                 End If
@@ -230,7 +237,9 @@ Public Class form_frosh_kharid_sayer
     End Sub
     Private Sub grid_update()
         Try
-            grid.ItemsSource = takdata_execute_table.databasetable("SELECT a.noe, MAX(a.noe_name) AS noe_name, a.shomareh," & _
+            ' databasetable hides every error behind an empty table, so the adapter fills here.
+            Dim jadval As New DataTable
+            Dim adapter As New SqlClient.SqlDataAdapter("SELECT a.noe, MAX(a.noe_name) AS noe_name, a.shomareh," & _
  " MAX(a.sharh1) AS sharh1, MAX(a.sharh2) AS sharh2, MAX(a.sharh3) AS sharh3, MAX(a.sharh4) AS sharh4," & _
  " MAX(a.sharh5) AS sharh5, MAX(a.sharh6)  AS sharh6, MAX(a.sharh7) AS sharh7, " & _
  " ( max(jamha.jam) * MAX(CASE WHEN a.noe_groh = 6 THEN a.sharh6 ELSE '' END))/100 AS sharh6_1" & _
@@ -247,10 +256,13 @@ Public Class form_frosh_kharid_sayer
  " (SELECT 1 AS noe, SUM(arzesh_kol) AS jam, shomareh_factor  FROM dbo.kharid WHERE (bayegani = '" & sal_mali & "')  GROUP BY shomareh_factor " & _
  " UNION ALL SELECT 2 AS noe, SUM(arzesh_kol) AS jam, frosh_shomareh_factor FROM dbo.frosh WHERE (bayegani = '" & sal_mali & "') GROUP BY frosh_shomareh_factor " & _
  " UNION ALL SELECT 3 AS noe, SUM(debit) AS jam, shomareh_update FROM dbo.hesab_asnad_auto WHERE (bayegani = '" & sal_mali & "')  GROUP BY shomareh_update) AS jamha ON a.shomareh = jamha.shomareh_factor " & _
- " AND a.noe = jamha.noe GROUP BY a.noe, a.shomareh having a.noe='" & _noe_form & "'")
+ " AND a.noe = jamha.noe GROUP BY a.noe, a.shomareh having a.noe='" & _noe_form & "'", Module_conection.ConnectionString)
+            adapter.Fill(jadval)
+            grid.ItemsSource = jadval
 
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -336,6 +348,11 @@ Public Class form_frosh_kharid_sayer
 
         If e.Key = Key.Delete Then
             If grid.CurrentItem Is Nothing Then Exit Sub
+            If dasrasi_user.dasrasi_sabt_eslah("فروش", tarikh_roz_sal, id_user.ToString()) = False Then
+                payam_msgbox("امکان برگشت ثبت برای شما تعریف نشده")
+                Exit Sub
+            End If
+            If MessageBox.Show("آیا از حذف اطلاعات اطمینان دارید؟", "", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then Exit Sub
             Dim noe = DirectCast(grid.CurrentItem, System.Data.DataRowView)("noe")
             Dim shomareh = DirectCast(grid.CurrentItem, System.Data.DataRowView)("shomareh")
             takdata_execute_table.sqlExecute("delete frosh_kharid_sayer where bayegani='" & sal_mali & "' and  shomareh='" & shomareh & "' and  noe_form ='" & noe & "'")
