@@ -63,7 +63,7 @@ Dim start As Boolean = True
                 grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.kart_anbar_table('" & id_kala_asli & "','" & kod_anbar_kart_anbar & "','" & tarikh_persianDatePicker.Text & "','" & noe_hesabdari & "')")
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
 
 
@@ -166,7 +166,7 @@ Dim start As Boolean = True
         Dim id_kala_asli As String = takdata_execute_table.tak_Data("select isnull((SELECT TOP(1) kod_kala  FROM tabdili  where bayegani='" & sal_mali & "' and kod_tabdili =" & kod_kala & ")," & kod_kala & ")")
        
 
-        grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.kart_anbar_table('" & id_kala_asli & "','" & combo_noe_anbar.SelectedValue & "','" & tarikh_persianDatePicker.Text & "','" & noe_hesabdari & "')")
+        grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.kart_anbar_table('" & id_kala_asli & "','" & combo_noe_anbar.SelectedValue & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "','" & noe_hesabdari & "')")
         combo_ask.SelectedValue = kod_kala
     End Sub
     Private Sub form_kart_anbar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
