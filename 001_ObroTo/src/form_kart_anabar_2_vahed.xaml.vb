@@ -209,8 +209,12 @@ Public Class form_kart_anabar_2_vahed
             payam_msgbox("در فهرست جاری به نام انبار ذخیره شد")
 
         Catch ex As Exception
-            view.ExportToXls(CurDir() & "\" & "anbar.xlsx")
-            payam_msgbox("در فهرست جاری به نام انبار ذخیره شد")
+            Try
+                view.ExportToXlsx(CurDir() & "\" & "anbar.xlsx")
+                payam_msgbox("در فهرست جاری به نام انبار ذخیره شد")
+            Catch ex2 As Exception
+                payam_msgbox(ex2.Message)
+            End Try
         End Try
     End Sub
     Private Sub namayesh_menu_asli()
@@ -286,7 +290,7 @@ Public Class form_kart_anabar_2_vahed
             Exit Sub
         End If
         Try
-            If sender.SelectedItem = Nothing Then
+            If sender.SelectedItem Is Nothing Then
                 Exit Sub
             End If
 
@@ -343,7 +347,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id")
             Dim new_value_double As Double = CDbl(new_value)
             Dim meghdar_joz As Double = CDbl(grid.GetCellValue(row_chang, "tedad_joz_bed"))
-            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & ((new_value_double * vahed_farei_tedad_kol) + meghdar_joz) & " where id=" & id)
+            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_joz_bed" And grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -351,7 +355,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id")
             Dim meghdar_kol = CDbl(grid.GetCellValue(row_chang, "tedad_kol_bed"))
             Dim new_value_double As Double = CDbl(new_value)
-            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & (meghdar_kol * vahed_farei_tedad_kol + new_value_double) & " where id=" & id)
+            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_kol_bes" And Not grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -359,7 +363,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id") - 9000000000
             Dim new_value_double As Double = CDbl(new_value)
             Dim meghdar_joz As Double = CDbl(grid.GetCellValue(row_chang, "tedad_joz_bes"))
-            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & ((new_value_double * vahed_farei_tedad_kol) + meghdar_joz) & " where id=" & id)
+            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_joz_bes" And Not grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -368,7 +372,7 @@ Public Class form_kart_anabar_2_vahed
             Dim meghdar_kol = CDbl(grid.GetCellValue(row_chang, "tedad_kol_bes"))
             Dim new_value_double As Double = CDbl(new_value)
 
-            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & (meghdar_kol * vahed_farei_tedad_kol + new_value_double) & " where id=" & id)
+            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
     End Sub
 
