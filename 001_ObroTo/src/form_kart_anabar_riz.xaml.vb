@@ -46,7 +46,7 @@ Public Class form_kart_anbar_riz
                 grid.ItemsSource = takdata_execute_table.databasetable("select  row,convert(money,ril_frosh/NULLIF(tedad_sader,0)) as fi_frosh, case when  noe=1 and kod_hesab =3 then 33  when name =N'موجودی اول دوره' then 44 when  noe=2 and kod_hesab =3 then 23 when  kod_hesab<1000 then 23 else noe end as noe, kart_anbar_table_riz_1.id, tarikh, shomareh, tedad_aval, garam_aval, ril_aval, tedad_vared, garam_vared, ril_vared, tedad_sader, garam_sader, ril_sader, ril_frosh, tedad_mandeh, garam_mandeh, ril_mandeh, sood_zian,bargasht, kod_hesab, tarikh_asli, ayar,dbo.tafzil_hesab.name  from dbo.kart_anbar_table_riz('" & fu_kod & "','" & kod_anbar_kart_anbar & "','" & tarikh_persianDatePicker.Text & "','" & noe_hesabdari & "')  AS kart_anbar_table_riz_1   LEFT OUTER JOIN   dbo.tafzil_hesab ON kart_anbar_table_riz_1.kod_hesab = dbo.tafzil_hesab.id  ").DefaultView
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
         Else
             Dim mycls = New Class_date
@@ -120,7 +120,7 @@ Public Class form_kart_anbar_riz
         Dim fu_kod As String
         fu_kod = takdata_execute_table.tak_Data("select isnull((SELECT TOP(1) kod_kala  FROM tabdili  where bayegani='" & sal_mali & "' and kod_tabdili =" & kod & ")," & kod & ")")
         grid.ItemsSource = takdata_execute_table.databasetable(
-           "select  row,convert(money,ril_frosh/NULLIF(tedad_sader,0)) as fi_frosh,case when  noe=1 and kod_hesab =3 then 33  when name =N'موجودی اول دوره' then 44 when  noe=2 and kod_hesab =3 then 23 when  kod_hesab<1000 then 23 else noe end as noe, kart_anbar_table_riz_1.id, tarikh, shomareh, tedad_aval, garam_aval, ril_aval, tedad_vared, garam_vared, ril_vared, tedad_sader, garam_sader, ril_sader, ril_frosh, tedad_mandeh, garam_mandeh, ril_mandeh, sood_zian,bargasht, kod_hesab, tarikh_asli, ayar,dbo.tafzil_hesab.name  from dbo.kart_anbar_table_riz('" & fu_kod & "','" & combo_noe_anbar.SelectedValue & "','" & tarikh_persianDatePicker.Text & "','" & noe_hesabdari & "')  AS kart_anbar_table_riz_1   LEFT OUTER JOIN " &
+           "select  row,convert(money,ril_frosh/NULLIF(tedad_sader,0)) as fi_frosh,case when  noe=1 and kod_hesab =3 then 33  when name =N'موجودی اول دوره' then 44 when  noe=2 and kod_hesab =3 then 23 when  kod_hesab<1000 then 23 else noe end as noe, kart_anbar_table_riz_1.id, tarikh, shomareh, tedad_aval, garam_aval, ril_aval, tedad_vared, garam_vared, ril_vared, tedad_sader, garam_sader, ril_sader, ril_frosh, tedad_mandeh, garam_mandeh, ril_mandeh, sood_zian,bargasht, kod_hesab, tarikh_asli, ayar,dbo.tafzil_hesab.name  from dbo.kart_anbar_table_riz('" & fu_kod & "','" & combo_noe_anbar.SelectedValue & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "','" & noe_hesabdari & "')  AS kart_anbar_table_riz_1   LEFT OUTER JOIN " &
            "  dbo.tafzil_hesab ON kart_anbar_table_riz_1.kod_hesab = dbo.tafzil_hesab.id  ").DefaultView
         combo_ask.SelectedValue = kod
     End Sub
