@@ -32,6 +32,7 @@ Class form_khadamat
             sqlExecute(sql)
         Catch ex As Exception
             payam_msgbox(ex.Message)
+            Return
         End Try
 
         msgbox1("کلیه اطلاعات خرید - فروش - دریافت ها - پرداخت ها - اسناد حسابداری سال مالی    " & sal_mali & "حذف شد", "پیام سیستم", 0)
@@ -190,8 +191,8 @@ Class form_khadamat
             ' Error 233 shows no message and leaves ok_backup as the caller set it, so no success
             ' message appears. Error 3201 is the server being unable to open the backup file,
             ' which leads to the folder permission instructions.
-            If CType(ex, SqlClient.SqlException).Number = 233 Then
-            ElseIf CType(ex, SqlClient.SqlException).Number = 3201 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 233 Then
+            ElseIf TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 3201 Then
                 payam_msgbox("دسترسی به فولدر  مورد نظر برای  کپی فایل  وجود ندارد" + Chr(13) + "روی فولدر مورد نظر  رفته و با راست کلیک تنظیمات زیر را انجام دهید" + Chr(13) + "Properties > Securety > Edit     Chang ->    Users (نام یوزر) = Full Control     Apply -> ")
                 ok_backup = False
             Else
@@ -226,6 +227,7 @@ Class form_khadamat
         ' An empty result or "backup" is treated as no file chosen.
         If path_file = "" Or path_file = "backup" Then Return
 
+        Dim oDbConnection1 As SqlClient.SqlConnection = Nothing
         Try
 
             ' SINGLE_USER WITH ROLLBACK IMMEDIATE drops other sessions and rolls back their open
@@ -234,7 +236,6 @@ Class form_khadamat
             Dim Str_sql_rest As String = " ALTER DATABASE  [" + test_database.name_file + "] SET SINGLE_USER with ROLLBACK IMMEDIATE " + _
                                           "USE [master] RESTORE DATABASE [" + test_database.name_file + "] FROM  DISK = N'" + Replace(path_file, "'", "''") + "' WITH  FILE = 1,  NOUNLOAD,  REPLACE,  STATS = 5 "
 
-            Dim oDbConnection1 As SqlClient.SqlConnection
             oDbConnection1 = New SqlClient.SqlConnection(ConnectionString)
             Dim oDbCommand As New SqlClient.SqlCommand(Str_sql_rest, oDbConnection1)
             oDbCommand.CommandTimeout = 100000
@@ -271,8 +272,9 @@ Class form_khadamat
             End If
         Catch ex As Exception
             payam_msgbox(ex.Message)
+            If oDbConnection1 IsNot Nothing Then oDbConnection1.Dispose()
             Try
-
+                sqlExecute("USE [master] ALTER DATABASE [" + test_database.name_file + "] SET MULTI_USER ")
             Catch ex3 As Exception
                 msgbox1("مشکل در برگشت اطلاعات از فایل بک آپ", "", 1)
             End Try
@@ -497,7 +499,7 @@ Class form_khadamat
         sqlExecute("update frosh set sabt_hesabdari ='false' where  bayegani='" & sal_mali & "' and tarikh_frosh>='" & sho_sal & "'")
 
         sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and  noe =3 and tarikh>='" & sho_sal & "'")
-        sqlExecute("update daryaft set sabt ='false' where  dbo.tarikh_in_salmali(isnull(tarikh_vagozari ,''))='true' or  dbo.tarikh_in_salmali(isnull(tarikh_vosul_vagozari ,''))='true' or tarikh_ghabz_daryaft>='" & sho_sal & "' ")
+        sqlExecute("update daryaft set sabt ='false' where  dbo.tarikh_in_salmali(isnull(tarikh_vagozari ,''))='true' or  dbo.tarikh_in_salmali(isnull(tarikh_vosul_vagozari ,''))='true' or (tarikh_ghabz_daryaft>='" & sho_sal & "' and dbo.tarikh_in_salmali(isnull(tarikh_ghabz_daryaft ,''))='true') ")
 
         sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "'  and  noe in (31,32) and tarikh>='" & sho_sal & "'")
 
