@@ -47,9 +47,15 @@ Partial Public Class form_kharid
                                     Dim str As String = "update kharid set tarikh='" + sql_matn(tarikh_persianDatePicker.text) + "',shomareh_factor= '" + sql_matn(shomareh.Text) + "'   where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & sql_matn(tarikh_old) & "' and shomareh_factor= '" & sql_matn(shomareh_old) & "' and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
 
                                     Try
-                                        sqlExecute(str)
+                                        ' sqlExecute hides every error, so tak_Data runs it and the failure reaches the catch.
+                                        takdata_execute_table.tak_Data(str)
                                     Catch ex As Exception
-
+                                        shomareh.Text = shomareh_old
+                                        tarikh_persianDatePicker.text = tarikh_old
+                                        ' The rows stay under the old key: post them there again.
+                                        sabt_faktor()
+                                        msgbox1(ex.Message, "", 0)
+                                        Return
                                     End Try
                                     ' Only automatic entries of the current fiscal year with code
                                     ' 333 follow the invoice.
