@@ -74,7 +74,7 @@ Partial Public Class form_kharid
                         ' to save it again.
                         Return False
                     Else
-                        comboashkhas.Text = grid.CurrentItem("kharidar_name")
+                        comboashkhas.Text = grid.CurrentItem("frosher_name")
                     End If
                 End If
             End If
@@ -106,7 +106,7 @@ Partial Public Class form_kharid
                 ' trigger the type-change prompt.
                 If checbox_eslah.IsChecked = True And noe_factor = 9 Then
                     noe_factor = 3
-                    Type_tasvieh_local = 9
+                    Type_tasvieh_local = 3
                 End If
                 ' The type-change prompt appears only when noe_hesabdari is 0.
                 If checbox_eslah.IsChecked = True And noe_factor <> Type_tasvieh_local And Module_dadeha.noe_hesabdari = 0 Then
@@ -201,7 +201,7 @@ Partial Public Class form_kharid
             Dim akharin_fi_kharid As Double = 0
             Dim fi_standard As Double = 0
             Try
-                akharin_fi_kharid = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) PERCENT arzesh_kol / ISNULL(tedad, 0) AS fi FROM dbo.kharid  WHERE  (bayegani = '" & sql_matn(sal_mali) & "') AND (kod_kala = '" & sql_matn(txt_kod_kala) & "') and kod_noe_kharid=3 and isnull(nahveh_tasvieh,0)<>13  ORDER BY id DESC),0)")
+                akharin_fi_kharid = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) arzesh_kol / NULLIF(tedad, 0) AS fi FROM dbo.kharid  WHERE  (bayegani = '" & sql_matn(sal_mali) & "') AND (kod_kala = '" & sql_matn(txt_kod_kala) & "') and kod_noe_kharid=3 and isnull(nahveh_tasvieh,0)<>13  ORDER BY id DESC),0)")
             Catch ex As Exception
                 akharin_fi_kharid = 0
             End Try
@@ -264,7 +264,7 @@ Partial Public Class form_kharid
                 grid_update()
                 Return True
             Else
-                Return True
+                Return False
             End If
         End If
 
@@ -294,6 +294,10 @@ Partial Public Class form_kharid
 
     Private Sub _delete()
 
+        If sabt.ischecked = True Then
+            payam_msgbox("برای حذف یا تغییر بایستی فاکتور را از ثبت خارج نماپید ")
+            Exit Sub
+        End If
         Dim dastrasi As Boolean
         Try
             ' Rights are checked against the current row's date and kod_sandoghdar. Any error,
