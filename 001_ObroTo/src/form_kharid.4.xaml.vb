@@ -50,9 +50,9 @@ Partial Public Class form_kharid
         Dim arzesh_bargashti_jadid As Double
 
 
-        ' Returns are refused while sabt is checked, and the user is pointed to deleting the row
+        ' Returns are refused while sabt is unchecked, and the user is pointed to deleting the row
         ' instead.
-        If sabt.ischecked = True Then
+        If sabt.ischecked = False Then
             msgbox1(" این کالا ثبت نشده است , در صورت تمایل  به برگشت خرید , شما میتواند رکورد را حذف کنید", "پیام سیستم", 0)
         Else
 
@@ -102,7 +102,7 @@ Partial Public Class form_kharid
                 ' = fi_kharid * ent and the return date, and the original keeps the rest. For
                 ' example, with tedad 10, fi_kharid 5000 and ent 3, the copy holds 3 and 15000,
                 ' and the original drops to 7 with arzesh_kol reduced by 15000.
-                If ((ent) > 0) And (Not ent = tedad.EditValue) Then
+                If ((ent) > 0) And (ent < tedad.EditValue) Then
                     arzesh_bargashti_jadid = round_adad((DirectCast(Grid.CurrentItem, DataRowView)!fi_kharid) * ent)
                     Dim arzesh_jadid As Double = (DirectCast(Grid.CurrentItem, DataRowView)!arzesh_kol) - arzesh_bargashti_jadid
                     sqlexecute("insert kharid SELECT  kod_noe_kharid, tarikh, shomareh_factor, kod_froshandeh, shomareh_factor_froshandeh, nahveh_tasvieh, shomareh_sanad, sabt_hesabdari, bayegani, barcode_froshandeh, barcode_kala, mojodi_aval_doreh, maliat,   kod_anbardar, kod_sandoghdar, kod_hesabdar, tarikh_eslah, kod_eslah_konandeh, kod_anbar, kod_kala, sharh_kala_dar_in_kharid, vazn, '" & ent & "' as tedad, ayar_tala, standard_vazn, ojrat_ril, ojrat_darsad_tala, arzesh_roz_tala, " & "'" & arzesh_bargashti_jadid & "' as arzesh_kol, kod_javaher, darsad_sood, pish_farz_1_frosh, kharid_ba_tala,'" & Replace(timavali, "'", "''") & "' as tarikh_bargasht, darsad_arzesh_amani, arzesh_bargashti, sahm_digaran, tolidi, kodjavaher, darsad_takhfif, kod_bed_bes_va_raygan, noe_ashkhas, fild_baz FROM  kharid where id='" & (DirectCast(Grid.CurrentItem, DataRowView)!id) & "'")
@@ -280,6 +280,12 @@ Partial Public Class form_kharid
         Else
             sql1 = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
+        ' Only the user's click asks; the posting that runs when the invoice is left
+        ' (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(sql1, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
+        End If
         If sabt.ischecked = True Then sabt_faktor()
 
         ' To unpost, the flag is cleared on the same rows that posting marks, except that
@@ -309,6 +315,7 @@ Partial Public Class form_kharid
         Try
             If not_chage Then Exit Sub
             Dim t As Double = tedad.EditValue
+            If t = 0 Then Exit Sub
             ' The unit price is derived from the total, for example arzesh 12000 with tedad 4
             ' gives fi 3000. Conversion errors are swallowed and leave fi as it was.
             fi.EditValue = arzesh.EditValue / t
@@ -326,8 +333,9 @@ Partial Public Class form_kharid
             If tab_index = 4 Then
                 Dim t As Double = tedad.EditValue
                 Dim dvalue As Double = Convert.ToDouble(e.NewValue)
-                not_chage = False
+                not_chage = True
                 arzesh.EditValue = dvalue * t
+                not_chage = False
             End If
         Catch ex As Exception
 
@@ -339,8 +347,9 @@ Partial Public Class form_kharid
         Try
             If tab_index = 4 Then
                 Dim dvalue As Double = Convert.ToDouble(e.NewValue)
-                not_chage = False
+                not_chage = True
                 arzesh.Text = (fi.EditValue * dvalue).ToString
+                not_chage = False
             End If
         Catch ex As Exception
 
