@@ -56,6 +56,7 @@ Partial Public Class form_kharid
             End If
 
         Catch ex As Exception
+            msgbox1(ex.Message, "پیام سیستم")
         End Try
     End Sub
     Private Sub namayesh_menu_asli()
@@ -64,7 +65,7 @@ Partial Public Class form_kharid
     End Sub
     Private Sub group_grid_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Group_grid.PreviewKeyDown
         If sabt.ischecked Then Exit Sub
-        If e.Key = Key.Delete And del_record.IsEnabled And (CType(grid.CurrentColumn, GridColumn).Name <> "fild_sharh_kala_dar_in_kharid") Then _delete()
+        If e.Key = Key.Delete AndAlso del_record.IsEnabled AndAlso grid.CurrentColumn IsNot Nothing AndAlso (CType(grid.CurrentColumn, GridColumn).Name <> "fild_sharh_kala_dar_in_kharid") Then _delete()
     End Sub
     Private Sub chap_barcode()
         Dim map_report_barcode As New print_barcode
@@ -83,8 +84,7 @@ Partial Public Class form_kharid
         Using tool As New ReportPrintTool(map_report_barcode)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             ' Invoke the Print Preview form.
-            tool.ShowRibbonPreviewDialog()
-            tool.ShowRibbonPreview(UserLookAndFeel.Default)
+            tool.ShowRibbonPreviewDialog(UserLookAndFeel.Default)
 
         End Using
 
@@ -179,14 +179,15 @@ Partial Public Class form_kharid
             sabt.ischecked = False
             If combo_noe_anbar.SelectedIndex < 0 Then combo_noe_anbar.SelectedIndex = 0
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم")
+            Exit Sub
         End Try
         combo_noe_anbar.SelectedValue = control_anbar
         Me.tarikh_persianDatePicker.t_mah.Focus()
         keybd_event(CUInt(System.Windows.Forms.Keys.Tab), Nothing, Nothing, Nothing)
         Me.tab_control_1.SelectedIndex = 0
         combokala.Text = ""
-        Me.comboashkhas.Text = ""
+        If Not (name_hesab_daftar > "") Then Me.comboashkhas.Text = ""
     End Sub
 
     Private Sub shomareh_KeyDown(sender As Object, e As KeyEventArgs) Handles shomareh.KeyDown
@@ -253,7 +254,7 @@ Partial Public Class form_kharid
 
 
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم")
         End Try
 
     End Sub
