@@ -159,7 +159,7 @@ Partial Public Class form_kharid
 		' The last unit price comes from the newest purchase of this item from a supplier with
 		' code above 1000 and nahveh_tasvieh 0. The fraction is truncated, for example 1250000 /
 		' 50 = 25000. The price is 0 when there is no such purchase.
-		Dim p As String = "select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / isnull(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(combokala.value_combo, "'", "''") & "') and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)"
+		Dim p As String = "select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / nullif(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(combokala.value_combo, "'", "''") & "') and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)"
 		Dim fi As Double = tak_Data(p)
 
 		' With noe_faaliat 9 the price goes to the currency box instead of fi.
