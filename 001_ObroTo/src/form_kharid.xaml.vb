@@ -103,13 +103,19 @@ Partial Public Class form_kharid
             End If
 
             ' Single quotes are doubled so the id stays inside the SQL string literal.
-            Me.TextBox_daraei.Text = takdata_execute_table.tak_Data("select  kontrol_kod_daraei from ashkhas where id='" & Replace(Me.comboashkhas.value_combo, "'", "''") & "'")
-            Me.TextBox_ask.Text = takdata_execute_table.tak_Data("select image_kod from ashkhas where id='" & Replace(comboashkhas.value_combo(), "'", "''") & "'")
-            Me.label_mob.Content = takdata_execute_table.tak_Data("select mobile_1 from ashkhas where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
-            Me.label_mob.ToolTip = takdata_execute_table.tak_Data("select address from ashkhas where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
-
+            Dim daraei As String = takdata_execute_table.tak_Data("select  kontrol_kod_daraei from ashkhas where id='" & Replace(Me.comboashkhas.value_combo, "'", "''") & "'")
+            Dim ask As String = takdata_execute_table.tak_Data("select image_kod from ashkhas where id='" & Replace(comboashkhas.value_combo(), "'", "''") & "'")
+            Dim mob As String = takdata_execute_table.tak_Data("select mobile_1 from ashkhas where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
+            Dim adres As String = takdata_execute_table.tak_Data("select address from ashkhas where id='" & Replace(comboashkhas.value_combo, "'", "''") & "'")
             ' isnull turns "no note found" into 0, which hides the note icon.
-            If takdata_execute_table.tak_Data("select isnull((select top(1) id from yaddasht where kod='" & Replace(Me.comboashkhas.value_combo, "'", "''") & "'),0)") > "0" Then
+            Dim yaddasht As String = takdata_execute_table.tak_Data("select isnull((select top(1) id from yaddasht where kod='" & Replace(Me.comboashkhas.value_combo, "'", "''") & "'),0)")
+
+            Me.TextBox_daraei.Text = daraei
+            Me.TextBox_ask.Text = ask
+            Me.label_mob.Content = mob
+            Me.label_mob.ToolTip = adres
+
+            If yaddasht > "0" Then
                 Me.image_yaddasht.Visibility = Windows.Visibility.Visible
             Else
                 Me.image_yaddasht.Visibility = Windows.Visibility.Hidden
@@ -120,7 +126,7 @@ Partial Public Class form_kharid
             name_hesab_daftar = Me.comboashkhas.Text
             kode_hesab_daftar = Me.comboashkhas.value_combo
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -133,6 +139,7 @@ Partial Public Class form_kharid
         view.AllowEditing = True
         view.NavigationStyle = GridViewNavigationStyle.Cell
         checbox_eslah.Visibility = Windows.Visibility.Collapsed
+        RemoveHandler Me.tedad.text_asli.EditValueChanging, AddressOf Me.tedad_EditValueChanging
         AddHandler Me.tedad.text_asli.EditValueChanging, AddressOf Me.tedad_EditValueChanging
 
         comboashkhas.add_item = True
@@ -145,6 +152,10 @@ Partial Public Class form_kharid
 
         ' One handler covers both Checked and Unchecked, and clicking the label counts as clicking
         ' the box.
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
@@ -156,6 +167,7 @@ Partial Public Class form_kharid
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
 
 
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf jq
         AddHandler comboashkhas.SelectedIndexChanged, AddressOf jq
 
         image_frosh.Visibility = Windows.Visibility.Collapsed
@@ -178,7 +190,8 @@ Partial Public Class form_kharid
                     grid_SelectedItemChanged(Nothing, Nothing)
                 Catch ex As Exception
                 End Try
-                ' This exit leaves start True, so a later Loaded opens the same invoice again.
+                ' start is cleared before this exit, so a later Loaded keeps the current invoice.
+                start = False
                 Exit Sub
             End If
             ' noe_namayesh 0 opens a blank invoice; any other value shows the last one.
