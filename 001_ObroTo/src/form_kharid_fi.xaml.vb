@@ -50,7 +50,7 @@ Partial Public Class form_kharid_fi
             ' is ojrat_ril / vazn + ojrat_darsad_tala × arzesh_roz_tala. NULLIF turns a zero cost
             ' into NULL instead of a divide error. Only this year's rows with retail > 0 and a
             ' ratio below 100 are touched.
-            sqlExecute("update kharid set darsad_sood =( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END),0)  where bayegani='" & sal_mali & "' and  pish_farz_1_frosh>0     and   ( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE (arzesh_kol / tedad) * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE (arzesh_kol / tedad) * (1) END),0) <100")
+            sqlExecute("update kharid set darsad_sood =( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END),0)  where bayegani='" & sal_mali & "' and  pish_farz_1_frosh>0     and   ( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE (arzesh_kol / nullif(tedad, 0)) * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE (arzesh_kol / nullif(tedad, 0)) * (1) END),0) <100")
         Catch ex As Exception
 
         End Try
@@ -72,7 +72,7 @@ Partial Public Class form_kharid_fi
         ' last purchase year is before sal_mali − 1. The third part adds second-barcode rows,
         ' whose frosher_name literal is what save_chang checks. All parts skip codes starting with
         ' 999.
-        grid.ItemsSource = databasetable("select * from dbo.ghimat_gozari_kalaha('', 0) where left(kod_kala,3)<>'999'       union all SELECT 1,'" & tarikh_roz & "',0,'ندارد','ندارد','1','0',full_kod  ,'',barcode,tafzil_hesab_2.name ,tafzil_hesab_3.name,kala.name ,vahed_meghdari_1.name,darsad_sood,kala.ril,0,[image_kod],0,0,0,isnull(fi_hamkar,0),isnull(fi_karkhaneh,0) from  kala   LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_3 ON kala.groh_kala_id  = tafzil_hesab_3.id LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_2 ON kala.dasteh_kala_id  = tafzil_hesab_2.id LEFT OUTER JOIN  dbo.vahed_meghdari  AS vahed_meghdari_1 ON kala.vahed_meghdari  = vahed_meghdari_1.id   where left(full_kod,3) <> '999' and  full_kod  in (Select kod_kala  FROM dbo.kharid GROUP BY kod_kala HAVING (MAX(bayegani) < N'" & sal_mali & "'-1))  union all SELECT 1,'" & tarikh_roz & "',0,'بارکدجدید','ندارد','1','0',full_kod  ,'',barcode,tafzil_hesab_2.name ,tafzil_hesab_3.name,kala.name ,vahed_meghdari_1.name,darsad_sood,kala.ril,0,[image_kod],0,0,0,isnull(fi_hamkar,0),isnull(fi_karkhaneh,0) from kala_2_barcode('" & new_ril_in_barcode_dovom & "') as kala   LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_3 ON kala.groh_kala_id  = tafzil_hesab_3.id LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_2 ON kala.dasteh_kala_id  = tafzil_hesab_2.id LEFT OUTER JOIN  dbo.vahed_meghdari  AS vahed_meghdari_1 ON kala.vahed_meghdari  = vahed_meghdari_1.id  ")
+        grid.ItemsSource = databasetable("select * from dbo.ghimat_gozari_kalaha('', 0) where left(kod_kala,3)<>'999'       union all SELECT 1,'" & tarikh_roz & "',0,'ندارد','ندارد','1','0',full_kod  ,'',barcode,tafzil_hesab_2.name ,tafzil_hesab_3.name,kala.name ,vahed_meghdari_1.name,darsad_sood,kala.ril,0,[image_kod],0,0,0,isnull(fi_hamkar,0),isnull(fi_karkhaneh,0) from  kala   LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_3 ON kala.groh_kala_id  = tafzil_hesab_3.id LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_2 ON kala.dasteh_kala_id  = tafzil_hesab_2.id LEFT OUTER JOIN  dbo.vahed_meghdari  AS vahed_meghdari_1 ON kala.vahed_meghdari  = vahed_meghdari_1.id   where left(full_kod,3) <> '999' and  full_kod  in (Select kod_kala  FROM dbo.kharid GROUP BY kod_kala HAVING (MAX(bayegani) < N'" & sal_mali & "'-1))  union all SELECT 1,'" & tarikh_roz & "',0,N'بارکدجدید','ندارد','1','0',full_kod  ,'',barcode,tafzil_hesab_2.name ,tafzil_hesab_3.name,kala.name ,vahed_meghdari_1.name,darsad_sood,kala.ril,0,[image_kod],0,0,0,isnull(fi_hamkar,0),isnull(fi_karkhaneh,0) from kala_2_barcode('" & new_ril_in_barcode_dovom & "') as kala   LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_3 ON kala.groh_kala_id  = tafzil_hesab_3.id LEFT OUTER JOIN  dbo.tafzil_hesab AS tafzil_hesab_2 ON kala.dasteh_kala_id  = tafzil_hesab_2.id LEFT OUTER JOIN  dbo.vahed_meghdari  AS vahed_meghdari_1 ON kala.vahed_meghdari  = vahed_meghdari_1.id  ")
     End Sub
     Private Sub view_CellValueChanged(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) _
     Handles view.CellValueChanged
@@ -134,7 +134,7 @@ Partial Public Class form_kharid_fi
         Dim barcode_jadid As Boolean
         ' Rows carrying this label come from kala_2_barcode. Their edits also go to
         ' kala_new_barcode.
-        If grid.GetCellValue(CInt(row_chang), "frosher_name").ToString = "بارکدجديد" Then
+        If grid.GetCellValue(CInt(row_chang), "frosher_name").ToString = "بارکدجدید" Then
             barcode_jadid = True
         End If
         If col_chang_name > "" Then
@@ -144,7 +144,7 @@ Partial Public Class form_kharid_fi
                     ' An entry below 100 against a retail price above 1000 is read as a percentage
                     ' off retail. For example, retail 20000 with 10 entered gives 20000 − 2000 =
                     ' 18000, which replaces the entry.
-                    If new_value < "100" And grid.GetCellValue(CInt(row_chang), "pish_farz_1_frosh").ToString > "1000" Then
+                    If IsNumeric(new_value) AndAlso IsNumeric(grid.GetCellValue(CInt(row_chang), "pish_farz_1_frosh").ToString) AndAlso Convert.ToDouble(new_value) < 100 AndAlso Convert.ToDouble(grid.GetCellValue(CInt(row_chang), "pish_farz_1_frosh").ToString) > 1000 Then
                         new_value = grid.GetCellValue(CInt(row_chang), "pish_farz_1_frosh").ToString - (grid.GetCellValue(CInt(row_chang), "pish_farz_1_frosh").ToString * (new_value / 100))
                         grid.SetCellValue(CInt(row_chang), col_chang_name, new_value)
                         Call grid.RefreshRow(CInt(row_chang))
@@ -239,9 +239,9 @@ Partial Public Class form_kharid_fi
                     If new_value = "" Then
                         new_value = "0"
                     End If
-                    ' The partial match on barcode or item code counts as a clash. The '0'
+                    ' An equal barcode or item code counts as a clash. The '0'
                     ' comparison makes an empty or "0" entry skip the check.
-                    If tak_Data("select sum(1) from dbo.kala_search()  where  '" & sql_matn(new_value) & "'>'0' and ( barcode  like N'%" & sql_matn(new_value) & "%'   or  full_kod  like N'%" & sql_matn(new_value) & "%' ) ") > "0" Then
+                    If tak_Data("select sum(1) from dbo.kala_search()  where  '" & sql_matn(new_value) & "'>'0' and ( barcode = N'" & sql_matn(new_value) & "'   or  full_kod = N'" & sql_matn(new_value) & "' ) ") > "0" Then
                         If msgbox_eslah(" این بارکد قبلا برای کالای دیگری استفاده شده است . آیا مایلید که این بارکد را به این کالا اختصاص دهید  ؟ ", MessageBoxButton.YesNo, "حذف و جایگزینی بارکد") = MessageBoxResult.Yes Then
                             ' The barcode is cleared from every other holder before it is
                             ' assigned. Running this after the assignment below would wipe the new
@@ -375,9 +375,15 @@ Partial Public Class form_kharid_fi
         Try
 
 
-            sqlExecute("update kharid set darsad_sood =( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END),0)  where bayegani='" & sal_mali & "' and  pish_farz_1_frosh>0   and   ( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE (arzesh_kol / tedad) * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE (arzesh_kol / tedad) * (1) END),0) <100")
+            ' sqlExecute hides every error, so the update runs here and a failure reaches the catch.
+            Using con As New SqlClient.SqlConnection(Module_conection.ConnectionString)
+                Dim cmd As New SqlClient.SqlCommand("update kharid set darsad_sood =( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE  dbo.fi_ghabl_az_takhfif(kharid.arzesh_kol,darsad_takhfif,kod_bed_bes_va_raygan,tedad)  * (1) END),0)  where bayegani='" & sal_mali & "' and  pish_farz_1_frosh>0   and   ( pish_farz_1_frosh- CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)  ELSE (arzesh_kol / nullif(tedad, 0)) * (1) END)  )/NULLIF(CONVERT(money, CASE WHEN arzesh_roz_tala > 0 THEN ((ojrat_ril / vazn) + (ojrat_darsad_tala * arzesh_roz_tala)) * (1)   ELSE (arzesh_kol / nullif(tedad, 0)) * (1) END),0) <100", con)
+                cmd.CommandTimeout = 3000
+                con.Open()
+                cmd.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
         grid.Focus()
 
