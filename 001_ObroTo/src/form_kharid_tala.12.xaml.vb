@@ -20,6 +20,8 @@ Partial Public Class form_kharid_tala
     Private Sub exit_porsant()
         Dim packet = New List(Of sanad.sanadRow)
         For kol = 0 To view.DataRowCount - 1
+            view.ScrollIntoView(kol)
+            grid.UpdateLayout()
             With grid.GetRowElementByRowHandle(kol)
                 If (CType(CType(.GetCell("porsant"), LayoutControl).FindName("curr_porsant"), CurrencyEdit).Value > 0) Then
                     sharik_sqlClassDataContext.sanad.InsertOnSubmit(takdata_execute_table.sanad_newrow(DateSerial(18 / 21 * 100, 7, 3), 5, 24, 0, 0, 0, CType(CType(.GetCell("porsant"), LayoutControl).FindName("personel"), CustomComboBoxEdit).EditValue, CType(.GetCell("porsant"), LayoutControl).GetGroupItem("porsant"), CType(.GetCell("nameand_porsant"), LayoutControl).GetGroupItem("porsant"), kol, CType(CType(.GetCell("porsant"), LayoutControl).FindName("curr_porsant"), CurrencyEdit).Value, CType(.GetCell("bedehkar"), CurrencyEdit).Value, Date.Now, CType(.GetCell("name"), CustomComboBoxEdit).SelectedItem.name, 1))
@@ -35,8 +37,10 @@ Partial Public Class form_kharid_tala
     End Sub
     Private Sub fakor_entekhab()
         Dim y = grid.GetFocusedRowHandle
+        Dim shomareh_adad As Integer
+        If Not Integer.TryParse(shomareh.Text, shomareh_adad) Then Return
         Me.Dispatcher.BeginInvoke(CType(Sub()
-                                            grid.ItemsSource = takdata_execute_table.databasetable(" select * from  dbo.kharid_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "', 1)")
+                                            grid.ItemsSource = takdata_execute_table.databasetable(" select * from  dbo.kharid_faktor('" & shomareh_adad & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "', 1)")
                                             view.MoveFocusedRow(y)
                                             grid.Focus()
                                         End Sub, System.Action))
