@@ -159,7 +159,7 @@ Partial Public Class form_kharid_tala
             If tab_index > 1 Then
                 Dim mj As Double = 0
                 Try
-                    mj = takdata_execute_table.tak_Data("select isnull(max(arzesh_kol /isnull(tedad,0) ),0) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & sql_matn(kod_kala) & "'")
+                    mj = takdata_execute_table.tak_Data("select isnull(max(arzesh_kol /nullif(tedad,0) ),0) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & sql_matn(kod_kala) & "'")
                 Catch ex As Exception
                     mj = 0
                 End Try
@@ -195,8 +195,10 @@ Partial Public Class form_kharid_tala
                 Return True
             End If
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
-        Return True
+        Return False
     End Function
     Private Sub save_insert_afzayesh_kahesh()
         ' This only runs for an unregistered invoice and when afzodani is set.
@@ -207,8 +209,10 @@ Partial Public Class form_kharid_tala
         ' Convert.ToInt32 throws if the invoice number is not numeric.
         Dim sqll As String = " afzodanihaye_kharid_frosh 1," & Convert.ToInt32(shomareh_naghdi) & " ,'" & sql_matn(tarikh) & "' "
         Try
-            sqlExecute(sqll)
+            ' sqlExecute hides every error, so tak_Data runs it and the failure reaches the message.
+            takdata_execute_table.tak_Data(sqll)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
         grid.ItemsSource = databasetable(" select * from  dbo.kharid_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & sql_matn(tarikh_persianDatePicker.text) & "', 1)")
