@@ -27,7 +27,7 @@ Partial Public Class form_kharid_tala
             End Try
 
 
-            tab_index = tab_control.SelectedIndex
+            tab_index = e.NewSelectedIndex
 
 
 
@@ -290,7 +290,10 @@ Partial Public Class form_kharid_tala
             ' unit price.
             If tab_index > 1 Then Exit Sub
             If LTrim(ayar.Text) = "" Or LTrim(ayar.Text) = "0" Then ayar.Text = "750"
-            arzesh.Text = ((mazaneh.ril_tala_roz * (vazn.EditValue * ayar.EditValue / 750)) + (If(noe_ojrat, ojrat.EditValue, (vazn.EditValue * ojrat.EditValue))))
+            ' The typed fineness is not in the editor yet; an empty or zero one counts as 750.
+            Dim ayar_jadid As Double = num(Convert.ToString(e.NewValue))
+            If ayar_jadid = 0 Then ayar_jadid = 750
+            arzesh.Text = ((mazaneh.ril_tala_roz * (vazn.EditValue * ayar_jadid / 750)) + (If(noe_ojrat, ojrat.EditValue, (vazn.EditValue * ojrat.EditValue))))
         Catch ex As Exception
 
         End Try
