@@ -25,7 +25,6 @@ Partial Public Class form_kharid_tala
         Using printTool As New DevExpress.XtraReports.UI.ReportPrintTool(print_rep)
             printTool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             printTool.ShowRibbonPreviewDialog()
-            printTool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
 
 
@@ -146,7 +145,8 @@ Partial Public Class form_kharid_tala
 
 
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم", 1)
+            Exit Sub
         End Try
         combo_noe_anbar.SelectedValue = control_anbar
         tarikh_persianDatePicker.t_mah.Focus()
@@ -258,8 +258,12 @@ Partial Public Class form_kharid_tala
 
         If sabt.ischecked = True Then
             msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+            Exit Sub
         End If
         If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", vbYesNo, "تغییر شماره و تاریخ فاکتور") <> vbYes Then
+            Exit Sub
+        End If
+        If grid.CurrentItem Is Nothing Then
             Exit Sub
         End If
         Dim tarikh_old = CType(grid.CurrentItem, DataRowView)("tarikh")
@@ -269,8 +273,11 @@ Partial Public Class form_kharid_tala
         Dim text_command As String = "update kharid set tarikh='" & sql_matn(tarikh_persianDatePicker.text) & "',shomareh_factor= '" & sql_matn(shomareh.Text) & "'" _
             & "   where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & tarikh_old & "' and shomareh_factor= '" & shomareh_old & "'"
         Try
-            sqlExecute(text_command)
+            ' sqlExecute hides every error, so tak_Data runs it and the failure reaches the message.
+            tak_Data(text_command)
         Catch ex As Exception
+            msgbox1(ex.Message, "", 1)
+            Exit Sub
         End Try
 
         tarikh_shomareh_old = ""
@@ -398,6 +405,7 @@ Partial Public Class form_kharid_tala
                     End If
                 End If
             Catch ex As Exception
+                msgbox1(ex.Message, "پیام سیستم", 1)
 
             End Try
 
