@@ -60,9 +60,14 @@ Partial Public Class form_kharid_tala
                 Exit Sub
             End If
 
-            takdata_execute_table.sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',1,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ")
             id_sang = "0"
-            id_sang = takdata_execute_table.tak_Data("select max(id) from javaher_sang").ToString()
+            Try
+                id_sang = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',1,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ; SELECT CAST(SCOPE_IDENTITY() AS int)") & ""
+            Catch ex As Exception
+                module_payamha.payam_msgbox(ex.Message)
+                Exit Sub
+            End Try
+            If id_sang = "" Then Exit Sub
             chang_tekrar = True
             grid_sang.SetCellValue(id_row, "id", id_sang)
             chang_tekrar = False
@@ -72,8 +77,14 @@ Partial Public Class form_kharid_tala
         s = "update javaher_sang set " + e.Column.FieldName + " = N'" & Replace(e.Value & "", "'", "''") & "' where id = " + CType(grid_sang.CurrentItem, System.Data.DataRowView)("id").ToString()
 
         Try
-            takdata_execute_table.sqlExecute(s)
+            ' sqlExecute hides every error, so tak_Data runs it and the failure reaches the catch.
+            takdata_execute_table.tak_Data(s)
         Catch ex As Exception
+            chang_tekrar = True
+            grid_sang.SetCellValue(id_row, e.Column.FieldName, e.OldValue)
+            chang_tekrar = False
+            module_payamha.payam_msgbox(ex.Message)
+            Exit Sub
         End Try
 
         If e.Column.FieldName = "name_sang" Then
@@ -112,9 +123,14 @@ Partial Public Class form_kharid_tala
                 Exit Sub
             End If
 
-            takdata_execute_table.sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',2,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ")
             id_ojrat = "0"
-            id_ojrat = takdata_execute_table.tak_Data("select max(id) from javaher_sang").ToString()
+            Try
+                id_ojrat = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',2,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ; SELECT CAST(SCOPE_IDENTITY() AS int)") & ""
+            Catch ex As Exception
+                module_payamha.payam_msgbox(ex.Message)
+                Exit Sub
+            End Try
+            If id_ojrat = "" Then Exit Sub
             chang_tekrar = True
             grid_ojrat.SetCellValue(id_row, "id", id_ojrat)
             chang_tekrar = False
@@ -124,13 +140,18 @@ Partial Public Class form_kharid_tala
         s = "update javaher_sang set " + e.Column.FieldName + " = N'" & Replace(e.Value & "", "'", "''") & "' where id = " + CType(grid_ojrat.CurrentItem, System.Data.DataRowView)("id").ToString()
 
         Try
-            takdata_execute_table.sqlExecute(s)
-        Catch
+            ' sqlExecute hides every error, so tak_Data runs it and the failure reaches the catch.
+            takdata_execute_table.tak_Data(s)
+        Catch ex As Exception
+            chang_tekrar = True
+            grid_ojrat.SetCellValue(id_row, e.Column.FieldName, e.OldValue)
+            chang_tekrar = False
+            module_payamha.payam_msgbox(ex.Message)
         End Try
     End Sub
 
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
-        takdata_execute_table.sqlExecute("update kala set sharh = N'" + Replace(Microsoft.VisualBasic.Right(textbox_sharh_javaher.Text, 30), "'", "''") + "' where  full_kod= '" + Replace(_codjavaher & "", "'", "''") + "'  ")
+        takdata_execute_table.sqlExecute("update kala set sharh = N'" + Replace(Microsoft.VisualBasic.Left(textbox_sharh_javaher.Text, 30), "'", "''") + "' where  full_kod= '" + Replace(_codjavaher & "", "'", "''") + "'  ")
     End Sub
     Private Sub namayesh_javaher_form()
         '------------------------
@@ -227,9 +248,11 @@ Partial Public Class form_kharid_tala
                 "' ),1)) ,'" + Replace(vahed_kala & "", "'", "''") + "',N'" & Replace(name_kala, "'", "''") & "')"
 
             Try
-                takdata_execute_table.sqlExecute(s)
+                takdata_execute_table.tak_Data(CStr(s))
                 takdata_execute_table.sqlExecute("update kala  set full_kod= (CONVERT([nvarchar](16),(format(CONVERT([int],[groh_kala_id]),'000')+format(CONVERT([int],[dasteh_kala_id]),'000'))+format(CONVERT([int],[kala_id]),'0000000000'))) where  isnull(full_kod,'')=''")
             Catch ex As Exception
+                module_payamha.payam_msgbox(ex.Message)
+                Exit Sub
             End Try
             TextBox_new_kala.Text = ""
             combokala.Text = name_kala
@@ -240,6 +263,9 @@ Partial Public Class form_kharid_tala
 
     Private Sub TextBox_new_kala_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles TextBox_new_kala.PreviewKeyDown
         If e.Key = Key.Escape Or e.Key = Key.Enter Then
+            If e.Key = Key.Escape Then
+                TextBox_new_kala.Text = ""
+            End If
             StackPanel_new_kala.Visibility = Visibility.Collapsed
             e.Handled = True
             combokala.Focus()
