@@ -31,6 +31,7 @@ Partial Public Class form_kharid_tala
     ''' </summary>
     Dim start As Boolean = True
     Dim afzodani As Boolean
+    Dim handlers_added As Boolean = False
 
     ''' <summary>
     ''' Windows virtual-key code for Tab, injected when Enter is pressed.
@@ -43,7 +44,7 @@ Partial Public Class form_kharid_tala
 
 
     Private Sub ashkhas_SelectedIndexChanged()
-        ' Any failure is ignored. Fields already filled keep their new values, while the rest,
+        ' Any failure is shown to the user. Fields already filled keep their new values, while the rest,
         ' including the account name and code below, keep the previous supplier's.
         Try
             ' A value of "0" leaves the supplier fields as they were, so they still show the
@@ -74,7 +75,7 @@ Partial Public Class form_kharid_tala
             name_hesab_daftar = comboashkhas.Text
             kode_hesab_daftar = comboashkhas.value_combo
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -90,21 +91,24 @@ Partial Public Class form_kharid_tala
         combo_noe_anbar.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.anbar").DefaultView
         combo_noe_anbar.SelectedIndex = 0
 
-        AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
-        AddHandler mazaneh.text_mazaneh_garam.EditValueChanged, AddressOf mazaneh_EditValueChanged
         tarikh_persianDatePicker.mah_roz = True
-
-        ' One handler serves both Checked and Unchecked, so every toggle runs the same code.
-        AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
-        AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
-        ' Clicking the label behaves the same as clicking the box.
-        AddHandler sabt.checbax1.Click, AddressOf sabt_Click
-        AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
-
         ' Grid rows are kept in ascending fild_id order.
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
 
-        AddHandler comboashkhas.SelectedIndexChanged, AddressOf jx
+        If Not handlers_added Then
+            AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
+            AddHandler mazaneh.text_mazaneh_garam.EditValueChanged, AddressOf mazaneh_EditValueChanged
+
+            ' One handler serves both Checked and Unchecked, so every toggle runs the same code.
+            AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            ' Clicking the label behaves the same as clicking the box.
+            AddHandler sabt.checbax1.Click, AddressOf sabt_Click
+            AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+
+            AddHandler comboashkhas.SelectedIndexChanged, AddressOf jx
+            handlers_added = True
+        End If
 
         image_frosh.Visibility = Windows.Visibility.Collapsed
         image_porsant.Visibility = Windows.Visibility.Collapsed
@@ -117,8 +121,8 @@ Partial Public Class form_kharid_tala
         ghimat_roz_tala.Text = arzesh_roz_tala_kharid.ToString
 
         ' Loaded can fire again when the control is re-attached to the visual tree. After the
-        ' first load, start stops invoice selection from repeating, but the handlers above are
-        ' still added again.
+        ' first load, start stops invoice selection from repeating, and the handlers above are
+        ' added only once.
         If start Then
             ' Under VB string comparison, Nothing counts as "", so neither Nothing nor an empty
             ' number opens a preset invoice.
@@ -179,7 +183,7 @@ Partial Public Class form_kharid_tala
     ''' Attached to the whole control, so it sees keys from every child before they handle them.
     ''' </summary>
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        If TextBox_new_kala.Focus And e.Key = System.Windows.Input.Key.Enter Then
+        If TextBox_new_kala.IsFocused And e.Key = System.Windows.Input.Key.Enter Then
             tedad.Focus()
             Exit Sub
         End If
