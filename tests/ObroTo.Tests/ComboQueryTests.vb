@@ -19,6 +19,10 @@ Public Class ComboQueryTests
         Dim sql = ObroTo.combobox_Module1.sql_text("x", "gold ring", "kala", "")
         Assert.Contains("name like  N'%gold%'", sql)
         Assert.Contains("and  name like  N'%ring%'", sql)
+        ' A leading space (an empty first word) still opens the condition with its first word.
+        For Each name In {"kala", "javaher", "kalaonly", "kala_tala", "kala_sang", "kala_sayer"}
+            Assert.Matches("where \(? \( name like  N'%gold%'", ObroTo.combobox_Module1.sql_text("x", " gold ring", name, ""))
+        Next
     End Sub
 
 End Class
