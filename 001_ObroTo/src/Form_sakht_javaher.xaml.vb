@@ -121,6 +121,7 @@ Partial Public Class form_sakht_javaher
         If e.Key = System.Windows.Input.Key.Enter And
                 new_record = False Then
             keybd_event(VK_TAB, 0&, 0&, 0&)
+            keybd_event(VK_TAB, 0&, 2, 0&)
         End If
     End Sub
     Private Sub del_record_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles del_record.Click

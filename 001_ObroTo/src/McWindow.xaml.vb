@@ -26,6 +26,7 @@ Public Class traz_moein_tafzili
             ' Enter is turned into a Tab keystroke (9 is VK_TAB) so focus moves to the next
             ' control.
             keybd_event(9, 0, 0, 0)
+            keybd_event(9, 0, 2, 0)
             Exit Sub
         End If
     End Sub

@@ -136,6 +136,7 @@ Public Class ahkam_hoghogh
     Private Sub me_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, &H0)
+            keybd_event(VK_TAB, 0, 2, &H0)
         End If
     End Sub
 

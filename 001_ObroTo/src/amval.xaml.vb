@@ -55,6 +55,7 @@ Partial Public Class amval
     Private Sub me_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -166,9 +166,11 @@ Partial Public Class amval_ghabz
         If chekbox_tak_vahed.IsChecked = True And e.Key = Key.Enter Then
 
             keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0)
+            keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0)
 
         ElseIf chekbox_tak_vahed.IsChecked = False And (e.Key = Key.Enter And new_record = False) Then
             keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0)
+            keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0)
         End If
     End Sub
 

@@ -210,6 +210,7 @@ Partial Public Class amval_ghabz
         Else
             Me.tarikh_persianDatePicker.t_mah.Focus()
             keybd_event(9, 0, 0, 0)
+            keybd_event(9, 0, 2, 0)
         End If
         Me.tab_control_1.SelectedIndex = 0
 

@@ -193,6 +193,7 @@ Partial Public Class amval_ghabz
         ' and input group.
         If e.Key = Key.Return And Not new_record And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, &H0, &H0, &H0)
+            keybd_event(VK_TAB, &H0, 2, &H0)
         End If
 
 

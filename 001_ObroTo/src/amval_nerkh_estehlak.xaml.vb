@@ -28,6 +28,7 @@ Public Class amval_nerkh_estehlak
     Private Sub me_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = System.Windows.Input.Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub checkBox1_Click(sender As Object, e As RoutedEventArgs) Handles checkBox1.Click

@@ -86,12 +86,14 @@ Partial Public Class ashkhas_form
         ' Enter is turned into a simulated Tab so data entry moves from field to field.
         If (e.Key = Key.Return And (new_record = False)) Then
             Call Module_dadeha.keybd_event(VK_TAB, 0, 0, 0)
+            Call Module_dadeha.keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
     Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If (e.Key = Key.Return And (new_record = False)) Then
             Call Module_dadeha.keybd_event(VK_TAB, 0, 0, 0)
+            Call Module_dadeha.keybd_event(VK_TAB, 0, 2, 0)
         End If
         If e.Key = Key.Delete Then
             ' In edit mode Delete belongs to the cell editor. A record is deleted only when

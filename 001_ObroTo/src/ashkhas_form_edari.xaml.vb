@@ -58,11 +58,13 @@ Public Class ashkhas_form_edari
 
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub view_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         If e.Key = Key.Delete Then
             If view.AllowEditing Then Exit Sub

@@ -40,6 +40,7 @@ Public Class ashkhas_jadid
         If e.Key = Key.Enter Then
             ' Enter in either input row sends a Tab key press, moving focus to the next field.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -87,6 +87,7 @@ Public Class ashkhas_new
             If e.Key = Key.Return Then
 
                 keybd_event(VK_TAB, 0, 0, 0)
+                keybd_event(VK_TAB, 0, 2, 0)
 
             End If
         End If

@@ -918,6 +918,7 @@ NewRecord:
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

@@ -32,6 +32,7 @@ Partial Public Class aval_doreh_bed_bes
         If e.Key = Key.Enter And Not new_record Then
             ' Enter is turned into a Tab press, so focus moves to the next cell.
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -40,6 +40,7 @@ Public Class aval_doreh_bed_bes_tala
         If e.Key = Key.Enter And new_record = False Then
             ' Enter is sent on as a Tab keypress, so focus moves to the next cell.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
  

@@ -25,6 +25,7 @@ Partial Public Class aval_doreh_chek_pardakht
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
@@ -356,6 +357,7 @@ x1:
     Private Sub group_vorod_data_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles stack2.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
@@ -363,6 +365,7 @@ x1:
                                                                                                 afzodan2.DragEnter
         save_insert()
         keybd_event(VK_TAB, 0, 0, 0)
+        keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub sharh1_KeyDown(sender As Object, e As KeyEventArgs) Handles sharh2.KeyDown

@@ -113,6 +113,7 @@ Partial Public Class aval_doreh_kala
 
         If e.Key = Key.Enter And new_record = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 #End Region

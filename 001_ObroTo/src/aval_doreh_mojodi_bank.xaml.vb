@@ -35,6 +35,7 @@ Public Class aval_doreh_mojodi_bank
         If e.Key = Key.Return And new_record = False Then
             ' Enter is sent on as Tab so the focus moves to the next cell.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -182,6 +182,7 @@ Public Class avaldoreh_ezafat_kosorat
             If butaval = True Then Exit Sub
             mojodi.AcceptsTab = False
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

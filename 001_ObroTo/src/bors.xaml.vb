@@ -223,6 +223,7 @@ Partial Public Class bors
 
             ' Enter is turned into a Tab keystroke so focus moves on to the next control.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

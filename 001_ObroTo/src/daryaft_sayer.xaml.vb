@@ -469,6 +469,7 @@ Partial Public Class daryaft_sayer
     Private Sub group_vorod_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles group_vorod.PreviewKeyDown
         If e.Key = Key.Return Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -46,7 +46,7 @@ Partial Public Class dastasi_user
 
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         ' Enter is sent on as a Tab keystroke so that editing moves to the next cell.
-        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0)
+        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 #Region "chng_value"
 
@@ -178,7 +178,7 @@ Partial Public Class dastasi_user
 #End Region ' col_error
 
     Private Sub group_kol_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles group_kol.PreviewKeyDown
-        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0)
+        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub form_kharid_fi_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown

@@ -967,6 +967,7 @@ Partial Public Class form_asnad
            Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then

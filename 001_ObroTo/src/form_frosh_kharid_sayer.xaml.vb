@@ -36,6 +36,7 @@ Public Class form_frosh_kharid_sayer
     Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         If e.Key = Key.Escape Then
             popup_1.IsOpen = False

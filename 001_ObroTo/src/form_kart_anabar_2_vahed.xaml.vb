@@ -15,9 +15,11 @@ Public Class form_kart_anabar_2_vahed
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         If e.Key = Key.Escape Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
             _Escape = True
         End If
 

@@ -128,8 +128,10 @@ Public Class form_kart_anbar_riz
     Private Sub form_kart_anbar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         ElseIf e.Key = Key.Escape Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
             _Escape = True
         End If
     End Sub

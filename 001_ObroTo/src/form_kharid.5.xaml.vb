@@ -185,6 +185,7 @@ Partial Public Class form_kharid
         combo_noe_anbar.SelectedValue = control_anbar
         Me.tarikh_persianDatePicker.t_mah.Focus()
         keybd_event(CUInt(System.Windows.Forms.Keys.Tab), Nothing, Nothing, Nothing)
+        keybd_event(CUInt(System.Windows.Forms.Keys.Tab), Nothing, 2, Nothing)
         Me.tab_control_1.SelectedIndex = 0
         combokala.Text = ""
         If Not (name_hesab_daftar > "") Then Me.comboashkhas.Text = ""

@@ -241,6 +241,7 @@ Partial Public Class form_kharid
             Exit Sub
         ElseIf e.Key = Key.Return And New_record = False Then
             Module_dadeha.keybd_event(VK_TAB, 0, 0, 0)
+            Module_dadeha.keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

@@ -112,6 +112,7 @@ Partial Public Class form_kharid_fi
         ' cell.
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(9, 0, 0, 0)
+            keybd_event(9, 0, 2, 0)
         End If
     End Sub
 
@@ -348,6 +349,7 @@ Partial Public Class form_kharid_fi
     Private Sub group_kol_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles group_kol.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(9, 0, 0, 0)
+            keybd_event(9, 0, 2, 0)
         End If
     End Sub
 

@@ -151,6 +151,7 @@ Partial Public Class form_kharid_tala
         combo_noe_anbar.SelectedValue = control_anbar
         tarikh_persianDatePicker.t_mah.Focus()
         keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0)
+        keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0)
         tab_control_1.SelectedIndex = 0
 
     End Sub

@@ -192,6 +192,7 @@ Partial Public Class form_kharid_tala
         ' itself is not marked handled, so the focused control still receives it.
         If e.Key = Key.Enter And Not new_record Then
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -45,7 +45,7 @@ Partial Public Class form_sanad
     End Sub
     Private Sub view_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         ' 9 is VK_TAB, so Enter moves focus as Tab does.
-        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0)
+        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
 
     End Sub
     Private Sub Image_MouseDown_1(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
@@ -394,7 +394,7 @@ Partial Public Class form_sanad
     ''' old_key is updated, so further arrows keep stepping while old_key stays Ctrl.
     ''' </summary>
     Private Sub stack_vorod_data_1_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles MyBase.PreviewKeyDown
-        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0)
+        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
 
 
         If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then

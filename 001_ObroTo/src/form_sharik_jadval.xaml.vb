@@ -47,6 +47,7 @@ Public Class form_sharik_jadval
     Private Sub view_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
@@ -277,6 +278,7 @@ L0:
     Private Sub group_vorod_1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles group_vorod_1.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

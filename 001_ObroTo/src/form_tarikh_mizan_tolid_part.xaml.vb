@@ -54,6 +54,7 @@ Public Class form_tarikh_mizan_tolid_part
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Key.Enter And new_record = False Then
             keybd_event(VK_TAB, &H0, 0&, 0)
+            keybd_event(VK_TAB, &H0, 2, 0)
         End If
     End Sub
 
@@ -340,6 +341,7 @@ Public Class form_tarikh_mizan_tolid_part
 
         If e.Key = Key.Enter And new_record = False Then
             keybd_event(VK_TAB, &H0, 0&, 0)
+            keybd_event(VK_TAB, &H0, 2, 0)
         End If
     End Sub
 

@@ -99,6 +99,7 @@ Partial Public Class form_tolid
         Else
             If e.Key = Key.Enter And new_record = False Then
                 keybd_event(VK_TAB, 0, 0, 0)
+                keybd_event(VK_TAB, 0, 2, 0)
 
             End If
         End If
@@ -840,6 +841,7 @@ Partial Public Class form_tolid
 
         tarikh_persianDatePicker.t_mah.Focus()
         keybd_event(VK_TAB, 0, 0, 0)
+        keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub tarikh_persianDatePicker_t_sal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)

@@ -39,6 +39,7 @@ Public Class form_vahed_kala
 
         If e.Key = Key.Return And new_record = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
 
@@ -230,6 +231,7 @@ a:
 
         If e.Key = Key.Return And new_record = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

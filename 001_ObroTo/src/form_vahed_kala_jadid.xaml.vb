@@ -26,6 +26,7 @@ Public Class form_vahed_kala_jadid
     Private Sub view_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Input.Key.Enter And new_record = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub del_record_Click(sender As Object, e As RoutedEventArgs) Handles del_record.Click
@@ -170,6 +171,7 @@ Public Class form_vahed_kala_jadid
     Private Sub group_vorod_1_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles group_vorod_1.PreviewKeyDown
         If e.Key = Input.Key.Enter And new_record = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub afzodan_Click(sender As Object, e As RoutedEventArgs) Handles afzodan.DragEnter, afzodan.Click

@@ -125,6 +125,7 @@ Public Class frosh_del_form
         ' records and when the single-unit box is ticked.
         If (e.Key = Key.Enter And Not new_record) And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub
@@ -375,6 +376,7 @@ Public Class frosh_del_form
     Private Sub Grid_PreviewKeyDown_1(sender As System.Object, e As System.Windows.Input.KeyEventArgs)
         If (e.Key = Key.Enter And Not new_record) And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

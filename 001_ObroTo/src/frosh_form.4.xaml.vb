@@ -315,6 +315,7 @@ Partial Public Class frosh_form
     Private Sub mandeh_pardakht_nashodeh_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles mandeh_pardakht_nashodeh.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0)
+            keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0)
         End If
     End Sub
 End Class

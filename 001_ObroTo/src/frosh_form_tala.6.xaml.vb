@@ -282,6 +282,7 @@ Partial Public Class frosh_form_tala
         Else
             tarikh_persianDatePicker.t_mah.Focus()
             keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0)
+            keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0)
         End If
         tab_control_1.SelectedIndex = 0
 

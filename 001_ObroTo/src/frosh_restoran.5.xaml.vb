@@ -164,6 +164,7 @@ Partial Public Class frosh_restoran
                     ' Sends virtual key 0x09 (Tab) so Enter moves to the next field, except while
                     ' a new record is being entered.
                     keybd_event(&H9S, &H0S, 0L, 0L)
+                    keybd_event(&H9S, &H0S, 2, 0L)
                 End If
             End If
 

@@ -115,6 +115,7 @@ Partial Public Class frosh_form_tala
 
         If e.Key = Key.[Return] And chekbox_tak_vahed.IsChecked = False And new_record = False Then
             keybd_event(CByte(System.Windows.Forms.Keys.Tab), 0, 0, 0)
+            keybd_event(CByte(System.Windows.Forms.Keys.Tab), 0, 2, 0)
 
         End If
 

@@ -95,6 +95,7 @@ Public Class frosh_to_ashkhas
             ' Enter acts as Tab. As a tunnelling event on an ancestor, this also runs before the
             ' combo's own Enter handler.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -296,6 +296,7 @@ Class ghatei_tala
         If e.Key = Key.Return Then
             ' Turns Enter into a Tab key press so Enter moves focus to the next field.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

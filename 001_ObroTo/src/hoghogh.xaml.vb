@@ -188,6 +188,7 @@ Public Class hoghogh
             ' Enter sends a synthetic Tab press so focus moves to the next field. The Enter is
             ' not marked handled, so it still reaches the focused control.
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
 
         End If
     End Sub

@@ -37,6 +37,7 @@ Public Class item_hoghogh
     Private Sub me_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter And new_record = False Then _
                 keybd_event(VK_TAB, 0, 0, 0)
+                keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub checkBox1_Click(sender As Object, e As RoutedEventArgs) Handles checkBox1.Click

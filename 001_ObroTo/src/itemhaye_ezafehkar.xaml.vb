@@ -148,7 +148,7 @@ Partial Public Class itemhaye_ezafehkar
 
 #Region "change shortkey to TAb"
     Private Sub me_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        If e.Key = Key.Enter Then keybd_event(VK_TAB, 0, 0, 0)
+        If e.Key = Key.Enter Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 #End Region
 

@@ -143,6 +143,7 @@ Public Class jabejaei_anbar
         If e.Key = Key.Return And (Not new_record) And (chekbox_tak_vahed.IsChecked = False) Then
 
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
 
 
         End If
@@ -806,6 +807,7 @@ Public Class jabejaei_anbar
         If e.Key = Key.Return And (Not new_record) And (chekbox_tak_vahed.IsChecked = False) Then
 
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
 
 
         End If
@@ -1206,6 +1208,7 @@ Public Class jabejaei_anbar
 
             tarikh_persianDatePicker.t_mah.Focus()
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

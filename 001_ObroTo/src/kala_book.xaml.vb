@@ -290,11 +290,13 @@ Public Class kala_book
         ' The simulated key goes to the focused element, so the book must take focus first to
         ' turn the page.
         keybd_event(VK_LEFT, 0, 0, 0)
+        keybd_event(VK_LEFT, 0, 2, 0)
     End Sub
 
     Private Sub right_book_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles right_book.MouseDown
         book.Focus()
         keybd_event(VK_RIGHT, 0, 0, 0)
+        keybd_event(VK_RIGHT, 0, 2, 0)
     End Sub
 
     Private Sub jostejo_book_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles jostejo_book.MouseDown

@@ -36,6 +36,7 @@ Partial Public Class karkard_mah
     Private Sub me_PreviewKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             Module_dadeha.keybd_event(VK_TAB, 0, &H0, 0)
+            Module_dadeha.keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub afzodan_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan.Click

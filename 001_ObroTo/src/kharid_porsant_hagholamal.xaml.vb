@@ -53,6 +53,7 @@ Public Class kharid_porsant_hagholamal
         If e.Key = System.Windows.Input.Key.Enter Then
             ' Enter is sent as a Tab key press so focus moves to the next field.
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

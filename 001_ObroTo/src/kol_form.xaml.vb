@@ -56,6 +56,7 @@ Public Class kol_form
 
     If e.Key = Key.Enter And Not new_record Then
       keybd_event(VK_TAB, 0, 0, 0)
+      keybd_event(VK_TAB, 0, 2, 0)
     End If
   End Sub
 

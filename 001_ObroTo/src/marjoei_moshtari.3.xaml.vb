@@ -36,7 +36,7 @@ Partial Public Class marjoei_moshtari
         Catch ex As Exception
         End Try
         combo_noe_anbar.SelectedValue = control_anbar
-        tarikh_persianDatePicker.t_mah.Focus() : keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0) : tab_control_1.SelectedIndex = 0
+        tarikh_persianDatePicker.t_mah.Focus() : keybd_event(System.Windows.Forms.Keys.Tab, 0, 0, 0) : keybd_event(System.Windows.Forms.Keys.Tab, 0, 2, 0) : tab_control_1.SelectedIndex = 0
         sharh_kala_dar_in_kharid.Text = "مرجوعی کالا توسط مشتری"
     End Sub
     Private Sub tarikh_persianDatePicker_t_sal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)

@@ -128,7 +128,7 @@ Partial Public Class marjoei_moshtari
         If tedad.num_focus = 2 Then Exit Sub
         If tedad_farei.num_focus = 2 Then Exit Sub
 
-        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0)
+        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub kharid_form_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles Me.PreviewKeyDown

@@ -139,6 +139,7 @@ Partial Public Class masraf_tolid
     Private Sub view_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         If e.Key = Input.Key.Return And new_record = False And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
 
@@ -705,6 +706,7 @@ Partial Public Class masraf_tolid
         End If
         If e.Key = Input.Key.Return And new_record = False And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

@@ -42,6 +42,7 @@ Public Class moein_form
     Private Sub combo_kol_KeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles combo_kol.KeyDown, kod_moein.KeyDown, name_moein.KeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

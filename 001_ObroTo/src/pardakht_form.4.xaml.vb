@@ -187,6 +187,7 @@ Partial Public Class pardakht_form
 		' Virtual key 9 is Tab, so only a Tab key-down is sent to move focus on from the month
 		' field.
 		Call keybd_event(9, 0, 0, 0)
+		Call keybd_event(9, 0, 2, 0)
 	End Sub
 
 	Private Sub tarikh_persianDatePicker_t_sal_KeyDown(sender As Object, e As KeyEventArgs)
@@ -328,6 +329,7 @@ Partial Public Class pardakht_form
 	Private Sub pardakht_form_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
 		If e.Key = Key.Enter Then
 			Call keybd_event(9, 0, 0, 0)
+			Call keybd_event(9, 0, 2, 0)
 		End If
 
 		' old_key holds the previous key. This branch exits before old_key is updated, so while

@@ -75,6 +75,7 @@ Public Class payam3
         ' Focus goes to the third button first. The synthesized Tab press then moves it on by
         ' normal tab order.
         keybd_event(VK_TAB, 0, 0, 0)
+        keybd_event(VK_TAB, 0, 2, 0)
 
         ' Texts are filled here on Loaded, so the constructor arguments reach the controls only
         ' once the window is shown.

@@ -49,6 +49,7 @@ Public Class payam_kharid_bargashti
         ' Sends a Tab keystroke through the input queue, so it arrives after Focus and moves
         ' keyboard focus one step past the picker.
         keybd_event(VK_TAB, 0, 0, 0)
+        keybd_event(VK_TAB, 0, 2, 0)
         text_payam.Text = "تاریخ برگشت  این کالا ( " & _name_kala & " ) را مشخص فرمائید "
 
     End Sub

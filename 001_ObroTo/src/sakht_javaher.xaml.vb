@@ -177,6 +177,7 @@ Partial Public Class form_sakht_javaher
             ' Key code 9 is Tab, so Enter moves focus to the next field except while a new record
             ' is being entered.
             keybd_event(9, 0, 0, 0)
+            keybd_event(9, 0, 2, 0)
         End If
     End Sub
 

@@ -216,6 +216,7 @@ Class sanad_jadid
             ' Enter sends a Tab keystroke so focus moves to the next field; the Enter key itself
             ' is not marked handled.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
 
         End If
         ' Ctrl is detected from the previous key. Each branch exits before old_key is updated, so

@@ -111,6 +111,7 @@ Public Class sefareshat
 
         If e.Key = Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
@@ -615,6 +616,7 @@ Public Class sefareshat
     Private Sub GroupFrame_PreviewKeyDown_1(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)
         If e.Key = Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -209,6 +209,7 @@ Public Class sorat_hesab_tala
             ' handler runs before the combo's own Enter handler, so Enter in the combo both moves
             ' focus and reloads.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

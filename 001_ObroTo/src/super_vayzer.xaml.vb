@@ -93,6 +93,7 @@ Public Class super_vayzer
 
         If e.Key = Key.Return Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

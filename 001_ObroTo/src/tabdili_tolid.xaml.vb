@@ -46,6 +46,7 @@ Public Class tabdili_tolid
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
 

@@ -57,6 +57,7 @@ Public Class tafzili_form
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub
@@ -65,6 +66,7 @@ Public Class tafzili_form
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
         If e.Key = Key.Delete Then

@@ -63,6 +63,7 @@ Public Class taghvim_dravirix
             ElseIf CType(e.Source, DevExpress.Xpf.Editors.SpinEdit).Name.ToString = "t_sal" Then
                 ' Sends a Tab key-down so focus leaves by the window's normal tab order.
                 keybd_event(VK_TAB, 0, 0, 0)
+                keybd_event(VK_TAB, 0, 2, 0)
             End If
         ElseIf e.Key = Input.Key.Right Then
             If CType(e.Source, DevExpress.Xpf.Editors.SpinEdit).Name.ToString = "t_roz" Then
@@ -74,6 +75,7 @@ Public Class taghvim_dravirix
             End If
         ElseIf e.Key = Input.Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         ElseIf e.Key = Input.Key.Escape Then
             ' The date is reset only when a box reads "00"; other values are kept.
             If t_roz.Text = "00" Or t_mah.Text = "00" Or t_sal.Text = "00" Then

@@ -66,6 +66,7 @@ Public Class talaei_kardan_faktor
         If e.Key = Windows.Input.Key.Enter Then
             ' Enter inside the frame sends a Tab key, so focus moves to the next field.
             keybd_event(VK_TAB, &H0, 0, 0)
+            keybd_event(VK_TAB, &H0, 2, 0)
         End If
     End Sub
     Private noe_sanad_tabadol As Integer

@@ -90,6 +90,7 @@ Partial Public Class tarif_groh
         ' Enter is sent on as a Tab press to move between fields, except while new_record is set.
         If (e.Key = Key.Return And new_record = False) Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

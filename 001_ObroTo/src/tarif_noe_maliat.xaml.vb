@@ -38,6 +38,7 @@ Public Class tarif_noe_maliat
     Private Sub me_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.PreviewKeyDown
         If e.Key = Key.Enter Then
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
    Private new_record As Boolean

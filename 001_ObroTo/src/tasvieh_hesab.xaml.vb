@@ -133,6 +133,7 @@ Public Class tasvieh_hesab
     Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Windows.Input.Key.Enter Then
             Module_dadeha.keybd_event(VK_TAB, 0, 0, 0)
+            Module_dadeha.keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     ''' <summary>

@@ -279,6 +279,7 @@ Public Class tolid_gozaresh_poshak_form
     Private Sub view2_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view2.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
     Private Sub view2_CellValueChanged(ByVal sender As Object, ByVal e As CellValueChangedEventArgs) Handles view2.CellValueChanged

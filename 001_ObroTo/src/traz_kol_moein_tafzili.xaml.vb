@@ -52,6 +52,7 @@ Public Class traz_kol_moein_tafzili
         If e.Key = Key.Enter Then
             ' Enter is sent as a Tab key press so focus moves to the next input.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

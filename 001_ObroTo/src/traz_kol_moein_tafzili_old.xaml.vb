@@ -78,6 +78,7 @@ Public Class traz_kol_moein_tafzili_old
         If e.Key = Key.Enter Then
             ' Enter sends a Tab keystroke so focus moves to the next date or radio input.
             keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

@@ -47,6 +47,7 @@ Public Class vam
     Private Sub me_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = System.Windows.Input.Key.Enter Then
             Call keybd_event(VK_TAB, 0, 0, 0)
+            Call keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

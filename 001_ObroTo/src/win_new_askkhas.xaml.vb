@@ -68,6 +68,7 @@ Public Class win_new_askkhas
         If e.Key = Key.Enter Then
             ' Enter moves to the next field, as Tab does.
             keybd_event(VK_TAB, 0, 0, 0) ' simulate the Tab-key
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

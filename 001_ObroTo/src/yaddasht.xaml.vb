@@ -59,7 +59,7 @@ Public Class yaddasht
         End If
     End Sub
     Private Sub me_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
-        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0)
+        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 #End Region
 
