@@ -14,10 +14,10 @@ Module StoredProcedures
         sql_str = " INSERT INTO [dbo].[kala]   ( groh_kala_id,dasteh_kala_id,kala_id,barcode,name,moshakhasat,sharh,image_kod,vahed_meghdari, maliat, kala_active,darsad_sood )  VALUES  ( '" & sql_text(groh_kala_id) & "','" & sql_text(dasteh_kala_id) & "','" & sql_text(kala_id) & "','" & sql_text(barcode) & "',N'" & sql_text(name) & "',N'" & sql_text(moshakhasat) & "',N'" & sql_text(sharh) & "','" & sql_text(image_kod) & "','" & sql_text(vahed_meghdari) & "','" & num(maliat) & "','" & num(kala_active) & "','" & sql_text(darsad_sood) & "')"
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 
@@ -73,10 +73,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 
@@ -131,10 +131,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 

@@ -115,12 +115,13 @@ Public Class ashkhas_form_edari
         Me.row_chang = CType(e.RowHandle, Integer)
 
         Try
-            old_value = CType(e.OldValue, Object).ToString
+            old_value = Convert.ToString(e.OldValue)
             new_value = CType(e.Value, Object).ToString
             col_chang_name = CType(e.Column, ColumnBase).FieldName
 
             save_chang()
         Catch ex As Exception
+            msgbox1(ex.Message, "", 0)
         End Try
     End Sub
     Private Sub save_chang()
@@ -259,7 +260,9 @@ Public Class ashkhas_form_edari
             End If
 
             filename = server_dir() & filename
-            print.pic.Image = New System.Drawing.Bitmap(filename)
+            Using bmp As New System.Drawing.Bitmap(filename)
+                print.pic.Image = New System.Drawing.Bitmap(bmp)
+            End Using
 
             print.name1.Text = CType(grid.CurrentItem, Data.DataRowView)("name").ToString
             print.farzand.Text = CType(grid.CurrentItem, Data.DataRowView)("email").ToString
@@ -331,6 +334,7 @@ Public Class ashkhas_form_edari
                 End If
 
             End Using
+            print.pic.Image.Dispose()
 
         Catch ex As Exception
             payam_msgbox(ex.Message)

@@ -225,13 +225,15 @@ Public Class kala
     End Sub
 
     Private Sub grid_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid.MouseDown
+        Try
+            kod_kala = (grid.GetCellValue(view.FocusedRowHandle, "full_kod")).ToString
+            name_kala = (grid.GetCellValue(view.FocusedRowHandle, "name")).ToString
+            Me.text_box_name_kala.Text = name_kala
+            Me.text_box_jostejo.Text = name_kala
+            text_box_jostejo.Focus()
+        Catch ex As Exception
 
-        kod_kala = (grid.GetCellValue(view.FocusedRowHandle, "full_kod")).ToString
-        name_kala = (grid.GetCellValue(view.FocusedRowHandle, "name")).ToString
-        Me.text_box_name_kala.Text = name_kala
-        Me.text_box_jostejo.Text = name_kala
-        text_box_jostejo.Focus()
-
+        End Try
     End Sub
     Private Sub grid_SelectedItemChanged(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try

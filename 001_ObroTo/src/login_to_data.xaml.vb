@@ -458,7 +458,9 @@ Public Class Login_to_data
             If MyDataReader.HasRows Then
                 While MyDataReader.Read
 
-                    Return Convert.ToString(MyDataReader.Item(0))
+                    Dim value As String = Convert.ToString(MyDataReader.Item(0))
+                    MyDataReader.Close()
+                    Return value
                 End While
 
             End If

@@ -80,6 +80,7 @@ Partial Public Class msgbox_wait
             dispatcherTimer.Start()
         End If
         If timer = 0 Then
+            CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
             Close()
         End If
         timer -= 1
@@ -89,6 +90,7 @@ Partial Public Class msgbox_wait
         ' 200 ticks of 0.005 take opacity from 1 to 0.
         op = op - 0.005
         Me.Opacity = op
+        If op <= 0 Then CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
 
         CommandManager.InvalidateRequerySuggested()
     End Sub

@@ -62,6 +62,7 @@ Class msgbox_windows
             dispatcherTimer.Start()
         End If
         If timer = 0 Then
+            CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
             Close()
         End If
         timer -= 1
@@ -70,6 +71,7 @@ Class msgbox_windows
     Private Sub dispatcherTimer_Tick۱(sender As Object, e As EventArgs)
         op = op - 0.005
         Me.Opacity = op
+        If op <= 0 Then CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
 
         CommandManager.InvalidateRequerySuggested()
     End Sub

@@ -59,6 +59,7 @@ Public Class msgbox_windows_hoshdar
             dispatcherTimer.Start()
         End If
         If timer = 0 Then
+            CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
             Close()
         End If
         timer -= 1
@@ -68,6 +69,7 @@ Public Class msgbox_windows_hoshdar
         ' Each tick lowers opacity by 0.005; 200 ticks reach zero.
         op = op - 0.005
         Me.Opacity = op
+        If op <= 0 Then CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
 
         CommandManager.InvalidateRequerySuggested()
     End Sub
