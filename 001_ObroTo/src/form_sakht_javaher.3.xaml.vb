@@ -150,7 +150,7 @@ Partial Public Class form_sakht_javaher
         If TextBox_new_kala.Focus And e.Key = Key.Return Then
             tedad.Focus()
         Else
-            If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+            If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
                 If e.Key = Key.Left Then
                     faktor_badi()
                     Exit Sub

@@ -34,9 +34,12 @@ Partial Public Class form_sakht_javaher
             If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) = False Then
                 payam_msgbox("این امکان برای شما تعریف نشده") : Exit Sub
             End If
-            takdata_execute_table.sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & _codjavaher & "',1,0,0,0," & grid_kol.CurrentItem("id_kharid") & ") ")
             Dim max_id As String = "0"
-            max_id = takdata_execute_table.tak_Data("select max(id) from javaher_sang").ToString
+            Try
+                max_id = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & _codjavaher & "',1,0,0,0," & grid_kol.CurrentItem("id_kharid") & ") ; select SCOPE_IDENTITY()").ToString
+            Catch ex As Exception
+                payam_msgbox(ex.Message) : Exit Sub
+            End Try
             chang_tekrar = True : grid_sang.SetCellValue(row, "id", max_id) : chang_tekrar = False
         End If
 
@@ -72,9 +75,12 @@ Partial Public Class form_sakht_javaher
             If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) = False Then
                 payam_msgbox("این امکان برای شما تعریف نشده") : Exit Sub
             End If
-            takdata_execute_table.sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & _codjavaher & "',2,0,0,0," & grid_joz.CurrentItem("id") & ") ")
             Dim max_id As String = "0"
-            max_id = takdata_execute_table.tak_Data("select max(id) from javaher_sang").ToString
+            Try
+                max_id = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & _codjavaher & "',2,0,0,0," & grid_joz.CurrentItem("id") & ") ; select SCOPE_IDENTITY()").ToString
+            Catch ex As Exception
+                payam_msgbox(ex.Message) : Exit Sub
+            End Try
             chang_tekrar = True : grid_ojrat.SetCellValue(row, "id", max_id) : chang_tekrar = False
         End If
         Dim sql As String = "update javaher_sang set " & e.Column.FieldName & " = N'" & Replace(e.Value & "", "'", "''") & "' where id = " & grid_ojrat.CurrentItem("id").ToString
@@ -84,7 +90,7 @@ Partial Public Class form_sakht_javaher
         End Try
     End Sub
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
-        takdata_execute_table.sqlExecute("update kharid set sharh_kala_dar_in_kharid = N'" & Replace(Right(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  id= '" & grid_kol.CurrentItem("id_kharid") & "'  ")
+        takdata_execute_table.sqlExecute("update kharid set sharh_kala_dar_in_kharid = N'" & Replace(Left(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  id= '" & grid_kol.CurrentItem("id_kharid") & "'  ")
     End Sub
     Private Sub namaysh_javaher_form()
         If grid_javaher.Visibility = Windows.Visibility.Visible Then

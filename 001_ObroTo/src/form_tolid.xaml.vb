@@ -41,6 +41,10 @@ Partial Public Class form_tolid
     Private Sub page_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         view.AllowEditing = True
         view.NavigationStyle = DevExpress.Xpf.Grid.GridViewNavigationStyle.Cell
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
@@ -110,7 +114,7 @@ Partial Public Class form_tolid
         If e.Key = Key.Insert Then
             factorjadid()
         Else
-            If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+            If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
                 If e.Key = Key.Left Then
                     faktor_badi()
                     Exit Sub
@@ -628,8 +632,10 @@ Partial Public Class form_tolid
 
         Dim query As String
 
-        If Not sabt.ischecked Then
-
+        ' Only the user's click asks; the posting done by sabt_Click(Nothing, Nothing) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(msg, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
         End If
 
         If sabt.ischecked Then
@@ -965,7 +971,7 @@ Partial Public Class form_tolid
             If tedad.EditValue = 0.0 Then tedad.EditValue = 1.0
             fi.Text = (arzesh.EditValue / tedad.EditValue).ToString
         Else
-            fi.Text = takdata_execute_table.tak_Data("SELECT TOP (1) CASE WHEN standard_vazn > 0 AND ojrat_ril > 0 THEN ojrat_ril / standard_vazn ELSE arzesh_kol / isnull(tedad, 0) END AS fi_kala " & _
+            fi.Text = takdata_execute_table.tak_Data("SELECT TOP (1) CASE WHEN standard_vazn > 0 AND ojrat_ril > 0 THEN ojrat_ril / standard_vazn ELSE arzesh_kol / nullif(tedad, 0) END AS fi_kala " & _
                                                      " FROM dbo.kharid WHERE (kod_kala = '" & combokala.value_combo & "') ORDER BY id DESC")
 
         End If

@@ -129,6 +129,12 @@ Partial Public Class frosh_form
             pyam = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
 
+        ' Only the user's click asks; the posting done by sabt_Click(Nothing, Nothing) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(pyam, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
+        End If
+
         If sabt.ischecked = True Then
 
             If afzodani = True Then

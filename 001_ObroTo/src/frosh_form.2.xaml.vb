@@ -310,7 +310,7 @@ Partial Public Class frosh_form
             If tab_index_faghat_shenasayi = 3 Then
                 ' Lowest unit purchase price of the item this year, from arzesh_kol / tedad over
                 ' purchase rows.
-                Dim kam_tarin_gheymat_kharid As Double = num(takdata_execute_table.tak_Data("select convert(money,isnull(min(arzesh_kol /isnull(tedad,0) ),0)) from kharid where bayegani ='" & sql_literal(sal_mali) & "' and  kod_kala= '" & sql_literal(kala) & "'").ToString)
+                Dim kam_tarin_gheymat_kharid As Double = num(takdata_execute_table.tak_Data("select convert(money,isnull(min(arzesh_kol /nullif(tedad,0) ),0)) from kharid where bayegani ='" & sql_literal(sal_mali) & "' and  kod_kala= '" & sql_literal(kala) & "'").ToString)
                 ' Warning only. Example: lowest price 1,000, 5 units, value 4,500 is below 5,000,
                 ' so it warns and still saves.
                 If kam_tarin_gheymat_kharid > 0 And arzesh_kol < kam_tarin_gheymat_kharid * tedad_kol And noe_faaliat <> 2 Then

@@ -59,7 +59,7 @@ Partial Public Class frosh_form
             input_zod = False
         End If
 
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then faktor_badi() : Exit Sub
             If e.Key = Key.Right Then faktor_ghabli() : Exit Sub
             If e.Key = Key.Home Then avalin_faktor() : Exit Sub

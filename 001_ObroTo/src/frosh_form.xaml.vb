@@ -143,6 +143,7 @@ Partial Public Class frosh_form
             image_fi_arzesh_open.Visibility = Windows.Visibility.Visible
         End If
 
+        RemoveHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
         AddHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
         tab_control_1.SelectedIndex = 0
         Try
@@ -163,6 +164,10 @@ Partial Public Class frosh_form
             fild_darsad_takhfif.Visible = False
             fild_raygan.Visible = False
 
+            RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+            RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
             AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Click, AddressOf sabt_Click
@@ -175,9 +180,11 @@ Partial Public Class frosh_form
             group_arzesh.Visibility = Windows.Visibility.Visible
 
             chekbox_tak_vahed.Visibility = Windows.Visibility.Visible
+            RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf gw
             AddHandler comboashkhas.SelectedIndexChanged, AddressOf gw
 
             tedad.mask = "n0"
+            RemoveHandler combokala.LostFocus, AddressOf combokala_LostFocus
             AddHandler combokala.LostFocus, AddressOf combokala_LostFocus
             ' Falls back to 'false' when options has no row or the flag is null.
             afzodani = tak_Data("select isnull(( select top(1) isnull(afzodani_active,'false')  FROM  options ),'false')")

@@ -313,7 +313,7 @@ Partial Public Class frosh_form_tala
             End If
 
             If tab_index = 3 Then
-                Dim nerkh_kharid As Double = tak_Data("select convert(money,isnull(min(arzesh_kol /isnull(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(Convert.ToString(kala_code), "'", "''") & "'")
+                Dim nerkh_kharid As Double = tak_Data("select convert(money,isnull(min(arzesh_kol /nullif(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(Convert.ToString(kala_code), "'", "''") & "'")
                 If nerkh_kharid > 0 And arzesh_pish < (nerkh_kharid * tedad_val) Then
                     msgbox1(" نرخ فروش از کمترین قیمت خرید هم کمتر است  . نرخ فروش را بررسی فرمائید", "", vbOKCancel)
                 End If

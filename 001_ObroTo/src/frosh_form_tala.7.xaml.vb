@@ -340,9 +340,8 @@ Partial Public Class frosh_form_tala
     End Sub
 
     Private Sub frosh_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        ' Ctrl shortcuts rely on old_key holding the previous key, so Ctrl must be the key pressed
-        ' just before the arrow, Home, End or P.
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        ' Ctrl shortcuts work while Ctrl is held down with the arrow, Home, End or P.
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
                 faktor_badi()
                 Exit Sub

@@ -205,9 +205,13 @@ Partial Public Class frosh_form_tala
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Exit Sub
             End If
-            sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',1,0,0,0) ")
             Dim id_sanad As String = "0"
-            id_sanad = tak_Data("select max(id) from javaher_sang").ToString()
+            Try
+                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',1,0,0,0) ; select SCOPE_IDENTITY()").ToString()
+            Catch ex As Exception
+                payam_msgbox(ex.Message)
+                Exit Sub
+            End Try
             chang_tekrar = True
             grid_sang.SetCellValue(_rowhendel, "id", id_sanad)
             chang_tekrar = False
@@ -254,9 +258,13 @@ Partial Public Class frosh_form_tala
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Exit Sub
             End If
-            sqlExecute("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',2,0,0,0) ")
             Dim id_sanad As String = "0"
-            id_sanad = tak_Data("select max(id) from javaher_sang").ToString()
+            Try
+                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',2,0,0,0) ; select SCOPE_IDENTITY()").ToString()
+            Catch ex As Exception
+                payam_msgbox(ex.Message)
+                Exit Sub
+            End Try
             chang_tekrar = True
             grid_ojrat.SetCellValue(_rowhendel, "id", id_sanad)
             chang_tekrar = False
@@ -277,7 +285,7 @@ Partial Public Class frosh_form_tala
     End Sub
 
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
-        sqlExecute("update kala set sharh = N'" & Replace(Right(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  full_kod= '" & matn_sql(_codjavaher) & "'  ")
+        sqlExecute("update kala set sharh = N'" & Replace(Left(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  full_kod= '" & matn_sql(_codjavaher) & "'  ")
     End Sub
 #End Region
 

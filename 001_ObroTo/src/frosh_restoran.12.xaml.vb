@@ -43,6 +43,9 @@ Partial Public Class frosh_restoran
         namayesh_barkod_tedad()
 
         Try
+            RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
             AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Click, AddressOf sabt_Click

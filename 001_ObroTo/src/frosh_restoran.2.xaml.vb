@@ -277,14 +277,14 @@ Partial Public Class frosh_restoran
 
 
                 If control_max_kharid = True Then
-                    check_kharid_tekrari = takdata_execute_table.tak_Data("select convert(money,isnull(max(arzesh_kol /isnull(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'  and isnull(nahveh_tasvieh,0) =0  ")
+                    check_kharid_tekrari = takdata_execute_table.tak_Data("select convert(money,isnull(max(arzesh_kol /nullif(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'  and isnull(nahveh_tasvieh,0) =0  ")
                 Else
-                    check_kharid_tekrari = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / isnull(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(kod_kala, "'", "''") & "') and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)")
+                    check_kharid_tekrari = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / nullif(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(kod_kala, "'", "''") & "') and kod_froshandeh>1000 and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)")
                 End If
 
 
                 If check_kharid_tekrari = 0 Then
-                    check_kharid_tekrari = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / isnull(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(kod_kala, "'", "''") & "')  and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)")
+                    check_kharid_tekrari = takdata_execute_table.tak_Data("select isnull((SELECT TOP (1) convert(bigint,( arzesh_kol / nullif(tedad, 0)))  AS fi_kala  FROM dbo.kharid WHERE (kod_kala = '" & Replace(kod_kala, "'", "''") & "')  and isnull(nahveh_tasvieh,0) =0  ORDER BY id DESC),0)")
                 End If
 
                 If check_kharid_tekrari > 0 And arzesh < (check_kharid_tekrari * tedad_) And Not noe_faaliat = 2 Then

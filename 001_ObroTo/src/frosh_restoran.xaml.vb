@@ -194,6 +194,10 @@ Partial Public Class frosh_restoran
         Else
             mes = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
+        If Not msgbox_hazf(mes, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
+        End If
         If sabt.ischecked = True Then
             If afzodani Then save_insert_afzayesh_kahesh_auto()
             sabt_faktor()

@@ -57,20 +57,27 @@ Partial Public Class frosh_form_tala
         fild_ghimat_ghabl_takhfif.Visible = False
         fild_darsad_takhfif.Visible = False
 
+        RemoveHandler mazaneh.text_mazaneh_garam.EditValueChanged, New DevExpress.Xpf.Editors.EditValueChangedEventHandler(AddressOf mazaneh_EditValueChanged)
         AddHandler mazaneh.text_mazaneh_garam.EditValueChanged, New DevExpress.Xpf.Editors.EditValueChangedEventHandler(AddressOf mazaneh_EditValueChanged)
 
         chekbox_tak_vahed.IsChecked = tic_scaner
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
         AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
 
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
 
         tarikh_persianDatePicker.mah_roz = True
 
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Descending
 
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf hj
         AddHandler comboashkhas.SelectedIndexChanged, AddressOf hj
 
         tedad.Mask = "n0"

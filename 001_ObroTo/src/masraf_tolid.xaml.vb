@@ -71,9 +71,11 @@ Partial Public Class masraf_tolid
 
         End If
 
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         tarikh_persianDatePicker.mah_roz = True
         tedad.mask = "n0"
+        RemoveHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
         AddHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
 
         view.AllowEditing = False
@@ -100,6 +102,10 @@ Partial Public Class masraf_tolid
 
         If start = True Then
 
+            RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+            RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+            RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
             AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
             AddHandler sabt.checbax1.Click, AddressOf sabt_Click
@@ -521,7 +527,7 @@ Partial Public Class masraf_tolid
 
             End If
             If start_tolid = 3 Then
-                tedad_baraye_tamam_astaneh = takdata_execute_table.tak_Data("select convert(money,isnull(min(arzesh_kol /isnull(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'")
+                tedad_baraye_tamam_astaneh = takdata_execute_table.tak_Data("select convert(money,isnull(min(arzesh_kol /nullif(tedad,0) ),0)) from kharid where bayegani ='" & sal_mali & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'")
                 If tedad_baraye_tamam_astaneh > 0 And fff < tedad_baraye_tamam_astaneh * tedad_kol Then
 
                     msgbox1(" نرخ فروش از کمترین قیمت خرید هم کمتر است  . نرخ فروش را بررسی فرمائید", , 1)
@@ -754,7 +760,10 @@ Partial Public Class masraf_tolid
             establish = "آيا مايليد این فاکتور از ثبت خارج شده و سند حسابداری آن نیز حذف  گردد ؟"
         Else : establish = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
-        If sabt.ischecked = False Then
+        ' Only the user's click asks; the posting done by sabt_Click(Nothing, Nothing) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(establish, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
         End If
 
         If sabt.ischecked = True Then
@@ -941,7 +950,7 @@ Partial Public Class masraf_tolid
     Public Function fi_akharin_kharid(ByVal kod As String) As Double
 
         Dim fi_frosh_akharin As String = takdata_execute_table.tak_Data(" select convert(money, isnull((select top(1) case when  standard_vazn >0 and ojrat_ril>0  then ojrat_ril /standard_vazn " & _
-            " else arzesh_kol/isnull(tedad,0) end as fi_akharin_kharid  from   ( select top(1)   * from kharid where  kod_kala='" & Replace(kod, "'", "''") & "'   ORDER BY tarikh  DESC )k),0)) ")
+            " else arzesh_kol/nullif(tedad,0) end as fi_akharin_kharid  from   ( select top(1)   * from kharid where  kod_kala='" & Replace(kod, "'", "''") & "'   ORDER BY tarikh  DESC )k),0)) ")
         Return fi_frosh_akharin * ((100 + darsadsood.EditValue) / 100)
     End Function
 

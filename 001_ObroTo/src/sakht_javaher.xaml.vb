@@ -331,7 +331,10 @@ Partial Public Class form_sakht_javaher
         Dim seval As String
         If sabt.ischecked = False Then
             seval = "آيا مايليد این فاکتور از ثبت خارج شده و سند حسابداری آن نیز حذف  گردد ؟"
-
+            If Not msgbox_hazf(seval, 4, "پیام سیستم") = 6 Then
+                sabt.ischecked = Not sabt.ischecked
+                Exit Sub
+            End If
         End If
 
         ' Stops the selection handler from overwriting fields while the grid reloads below.
