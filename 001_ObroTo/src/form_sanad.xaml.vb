@@ -389,15 +389,14 @@ Partial Public Class form_sanad
     End Sub
     Dim old_key As Key
     ''' <summary>
-    ''' The previous key is kept in old_key, so Ctrl then an arrow steps vouchers. Left means next
-    ''' and Right means previous because the layout is RightToLeft. These branches exit before
-    ''' old_key is updated, so further arrows keep stepping while old_key stays Ctrl.
+    ''' Ctrl with an arrow steps vouchers. Left means next and Right means previous because the
+    ''' layout is RightToLeft.
     ''' </summary>
     Private Sub stack_vorod_data_1_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles MyBase.PreviewKeyDown
         If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
 
 
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
                 faktor_badi()
                 Exit Sub

@@ -106,7 +106,7 @@ L0:
     Private Sub grid_CurrentItemChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
 
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked.Value = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked.Value = False Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -120,7 +120,7 @@ L0:
 
     Private Sub grid_CurrentColumnChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked.Value = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked.Value = False Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)

@@ -107,7 +107,7 @@ a:
 
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked.Value = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked.Value = False Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -123,7 +123,7 @@ a:
 
     Private Sub grid_CurrentColumnChanged(ByVal sender As Object, ByVal e As CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checbox_eslah.IsChecked.Value = False Then
+            If row_chang >= 0 And checbox_eslah.IsChecked.Value = False Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)

@@ -108,20 +108,26 @@ Partial Public Class pardakht_form
         view.NavigationStyle = DevExpress.Xpf.Grid.GridViewNavigationStyle.Cell
         checbox_eslah.Visibility = Windows.Visibility.Collapsed
         combo_daryaftkonandeh1.add_item = True
+        RemoveHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf kx
         AddHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf kx
         ' The blank first row (id 0) lets the description stay empty. text_only allows free text
         ' too.
         sharh1.sql_data_String = "SELECT '' as name,0 as id union all SELECT name,id FROM sharh_pishfarz"
         sharh1.text_only = True
         ' Checking and unchecking go to the same handler.
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
 
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
         AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
 
 
         ' Keys in the month box are routed to the year box's handler.
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         tarikh_persianDatePicker.mah_roz = True
         shomareh.Focus()

@@ -429,7 +429,7 @@ Partial Public Class pardakht_form
             Return True
         Else
 
-            Return True
+            Return False
         End If
 
     End Function

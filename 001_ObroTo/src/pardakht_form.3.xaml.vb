@@ -297,6 +297,12 @@ Partial Public Class pardakht_form
         Else
             x = "آيا مايليد پرداختها ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
+        ' Only the user's click asks; the posting that runs when the voucher is left
+        ' (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(x, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
+        End If
         ' The sabt flag is set on every row of the voucher before any row is posted or unposted. A
         ' Boolean concatenated here becomes 'True' or 'False', which SQL Server converts to bit.
         Dim sql As String = "update  pardakht  set sabt ='" & sabt.ischecked & "' where  tarikh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and   shomareh = " & Convert.ToInt32(shomareh.Text)

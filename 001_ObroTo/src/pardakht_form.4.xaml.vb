@@ -332,10 +332,8 @@ Partial Public Class pardakht_form
 			Call keybd_event(9, 0, 2, 0)
 		End If
 
-		' old_key holds the previous key. This branch exits before old_key is updated, so while
-		' Ctrl stays held each arrow press navigates again. Left goes to the next voucher and
-		' Right to the previous one.
-		If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+		' With Ctrl held, Left goes to the next voucher and Right to the previous one.
+		If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
 			If e.Key = Key.Left Then
 				faktor_badi()
 				Exit Sub

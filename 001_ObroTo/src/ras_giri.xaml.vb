@@ -46,9 +46,7 @@ Public Class ras_giri
             Dim tarikh_sarresid As String
             tarikh_sarresid = tarikh_roz
             Try
-                ' Both loops stop one row short of VisibleRowCount, so the last visible row never
-                ' counts; keep the bounds equal.
-                For i = 0 To grid1.VisibleRowCount - 2
+                For i = 0 To grid1.VisibleRowCount - 1
                     If Not chek_tarikh(grid1.GetCellValue(i, "tarikh_sarresid")) Then payam_msgbox("تاریخ اشتباه است") : Exit Sub
 
                     ' Dates compare as strings, which matches date order only for zero-padded
@@ -62,7 +60,7 @@ Public Class ras_giri
             If tarikh_sarresid = "" Then tarikh_sarresid = tarikh_roz
             Dim mo As Integer
             Dim kol_ghest As Double = 0
-            For i = 0 To grid1.VisibleRowCount - 2
+            For i = 0 To grid1.VisibleRowCount - 1
                 Try
                     mo = Convert.ToInt32(class_taghvim.date_dif(grid1.GetCellValue(i, "tarikh_sarresid").ToString(), tarikh_sarresid.ToString()))
                 Catch ex As Exception
@@ -111,7 +109,7 @@ Public Class ras_giri
     Private Sub grid1_CurrentItemChanged(sender As Object, e As CurrentItemChangedEventArgs) Handles grid1.CurrentItemChanged
         mohasebeh()
     End Sub
-    Private Sub text_darsad_EditValueChanging(sender As Object, e As EditValueChangingEventArgs) Handles text_darsad.EditValueChanging
+    Private Sub text_darsad_EditValueChanged(sender As Object, e As EditValueChangedEventArgs) Handles text_darsad.EditValueChanged
         mohasebeh()
     End Sub
 

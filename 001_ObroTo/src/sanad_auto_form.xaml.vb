@@ -68,7 +68,7 @@ Public Class sanad_auto_form
 
     Private Sub grid_CurrentItemChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If Me.old_value <> Me.new_value Then
-            If Me.view.FocusedRowHandle > 0 And Me.checkBox1.IsChecked.Value = False Then
+            If Me.row_chang >= 0 And Me.checkBox1.IsChecked.Value = False Then
                 Me.view.AllowEditing = False
                 Me.grid.SetCellValue(Me.row_chang, Me.col_chang_name, Me.old_value)
                 Me.grid.RefreshRow(Me.row_chang)
@@ -84,7 +84,7 @@ Public Class sanad_auto_form
 
     Private Sub grid_CurrentColumnChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If Me.old_value <> Me.new_value Then
-            If Me.view.FocusedRowHandle > 0 And Me.checkBox1.IsChecked.Value = False Then
+            If Me.row_chang >= 0 And Me.checkBox1.IsChecked.Value = False Then
                 Me.view.AllowEditing = False
                 Me.grid.SetCellValue(Me.row_chang, Me.col_chang_name, Me.old_value)
                 Me.grid.RefreshRow(Me.row_chang)

@@ -219,9 +219,7 @@ Class sanad_jadid
             keybd_event(VK_TAB, 0, 2, 0)
 
         End If
-        ' Ctrl is detected from the previous key. Each branch exits before old_key is updated, so
-        ' Ctrl stays recorded and repeated arrows keep navigating.
-        If Me.old_key = Key.LeftCtrl Or Me.old_key = Key.RightCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             ' Left goes to the next voucher and Right to the previous one, following the
             ' right-to-left layout.
             If e.Key = Key.Left Then

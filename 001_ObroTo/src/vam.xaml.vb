@@ -166,7 +166,7 @@ Public Class vam
 
     Private Sub grid_CurrentItemChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If old_value <> new_value Then
-            If view.FocusedRowHandle > 0 And checkBox1.IsChecked = False Then
+            If row_chang >= 0 And checkBox1.IsChecked = False Then
                 view.AllowEditing = False
 
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
@@ -186,7 +186,7 @@ Public Class vam
     Private Sub grid_CurrentColumnChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And checkBox1.IsChecked = False Then
+            If row_chang >= 0 And checkBox1.IsChecked = False Then
                 view.AllowEditing = False
 
                 grid.SetCellValue(row_chang, col_chang_name, old_value)

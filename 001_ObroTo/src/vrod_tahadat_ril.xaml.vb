@@ -58,7 +58,7 @@ End Sub
 
     Private Sub aghsati_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
 
-        ' After an explicit save, unloading does not rewrite the rows.
+        ' After an explicit save, unloading does not rewrite the rows; any later change clears save_ok.
         If save_ok = True Then
             Exit Sub
         End If
@@ -75,10 +75,15 @@ End Sub
 
         If grid1.IsValidRowHandle(view1.FocusedRowHandle) Then
             view1.DeleteRow(view1.FocusedRowHandle)
+            save_ok = False
         End If
 
 
 
+    End Sub
+
+    Private Sub view1_CellValueChanged(sender As Object, e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view1.CellValueChanged
+        save_ok = False
     End Sub
 
     Private Sub button_save_Click(sender As Object, e As RoutedEventArgs) Handles button_save.Click

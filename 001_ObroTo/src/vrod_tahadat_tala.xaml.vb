@@ -48,7 +48,7 @@ Public Class vrod_tahadat_tala
 
     Private Sub aghsati_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Unloaded
 
-        ' Once button_save has run, closing does not rewrite the table.
+        ' Once button_save has run, closing does not rewrite the table; any later change clears save_ok.
         If save_ok = True Then
             Exit Sub
         End If
@@ -63,9 +63,14 @@ Public Class vrod_tahadat_tala
 
         If grid1.IsValidRowHandle(view1.FocusedRowHandle) = True Then
             view1.DeleteRow(view1.FocusedRowHandle)
+            save_ok = False
         End If
 
 
+    End Sub
+
+    Private Sub view1_CellValueChanged(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view1.CellValueChanged
+        save_ok = False
     End Sub
 
     Private Sub button_save_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles button_save.Click
