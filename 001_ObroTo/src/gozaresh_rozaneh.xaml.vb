@@ -670,7 +670,7 @@ Public Class gozaresh_rozaneh
     ''' from the day-mode sales query.
     ''' </summary>
     Private Sub GridView1_CustomColumnDisplayText(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If e.Column.FieldName = "مبلغ" Or e.Column.FieldName = "اجرت" Or e.Column.FieldName = "فی" Or e.Column.FieldName = "وزن" Or e.Column.FieldName = "تعداد" Or e.Column.FieldName = "مقدار" Then
+        If (e.Column.FieldName = "مبلغ" Or e.Column.FieldName = "اجرت" Or e.Column.FieldName = "فی" Or e.Column.FieldName = "وزن" Or e.Column.FieldName = "تعداد" Or e.Column.FieldName = "مقدار") AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
 

@@ -87,16 +87,22 @@ Public Class jabejaei_anbar
 
     Private Sub page_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
+        RemoveHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
         AddHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
 
 
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
 
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
         AddHandler sabt.checbax1.Click, AddressOf sabt_Click
         AddHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
 
         chekbox_tak_vahed.IsChecked = tic_scaner
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
 
         tarikh_persianDatePicker.mah_roz = True
@@ -870,9 +876,11 @@ Public Class jabejaei_anbar
             ss = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
 
-        If Not sabt.ischecked Then
-
-
+        ' Only the user's click asks; the posting that runs when the invoice is left
+        ' (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(ss, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
         End If
 
 
@@ -1455,7 +1463,7 @@ Public Class jabejaei_anbar
 
     Private Sub frosh_form_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
 
-        If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
                 faktor_badi()
                 Exit Sub
@@ -1532,7 +1540,7 @@ Public Class jabejaei_anbar
         If Not IsInitialized Then Exit Sub
 
         tic_scaner = chekbox_tak_vahed.IsChecked
-        tedad_barkod_khan.Visibility = IIf(chekbox_tak_vahed.IsChecked = False, Windows.Visibility.Visible, Windows.Visibility.Hidden)
+        tedad_barkod_khan.Visibility = IIf(chekbox_tak_vahed.IsChecked = False, Windows.Visibility.Collapsed, Windows.Visibility.Visible)
         tedad_barkod_khan.Text = "1"
         grid.Focus()
 
@@ -1608,7 +1616,7 @@ Public Class jabejaei_anbar
         akharin_faktor()
     End Sub
     Private Sub GridView1_CustomColumnDisplayText(sender As Object, e As CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If (e.Column.FieldName = "tedad") Or (e.Column.FieldName = "vazn") Then
+        If ((e.Column.FieldName = "tedad") Or (e.Column.FieldName = "vazn")) AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
 

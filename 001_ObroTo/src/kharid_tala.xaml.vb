@@ -11,7 +11,7 @@ Partial Public Class form_kharid_tala
         If e.Key = Key.Insert Then
             factorjadid()
         Else
-            If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+            If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
                 If e.Key = Key.Left Then
                     faktor_badi()
                     Exit Sub
@@ -136,7 +136,7 @@ ad:
     Private Sub grid_CurrentItemChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+            If row_chang >= 0 And Not checbox_eslah.IsChecked.Value Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -156,7 +156,7 @@ ad:
 
         If old_value <> new_value Then
 
-            If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+            If row_chang >= 0 And Not checbox_eslah.IsChecked.Value Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)

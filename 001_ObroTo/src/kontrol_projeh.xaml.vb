@@ -69,7 +69,7 @@ Public Class kontrol_projeh
         End Try
     End Sub
     Private Sub GridView_CustomColumnDisplayText(sender As Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If e.Column.FieldName = "tedad" Or e.Column.FieldName = "ril" Or e.Column.FieldName = "mandeh" Or e.Column.FieldName = "tedad_standard" Then
+        If (e.Column.FieldName = "tedad" Or e.Column.FieldName = "ril" Or e.Column.FieldName = "mandeh" Or e.Column.FieldName = "tedad_standard") AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
     End Sub

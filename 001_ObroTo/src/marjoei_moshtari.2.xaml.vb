@@ -159,6 +159,12 @@ Partial Public Class marjoei_moshtari
         Else
             matn_ = "آيا مايليد این فاکتور ثبت شده و سند حسابداری آن  صادر گردد ؟"
         End If
+        ' Only the user's click asks; the posting that runs when the invoice is left or another
+        ' screen is opened (sabt_Click(Nothing, Nothing)) goes on unasked.
+        If sender IsNot Nothing AndAlso Not msgbox_hazf(matn_, 4, "پیام سیستم") = 6 Then
+            sabt.ischecked = Not sabt.ischecked
+            Exit Sub
+        End If
         If sabt.ischecked Then
             sabt_faktor()
         End If

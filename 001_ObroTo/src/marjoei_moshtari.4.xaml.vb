@@ -25,11 +25,11 @@ Partial Public Class marjoei_moshtari
     ''' </summary>
     Private Sub GridView1_CustomColumnDisplayText(sender As Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
 
-        If e.Column.FieldName = "tedad" Or e.Column.FieldName = "vazn" Then
+        If (e.Column.FieldName = "tedad" Or e.Column.FieldName = "vazn") AndAlso Not IsDBNull(e.Value) Then
 
 
-            ' CDbl throws on DBNull or non-numeric text, so values in these columns must convert
-            ' to Double.
+            ' A NULL cell keeps the grid's own display text; CDbl throws on non-numeric text, so
+            ' other values in these columns must convert to Double.
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
 

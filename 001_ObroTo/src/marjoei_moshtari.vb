@@ -63,6 +63,12 @@ Partial Public Class marjoei_moshtari
     Private Sub page_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
 
+        RemoveHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
+        RemoveHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Checked, AddressOf sabt_Checked
+        RemoveHandler sabt.checbax1.Click, AddressOf sabt_Click
+        RemoveHandler sabt.label_sabt.MouseDown, AddressOf sabt_Click
+        RemoveHandler tarikh_persianDatePicker.t_mah.KeyDown, AddressOf tarikh_persianDatePicker_t_sal_KeyDown
         AddHandler tedad.text_asli.EditValueChanging, AddressOf tedad_EditValueChanging
         AddHandler sabt.checbax1.Unchecked, AddressOf sabt_Checked
         AddHandler sabt.checbax1.Checked, AddressOf sabt_Checked
@@ -73,6 +79,7 @@ Partial Public Class marjoei_moshtari
 
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
 
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf kr
         AddHandler comboashkhas.SelectedIndexChanged, AddressOf kr
         image_frosh.Visibility = 2
         image_porsant.Visibility = 2
@@ -137,7 +144,7 @@ Partial Public Class marjoei_moshtari
             factorjadid()
 
         Else
-            If old_key = Key.RightCtrl Or old_key = Key.LeftCtrl Then
+            If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
 
                 If e.Key = Key.Left Then
                     faktor_badi()

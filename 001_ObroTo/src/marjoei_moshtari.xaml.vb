@@ -214,7 +214,7 @@ Partial Public Class marjoei_moshtari
         If doreh >= 3 Then
             Dim arzesh_moj As Double = 0
             Try
-                arzesh_moj = takdata_execute_table.tak_Data("select isnull(max(arzesh_kol /isnull(tedad,0) ),0) from kharid where bayegani ='" & Replace(sal_mali, "'", "''") & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'")
+                arzesh_moj = takdata_execute_table.tak_Data("select isnull(max(arzesh_kol /nullif(tedad,0) ),0) from kharid where bayegani ='" & Replace(sal_mali, "'", "''") & "' and  kod_kala= '" & Replace(kod_kala, "'", "''") & "'")
             Catch ex As Exception
                 arzesh_moj = 0
             End Try

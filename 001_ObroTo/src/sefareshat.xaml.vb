@@ -993,7 +993,7 @@ Public Class sefareshat
     End Sub
 
     Private Sub GridView1_CustomColumnDisplayText(sender As Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If e.Column.FieldName = "tedad" Or e.Column.FieldName = "vazn" Then
+        If (e.Column.FieldName = "tedad" Or e.Column.FieldName = "vazn") AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
 
         End If

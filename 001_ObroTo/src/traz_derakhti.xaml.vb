@@ -82,7 +82,7 @@ Public Class traz_derakhti
     ''' Only mandeh is reformatted here. Debit and credit keep their default display.
     ''' </summary>
     Private Sub GridView1_CustomColumnDisplayText(sender As System.Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs) Handles grid.CustomColumnDisplayText
-        If e.Column.FieldName = "mandeh" Then
+        If e.Column.FieldName = "mandeh" AndAlso Not IsDBNull(e.Value) Then
             e.DisplayText = format_number_ril(CDbl(e.Value))
         End If
 
