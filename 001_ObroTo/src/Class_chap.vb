@@ -8,6 +8,12 @@ Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.IO
 Public Class Class_chap
+    ''' <summary>A copy of the image in the file at path, so the file itself is released at once.</summary>
+    Friend Shared Function kopi_tasvir(path As String) As Bitmap
+        Using bmp As New Bitmap(path)
+            Return New Bitmap(bmp)
+        End Using
+    End Function
 Dim faktor_tarikh As String
 Dim factor_shomareh As String
 Dim factor_name_kharidar As String
@@ -70,9 +76,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 ClassDate = New Class_date
@@ -206,9 +210,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where noe_frosh=3 "))
@@ -291,9 +293,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where noe_frosh=3 "))
@@ -375,9 +375,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')   where  noe_frosh=3 "))
@@ -511,9 +509,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -597,9 +593,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -736,9 +730,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from  View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')    where  noe_frosh=3 "))
@@ -888,9 +880,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from View_frosh('" & faktor_tarikh & "','" & factor_shomareh & "')  where  noe_frosh=3 "))
@@ -1152,9 +1142,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
                 'logo
                 Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
                 If File.Exists(logo) Then
-                    Using bmp As New Bitmap(logo)
-                        .arm.Image = New Bitmap(bmp)
-                    End Using
+                    .arm.Image = kopi_tasvir(logo)
                 End If
 
                 Dim arzesh_kol As Double
@@ -1345,9 +1333,7 @@ Sub chapfaktorha(grid As GridControl, _strJPGFile As String, _ersal_imail As Boo
             'logo
             Dim logo As String = read_Write_IniFile("main", "logo", "/ObroTo;component/Assets/Pic/Apple_Logo.png", False)
             If File.Exists(logo) Then
-                Using bmp As New Bitmap(logo)
-                    .arm.Image = New Bitmap(bmp)
-                End Using
+                .arm.Image = kopi_tasvir(logo)
             End If
 
             Dim arzesh_kol1 As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select sum(arzesh_kol) from dbo.kharid_faktor('" & factor_shomareh & "','" & faktor_tarikh & "','1')   where kod_noe_kharid=3 "))

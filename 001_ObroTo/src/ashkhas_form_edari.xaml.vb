@@ -260,9 +260,7 @@ Public Class ashkhas_form_edari
             End If
 
             filename = server_dir() & filename
-            Using bmp As New System.Drawing.Bitmap(filename)
-                print.pic.Image = New System.Drawing.Bitmap(bmp)
-            End Using
+            print.pic.Image = Class_chap.kopi_tasvir(filename)
 
             print.name1.Text = CType(grid.CurrentItem, Data.DataRowView)("name").ToString
             print.farzand.Text = CType(grid.CurrentItem, Data.DataRowView)("email").ToString
