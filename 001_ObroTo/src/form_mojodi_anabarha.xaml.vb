@@ -57,6 +57,7 @@ Public Class form_mojodi_anabarha
                                                        ' lands on the same index even if the row order
                                                        ' changed.
                                                        grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.mohasebat_anbar_new_roz('" & sal_mali.ToString & "','" & Replace(tarikh_mojodi.text, "'", "''") & "')")
+                                                       noe_form = 1
                                                        view.MoveFocusedRow(MojodiKoli)
                                                        Return
                                                    End Sub
@@ -165,6 +166,7 @@ Public Class form_mojodi_anabarha
     End Sub
 
     Private Sub butt_formul_Click(sender As Object, e As RoutedEventArgs) Handles butt_formul.Click
+        noe_form = 1
         Dim f As New tabdili
         grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.mohasebat_anbar_new_roz('" & sal_mali.ToString & "','" & Replace(tarikh_mojodi.text, "'", "''") & "')")
     End Sub
@@ -172,14 +174,14 @@ Public Class form_mojodi_anabarha
     Private Sub butt_namayesh_Click(sender As Object, e As RoutedEventArgs) Handles butt_namayesh.Click
         Dim MojodiKoli = view.FocusedRowHandle
         grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.mohasebat_anbar_new_roz('" & sal_mali.ToString & "','" & Replace(tarikh_mojodi.text, "'", "''") & "')")
-        ' The reload runs for every user. Only users with noe_user of 2 or less get the money
-        ' columns and the noe_form switch.
+        ' The reload and the noe_form switch apply to every user. Only users with noe_user of 2 or
+        ' less get the money columns.
         view.MoveFocusedRow(MojodiKoli)
+        noe_form = 1
 
         If noe_user > 2 Then
             Exit Sub
         End If
-        noe_form = 1
         fild_mandeh_ril.Visible = True
         fild_sood.Visible = True
 
