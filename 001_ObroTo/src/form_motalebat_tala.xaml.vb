@@ -2,7 +2,7 @@ Imports System.Windows
 
 Public Class form_motalebat_tala
     Private start As Boolean = True
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
     Public Property msg As String
 
     Public Property msgowner As String
@@ -10,7 +10,7 @@ Public Class form_motalebat_tala
             Return _msgowner
         End Get
         Set(value As String)
-            _msg = msgowner
+            _msgowner = value
         End Set
     End Property
 
