@@ -175,10 +175,6 @@ Partial Public Class form_sakht_javaher
         name_khanom = combobox_kala.value_combo
         anbar_id = combo_ashkhas.value_combo
         code_anbar = combo_noe_anbar.SelectedValue
-        ' Existing type-31 lines with the same date, invoice number and item have their
-        ' barcode_froshandeh cleared first. The delivered weight then stays only on the line
-        ' inserted below.
-        takdata_execute_table.sqlExecute("update javaher set barcode_froshandeh=''  where tarikh ='" & Replace(tarikh_persian, "'", "''") & "' and shomareh_factor ='" & Replace(shomare_factor, "'", "''") & "' and kod_javaher ='" & Replace(name_khanom, "'", "''") & "' and kod_noe_kharid =31 ")
 
         Dim barcode_froshandeh As String = vazn_tahvili.Text
 
@@ -212,6 +208,8 @@ Partial Public Class form_sakht_javaher
         Dim chek_kharid_sangin As Boolean = False
 
         Dim ch_javaher_insert As Boolean
+        ' Every line already saved has an id no higher than this; the line inserted below gets a higher one.
+        Dim id_ghabl_az_insert As Integer = Tak_Data_int(" select isnull((select max(id) from javaher),0) ")
         Try
             ' Any exception from the insert is shown with tag 5 and the save returns False.
             ch_javaher_insert = StoredProcedures.javaher_insert(tarikh_persian, shomare_factor, atf, barcode_froshandeh, kod_noe_kharid, name_khanom, code_anbar, vazn_sang_eslami, adad2, ayar_sharh, num_arzesh, ghimat_ojrat_amaliat_tolid, mablagh_hazineh_amaliat_tolid, jam_ojrat_sharh, adad1, anbar_id, ch_factor_bazargard, int_ghimat_roz_tala, id_user, kalaha_bedoon_ojrat_ghati_hesab_javaher_khamoosh, cheke_kharid_sang, chek_kharid_sangin)
@@ -245,6 +243,10 @@ Partial Public Class form_sakht_javaher
             ' The highest id in javaher is passed as the row reference for the
             ' production-cycle update that follows the insert.
             Dim mkh As Integer = Tak_Data_int(" select isnull((select max(id) from javaher),0) ")
+            ' The older type-31 lines with the same date, invoice number and item have their
+            ' barcode_froshandeh cleared once the insert has succeeded. The delivered weight
+            ' then stays only on the line just inserted.
+            takdata_execute_table.sqlExecute("update javaher set barcode_froshandeh=''  where tarikh ='" & Replace(tarikh_persian, "'", "''") & "' and shomareh_factor ='" & Replace(shomare_factor, "'", "''") & "' and kod_javaher ='" & Replace(name_khanom, "'", "''") & "' and kod_noe_kharid =31 and id <= " & id_ghabl_az_insert)
             ' The cycle update gets the fine-gold value when it is positive, otherwise the
             ' count.
             If num_arzesh > 0 Then jam_kol_mablagh_factor = num_arzesh.ToString Else jam_kol_mablagh_factor = adad1
@@ -254,7 +256,7 @@ Partial Public Class form_sakht_javaher
             If ch_isert = True Then view.MoveFocusedRow(v_row)
             Return True
         Else
-            Return True
+            Return False
         End If
     End Function
 End Class
