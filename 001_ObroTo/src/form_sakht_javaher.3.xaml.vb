@@ -51,6 +51,7 @@ Partial Public Class form_sakht_javaher
             shomareh_factor_sakht_javaher = DirectCast(CType(sender, DataControlBase).SelectedItem, DataRowView).Row.ItemArray(0)
             tarikh_factor_sakht_javaher = DirectCast(CType(sender, DataControlBase).SelectedItem, DataRowView).Row.ItemArray(1)
         Catch ex As Exception
+            Exit Sub
         End Try
         Me.Content = _Content
         faktor_moshakhas()
@@ -99,9 +100,12 @@ Partial Public Class form_sakht_javaher
 
 
             Try
-                sqlExecute(b)
+                ' sqlExecute hides every error, so tak_Data runs the insert and a failure reaches the Catch.
+                tak_Data(b)
                 sqlExecute("update kala  set full_kod= (CONVERT([nvarchar](16),(format(CONVERT([int],[groh_kala_id]),'000')+format(CONVERT([int],[dasteh_kala_id]),'000'))+format(CONVERT([int],[kala_id]),'0000000000'))) where  isnull(full_kod,'')=''")
             Catch ex As Exception
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
             TextBox_new_kala.Text = ""
             combobox_kala.Text = sharh_kala
@@ -147,7 +151,7 @@ Partial Public Class form_sakht_javaher
 
 
     Private Sub form_sakht_javaher_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
-        If TextBox_new_kala.Focus And e.Key = Key.Return Then
+        If TextBox_new_kala.IsKeyboardFocused And e.Key = Key.Return Then
             tedad.Focus()
         Else
             If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
@@ -268,7 +272,7 @@ Partial Public Class form_sakht_javaher
 
             sql = "select sum(standard_vazn)  FROM  dbo.javaher  WHERE id_kharid=" & DirectCast(grid_kol.CurrentItem, System.Data.DataRowView)("id_kharid") & " and kod_noe_kharid=31"
             j_vazn_ghabli.Content = format_number_ril(num(tak_Data(sql)))
-            j_vazn_feli.Content = format_number_ril(vazn_tahvili.Text)
+            j_vazn_feli.Content = format_number_ril(num(vazn_tahvili.Text))
             j_vazn_jam_ghabli.Content = format_number_ril(jam_grid_control(grid_joz, "vazn_garam"))
             j_vazn_sang_garam.Content = format_number_ril(Convert.ToDouble(j_vazn_jam_ghabli.Content) - Convert.ToDouble(j_vazn_ghabli.Content))
             j_vazn_kasri.Content = format_number_ril(Convert.ToDouble(j_vazn_feli.Content) - Convert.ToDouble(j_vazn_jam_ghabli.Content))
@@ -281,6 +285,7 @@ Partial Public Class form_sakht_javaher
             nerkh_frosh_javaher(4)
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
