@@ -45,7 +45,7 @@ Partial Public Class form_sakht_javaher
             view1.MoveFocusedRow(id_row)
             grid_joz_ItemsSource()
         Catch ex As Exception
-
+            ms_payam(ex.Message & "    " & Name)
         End Try
 
     End Sub
@@ -64,6 +64,7 @@ Partial Public Class form_sakht_javaher
     Private Sub arzesh_sang_EditValueChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Editors.EditValueChangedEventArgs) Handles arzesh_sang.EditValueChanged
 
         Dim vazn As Double
+        If not_chage = True Then Exit Sub
 
         ' An empty or "0" weight falls back to the count when the count has text. For example, a
         ' value of 1200000 with no weight and a count of 4 gives a unit price of 300000.
@@ -75,6 +76,7 @@ Partial Public Class form_sakht_javaher
             vazn = Convert.ToDouble(tedad1.Text)
         End If
         ' Unit price = stone value / weight (or count). For example, 500 / 2.5 = 200.
+        If vazn = 0 Then Exit Sub
         fi_sang.Text = (Convert.ToDouble(arzesh_sang.Text) / vazn).ToString
     End Sub
 
@@ -112,10 +114,15 @@ Partial Public Class form_sakht_javaher
                 fi_sang.Text = "0"
             End If
             Dim fi As Double = Convert.ToDouble(fi_sang.Text)
-            ' One handler serves both vazn1 and tedad1, so the value is the unit price times
-            ' whichever of the two is changing.
+            ' One handler serves both vazn1 and tedad1. A nonzero weight prices the value, and the
+            ' count is used only when the weight is empty or "0".
+            Dim meghdar As Double = num(e.NewValue)
+            If sender Is tedad1 AndAlso LTrim(vazn1.Text) <> "" AndAlso LTrim(vazn1.Text) <> "0" Then
+                meghdar = Convert.ToDouble(vazn1.Text)
+            End If
             not_chage = True
-            arzesh_sang.Text = (fi * num(e.NewValue)).ToString
+            arzesh_sang.Text = (fi * meghdar).ToString
+            not_chage = False
         Catch ex As Exception
             ms_payam(ex.Message & "    شماره 24 " & Name)
         End Try
@@ -391,6 +398,7 @@ Partial Public Class form_sakht_javaher
     Private Sub tagit_tarikh_shomareh()
         If sabt.ischecked = True Then
             msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+            Return
         End If
 
         If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", MsgBoxStyle.YesNo, "تغییر شماره و تاریخ فاکتور") = MsgBoxResult.Yes Then
@@ -404,8 +412,11 @@ Partial Public Class form_sakht_javaher
 
         Dim update_string = "update javaher set tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "',shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'   where  kod_noe_kharid in(31,32,35,33)  and   tarikh='" & Replace(tarikh_noni.ToString, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh_noni.ToString, "'", "''") & "'"
         Try
-            sqlExecute(update_string)
+            ' sqlExecute hides every error, so tak_Data runs the update and a failure reaches the Catch.
+            tak_Data(update_string)
         Catch ex As Exception
+            ms_payam(ex.Message & "    " & Name)
+            Return
         End Try
         ' After the list is rebuilt, the same position is selected again, not necessarily the same
         ' invoice.
