@@ -231,7 +231,7 @@ Partial Public Class form_sakht_javaher
                 ' The weight is sent when there is one, otherwise the count. The invariant culture
                 ' keeps the decimal point as "." inside the SQL text.
                 If vazn_mazad > 0 Then
-                    ril_f = vazn_mazad.ToString
+                    ril_f = vazn_mazad.ToString(CultureInfo.InvariantCulture)
                 Else
                     ril_f = Val(tedad).ToString(CultureInfo.InvariantCulture)
                 End If
@@ -246,7 +246,7 @@ Partial Public Class form_sakht_javaher
             End If
             Return True
         Else
-            Return True
+            Return False
         End If
 
     End Function
@@ -379,7 +379,7 @@ Partial Public Class form_sakht_javaher
             End If
         End If
 
-        Return True
+        Return x
 
     End Function
 
@@ -417,8 +417,8 @@ Partial Public Class form_sakht_javaher
 
                 jam_tala_kami += num(talai)
                 jam_arzesh_sang_kol += num(arzesh_sang_kol)
-                ' This is assigned, not added, so the value from the last counted row is the one
-                ' shown.
+                ' This is assigned, not added: every row belongs to the same invoice and the query
+                ' already sums the whole invoice, so adding would count it once per row.
                 jam_sang_sayer_kami = num(str_arzesh_sang_anbar)
                 jam_ojrat_sayer += num(ojrat_ril_kami)
                 jam_ojrat_ril_kami += num(ril_kami)
@@ -504,7 +504,7 @@ Partial Public Class form_sakht_javaher
     Private Sub _delete_kol_factor()
         Try
             ' Rights are checked against the focused invoice row. The delete below uses the date
-            ' and number boxes, so both must show the same invoice.
+            ' and number of that same row.
             If Not dasrasi_sabt_delete(Uid, grid_kol.CurrentItem("tarikh"), grid_kol.CurrentItem("kod_sandoghdar").ToString) Then
                 payam_msgbox("امکان حذف برای شما تعریف نشده")
                 Exit Sub
@@ -520,7 +520,7 @@ Partial Public Class form_sakht_javaher
                     ' invoice number, not only the rows in the grid.
                     cmd = "delete  javaher  where " &
                           " kod_noe_kharid in(31,32,35,33) " &
-                          " and  tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
+                          " and  tarikh ='" & Replace(CStr(grid_kol.CurrentItem("tarikh")), "'", "''") & "' and  shomareh_factor  = " & Convert.ToInt32(grid_kol.CurrentItem("shomareh_factor"))
 
                     sqlExecute(cmd)
                     grid_1_ItemsSource()
