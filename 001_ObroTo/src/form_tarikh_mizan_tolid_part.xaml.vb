@@ -133,7 +133,7 @@ Public Class form_tarikh_mizan_tolid_part
             Try
                 Dim sqltxt As String
                 sqltxt = "update tolid_part set " & col_chang_name & "=N'" & Replace(new_value, "'", "''") & "' where id = " & _id
-                sqlExecute(sqltxt)
+                tak_Data(sqltxt)
 
                 If col_chang_name <> "baravord_kar" And col_chang_name <> "baravord_sarbar" Then
                     changhEvent()
@@ -228,15 +228,20 @@ Public Class form_tarikh_mizan_tolid_part
                     Dim tedad As Double = StoredProcedures.num(row.ItemArray(2).ToString)
                     Dim arzesh As Double = 1
                     Dim shomareh_havaleh As String = tak_Data("select isnull((select max(frosh_shomareh_factor)+1 from frosh where bayegani='" & sal_mali & "' and noe_frosh=7 ),2)")
-                    sqlExecute("INSERT INTO [dbo].[frosh] ([noe_frosh],[tarikh_frosh],[kod_kharidar],[frosh_shomareh_factor],[vaziat_tasvieh], [shomareh_sanad],[sabt_hesabdari] , [kod_anbardar],[kod_sandoghdar], [kod_hesabdar],[tarikh_eslah],[kod_eslah_konandeh],[kod_anbar],[kod_kala],[sharh_kala_dar_in_kharid] , [vazn],[tedad],[ayar_tala],[standard_vazn],[ojrat_ril],[ojrat_darsad_tala], [arzesh_roz_tala],[arzesh_kol],[javaher_ril] , [frosh_ba_tala],[bayegani],[noe_ashkhas],[kod_bed_bes_va_raygan],[ghimat_tamam_shodeh_frosh],[fild_baz]) " _
+                    ' tak_Data rather than sqlExecute, so a failed issue reaches the Catch below.
+                    tak_Data("INSERT INTO [dbo].[frosh] ([noe_frosh],[tarikh_frosh],[kod_kharidar],[frosh_shomareh_factor],[vaziat_tasvieh], [shomareh_sanad],[sabt_hesabdari] , [kod_anbardar],[kod_sandoghdar], [kod_hesabdar],[tarikh_eslah],[kod_eslah_konandeh],[kod_anbar],[kod_kala],[sharh_kala_dar_in_kharid] , [vazn],[tedad],[ayar_tala],[standard_vazn],[ojrat_ril],[ojrat_darsad_tala], [arzesh_roz_tala],[arzesh_kol],[javaher_ril] , [frosh_ba_tala],[bayegani],[noe_ashkhas],[kod_bed_bes_va_raygan],[ghimat_tamam_shodeh_frosh],[fild_baz]) " _
                                & "  VALUES ( '7','" & tarikh & "','3','" & shomareh_havaleh & "','0','0','0','" & id_user & "','" & id_user & "','" & id_user & "','','','" & kod_anbar & "','" & kod_kala & "'," _
                                & " N'تولید '+'" & tarikh & "','0','" & tedad & "','0','0','0','0','0','" & arzesh & "','0','True', '" & sal_mali & "','0','91','" & arzesh & "'," & serial & " )")
                 Next
+            Else
+                payam_msgbox("رسید انبار این تولید ثبت نشد")
+                Exit Sub
             End If
             If oksave = False Then
                 payam_msgbox("این تولید با شماره رسید شماره " & shomareh_resid & " ثبت شد ")
             End If
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -419,6 +424,7 @@ Public Class form_tarikh_mizan_tolid_part
                                                    deleteinsertEvent()
                                                    grid_update()
                                                End If
+                                               oksave = False
                                                combo_noe_resid.Focus()
                                            End Sub
 
