@@ -72,7 +72,7 @@ Public Class form_vahed_kala_jadid
     End Sub
     Private Sub grid_CurrentItemChanged(sender As Object, e As CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
         If Not old_value = new_value Then
-            If (view.FocusedRowHandle > 0) And (checbox_eslah.IsChecked = False) Then
+            If (row_chang >= 0) And (checbox_eslah.IsChecked = False) Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -87,7 +87,7 @@ Public Class form_vahed_kala_jadid
     End Sub
     Private Sub grid_CurrentColumnChanged(sender As Object, e As CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If Not old_value = new_value Then
-            If (view.FocusedRowHandle > 0) And (checbox_eslah.IsChecked = False) Then
+            If (row_chang >= 0) And (checbox_eslah.IsChecked = False) Then
                 view.AllowEditing = False
                 grid.SetCellValue(row_chang, col_chang_name, old_value)
                 grid.RefreshRow(row_chang)
@@ -116,8 +116,8 @@ Public Class form_vahed_kala_jadid
     Private Sub grid_SelectedItemChanged(sender As Object, e As SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
             row_chang = view.FocusedRowHandle
-            textbox_vahed_joz_name.Text = CType(grid.CurrentItem, DataRowView).Row.Item("name")
-            textbox_vahed_kol_name.Text = CType(grid.CurrentItem, DataRowView).Row.Item("name_kol")
+            textbox_vahed_joz_name.Text = CType(grid.CurrentItem, DataRowView).Row.Item("name").ToString
+            textbox_vahed_kol_name.Text = CType(grid.CurrentItem, DataRowView).Row.Item("name_kol").ToString
             textbox_tedad_kol.Text = CType(grid.CurrentItem, DataRowView).Row.Item("tedad_kol").ToString
         Catch ex As Exception
         End Try
