@@ -27,8 +27,9 @@ Partial Public Class frosh_form
             Dim queri As String = "update frosh set " & filde_update & "='" & value_update & "' ,frosh_ba_tala='False' where  noe_frosh>1 and " & " id = " & _id
 
             Try
-                takdata_execute_table.sqlExecute(queri)
+                takdata_execute_table.tak_Data(queri)
             Catch ex As Exception
+                module_payamha.msgbox1(ex.Message, "پیام 17 سیستم", 0)
             End Try
 
             grid_update()
@@ -36,11 +37,12 @@ Partial Public Class frosh_form
 
         If moraf = 2 Then
 
-            Dim queri As String = "update  frosh  set darsad_arzesh_amani='" & Replace(darsad_amani.Text, "'", "''") & "'  " & " where   not  noe_frosh=8   and  noe_frosh>1 and not kod_frosh =333 and  tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
+            Dim queri As String = "update  frosh  set darsad_arzesh_amani='" & Replace(darsad_amani.Text, "'", "''") & "'  " & " where   not  noe_frosh=8   and  noe_frosh>1 and not noe_frosh =333 and  tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
 
             Try
-                takdata_execute_table.sqlExecute(queri)
+                takdata_execute_table.tak_Data(queri)
             Catch ex As Exception
+                module_payamha.msgbox1(ex.Message, "پیام 17 سیستم", 0)
             End Try
 
             grid_update()
