@@ -240,6 +240,8 @@ Partial Public Class frosh_form
         If e.NewValue = "0" Then
             Exit Sub
         Else
+            Dim tedad_adad As Double
+            If Not Double.TryParse(Convert.ToString(tedad_eslah.EditValue), tedad_adad) OrElse tedad_adad = 0 Then Exit Sub
             fi_eslah.EditValue = e.NewValue / tedad_eslah.EditValue
         End If
 
