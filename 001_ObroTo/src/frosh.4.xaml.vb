@@ -101,13 +101,14 @@ Partial Public Class frosh_restoran
                 ' (list_shomareh) only, not from the kala table, and never adds it to the invoice.
                 If form.chek_hazf_kala.IsChecked = True Then
                     Try
+                        tak_Data("delete  kala_fehrest where  tab='" & form.list_shomareh & "'  and kod_kala ='" & Replace(CStr(dokmeh_kala.Tag), "'", "''") & "' ")
                         form.payam("کالای " + tak_Data(" select top(1) name from kala where full_kod=N'" & Replace(CStr(dokmeh_kala.Tag), "'", "''") & "'") + " از این بخش حذف شد . در صورت اتمام حذف در بخش آیتم ها , تیک حذف کالا را بردارید   ", "", 1)
-                        sqlExecute("delete  kala_fehrest where  tab='" & form.list_shomareh & "'  and kod_kala ='" & Replace(CStr(dokmeh_kala.Tag), "'", "''") & "' ")
                         ' Clearing list_box_data_ok makes fehrest_kala rebuild the tab, so the
                         ' removed button disappears.
                         form.list_box_data_ok = False
                         form.fehrest_kala()
                     Catch ex As Exception
+                        payam_msgbox(ex.Message)
                     End Try
                     Exit Sub
                 End If
@@ -194,6 +195,7 @@ Partial Public Class frosh_restoran
 
 
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
         End Sub
 
@@ -373,6 +375,7 @@ Partial Public Class frosh_restoran
                 ' warehouse, fiscal year and invoice date.
                 kala.mandeh_mojodi.value_dravirix = tak_Data(" select dbo.darsad_frosh_rozaneh('" & Replace(kod_kala, "'", "''") & "','" & Replace(kod_anbar, "'", "''") & "','" & sal_mali & "','" & Replace(form.tarikh_persianDatePicker.text, "'", "''") & "',  0, 0)")
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
         End Sub
 
