@@ -151,8 +151,8 @@ Public Class frosh_del_form
 
     ''' <summary>
     ''' Fills the editors from the focused row and points the shared stock-card values at it. If any
-    ''' step throws, for example on an empty grid or a null field, the rest is skipped silently and
-    ''' the later editors keep their old values.
+    ''' step throws, for example on an empty grid or a null field, the remaining editors are skipped
+    ''' silently and keep their old values, while the shared values still follow the focused row.
     ''' </summary>
     Private Sub grid_SelectedItemChanged(sender As Object, e As SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
@@ -217,7 +217,14 @@ Public Class frosh_del_form
             End If
 
         Catch ex As Exception
-
+            Dim _row As System.Data.DataRowView = TryCast(grid.CurrentItem, System.Data.DataRowView)
+            If _row IsNot Nothing Then
+                kod_anbar_kart_anbar = _row.Item("kod_anbar").ToString
+                kod_kala_kod_kart_anbar = _row.Item("kod_kala").ToString
+                tarikh_kart_anbar = _row.Item("tarikh_frosh").ToString
+                shomareh_factor_frosh = _row.Item("frosh_shomareh_factor").ToString
+                tarikh_factor_frosh = _row.Item("tarikh_frosh").ToString
+            End If
         End Try
     End Sub
     Private Sub view_InvalidRowException(sender As Object, e As InvalidRowExceptionEventArgs) Handles view.InvalidRowException
@@ -727,6 +734,7 @@ Public Class frosh_del_form
     Private Sub tagit_tarikh_shomareh()
         If sabt.ischecked = True Then
             msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+            Exit Sub
         End If
         ' Any answer other than 6 leaves the invoice untouched.
         If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") <> 6 Then
@@ -741,14 +749,16 @@ Public Class frosh_del_form
         tarikh_new = "update frosh set tarikh_frosh='" & Replace(tarikh_persianDatePicker.Text, "'", "''") & "',frosh_shomareh_factor= '" &
                          Replace(shomareh.Text, "'", "''") & "'  where tarikh_frosh='" & Replace(Convert.ToString(tarikh_old), "'", "''") & "' and frosh_shomareh_factor= '" & Replace(Convert.ToString(shomareh_old), "'", "''") & "'"
         Try
-            sqlExecute(tarikh_new)
+            tak_Data(tarikh_new)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Exit Sub
         End Try
         Dim help1 As Integer
         help1 = combo_shomareh.SelectedIndex
         ' Clearing the key forces the next namayesh_factor call to reload even for the same pair.
         tarikh_shomareh_old = ""
-        combo_shomareh.ItemsSource = databasetable("SELECT DISTINCT  tarikh_frosh as tarikh,frosh_shomareh_factor as shomareh  FROM dbo.frosh   where bayegani ='" & sal_mali & "' order by tarikh_frosh,frosh_shomareh_factor ").DefaultView
+        combo_shomareh.ItemsSource = databasetable("SELECT DISTINCT  tarikh_frosh as tarikh,frosh_shomareh_factor as shomareh  FROM dbo.frosh_del   where bayegani ='" & sal_mali & "' order by tarikh_frosh,frosh_shomareh_factor ").DefaultView
         ' The old list position is restored by index, so after renumbering it may point at a
         ' different invoice in the reordered list.
         combo_shomareh.SelectedIndex = help1
