@@ -240,7 +240,7 @@ Partial Public Class frosh_form
 
         Try
             If grid.VisibleRowCount > 0 Then
-                form1.ril_daryaft = tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor ='" & sql_matn(shomareh.Text) & "'")
+                form1.ril_daryaft = tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor ='" & sql_matn(shomareh.Text) & "'  and   noe_frosh in (3,9)  ")
 
             End If
         Catch ex As Exception
