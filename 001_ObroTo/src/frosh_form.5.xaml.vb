@@ -112,14 +112,12 @@ Partial Public Class frosh_form
     Private Sub takhfif_ejra(ByVal noe As String)
         Try
             ' Permission is checked against the current grid row's tarikh_frosh and kod_anbardar.
-            ' A denial or a failed lookup, such as no current row, flips sabt back and stops.
+            ' A denial or a failed lookup, such as no current row, stops without changing sabt.
             If Not dasrasi_user.dasrasi_sabt_eslah(Uid, CType(grid.CurrentItem, DataRowView)("tarikh_frosh").ToString, CType(grid.CurrentItem, DataRowView)("kod_anbardar").ToString) Then
                 payam_msgbox("امکان برگشت ثبت برای شما تعریف نشده")
-                sabt.ischecked = Not sabt.ischecked
                 Exit Sub
             End If
         Catch ex As Exception
-            sabt.ischecked = Not sabt.ischecked
             Exit Sub
         End Try
         Try
@@ -237,11 +235,11 @@ Partial Public Class frosh_form
                 End If
                 meghdar = 1
                 ' Handles the "quantity/code" form, where the slash must not be the first
-                ' character. For example, "3/1234" gives meghdar 3 and kod "/1234", because Mid
-                ' starts at the slash.
+                ' character. For example, "3/1234" gives meghdar 3 and kod "1234", because Mid
+                ' starts after the slash.
                 If InStr(text_barcode.Text, "/") > 1 Then
                     Try
-                        kod = Mid(text_barcode.Text, InStr(text_barcode.Text, "/"))
+                        kod = Mid(text_barcode.Text, InStr(text_barcode.Text, "/") + 1)
                         meghdar = CDbl(Mid(text_barcode.Text, 1, InStr(text_barcode.Text, "/") - 1))
                         noe_barcode = 0
                         name_kala = tak_Data("SELECT top(1) name FROM  dbo.kala_search()  where  full_kod  like  N'%" + Replace(kod, "'", "''") + "%' or    barcode  like  N'%" + Replace(kod, "'", "''") + "%'   ")
@@ -284,8 +282,8 @@ Partial Public Class frosh_form
                 End If
                 barcode_text = text_barcode.Text
                 ' These fixed codes trigger actions from the scanner. 555555x applies discount
-                ' preset x. 666666x selects payment type index x-1 and records the payment. None
-                ' of them exits, so the text then falls through to the item lookup below.
+                ' preset x. 666666x selects payment type index x-1 and records the payment. Each
+                ' of them then clears the box and exits, so the text never reaches the item lookup below.
                 If barcode_text = "5555551" Then takhfif_ejra("takhfif1")
                 If barcode_text = "5555552" Then takhfif_ejra("takhfif2")
                 If barcode_text = "5555553" Then takhfif_ejra("takhfif3")
@@ -308,6 +306,11 @@ Partial Public Class frosh_form
                 If barcode_text = "6666665" Then
                     combo_daryaft.SelectedIndex = 4
                     button_daryaft_Click(Nothing, Nothing)
+                End If
+                If barcode_text = "5555551" Or barcode_text = "5555552" Or barcode_text = "5555553" Or barcode_text = "6666661" Or barcode_text = "6666662" Or barcode_text = "6666663" Or barcode_text = "6666664" Or barcode_text = "6666665" Then
+                    text_barcode.Text = ""
+                    text_barcode.Focus()
+                    Exit Sub
                 End If
                 ' Picking mode applies when the barcode reader is off, the text has no "/" or "-",
                 ' and stack_joze is shown. The typed text is then a quantity for the first item in
