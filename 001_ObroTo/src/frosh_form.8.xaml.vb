@@ -88,6 +88,7 @@ Partial Public Class frosh_form
             save_insert()
             update_poz_ril()
         Catch ex As Exception
+            module_payamha.payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -110,8 +111,12 @@ Partial Public Class frosh_form
             takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor in('" & sql_matn(tarikh_old) & "','" & sql_matn(tarikh_persianDatePicker.text) & "')  and (noe IN (2, 88)) ")
             Dim sql_update As String = "update frosh set tarikh_frosh='" & sql_matn(tarikh_jadid) & "',frosh_shomareh_factor= '" & shomareh_jadid & "'  where  bayegani ='" & Module_dadeha.sal_mali & "' and tarikh_frosh='" & sql_matn(tarikh_old) & "' and frosh_shomareh_factor= '" & sql_matn(shomareh_old) & "'    and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             Try
-                takdata_execute_table.sqlExecute(sql_update)
+                takdata_execute_table.tak_Data(sql_update)
             Catch ex As Exception
+                module_payamha.payam_msgbox(ex.Message)
+                shomareh.Text = shomareh_old
+                tarikh_persianDatePicker.text = tarikh_old
+                Return
             End Try
             takdata_execute_table.sqlExecute(" update  daryaft set sabt=0,shomareh_frosh ='" & shomareh_jadid & "',tarikh='" & sql_matn(tarikh_jadid) & "',sharh =REPLACE(REPLACE(sharh,'" & sql_matn(tarikh_old) & "','" & sql_matn(tarikh_jadid) & "'),N'فروش " & sql_matn(shomareh_old) & "'," & "N'فروش " & shomareh_jadid & "')  where bayegani ='" & Module_dadeha.sal_mali & "' and shomareh_frosh='" & sql_matn(shomareh_old) & "' and tarikh='" & sql_matn(tarikh_old) & "'")
             ' Runs after the receipt update, since it finds the receipts by their new number and
