@@ -30,10 +30,10 @@ Partial Public Class frosh_form
                 Dim CurrentKeyPressTime As TimeSpan = Now.Subtract(PreviousKeyPressTime)
                 Dim millis_current As Integer = CurrentKeyPressTime.Milliseconds
                 Dim second_current As Integer = CurrentKeyPressTime.Seconds
-                Dim millis_tafazol As Integer = (second_current * 1000) + millis_current
+                Dim millis_tafazol As Integer = CInt(Math.Min(CurrentKeyPressTime.TotalMilliseconds, Integer.MaxValue))
                 If millis_tafazol <= Module_dadeha.modat_sanieh And zaman_ghabl = 1 Then
                     If chekbox_tak_vahed.IsChecked = True Then
-                        If text_barcode.Focus() = False Then
+                        If text_barcode.IsFocused = False Then
                             text_barcode.Text = Replace(key_old.ToString, "D", "")
                             text_barcode.SelectionStart = 1
                             text_barcode.Focus()
@@ -172,6 +172,8 @@ Partial Public Class frosh_form
             Send_Email(comboashkhas.value_combo, " فاکتور خرید جناب : " & comboashkhas.Text, "با عرض سلام - فاکتور خرید شما  به پیوست تقدیم میگردد   با تشکر  : " & Module_dadeha.name_sherkat, strJPGFile)
             ersal_imail = False
         Catch ex As Exception
+            ersal_imail = False
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -196,6 +198,8 @@ Partial Public Class frosh_form
                     Exit Sub
                 End If
             Catch ex As Exception
+                payam_msgbox("فاکتور مورد نظر را انتخاب کنید")
+                Exit Sub
             End Try
 
             Dim shomareh_ghabz As Integer = tak_data("select isnull(shomareh_ghabz_daryaft,0) from daryaft where  bayegani='" & Module_dadeha.sal_mali & "' and tarikh='" & matn_amn_sql(tarikh_persianDatePicker.text) & "' and shomareh_frosh ='" & matn_amn_sql(shomareh.Text) & "'")
@@ -305,8 +309,9 @@ Partial Public Class frosh_form
                         Bank = Microsoft.VisualBasic.Left(Bank, 30)
                         check_actions = StoredProcedures.daryaft_insert(shomareh_ghabz_daryaft, tarikh_daryaft_kol, shabaeh_vahed, noe, tarikh_daryaft, shomareh_factor_hazineh, shakhs_daryaft, 0, mandeh_barayeh_daryaft, melgh, sharh, shomareh_cheke, tarikh_cheke, Bank, user, "", "0")
                     Catch ex As Exception
-
+                        check_actions = False
                     End Try
+                    If check_actions = False Then payam_msgbox("ثبت دریافت انجام نشد") : Exit Sub
                     melgh = Nothing
                 End If
 
@@ -328,8 +333,9 @@ Partial Public Class frosh_form
                         Bank = Microsoft.VisualBasic.Left(Bank, 30)
                         check_actions = StoredProcedures.daryaft_insert(shomareh_ghabz_daryaft, tarikh_daryaft_kol, shabaeh_vahed, noe, tarikh_daryaft, shomareh_factor_hazineh, shakhs_daryaft, 0, mandeh_barayeh_daryaft, melgh, sharh, shomareh_cheke, tarikh_cheke, Bank, user, "", "0")
                     Catch ex As Exception
-
+                        check_actions = False
                     End Try
+                    If check_actions = False Then payam_msgbox("ثبت دریافت انجام نشد") : Exit Sub
 
                     melgh = Nothing
                 End If
