@@ -223,6 +223,7 @@ Partial Public Class frosh_form
             Me.ashkhas_SelectedIndexChanged()
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -296,7 +297,7 @@ Partial Public Class frosh_form
                 Dim sql As String
 
                 sql = "update frosh set sharh_kala_dar_in_kharid = N'" & Replace(CStr(e.Value), "'", "''") & "' where id = " & id_frosh
-                sqlExecute(sql)
+                tak_Data(sql)
                 sharh_kala_dar_in_kharid.Text = e.Value
                 Exit Sub
             End If
@@ -308,9 +309,9 @@ Partial Public Class frosh_form
                     Dim raygan, ordat As Double
                     ghimat_ghabl_az_tekhfif = CType(grid.CurrentItem, DataRowView)("jam_ghabl_az_takhfif")
                     darsad_tekhfif = e.Value
-                    ' Rejects exactly 100, and any value at or above the row's current arzesh_kol,
-                    ' even one below 100.
-                    If darsad_tekhfif = 100 Or darsad_tekhfif >= CType(grid.CurrentItem, DataRowView)("arzesh_kol") Then
+                    ' Rejects exactly 100, and any amount above 100 at or above the pre-discount
+                    ' total.
+                    If darsad_tekhfif = 100 Or (darsad_tekhfif > 100 And darsad_tekhfif >= ghimat_ghabl_az_tekhfif) Then
                         payam_msgbox("مبلغ بایستی زیر 100 (به عنوان درصد تخفیف) یا بالاتر از 100 ( به عنوان مبلغ تخفیف ) باشد و همچنین معادل قیمت فروش نباشد")
                         Exit Sub
                     End If
@@ -345,7 +346,7 @@ Partial Public Class frosh_form
                     ' The stored darsad_takhfif is the converted percent, not the amount the user
                     ' typed.
                     noe_faktor = "update frosh set darsad_takhfif = N'" & darsad_tekhfif & "',arzesh_kol='" & arzesh_kol & "',sharh_kala_dar_in_kharid='" & Replace(sharh_kala, "'", "''") & "' where id = " & id_frosh
-                    sqlExecute(noe_faktor)
+                    tak_Data(noe_faktor)
 
                     sharh_kala_dar_in_kharid.Text = sharh_kala
                 End If
@@ -396,6 +397,7 @@ Partial Public Class frosh_form
             End If
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
