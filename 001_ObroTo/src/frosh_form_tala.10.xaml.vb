@@ -198,7 +198,9 @@ Partial Public Class frosh_form_tala
             chang_fi = True
             ' The stored default is per gram, so it is multiplied by the weight just filled in to
             ' get the total wage.
-            ojrat.Text = tak_Data(" select pish_farz_1_frosh from kharid where kod_kala='" & Replace(CStr(combokala.value_combo), "'", "''") & "' and kod_noe_kharid=30 and sharh_kala_dar_in_kharid=N'" & Replace(CStr(selec), "'", "''") & "'") * vazn.EditValue
+            Dim pish_farz As Object = tak_Data(" select pish_farz_1_frosh from kharid where kod_kala='" & Replace(CStr(combokala.value_combo), "'", "''") & "' and kod_noe_kharid=30 and sharh_kala_dar_in_kharid=N'" & Replace(CStr(selec), "'", "''") & "'")
+            If pish_farz Is Nothing OrElse IsDBNull(pish_farz) OrElse Trim(CStr(pish_farz)) = "" Then pish_farz = 0
+            ojrat.Text = pish_farz * vazn.EditValue
             noe_ojrat = True
             If noe_ojrat = False Then
                 GroupFrame_ojrat.Header = "اجرت گرمی به ریال"
