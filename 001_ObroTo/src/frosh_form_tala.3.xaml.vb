@@ -10,9 +10,8 @@ Partial Public Class frosh_form_tala
     ''' seller, buyer, totals and balance fields, then exports, previews or prints it.
     ''' </summary>
     Private Sub chap_faktor_rol_a4_a5_b5_sefareshi()
-        ' Any runtime error jumps to payan and ends the method silently, with nothing printed and
-        ' no message. Layouts 3 and 11 replace this with Resume Next, so from there on a failing
-        ' step is skipped instead.
+        ' Any runtime error jumps to payan, which shows the error message and ends the method with
+        ' nothing printed.
         On Error GoTo payan
 
         '================================
@@ -137,10 +136,9 @@ Partial Public Class frosh_form_tala
         '------------------------------------------------
         ' ============= Faktor Daraei A5=======================
         If user_noe_chap_frosh = 3 Then
-            ' From here to the end of the method, a failing statement is skipped and the next one
-            ' runs. A failed lookup leaves that field at its previous text instead of cancelling
-            ' the invoice.
-            On Error Resume Next
+            ' From here to the end of the method, a failing statement still jumps to payan, so a
+            ' failed lookup cancels the invoice instead of printing stale text.
+            On Error GoTo payan
 
             Dim report_b5 As New print_faktor_tala
             With report_b5
@@ -175,8 +173,11 @@ Partial Public Class frosh_form_tala
                 gregorianDate = tak_Data(" select  frosh_time from frosh  where  tarikh_frosh  ='" & tarikh_matn & "'  and frosh_shomareh_factor='" & shomareh_matn & "'")
 
                 ' The sale time stored with the invoice is converted by t_f_tarikh_time for
-                ' display.
+                ' display. A sale saved before frosh_time existed has no time, so only this field
+                ' is skipped then and the invoice still prints.
+                On Error Resume Next
                 .saat.Text = classDateg.t_f_tarikh_time(gregorianDate)
+                On Error GoTo payan
 
 
 
@@ -331,7 +332,7 @@ Partial Public Class frosh_form_tala
 
         ' ============= Faktor Daraei A3=======================
         If user_noe_chap_frosh = 11 Then
-            On Error Resume Next
+            On Error GoTo payan
 
             Dim report_b3 As New print_faktor_a3_ofoghi_daraei
             With report_b3
@@ -360,7 +361,9 @@ Partial Public Class frosh_form_tala
                 Dim gregorianDate As String
                 gregorianDate = tak_Data(" select  frosh_time from frosh  where  tarikh_frosh  ='" & tarikh_matn & "'  and frosh_shomareh_factor='" & shomareh_matn & "'")
 
+                On Error Resume Next
                 .saat.Text = classDateg.t_f_tarikh_time(gregorianDate)
+                On Error GoTo payan
 
 
                 Dim s_eghtesadi As String
@@ -714,8 +717,9 @@ Partial Public Class frosh_form_tala
             End With
         End If
 
+        Exit Sub
 payan:
-
+        System.Windows.MessageBox.Show(Err.Description)
     End Sub
 
 
