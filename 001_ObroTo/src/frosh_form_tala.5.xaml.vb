@@ -346,7 +346,7 @@ Partial Public Class frosh_form_tala
             If LTrim(ayar.Text) = "" Or LTrim(ayar.Text) = "0" Then
                 ayar.Text = "750"
             End If
-            arzesh.Text = CStr(mazaneh.ril_tala_roz * (vazn.EditValue * ayar.EditValue / 750) + (If(noe_ojrat = True, ojrat.EditValue, vazn.EditValue * ojrat.EditValue)))
+            arzesh.Text = CStr(mazaneh.ril_tala_roz * (vazn.EditValue * Convert.ToDouble(e.NewValue) / 750) + (If(noe_ojrat = True, ojrat.EditValue, vazn.EditValue * ojrat.EditValue)))
         Catch ex As Exception
 
         End Try
