@@ -27,7 +27,7 @@ Partial Public Class frosh_form_tala
                 Exit Sub
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message) : Exit Sub
         End Try
         If grid.CurrentColumn.Name = "fild_name_kala" Then
             my_Content = Content
@@ -180,9 +180,9 @@ Partial Public Class frosh_form_tala
     Private Sub faktor_ghabli()
         fild_id.SortOrder = ColumnSortOrder.Ascending
         Dim shomareh1 = shomareh.Text
-        shomareh.Text = tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor <'" & sql_matn(shomareh.Text) & "' ) or (tarikh_frosh <'" & sql_matn(tarikh_persianDatePicker.text) & "' ) and not isnull(noe_ashkhas,0) =71 ) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
+        shomareh.Text = tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor <'" & sql_matn(shomareh.Text) & "' ) or (tarikh_frosh <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) and not isnull(noe_ashkhas,0) =71  order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then avalin_faktor() : Exit Sub
-        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor <'" & sql_matn(shomareh1) & "' ) or (tarikh_frosh <'" & sql_matn(tarikh_persianDatePicker.text) & "' ) and not isnull(noe_ashkhas,0) =71 ) order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
+        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor <'" & sql_matn(shomareh1) & "' ) or (tarikh_frosh <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) and not isnull(noe_ashkhas,0) =71  order by tarikh_frosh desc ,frosh_shomareh_factor desc ")
         combo_shomareh_SelectionChanged()
         dayaft_shodeh()
     End Sub
@@ -190,9 +190,9 @@ Partial Public Class frosh_form_tala
         ghimat_roz_tala.Text = arzesh_roz_tala.ToString
         fild_id.SortOrder = ColumnSortOrder.Ascending
         Dim shomareh1 = shomareh.Text
-        shomareh.Text = tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor >'" & sql_matn(shomareh.Text) & "' ) or (tarikh_frosh >'" & sql_matn(tarikh_persianDatePicker.text) & "' ) and not isnull(noe_ashkhas,0) =71 ) order by tarikh_frosh,frosh_shomareh_factor  ")
+        shomareh.Text = tak_Data("select top(1) frosh_shomareh_factor  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor >'" & sql_matn(shomareh.Text) & "' ) or (tarikh_frosh >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) and not isnull(noe_ashkhas,0) =71  order by tarikh_frosh,frosh_shomareh_factor  ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then akharin_faktor() : Exit Sub
-        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor >'" & sql_matn(shomareh1) & "' ) or (tarikh_frosh >'" & sql_matn(tarikh_persianDatePicker.text) & "' ) and not isnull(noe_ashkhas,0) =71 ) order by tarikh_frosh,frosh_shomareh_factor  ")
+        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_frosh  from frosh  where bayegani ='" & sal_mali & "' and ((tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and frosh_shomareh_factor >'" & sql_matn(shomareh1) & "' ) or (tarikh_frosh >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) and not isnull(noe_ashkhas,0) =71  order by tarikh_frosh,frosh_shomareh_factor  ")
         combo_shomareh_SelectionChanged()
         dayaft_shodeh()
     End Sub
