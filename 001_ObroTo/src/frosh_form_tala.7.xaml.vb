@@ -32,7 +32,10 @@ Partial Public Class frosh_form_tala
     End Sub
 
     Private Sub tagit_tarikh_shomareh()
-        If sabt.ischecked = True Then msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", MsgBox_icon.warning)
+        If sabt.ischecked = True Then
+            msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", MsgBox_icon.warning)
+            Exit Sub
+        End If
         If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
         ' The old date and number are read from the current grid row because the text boxes
@@ -42,9 +45,11 @@ Partial Public Class frosh_form_tala
         Dim sqlupdate As String = "update frosh set tarikh_frosh='" & tarikh_persianDatePicker.text.Replace("'", "''") + "',frosh_shomareh_factor= '" + shomareh.Text.Replace("'", "''") + "'  where tarikh_frosh='" & Convert.ToString(tarikh).Replace("'", "''") & "' and frosh_shomareh_factor= '" & Convert.ToString(shomareh_).Replace("'", "''") & "'    and noe_frosh<>8   "
 
         Try
-            takdata_execute_table.sqlExecute(sqlupdate)
+            ' sqlExecute hides every error, so tak_Data runs it and a failure reaches the Catch.
+            takdata_execute_table.tak_Data(sqlupdate)
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم", MsgBox_icon.warning)
+            Exit Sub
         End Try
 
         ' Clearing the stored key makes the next namayesh_factor reload even if the date and
@@ -166,7 +171,7 @@ Partial Public Class frosh_form_tala
     Private Sub comboashkhas_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles comboashkhas.PreviewKeyDown
         ' با کلید ترکیبی آلت جدید وارد شود
         If e.Key = System.Windows.Input.Key.LeftAlt Or e.Key = System.Windows.Input.Key.RightAlt Then
-            Dim form_ashkhas As New ashkhas_new(" این نام { " + combokala.Text + " } قبلا تعریف نشده است ", comboashkhas.Text)
+            Dim form_ashkhas As New ashkhas_new(" این نام { " + comboashkhas.Text + " } قبلا تعریف نشده است ", comboashkhas.Text)
             comboashkhas.Text = name_hesab_daftar
         End If
 
@@ -249,7 +254,7 @@ Partial Public Class frosh_form_tala
             If tab_index = 2 Then
                 Dim i As Double
                 Dim m As Double
-                i = vazn.EditValue
+                i = Convert.ToDouble(fi.EditValue)
                 tedad.Text = vazn.Text
                 m = Convert.ToDouble(e.NewValue)
                 arzesh.Text = (m * i).ToString()
