@@ -85,14 +85,13 @@ Partial Public Class frosh_form_tala
             Dim str1 As String = tarikh_persianDatePicker.text & "_" & shomareh.Text & ".jpg"
             str1 = Replace(str1, "/", "_")
             strJPGFile = get_strJPGFile()
-            ' ersal_imail is true only between these calls on the normal path. An exception skips
-            ' the reset.
+            ' ersal_imail is true only between these calls. The Catch below also resets it.
             ersal_imail = True
             chap_faktor()
             Send_Email(comboashkhas.value_combo, " فاکتور خرید جناب : " & comboashkhas.Text, "با عرض سلام - فاکتور خرید شما  به پیوست تقدیم میگردد   با تشکر  : " & name_sherkat, strJPGFile)
             ersal_imail = False
         Catch ex As Exception
-
+            ersal_imail = False
         End Try
     End Sub
 
@@ -149,7 +148,8 @@ Partial Public Class frosh_form_tala
                     Exit Sub
                 End If
             Catch ex As Exception
-
+                msgbox1("امکان دریافت در این تاریخ برای شما تعریف نشده", "", 1)
+                Exit Sub
             End Try
             ' This local shadows the field of the same name, so the field used by sabt_daryaft is
             ' not changed here.
@@ -288,6 +288,10 @@ Partial Public Class frosh_form_tala
                     ril = 0
                 End If
 
+                If CInt(tak_Data("select isnull(sum(1),0) from daryaft where tarikh_ghabz_daryaft ='" & sql_str(tarikh_daryaf) & "' and shomareh_ghabz_daryaft = " & shomareh_ghabz_daryaft)) = 0 Then
+                    payam_msgbox("دریافت ثبت نشد")
+                    Exit Sub
+                End If
                 ' sabt_daryaft marks and posts the new receipt. dayaft_shodeh then finds it and
                 ' switches the button to reversal mode.
                 sabt_daryaft()
