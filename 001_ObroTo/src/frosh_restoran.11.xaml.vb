@@ -211,6 +211,7 @@ Partial Public Class frosh_restoran
                     parent_data.form_frosh.save_insert()
                     parent_data.form_frosh.update_poz_ril()
                 Catch ex As Exception
+                    module_payamha.payam_msgbox(ex.Message)
                 End Try
             End Sub
         End Class
@@ -261,8 +262,13 @@ Partial Public Class frosh_restoran
             takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor in('" & sql_matn(tarikh_old) & "','" & sql_matn(form_frosh.tarikh_persianDatePicker.text) & "')  and (noe IN (2, 88)) ")
             sql = "update frosh set tarikh_frosh='" & sql_matn(tarikh_jadid) & "',frosh_shomareh_factor= '" & shomareh_jadid & "'  where  bayegani ='" & Module_dadeha.sal_mali & "' and tarikh_frosh='" & sql_matn(tarikh_old) & "' and frosh_shomareh_factor= '" & sql_matn(shomareh_old) & "'    and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             Try
-                takdata_execute_table.sqlExecute(sql)
+                ' tak_Data, unlike sqlExecute, throws when the update fails.
+                takdata_execute_table.tak_Data(sql)
             Catch ex As Exception
+                module_payamha.payam_msgbox(ex.Message)
+                form_frosh.shomareh.Text = shomareh_old
+                form_frosh.tarikh_persianDatePicker.text = tarikh_old
+                Exit Sub
             End Try
             ' Receipts are set back to sabt=0. The old date and "فروش <old number>" in their
             ' description are replaced with the new values.
