@@ -94,6 +94,12 @@ Partial Public Class frosh_restoran
                     End If
                 End If
             End If
+        Catch ex As FormatException
+            payam_msgbox("شماره فاکتور درست نیست")
+            Return False
+        Catch ex As OverflowException
+            payam_msgbox("شماره فاکتور درست نیست")
+            Return False
         Catch ex As Exception
         End Try
 
@@ -346,13 +352,14 @@ Partial Public Class frosh_restoran
             End If
 
             tedad_entekhab = 0
-            Return True
+            Return False
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
         tedad_entekhab = 0
-        Return True
+        Return False
 
 
     End Function
