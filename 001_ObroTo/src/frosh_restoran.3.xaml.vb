@@ -189,7 +189,7 @@ Partial Public Class frosh_restoran
 
     Private Sub chap_faktor()
 
-        ' Marked as printed before any print attempt, even if printing then fails.
+        ' Marked as printed before any print attempt, and cleared again if printing fails.
         print_fish_shodeh = True
 
         Try
@@ -202,6 +202,8 @@ Partial Public Class frosh_restoran
             Dim chap_obj As New Class_chap
             chap_obj.chapfaktorha(grid, strJPGFile, ersal_imail, CStr(lab_shomareh_rozaneh.Content))
         Catch ex As Exception
+            print_fish_shodeh = False
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub print_faktor_tak_sefareshi()
