@@ -44,7 +44,7 @@ Partial Public Class frosh_restoran
             image_grid.Height = meghdar
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -164,7 +164,7 @@ Partial Public Class frosh_restoran
             fehrest_kala()
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -254,7 +254,7 @@ Partial Public Class frosh_restoran
                 update_poz_ril()
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -273,7 +273,7 @@ Partial Public Class frosh_restoran
             Dim colorDiag As System.Windows.Forms.ColorDialog = New System.Windows.Forms.ColorDialog()
             colorDiag.AllowFullOpen = True
 
-            colorDiag.ShowDialog()
+            If colorDiag.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             Dim temp1 As Color = New Color
             temp1.A = colorDiag.Color.A
             temp1.B = colorDiag.Color.B
@@ -297,7 +297,7 @@ Partial Public Class frosh_restoran
             Dim colorDiag As System.Windows.Forms.ColorDialog = New System.Windows.Forms.ColorDialog()
             colorDiag.AllowFullOpen = True
 
-            colorDiag.ShowDialog()
+            If colorDiag.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             Dim temp1 As Color = New Color
             temp1.A = colorDiag.Color.A
             temp1.B = colorDiag.Color.B
@@ -390,9 +390,10 @@ Partial Public Class frosh_restoran
                 fi.EditValue = fi_trazo
 
                 If daryaft_shod.IsChecked = True Then factorjadid()
-                save_insert()
-                Dim id_frosh As Integer = tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & Sal_mali & "' and  tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text & "", "'", "''") & "' and frosh_shomareh_factor='" & Replace(shomareh.Text, "'", "''") & "'")
-                sqlExecute("update trazo set id_frosh=" & id_frosh & " where  id =" & id_trazo)
+                If save_insert() Then
+                    Dim id_frosh As Integer = tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & Sal_mali & "' and  tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text & "", "'", "''") & "' and frosh_shomareh_factor='" & Replace(shomareh.Text, "'", "''") & "'")
+                    sqlExecute("update trazo set id_frosh=" & id_frosh & " where  id =" & id_trazo)
+                End If
                 e.Source.update_grid_2()
                 update_poz_ril()
                 e.Handled = False
