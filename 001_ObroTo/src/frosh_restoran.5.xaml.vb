@@ -116,13 +116,13 @@ Partial Public Class frosh_restoran
             Dim _shomar As Integer
 
 
-            Me.save_insert()
-
-            ' Must run after save_insert. The newest frosh id for this fiscal year, date and
-            ' invoice number is taken as the row just saved, and the scale row is linked to it so
-            ' a second double-click opens it rather than adding it twice.
-            _shomar = tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & Module_dadeha.sal_mali & "' and  tarikh_frosh ='" & Replace(Me.tarikh_persianDatePicker.text, "'", "''") & "' and frosh_shomareh_factor='" & Replace(Me.shomareh.Text, "'", "''") & "'")
-            sqlExecute("update trazo set id_frosh=" & _shomar & " where  id =" & _idfrosh)
+            ' Must run after save_insert, and only when it saved. The newest frosh id for this
+            ' fiscal year, date and invoice number is taken as the row just saved, and the scale
+            ' row is linked to it so a second double-click opens it rather than adding it twice.
+            If Me.save_insert() Then
+                _shomar = tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & Module_dadeha.sal_mali & "' and  tarikh_frosh ='" & Replace(Me.tarikh_persianDatePicker.text, "'", "''") & "' and frosh_shomareh_factor='" & Replace(Me.shomareh.Text, "'", "''") & "'")
+                sqlExecute("update trazo set id_frosh=" & _shomar & " where  id =" & _idfrosh)
+            End If
 
 
             ' Refreshes the scale list so the newly linked row shows its invoice.
@@ -224,7 +224,8 @@ Partial Public Class frosh_restoran
             ersal_imail = False
 
         Catch ex As Exception
-
+            ersal_imail = False
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -308,6 +309,9 @@ Partial Public Class frosh_restoran
     End Sub
 
     Private Sub daryaftshod()
+        Dim _halat_daryaft_shod As Object = Me.daryaft_shod.IsChecked
+        Dim _tedad_ghabz_ghabli As Integer = tedad_ghabz_daryaft
+        Dim _daryaft_sabt_shod As Boolean = False
         ' daryaft_shod is checked first and stays checked even when a later check exits early.
         Me.daryaft_shod.IsChecked = True
 
@@ -327,7 +331,8 @@ Partial Public Class frosh_restoran
                     Exit Sub
                 End If
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
 
 
@@ -485,7 +490,7 @@ Partial Public Class frosh_restoran
                     ' A value_combo of 0 records cash, with the user id as _kod. A value above 0
                     ' records a bank deposit, with the bank code as _kod. A negative value inserts
                     ' nothing but still reaches sabt_daryaft. A non-numeric value throws, and the
-                    ' outer Catch ends the receipt with no message.
+                    ' outer Catch ends the receipt with a message.
                     If CDbl(.combo_daryaft.value_combo) = 0 Then
                         _noe_doreh_daryaft = 1
                         _shomareh_doreh = _tarikh_rooz
@@ -501,8 +506,9 @@ Partial Public Class frosh_restoran
                             ' The bank name is cut to 30 characters before insert.
                             _name_bank = Microsoft.VisualBasic.Left(_name_bank, 30)
                             Dim ok As Boolean = daryaft_insert(shomareh_ghabz_daryaft, _tarikh_daryaft, _name_ashkhas, _noe_doreh_daryaft, _shomareh_doreh, _shomareh_mashin, _setr_kol, "0", _mablagh, _mablagh_kol, _sandogh, _bank, _shabake, _name_bank, _kod, "", "0")
+                            If Not ok Then Throw New Exception("دریافت ثبت نشد")
                         Catch ex As Exception
-
+                            Throw
                         End Try
                         _mablagh_kol = 0
                     End If
@@ -522,15 +528,17 @@ Partial Public Class frosh_restoran
                         Try
                             _name_bank = Microsoft.VisualBasic.Left(_name_bank, 30)
                             Dim ok As Boolean = daryaft_insert(shomareh_ghabz_daryaft, _tarikh_daryaft, _name_ashkhas, _noe_doreh_daryaft, _shomareh_doreh, _shomareh_mashin, _setr_kol, "0", _mablagh, _mablagh_kol, _sandogh, _bank, _shabake, _name_bank, _kod, "", "0")
+                            If Not ok Then Throw New Exception("دریافت ثبت نشد")
                         Catch ex As Exception
-
+                            Throw
                         End Try
                         _mablagh_kol = 0
                     End If
 
-                    ' This runs whatever daryaft_insert returned, because the insert result is not
-                    ' checked.
+                    ' A failed daryaft_insert throws to the outer Catch, so this runs only after the
+                    ' receipt is saved (or, for a negative value, with nothing inserted).
                     Me.sabt_daryaft(_tarikh_daryaft)
+                    _daryaft_sabt_shod = True
 
                     Me.update_poz_ril()
 
@@ -556,7 +564,11 @@ Partial Public Class frosh_restoran
 
                 End With
             Catch ex As Exception
-
+                If Not _daryaft_sabt_shod Then
+                    Me.daryaft_shod.IsChecked = _halat_daryaft_shod
+                    tedad_ghabz_daryaft = _tedad_ghabz_ghabli
+                End If
+                payam_msgbox(ex.Message)
             End Try
 
 
