@@ -114,7 +114,7 @@ Partial Public Class frosh_restoran
                             update_poz_ril()
                             text_barcode.Focus()
                         Catch ex As Exception
-
+                            payam(ex.Message)
                         End Try
                         Exit Sub
                     Else
@@ -182,13 +182,14 @@ Partial Public Class frosh_restoran
                                         If id_frosh1 = 0 Then
 
                                             If combokala_barkod_Text > "" Then
-                                                save_insert()
+                                                If save_insert() Then
+                                                    Dim id_rad_shode As Integer = takdata_execute_table.tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & matn_sql(sal_mali) & "' and  tarikh_frosh ='" & matn_sql(tarikh_persianDatePicker.text) & "' and frosh_shomareh_factor='" & matn_sql(shomareh.Text) & "'")
+                                                    takdata_execute_table.sqlExecute("update trazo set id_frosh=" & id_rad_shode & " where  id =" & kod_id)
+                                                End If
                                             Else
                                                 payam("بارکد این کالا برای سیستم تعریف نشده ")
                                             End If
                                             ok_sanad = True
-                                            Dim id_rad_shode As Integer = takdata_execute_table.tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & matn_sql(sal_mali) & "' and  tarikh_frosh ='" & matn_sql(tarikh_persianDatePicker.text) & "' and frosh_shomareh_factor='" & matn_sql(shomareh.Text) & "'")
-                                            takdata_execute_table.sqlExecute("update trazo set id_frosh=" & id_rad_shode & " where  id =" & kod_id)
                                         Else : payam("یک یا چند قلم از این بارکد قبلا وارد سیستم فروش  شده است")
                                         End If
 
@@ -236,14 +237,15 @@ Partial Public Class frosh_restoran
                                         fi.EditValue = fi_ja
                                         If id_frosh1 = 0 Then
                                             If combokala_barkod_Text > "" Then
-                                                save_insert()
+                                                If save_insert() Then
+                                                    Dim id_rad_shode As Integer = takdata_execute_table.tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & matn_sql(sal_mali) & "' and  tarikh_frosh ='" & matn_sql(tarikh_persianDatePicker.text) & "' and frosh_shomareh_factor='" & matn_sql(shomareh.Text) & "'")
+                                                    takdata_execute_table.sqlExecute("update trazo set id_frosh=" & id_rad_shode & " where  id =" & kod_id)
+                                                End If
                                             Else
                                                 payam("بارکد این کالا برای سیستم تعریف نشده ")
                                             End If
                                             ok_sanad = True
 
-                                            Dim id_rad_shode As Integer = takdata_execute_table.tak_Data("select max(isnull(id,0)) from frosh where bayegani='" & matn_sql(sal_mali) & "' and  tarikh_frosh ='" & matn_sql(tarikh_persianDatePicker.text) & "' and frosh_shomareh_factor='" & matn_sql(shomareh.Text) & "'")
-                                            takdata_execute_table.sqlExecute("update trazo set id_frosh=" & id_rad_shode & " where  id =" & kod_id)
 
                                         Else : payam("یک یا چند قلم از این بارکد قبلا وارد سیستم فروش  شده است")
                                         End If
@@ -339,7 +341,7 @@ Partial Public Class frosh_restoran
                                             Dim kala_new1 As kala_new = New kala_new(" این کالا {  بارکد جدید  } قبلا تعریف نشده است ", kod_kala_asli, "")
                                         End If
                                     Catch ex As Exception
-
+                                        payam(ex.Message)
                                     End Try
                                 End If
 
@@ -351,7 +353,10 @@ Partial Public Class frosh_restoran
                 barcodekhan = False
                 text_barcode.Focus()
                 Catch ex As Exception
-
+                    payam(ex.Message)
+                    tedad_entekhab = 0
+                    barcodekhan = False
+                    text_barcode.Focus()
                 End Try
             Case Else
 
@@ -424,7 +429,7 @@ Partial Public Class frosh_restoran
                         End If
                     End If
                 Catch ex As Exception
-
+                    payam(ex.Message)
                 End Try
 
         End Select
