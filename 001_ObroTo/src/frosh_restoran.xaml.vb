@@ -206,10 +206,16 @@ Partial Public Class frosh_restoran
             text_barcode.Focus()
         Else
             If sabt.ischecked = False Then
-                sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & tarikh_persianDatePicker.text & "'  and (noe IN (2, 88)) ")
-                Dim s As String
-                s = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & tarikh_persianDatePicker.text & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
-                sqlExecute(s)
+                Try
+                    Dim s As String
+                    s = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
+                    sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and (noe IN (2, 88)) ")
+                    sqlExecute(s)
+                Catch ex As Exception
+                    sabt.ischecked = Not sabt.ischecked
+                    payam(ex.Message, "پیام 17 سیستم", 0)
+                    Exit Sub
+                End Try
             End If
             grid_update()
             text_barcode.Focus()
@@ -219,7 +225,7 @@ Partial Public Class frosh_restoran
         If tarikh_persianDatePicker.text < "1300/01/01" Or shomareh.Text = "" Or grid.VisibleRowCount = 0 Then Exit Sub
         Try
             Dim s As String
-            s = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & tarikh_persianDatePicker.text & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
+            s = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             sqlExecute(s)
             If msgbox_sabt Then payam_msgbox("فاکتور ثبت شد")
         Catch ex As Exception
