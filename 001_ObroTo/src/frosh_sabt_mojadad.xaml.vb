@@ -41,8 +41,8 @@ Public Class frosh_sabt_mojadad
 
             ww = New WaitWind
 
-            ' With no current row, reading id throws and the empty Catch ends the handler without
-            ' a message.
+            ' With no current row, reading id throws and the Catch ends the handler with the
+            ' error message.
             sqlExecute("exec ghimat_tamam_shodeh_update " & DirectCast(grid.CurrentItem, DataRowView).Item("id"))
 
 
@@ -61,7 +61,7 @@ Public Class frosh_sabt_mojadad
             End If
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -98,7 +98,7 @@ Public Class frosh_sabt_mojadad
             End If
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
