@@ -69,11 +69,11 @@ Public Class frosh_to_ashkhas
                 Dim ril_meghdar As Double = num(ril.EditValue.ToString())
                 ' Invariant culture keeps a dot as the decimal separator in the SQL, whatever the
                 ' locale.
-                sqlExecute("update frosh set javaher_ril=" + ril_meghdar.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ,kod_bed_bes_va_raygan='" + Replace(comboashkhas.value_combo.ToString(), "'", "''") + "' where id=" & _id)
+                tak_Data("update frosh set javaher_ril=" + ril_meghdar.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ,kod_bed_bes_va_raygan='" + Replace(comboashkhas.value_combo.ToString(), "'", "''") + "' where id=" & _id)
                 _grid_frosh.SetCellValue(_row, "kod_bes", comboashkhas.value_combo)
                 _grid_frosh.SetCellValue(_row, "javaher_ril", ril.EditValue.ToString())
             Catch ex As Exception
-
+                payam_msgbox("ذخیره انجام نشد: " & ex.Message)
             End Try
 
         End If
