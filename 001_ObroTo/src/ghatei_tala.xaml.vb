@@ -179,8 +179,8 @@ Class ghatei_tala
     End Sub
     Public Sub sabt_faktor_jadid_frosh(ByVal id_jadid As Integer, ByVal tarikh As String, ByVal shomareh As Integer)
 
-        sqlExecute("exec dbo.update_asnad_kharid_kol 2,'" & Replace(tarikh, "'", "''") & "','" & shomareh & "'")
-        sqlExecute("update  kharid  set sabt_hesabdari =1 where id  = " & id_jadid)
+        sqlExecute("exec dbo.update_asnad_frosh_kol 2,'" & Replace(tarikh, "'", "''") & "','" & shomareh & "'")
+        sqlExecute("update  frosh  set sabt_hesabdari =1 where id  = " & id_jadid)
     End Sub
 
     ''' <summary>
@@ -207,6 +207,7 @@ Class ghatei_tala
             End If
 
         Catch ex As Exception
+            edit = stack_ghatei.IsEnabled
         End Try
 
 
