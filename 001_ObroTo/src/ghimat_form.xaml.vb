@@ -51,6 +51,7 @@ Public Class ghimat_form
                 ril.EditValue = round_adad(fi1)
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
