@@ -92,7 +92,7 @@ Public Class gozaresh_frosh
             Case 6
                 sql = "SELECT TOP (100) PERCENT SUM(arzesh_kol - ghimat_tamam_shodeh_frosh) AS adad, '['+dbo.name_mah(tarikh_frosh)+']' AS name " _
                 & " FROM dbo.frosh WHERE (tarikh_frosh BETWEEN dbo.Fardate(DATEADD(y, - 365, dbo.ENGDATE(N'" & tarikh & "'))) AND '" & tarikh & "') " _
-                & " GROUP BY tarikh_frosh ORDER BY name DESC"
+                & " GROUP BY dbo.name_mah(tarikh_frosh) ORDER BY name DESC"
 
             Case 7
                 sql = "SELECT TOP (100) PERCENT SUM(dbo.frosh.arzesh_kol) AS adad, dbo.ashkhas.name FROM dbo.frosh LEFT OUTER JOIN " _
