@@ -560,7 +560,7 @@ Public Class gozaresh_rozaneh
             ' month-mode receipts and payments. Reordering a SELECT changes the sort key.
             grid.Columns(1).SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
 
@@ -651,7 +651,7 @@ Public Class gozaresh_rozaneh
                 lab_daramad.Content = format_number_ril_fix(CDbl(get7.ToString)) & " ریال"
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
