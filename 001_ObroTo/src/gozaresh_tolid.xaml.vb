@@ -127,7 +127,9 @@ Public Class gozaresh_projeh
                                                               " WHERE  (tepe = 4)))  AND (LEFT(moi_id, 1) IN ('1', '2')) ORDER BY dbo.hesab_asnad_auto.tafzil_1, dbo.hesab_asnad_auto.tarikh, dbo.hesab_asnad_auto.tafzil_2 DESC").DefaultView
         Dim man_deh As Double = 0
         Dim name_onor As String = ""
-        For item As Integer = 0 To grid.VisibleRowCount - 1
+        ' VisibleRowCount counts group rows and leaves out rows of collapsed groups, so the loop
+        ' runs over the data row handles, 0 to the data row count - 1, which follow the grouped order.
+        For item As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
             ' Rows of one project sit together because of the grouping by name and the ORDER BY
             ' tafzil_1, so a change of name starts a new balance at zero.
             If name_onor <> grid.GetCellValue(item, "name").ToString Then man_deh = 0
