@@ -202,13 +202,14 @@ Public Class hoghogh
         Try
 
             ' With nothing selected, CInt(Nothing) is 0 and the yearly path runs. Any error is
-            ' swallowed and leaves the grid as it was.
+            ' shown and the grid is cleared.
             Dim val As Integer = CInt(combo_mah.SelectedValue)
 
             If val = 0 Then
 
-                ' The query below reads _hoghogh_sal, so the procedure runs first.
-                sqlExecute("exec mohasebeh_hoghogh_sal '" & sal_mali & "'")
+                ' The query below reads _hoghogh_sal, so the procedure runs first. tak_Data, unlike
+                ' sqlExecute, lets a failure reach the Catch instead of showing the last table.
+                tak_Data("exec mohasebeh_hoghogh_sal '" & sal_mali & "'")
                 ' radif is numbered in id_ashkhas order. The left joins keep payroll rows that
                 ' have no group or person. Overtime and holiday work are merged into
                 ' ril_ezafehkari, and sayer_kosorat plus bedehi into ril_bedehi. The leaving
@@ -219,7 +220,7 @@ Public Class hoghogh
                 & "case when tarikh_tark_kar between tarikh_shoroe and payan then tarikh_tark_kar else '' end as tarikh_tark_kar, kod_groh,kod_shobeh_daraei, " _
                 & " ril_item1, ril_item2, ril_item3, ril_item4, ril_item5, ril_item6, ril_item7, ril_item8,ril_item9,ril_item10,ril_item11, " _
                 & "  ril_item12, ril_item13, ril_item14, ril_item15,  ril_mamoriat, isnull(ril_ezafehkari,0)+isnull(ril_tatilkari,0) as ril_ezafehkari,(isnull(ril_2shift,0)+ " _
-                & " isnull(ril_3shift,0)+ isnull(ril_shift_khas,1)) as ril_shift , ril_shabkari,mandeh_az_ghabl, " _
+                & " isnull(ril_3shift,0)+ isnull(ril_shift_khas,0)) as ril_shift , ril_shabkari,mandeh_az_ghabl, " _
                 & " padash_modirat,  " _
                 & " ril_kasri_kar, ril_bimeh_kargar, ril_maliat, " _
                 & " vam,  " _
@@ -238,14 +239,14 @@ Public Class hoghogh
 
 
                 ' The procedure gets the combo id minus 300, so an id of 301 passes 1.
-                sqlExecute("exec mohasebeh_hoghogh '" & sal_mali & "','" & val - 300 & "'")
+                tak_Data("exec mohasebeh_hoghogh '" & sal_mali & "','" & val - 300 & "'")
                 ' This has the same column list as the yearly query but reads _hoghogh2. Keep
                 ' the two lists in step.
                 grid.ItemsSource = databasetable("SELECT ROW_NUMBER() OVER (ORDER BY  id_ashkhas) AS radif,  mah, id_ashkhas, tarikh_shoroe, payan, tedad_roz," _
                & "case when tarikh_tark_kar between tarikh_shoroe and payan then tarikh_tark_kar else '' end as tarikh_tark_kar, kod_groh,kod_shobeh_daraei, " _
                & " ril_item1, ril_item2, ril_item3, ril_item4, ril_item5, ril_item6, ril_item7, ril_item8,ril_item9,ril_item10,ril_item11, " _
                & "  ril_item12, ril_item13, ril_item14, ril_item15,  ril_mamoriat, isnull(ril_ezafehkari,0)+isnull(ril_tatilkari,0) as ril_ezafehkari,(isnull(ril_2shift,0)+ " _
-               & " isnull(ril_3shift,0)+ isnull(ril_shift_khas,1)) as ril_shift , ril_shabkari,mandeh_az_ghabl, " _
+               & " isnull(ril_3shift,0)+ isnull(ril_shift_khas,0)) as ril_shift , ril_shabkari,mandeh_az_ghabl, " _
                & " padash_modirat,  " _
                & " ril_kasri_kar, ril_bimeh_kargar, ril_maliat, " _
                & " vam,  " _
@@ -261,7 +262,8 @@ Public Class hoghogh
             End If
 
         Catch ex As Exception
-
+            grid.ItemsSource = Nothing
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
