@@ -21,6 +21,7 @@ Public Class hoghogh_list_bank
 
     Private Sub image_excel_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles image_excel.MouseDown
         ' The month and branch in the print title come from the current row alone.
+        If Not TypeOf grid.CurrentItem Is DataRowView Then Return
         model_print_grid.printgrid(grid, "لیست حقوق کارکنان در  " & num_mah(CType(grid.CurrentItem, DataRowView)("mah").ToString()) & " سال " & sal_mali.ToString(), " پرداخت در شعبه  " & CType(grid.CurrentItem, DataRowView)("name_bank").ToString())
     End Sub
 
