@@ -104,6 +104,9 @@ Public Class item_hoghogh
     Private Sub save_chang()
         If dasrasi_sabt_save(Uid, tarikh_roz) = False Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If col_chang_name = Nothing Then
