@@ -136,7 +136,7 @@ Partial Public Class itemhaye_ezafehkar
 
 #Region "View PreviewKeyDown"
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             If Not dasrasi_sabt_delete(Me.Uid, tarikh_roz, id_user) Then
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Exit Sub
@@ -233,6 +233,9 @@ Partial Public Class itemhaye_ezafehkar
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If col_chang_name = Nothing Then Exit Sub
