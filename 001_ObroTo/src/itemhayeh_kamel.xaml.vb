@@ -137,7 +137,7 @@ Public Class itemhayeh_kamel
         grid.ItemsSource = databasetable("select 	*  from hoghogh_itemhaye_kamel").DefaultView
   End Sub
     Private Sub view_PreviewKeyDown(sender As object, e As KeyEventArgs) handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             'delete
             If (dasrasi_sabt_delete(Uid, tarikh_roz, id_user) = False) Then
                 payam_msgbox("این امکان برای شما تعریف نشده")
@@ -239,6 +239,9 @@ Public Class itemhayeh_kamel
 
         If (dasrasi_sabt_save(Uid, tarikh_roz) = False) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If (col_chang_name = Nothing) Then Exit Sub
