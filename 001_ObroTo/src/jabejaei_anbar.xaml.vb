@@ -357,7 +357,7 @@ Public Class jabejaei_anbar
                     noe_fa = 9
                     noe_faa = 9
                 End If
-                If checbox_eslah.IsChecked = True And (noe_factor <> tab_index) And noe_hesabdari = 0 Then
+                If checbox_eslah.IsChecked = True And (noe_factor <> 333) And noe_hesabdari = 0 Then
 
                     If msgbox_hazf("نوع  فروش تغییر کرده 0 آيا مايليد نوع فروش را هم تغییر دهید", vbYesNo, "اصلاح نوع فروش") = vbYes Then
                     Else
@@ -433,7 +433,7 @@ Public Class jabejaei_anbar
                     ojrat_ril_e = 0
                 End If
             End If
-            Dim arzesh_e As Double = tedad_kol_e
+            Dim arzesh_e As Double = num(arzesh.Text)
             Dim vazn_tamam_shodeh_e As String = "0"
             Dim kod_sandogh_dar_e As Integer = 0
             Dim kol_kherid As Double = takdata_execute_table.tak_Data(" select dbo.mojodi_kala('" & sql_matn(kala_kod_e) & "','" & sql_matn(combo_noe_anbar_az.SelectedValue) & "','" & Module_dadeha.sal_mali & "')")
@@ -570,7 +570,8 @@ Public Class jabejaei_anbar
             Return True
 
         Catch ex As Exception
-            Return True
+            payam_msgbox(ex.Message)
+            Return False
 
         End Try
         Return True
@@ -833,7 +834,7 @@ Public Class jabejaei_anbar
 
         If tarikh_persianDatePicker.text < "1300/01/01" OrElse shomareh.Text = "" OrElse grid.VisibleRowCount = 0 Then Exit Sub
         Try
-            Dim sq As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8)   "
+            Dim sq As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8)  and noe_frosh='333' and bayegani='" & Module_dadeha.sal_mali & "' "
 
             takdata_execute_table.sqlExecute(sq)
             If msgbox_sabt Then payam_msgbox("فاکتور ثبت شد")
@@ -893,7 +894,7 @@ Public Class jabejaei_anbar
 
                 takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and (noe IN (2, 88)) ")
 
-                Dim sq As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8)   "
+                Dim sq As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8)  and noe_frosh='333' and bayegani='" & Module_dadeha.sal_mali & "' "
 
                 takdata_execute_table.sqlExecute(sq)
             End If
@@ -1034,7 +1035,7 @@ Public Class jabejaei_anbar
     End Sub
     Private Sub namayesh_sanad_LostFocus(sender As Object, e As RoutedEventArgs) Handles namayesh_sanad.LostFocus
         shomareh_factor_frosh = shomareh.Text
-        tarikh_factor_frosh = tarikh.ToString
+        tarikh_factor_frosh = tarikh_persianDatePicker.text
 
     End Sub
     Private Sub group_grid_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles group_grid.PreviewKeyDown
@@ -1348,19 +1349,21 @@ Public Class jabejaei_anbar
 
     Private Sub tagit_tarikh_shomareh()
 
-        If sabt.ischecked Then msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+        If sabt.ischecked Then msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1) : Exit Sub
         If Not msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", vbYesNo, "تغییر شماره و تاریخ فاکتور") = vbYes Then
 
         Else
             Dim oltarikh As Object = CType(grid.CurrentItem, DataRowView)("tarikh_frosh")
             Dim oldshomareh_factor As Object = CType(grid.CurrentItem, DataRowView)("frosh_shomareh_factor")
-            Dim sq As String = "update frosh set tarikh_frosh='" & sql_matn(tarikh_persianDatePicker.text) & "',frosh_shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'  where tarikh_frosh='" & sql_matn(oltarikh) & "' and frosh_shomareh_factor= '" & sql_matn(oldshomareh_factor) & "'    and  not noe_frosh in(7,8)   "
+            Dim sq As String = "update frosh set tarikh_frosh='" & sql_matn(tarikh_persianDatePicker.text) & "',frosh_shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'  where tarikh_frosh='" & sql_matn(oltarikh) & "' and frosh_shomareh_factor= '" & sql_matn(oldshomareh_factor) & "'    and  not noe_frosh in(7,8)  and noe_frosh='333' "
 
             Try
-                takdata_execute_table.sqlExecute(sq)
+                ' tak_Data, unlike sqlExecute, lets a failed update reach the Catch.
+                takdata_execute_table.tak_Data(sq)
 
             Catch ex As Exception
-
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
             tarikh_shomareh_old = ""
             msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
