@@ -43,13 +43,14 @@ Public Class kala_book
 
         Dim rows As List(Of DataRow) = dataTable.Select().ToList()
 
+        list.Clear()
         For Each row As DataRow In rows
             ' Columns are read by position, so the function's column order must match the
             ' constructor's parameter order.
             list.Add(New datakala(row.ItemArray(0).ToString(), row.ItemArray(1).ToString(), row.ItemArray(2).ToString(), row.ItemArray(3).ToString(), row.ItemArray(4).ToString(), row.ItemArray(5).ToString(), String.Format("{0:N0}", row.ItemArray(6).ToString()), row.ItemArray(7).ToString(), row.ItemArray(8).ToString(), row.ItemArray(9).ToString()))
         Next
 
-        book.DataSource = list
+        book.DataSource = list.ToList()
     End Sub
 
     Private Sub Border_MouseDown_1(sender As Object, e As MouseButtonEventArgs)
@@ -136,8 +137,8 @@ Public Class kala_book
         For Each row In rows
             list.Add(New datakala(row.ItemArray(0).ToString(), row.ItemArray(1).ToString(), row.ItemArray(2).ToString(), row.ItemArray(3).ToString(), row.ItemArray(4).ToString(), row.ItemArray(5).ToString(), String.Format("{0:N0}", row.ItemArray(6).ToString()), row.ItemArray(7).ToString(), row.ItemArray(8).ToString(), row.ItemArray(9).ToString()))
         Next
-        ' The same list instance is handed back to the book after being refilled.
-        book.DataSource = list
+        ' A new copy of the list is handed to the book after being refilled.
+        book.DataSource = list.ToList()
         book.Focus()
 
         grid_jostejo.Width = 0
