@@ -100,7 +100,13 @@ Class kala_new_add
                         " VALUES ('" + Replace(Strings.Left(kodkala, 3), "'", "''") + "','" + Replace(Right(Strings.Left(kodkala, 6), 3), "'", "''") + "',(select isnull((select max(convert(int,kala_id))+1 from kala where kala_id<999999000 " + _
                         " and  groh_kala_id ='" + Replace(Strings.Left(kodkala, 3), "'", "''") + "' and  dasteh_kala_id ='" + Replace(Right(Strings.Left(kodkala, 6), 3), "'", "''") + "' ),1))" + _
                         " ,'" + Replace(rvmg, "'", "''") + "',N'" + Replace(kala, "'", "''") + "'+'('+N'" + Replace(pasvand, "'", "''") + "'+N'" + Replace(rpesh, "'", "''") + "'+')')"
-                    sqlExecute(sql)
+                    Try
+                        ' tak_Data, unlike sqlExecute, lets a failed insert reach the Catch.
+                        tak_Data(sql)
+                    Catch ex As Exception
+                        MessageBox.Show(ex.Message)
+                        Exit Sub
+                    End Try
                 End If
             Catch ex As Exception
             End Try
