@@ -154,10 +154,13 @@ Public Class kharid_porsant_hagholamal
             ' top(1) removes a single row even when several rows share the same number, date,
             ' amount and description.
             ins = "delete top(1) hesab_asnad_auto where shomareh_update ='" & shomareh_sanad & "' and tarikh ='" & tarikh_sanad & "' and noe='1'  and credit=" & CType(grid.CurrentItem, DataRowView).Item("debit").ToString & " and sharh=N'" & CType(grid.CurrentItem, DataRowView).Item("sharh").ToString.Replace("'", "''") & "'"
-            ' A failed delete is ignored, and the redistribution below still runs.
+            ' A failed delete is reported, and the redistribution below is skipped.
             Try
-                takdata_execute_table.sqlExecute(ins)
+                ' tak_Data, unlike sqlExecute, lets a failed delete reach the Catch.
+                takdata_execute_table.tak_Data(ins)
             Catch ex As Exception
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
 
             Try
@@ -204,12 +207,14 @@ Public Class kharid_porsant_hagholamal
                     End If
                 End If
             Catch ex As Exception
+                payam_msgbox(ex.Message)
             End Try
             ' This covers every invoice in the fiscal year, not just this one. Any nonzero share
             ' below 1000, negatives included, is reset along with its note.
             takdata_execute_table.sqlExecute("update kharid set sharh_kala_dar_in_kharid='',sahm_digaran =0 where bayegani ='" & sal_mali & "' and sahm_digaran <1000  and not sahm_digaran =0")
             grid.ItemsSource = takdata_execute_table.databasetable("select shomareh_update,tarikh,credit as debit ,tafzil_1 as id_name,sharh,atf from hesab_asnad_auto   where bayegani='" & sal_mali & "'  and noe=1  and  atf='" & sql_matn(_shomareh) & "' and credit >0")
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
