@@ -62,7 +62,7 @@ Public Class kol_form
 
   Private Sub combo_1_KeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles combo_1.KeyDown
 
-    button_afzodan.Focus()
+    If e.Key = Key.Enter Then button_afzodan.Focus()
   End Sub
  
   Private Sub Button_Click_afzodan(sender As System.Object, e As System.Windows.RoutedEventArgs)
@@ -85,6 +85,7 @@ Public Class kol_form
 
   Private Sub kod_moein_GotFocus(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles kod_kol.GotFocus
 
+    If Me.combo_groh.SelectedValue Is Nothing Then Exit Sub
     Me.kod_kol.Text = tak_Data("SELECT    isnull(MAX(RIGHT(id, 2)),100)+1 AS kod  FROM dbo.hesab_kol WHERE (LEFT(id, 2) = '" & Me.combo_groh.SelectedValue.ToString & "')")
 
   End Sub
@@ -98,9 +99,9 @@ Public Class kol_form
     If e.RowHandle < 0 Then Exit Sub
     Try
       Try
-        new_value = e.Value.ToString
-        old_value = e.OldValue.ToString
         row_chang = e.RowHandle
+        new_value = Convert.ToString(e.Value)
+        old_value = Convert.ToString(e.OldValue)
       Catch ex As Exception
         new_value = ""
       End Try
@@ -141,8 +142,11 @@ Public Class kol_form
 
       strsql = "update hesab_kol set " & col_chang_name & "='" & sql_text(new_value) & "' where id = " & id_moein
       Try
-        sqlExecute(strsql)
+        tak_Data(strsql)
       Catch ex As Exception
+        payam_msgbox(ex.Message)
+        _Changing = True
+        grid.SetCellValue(row_chang, "kod_kol", old_value)
         Exit Sub
       End Try
 
@@ -183,6 +187,7 @@ Public Class kol_form
   Public Function save_insert() As Boolean
     new_record = False
     Dim kod_full As String
+    If combo_groh.SelectedValue Is Nothing OrElse Not Integer.TryParse(Convert.ToString(Me.kod_kol.EditValue), New Integer) Then Return False
     kod_full = combo_groh.SelectedValue.ToString & Format(Convert.ToInt32(Me.kod_kol.EditValue), "00")
 
     Dim name As String
@@ -200,7 +205,7 @@ Public Class kol_form
         view.MoveFocusedRow(i)
         If CType(grid.CurrentItem, DataRowView)("id").ToString = kod_full Then Exit For
       Next
-      grid.SelectItem(i)
+      If i < grid.VisibleRowCount Then grid.SelectItem(i)
     Else
       payam_msgbox("کد حساب تکراری است")
 
@@ -211,6 +216,10 @@ Public Class kol_form
 
 
   Private Sub _delete()
+    If dasrasi_user.dasrasi_sabt_delete(Uid, tarikh_roz, id_user) = False Then
+      payam_msgbox("این امکان برای شما تعریف نشده")
+      Exit Sub
+    End If
     If msgbox_hazf("آيا مايليد این  رکورد حذف شود", vbYesNo, "حذف رکورد") = vbYes Then
       Try
         If tak_Data("select sum(1)  FROM hesab_asnad_auto  where left(moi_id,4)='" & CType(grid.CurrentItem, DataRowView)("id").ToString & "'").ToString > "0" Then
