@@ -119,19 +119,26 @@ Public Class kontrol_projeh
             old_value = e.OldValue.ToString
             new_value = e.Value.ToString
             col_chang_name = e.Column.FieldName
-            ' Id "0" comes from ISNULL(kontrol_projeh.id, 0) in query1 and means no standard is
-            ' saved yet for this project and item pair, so a row is inserted; any other id is
-            ' updated in place.
+            ' Id "0" comes from ISNULL(kontrol_projeh.id, 0) in query1 and means no standard was
+            ' saved for this project and item pair when the grid was loaded, so a row is inserted,
+            ' or updated if an earlier edit already inserted it; any other id is updated in place.
             If _id = "0" Then
-                Dim query As String = "INSERT INTO kontrol_projeh  ([kod_projeh], [kod_kala], [tedad_standard]) VALUES('" & dr("kod_projeh").ToString & "','" & dr("kod_kala").ToString & "',N'" & Replace(new_value, "'", "''") & "')"
+                Dim query As String = "IF EXISTS (SELECT id FROM kontrol_projeh WHERE kod_projeh = '" & dr("kod_projeh").ToString & "' AND kod_kala = '" & dr("kod_kala").ToString & "') UPDATE kontrol_projeh SET [tedad_standard] = N'" & Replace(new_value, "'", "''") & "' WHERE kod_projeh = '" & dr("kod_projeh").ToString & "' AND kod_kala = '" & dr("kod_kala").ToString & "' ELSE INSERT INTO kontrol_projeh  ([kod_projeh], [kod_kala], [tedad_standard]) VALUES('" & dr("kod_projeh").ToString & "','" & dr("kod_kala").ToString & "',N'" & Replace(new_value, "'", "''") & "')"
                 Try
-                    sqlExecute(query)
+                    ' sqlExecute hides every error, so tak_Data runs the statement and a failure
+                    ' reaches the message in the Catch.
+                    tak_Data(query)
                     _Changing = True
                     ' Recomputes ril here as quantity times fi, e.g. 5 × 1200 = 6000, so the grid
-                    ' need not be reloaded. A non-numeric entry makes CDbl throw, and the empty
-                    ' catch leaves the cell as it is.
+                    ' need not be reloaded. A non-numeric entry makes CDbl throw, and the catch
+                    ' leaves the cell as it is.
                     Me.grid1.SetCellValue(view1.FocusedRowHandle, "ril", CDbl(new_value) * CDbl(CType(Me.grid1.CurrentItem, DataRowView)("fi").ToString))
                 Catch ex As Exception
+                    If _Changing Then
+                        _Changing = False
+                    Else
+                        payam_msgbox("ثبت اطلاعات انجام نشد")
+                    End If
                 End Try
                 Exit Sub
             Else
@@ -156,10 +163,15 @@ Public Class kontrol_projeh
         ' and goes into the statement as is.
         Dim query As String = "update kontrol_projeh set " & col_chang_name & "=N'" & Replace(new_value, "'", "''") & "' where id = " & _id
         Try
-            sqlExecute(query)
+            tak_Data(query)
             _Changing = True
             Me.grid1.SetCellValue(view1.FocusedRowHandle, "ril", CDbl(new_value) * CDbl(CType(Me.grid1.CurrentItem, DataRowView)("fi").ToString))
         Catch ex As Exception
+            If _Changing Then
+                _Changing = False
+            Else
+                payam_msgbox("ثبت اطلاعات انجام نشد")
+            End If
         End Try
     End Sub
     Private Sub serch_box_KeyUp(sender As Object, e As KeyEventArgs) Handles serch_box.KeyUp
