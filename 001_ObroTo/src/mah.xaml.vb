@@ -29,7 +29,7 @@ Partial Public Class mah
         Try
             ' Mid counts from 1, so characters 6 and 7 are read as the month; non-numeric text
             ' leaves the selection unchanged.
-            Flip_mah.SelectedIndex = Convert.ToInt16(Mid(Module1.tarikh_roz_sal, 6, 2).ToString)
+            Flip_mah.SelectedIndex = Convert.ToInt16(Mid(Module1.tarikh_roz_sal, 6, 2).ToString) - 1
         Catch ex As Exception
         End Try
     End Sub
