@@ -61,6 +61,8 @@ Partial Public Class main_gozaresh
             End If
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Exit Sub
         End Try
 
 
