@@ -89,11 +89,12 @@ Partial Public Class marjoei_moshtari
     End Sub
     Private Sub tagit_tarikh_shomareh()
         Dim str As String, tarikhe, shomareh_faktori
-        If sabt.ischecked = True Then msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+        If sabt.ischecked = True Then msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1) : Exit Sub
         If msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") <> 6 Then Exit Sub
+        If grid.CurrentItem Is Nothing Then Exit Sub
         tarikhe = CType(grid.CurrentItem, DataRowView)("tarikh") : shomareh_faktori = CType(grid.CurrentItem, DataRowView)("shomareh_factor")
-        str = "update kharid set tarikh='" & matn_sql(tarikh_persianDatePicker.text) & "',shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'   where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & matn_sql(tarikhe) & "' and shomareh_factor= '" & matn_sql(shomareh_faktori) & "'"
-        Try : sqlExecute(str) : Catch ex As Exception : End Try
+        str = "update kharid set tarikh='" & matn_sql(tarikh_persianDatePicker.text) & "',shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'   where   kod_noe_kharid in(0,1,2,3) and nahveh_tasvieh=13 and   tarikh='" & matn_sql(tarikhe) & "' and shomareh_factor= '" & matn_sql(shomareh_faktori) & "'"
+        Try : tak_Data(str) : Catch ex As Exception : msgbox1(ex.Message, "پیام سیستم", 1) : Exit Sub : End Try
         tarikh_shomareh_old = ""
         msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
     End Sub
@@ -105,6 +106,7 @@ Partial Public Class marjoei_moshtari
         ghimat_roz_tala.Text = arzesh_roz_tala.ToString : tarikh_shomareh_old = "" : akharin_faktor()
     End Sub
     Private Sub arzesh_gozari_frosh_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles arzesh_gozari_frosh.Click
+        If shomareh.Text = "" Then Exit Sub
         Dim fi = New form_kharid_fi_faktori(tarikh_persianDatePicker.text, Convert.ToInt32(shomareh.Text))
     End Sub
     Private Sub exit_form(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
