@@ -48,7 +48,7 @@ Partial Public Class marjoei_moshtari
             name_hesab_daftar = comboashkhas.Text
             kode_hesab_daftar = comboashkhas.value_combo
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
 
         End Try
         
@@ -247,7 +247,7 @@ tgj:    If Not (DBNull.Value.Equals(e.Value)) Then
     Private Sub grid_CurrentItemChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentItemChangedEventArgs) Handles grid.CurrentItemChanged
 
         If old_value = new_value Then Exit Sub
-        If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+        If view.FocusedRowHandle >= 0 And Not checbox_eslah.IsChecked.Value Then
 
             view.AllowEditing = False
             grid.SetCellValue(row_chang, col_chang_name, old_value)
@@ -263,7 +263,7 @@ tgj:    If Not (DBNull.Value.Equals(e.Value)) Then
 
     Private Sub grid_CurrentColumnChanged(sender As Object, e As DevExpress.Xpf.Grid.CurrentColumnChangedEventArgs) Handles grid.CurrentColumnChanged
         If old_value = new_value Then Exit Sub
-        If view.FocusedRowHandle > 0 And Not checbox_eslah.IsChecked.Value Then
+        If view.FocusedRowHandle >= 0 And Not checbox_eslah.IsChecked.Value Then
 
             view.AllowEditing = False
 
