@@ -171,7 +171,8 @@ Public Class menu_bar
         If _play Then
 
             Try
-                mplayer.Open(New Uri(server_dir() & "\MUSIC.mp3", UriKind.Relative))
+                mplayer.Open(New Uri(server_dir() & "\MUSIC.mp3", UriKind.RelativeOrAbsolute))
+                mplayer.Play()
 
             Catch ex As Exception
 
