@@ -7,7 +7,8 @@ Module model_grid_control
         Dim jam As Double = 0
         ' Only currently visible rows are summed; an empty grid gives 0.
         For t = 0 To grid.VisibleRowCount - 1
-            jam += grid.GetCellValue(t, col)
+            Dim h As Integer = grid.GetRowHandleByVisibleIndex(t)
+            If Not grid.IsGroupRowHandle(h) Then jam += grid.GetCellValue(h, col)
         Next
         Return jam
     End Function

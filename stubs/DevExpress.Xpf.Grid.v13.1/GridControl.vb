@@ -295,6 +295,15 @@ Namespace DevExpress.Xpf.Grid
             Return rowHandle >= 0 AndAlso rowHandle < GetRows().Count
         End Function
 
+        ''' The stand-in shows no group rows, so a row's handle is its visible index.
+        Public Function GetRowHandleByVisibleIndex(visibleIndex As Integer) As Integer
+            Return If(IsValidRowHandle(visibleIndex), visibleIndex, InvalidRowHandle)
+        End Function
+
+        Public Function IsGroupRowHandle(rowHandle As Integer) As Boolean
+            Return rowHandle < 0 AndAlso rowHandle <> InvalidRowHandle
+        End Function
+
         Public Function GetRow(rowHandle As Integer) As Object
             If Not IsValidRowHandle(rowHandle) Then Return Nothing
             Return GetRows()(rowHandle)
