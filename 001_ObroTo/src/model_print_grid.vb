@@ -111,6 +111,8 @@ Module model_print_grid
         query = query & " where 1=2 "
         Dim dt As DataTable = takdata_execute_table.databasetable(query)
         For n As Integer = 0 To grid.VisibleRowCount - 1
+            Dim rh As Integer = grid.GetRowHandleByVisibleIndex(n)
+            If grid.IsGroupRowHandle(rh) Then Continue For
             Dim row1 As DataRow = dt.NewRow
             For z As Integer = 0 To k - 1
                 Dim help_index2 = ra(z)
@@ -119,7 +121,7 @@ Module model_print_grid
                     ' Display text is used so the report shows exactly what the grid shows. If it
                     ' cannot be stored in the column's type, the Catch stores 0 or an empty string
                     ' instead.
-                    row1(z) = grid.GetCellDisplayText(n, grid.Columns(help_index2)).ToString
+                    row1(z) = grid.GetCellDisplayText(rh, grid.Columns(help_index2)).ToString
                 Catch ex As Exception
                     ' This repeats the Nullable`1/Decimal test from the schema step but leaves out
                     ' the combo and caption overrides. So for those columns it does not always
@@ -131,7 +133,7 @@ Module model_print_grid
                     End If
                 End Try
             Next
-            ' One report row is added per visible grid row, in grid order.
+            ' One report row is added per visible data row, in grid order. Group rows are skipped.
             dt.Rows.Add(row1)
         Next
         ' The header fields are filled from values set elsewhere in the program along with the two
