@@ -30,7 +30,7 @@ Module Module_dataclass
             Dim vir As String = tak_Data("select virayesh  FROM options")
             ' When this test fails, the update_bank1 chain runs before update_bank_jadid_301. Both
             ' branches then call insert_First_record.
-            If vir > "635" Then
+            If Val(vir) > 635 Then
                 update_bank_jadid_301()
                 sqlExecute_time("exec dbo.insert_First_record")
                 payam_msgbox("بروزآوری بانکها با موفقیت انجام شد")
@@ -93,6 +93,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         file1.Dispose()
@@ -135,6 +136,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         file1.Dispose()
@@ -176,6 +178,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         update_bank_hoghogh()
@@ -215,6 +218,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         update_bank_amval()
@@ -254,6 +258,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         update_bank12()
@@ -293,6 +298,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
         update_bank13()
@@ -331,6 +337,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
         update_bank_201()
     End Sub
@@ -368,6 +375,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
     End Sub
@@ -405,6 +413,7 @@ Module Module_dataclass
             End If
 
         Loop While file.Peek() <> -1
+        file.Dispose()
         file1.Dispose()
 
     End Sub
@@ -454,8 +463,8 @@ Module Module_dataclass
 
     ''' <summary>
     ''' Checks a Persian date by fixed positions in "yyyy/mm/dd": year at 1-4, month at 6-7, day at
-    ''' 9-10. The separator characters are not checked. A non-digit part makes Convert.ToInt32 throw
-    ''' instead of returning False.
+    ''' 9-10. The separator characters are not checked. A non-digit part makes the function return
+    ''' False.
     ''' </summary>
     Public Function ok_tarikh(ByVal t As String) As Boolean
         Dim rooz, mah, sal As String
@@ -464,21 +473,26 @@ Module Module_dataclass
             ok_tarikh = False
             Exit Function
         End If
-        rooz = Format(Convert.ToInt32(Mid(t, 9, 2)), "00")
-        mah = Format(Convert.ToInt32(Mid(t, 6, 2)), "00")
-        sal = Format(Convert.ToInt32(Mid(t, 1, 4)), "00")
+        Try
+            rooz = Format(Convert.ToInt32(Mid(t, 9, 2)), "00")
+            mah = Format(Convert.ToInt32(Mid(t, 6, 2)), "00")
+            sal = Format(Convert.ToInt32(Mid(t, 1, 4)), "00")
+        Catch ex As FormatException
+            ok_tarikh = False
+            Exit Function
+        End Try
         ' Format "00" turns a zero year, month or day into "00", so any zero part is rejected.
         If rooz = "00" Or mah = "00" Or sal = "00" Then
             ok_tarikh = False
             Exit Function
         End If
-        ' The year is a leap year when sal + 621 is divisible by 4. For example, 1403 gives 2024
-        ' and counts as leap, while 1402 gives 2023 and does not.
-        If ((sal - 1 + 622) / 4) = Int((sal - 1 + 622) / 4) Then
+        ' The year is a leap year by the 33-year cycle that dbo.engdate uses. For example, 1403 and
+        ' 1408 count as leap, while 1402 and 1407 do not.
+        If (25 * sal + 11) Mod 33 < 8 Then
             karbisal = True
         End If
         ' Months 7 to 12 allow at most 30 days, and months 1 to 6 allow at most 31.
-        If (mah > 6 And rooz > 30) Or (mah < 7 And rooz > 31) Then
+        If mah > 12 Or (mah > 6 And rooz > 30) Or (mah < 7 And rooz > 31) Then
             ok_tarikh = False
             Exit Function
         ElseIf Not karbisal And mah = 12 And rooz > 29 Then
