@@ -551,7 +551,7 @@ Module module_payamha
                 End If
             End If
             ' When the Gregorian year soal + 621 divides by 4, the result moves one day earlier,
-            ' so 1403/01/01 gives 20 March 2024. A day of 0 wraps to the 31st of the previous
+            ' so 1403/01/01 gives 20 March 2024. A day of 0 wraps to the last day of the previous
             ' month, and month 0 wraps to December of the previous year.
             If (soal - 1 + 622) / 4 = Int((soal - 1 + 622) / 4) Then
                 rrooz = rrooz - 1
@@ -563,10 +563,11 @@ Module module_payamha
                     mmah = 12
                     ssoal = ssoal - 1
                 End If
+                If rrooz > Date.DaysInMonth(ssoal, mmah) Then rrooz = Date.DaysInMonth(ssoal, mmah)
             End If
             engdate1 = ssoal & "/" & Format(mmah, "0#") & "/" & Format(rrooz, "0#")
-            ' A wrap to the 31st can name a day the month lacks, so the day steps back until the
-            ' text parses. It stops at day 0.
+            ' The wrap above is held to the month's last day. engdate1 is a Date, so a text that
+            ' names no real day throws on the assignment and this loop never steps back.
             While Not IsDate(engdate1)
                 If rrooz = 0 Then engdate1 = "    /  /  " : Exit While
                 rrooz = rrooz - 1
