@@ -149,7 +149,10 @@ Module module_ramz
         takdata_execute_table.sqlExecute("INSERT INTO Acc_User (id,acc_user_pass,user_sal_change,user_login,user_noe) " & _
                 " VALUES('" & kod & "','" & v_ramz & "','" & sal_mali & "','" & name & "','" & noe & "')")
         Dim pass_sql As String = Replace(pass, "'", "''")
+        Dim sabt_ok As Boolean = True
         Try
+            ' Every login gets the rights of level 1. What a level may do is kept in dastrasi_new
+            ' (dasrasi_user); the role sets below would deny sellers and cashiers their own tables.
             noe = 1
             Select Case noe
                 Case 1
@@ -350,8 +353,10 @@ Module module_ramz
             End Select
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
+            sabt_ok = False
         End Try
+        Dim saved_con As String = ConnectionString
         Try
 
             sql = "ALTER LOGIN [" & name & "] WITH PASSWORD='" & pass_sql & "'"
@@ -360,6 +365,7 @@ Module module_ramz
             ConnectionString = Replace(ConnectionString, "userpass", "DB_PASSWORD_PLACEHOLDER")
             ConnectionString = Replace(ConnectionString, "username", "lanvatro")
             conent_user_to_data(name, pass)
+            ConnectionString = saved_con
             takdata_execute_table.sqlExecute("   update acc_user set user_noe =1 where id in " & _
             " ( select top(1)  id  from acc_user where  " & _
              " (select isnull((select sum(1)  " & _
@@ -370,7 +376,7 @@ Module module_ramz
 
         End Try
 
-        payam_msgbox("کاربر جدید ثبت شد")
+        If sabt_ok Then payam_msgbox("کاربر جدید ثبت شد")
     End Sub
 
     Public Sub sql_user_delete(ByVal name As String, ByVal kod As Integer)
