@@ -47,7 +47,9 @@ Public Class moein_form
     End Sub
 
     Private Sub combo_1_KeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles combo_1.KeyDown
-        button_afzodan.Focus()
+        If e.Key = Key.Enter Then
+            button_afzodan.Focus()
+        End If
 
     End Sub
     Private Sub Button_Click_afzodan(sender As Object, e As RoutedEventArgs)
@@ -81,8 +83,8 @@ Public Class moein_form
         End If
         Try
             Try
-                new_value = e.Value.ToString
-                old_value = e.OldValue.ToString
+                new_value = Convert.ToString(e.Value)
+                old_value = Convert.ToString(e.OldValue)
                 row_chang = e.RowHandle
             Catch ex As Exception
                 new_value = ""
@@ -91,7 +93,7 @@ Public Class moein_form
             col_chang_name = e.Column.FieldName
             save_chang()
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -122,16 +124,19 @@ Public Class moein_form
                 dastvair = "update hesab_moi set " & col_chang_name & "='" & new_value.Replace("'", "''") & "' where id = " & idd
 
                 Try
-                    sqlExecute(dastvair)
+                    tak_Data(dastvair)
                 Catch ex As Exception
-
+                    payam_msgbox(ex.Message)
+                    _Changing = True
+                    grid.SetCellValue(row_chang, "kod_moein", old_value)
+                    Exit Sub
                 End Try
 
                 dastvair = "update hesab_asnad_auto set moi_id='" & new_value.Replace("'", "''") & "' where moi_id = '" & (grid.GetCellValue(row_chang, "kod_kol") & old_value).Replace("'", "''") & "'"
                 Try
-                    sqlExecute(dastvair)
+                    tak_Data(dastvair)
                 Catch ex As Exception
-
+                    payam_msgbox(ex.Message)
                 End Try
                 grid.SetCellValue(row_chang, "id", new_value)
 
@@ -157,6 +162,12 @@ Public Class moein_form
     End Sub
     Public Function save_insert() As Boolean
         new_record = False
+        Try
+            Convert.ToInt32(kod_moein.EditValue)
+        Catch ex As Exception
+            payam_msgbox("فرمت کد 3 کارکتر است")
+            Return False
+        End Try
         If Len(Format(Convert.ToInt32(kod_moein.EditValue), "000")) > 3 Then
             payam_msgbox("فرمت کد 3 کارکتر است")
             Return False
@@ -187,13 +198,16 @@ Public Class moein_form
             Else
                 payam_msgbox("کد حساب تکراری است")
             End If
-            Return True
+            Return result
         End If
 
 
     End Function
     Private Sub _delete()
-
+        If dasrasi_user.dasrasi_sabt_delete(Uid, tarikh_roz, id_user) = False Then
+            payam_msgbox("این امکان برای شما تعریف نشده")
+            Exit Sub
+        End If
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", 4, "حذف رکورد") = 6 Then
             Try
 
