@@ -70,14 +70,14 @@ Public Class motalebat_ril
 
     Public Property msgowner As String
         Set(ByVal value As String)
-            _msg = msgowner
+            _msgowner = value
 
         End Set
         Get
             Return _msgowner
         End Get
     End Property
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
 
     Private _noe As Integer = 0
     Public Property noe As Integer
