@@ -48,14 +48,14 @@ Public Class motalebat_tala
 
     Public Property msgowner As String
         Set(ByVal value As String)
-            _msg = msgowner
+            _msgowner = value
 
         End Set
         Get
             Return _msgowner
         End Get
     End Property
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
 
     Private Sub grid_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles grid.PreviewKeyDown
         If e.Key = Key.Escape Then
