@@ -55,6 +55,7 @@ Partial Public Class msgbox_wait
         AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick
         ' tim is set in the constructor before Show, so this sees 1 or 10.
         dispatcherTimer.Interval = New TimeSpan(0, 0, tim)
+        AddHandler Me.Closed, Sub(s As Object, ea As EventArgs) dispatcherTimer.Stop()
         dispatcherTimer.Start()
 
     End Sub
@@ -77,6 +78,7 @@ Partial Public Class msgbox_wait
             Dim dispatcherTimer As New System.Windows.Threading.DispatcherTimer
             AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick۱
             dispatcherTimer.Interval = TimeSpan.FromSeconds(0.0005)
+            AddHandler Me.Closed, Sub(s As Object, ea As EventArgs) dispatcherTimer.Stop()
             dispatcherTimer.Start()
         End If
         If timer = 0 Then
