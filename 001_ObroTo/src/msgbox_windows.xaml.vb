@@ -34,6 +34,7 @@ Class msgbox_windows
         Dim dispatcherTimer As New System.Windows.Threading.DispatcherTimer
         AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick
         dispatcherTimer.Interval = New TimeSpan(0, 0, 1)
+        AddHandler Me.Closed, Sub() dispatcherTimer.Stop()
         dispatcherTimer.Start()
 
     End Sub
@@ -59,6 +60,7 @@ Class msgbox_windows
             Dim dispatcherTimer As New System.Windows.Threading.DispatcherTimer
             AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick۱
             dispatcherTimer.Interval = TimeSpan.FromSeconds(0.0005)
+            AddHandler Me.Closed, Sub() dispatcherTimer.Stop()
             dispatcherTimer.Start()
         End If
         If timer = 0 Then
