@@ -5,6 +5,8 @@ Public Class msgbox_windows_hoshdar
     Implements DevExpress.Xpf.Core.ISplashScreen
     Private timer As Integer = 3
     Private op As Double = 1
+    Private closeTimer As System.Windows.Threading.DispatcherTimer
+    Private fadeTimer As System.Windows.Threading.DispatcherTimer
     Public Property msg As String
     Public Property matn_payam As String
 
@@ -36,6 +38,7 @@ Public Class msgbox_windows_hoshdar
         AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick
         dispatcherTimer.Interval = New TimeSpan(0, 0, 1)
         dispatcherTimer.Start()
+        closeTimer = dispatcherTimer
 
     End Sub
 
@@ -51,12 +54,17 @@ Public Class msgbox_windows_hoshdar
     Private Sub msgbox_windows_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
         Close()
     End Sub
+    Private Sub msgbox_windows_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+        If closeTimer IsNot Nothing Then closeTimer.Stop()
+        If fadeTimer IsNot Nothing Then fadeTimer.Stop()
+    End Sub
     Private Sub dispatcherTimer_Tick(sender As Object, e As EventArgs)
         If timer = 2 Then
             Dim dispatcherTimer As New System.Windows.Threading.DispatcherTimer
             AddHandler dispatcherTimer.Tick, AddressOf dispatcherTimer_Tick۱
             dispatcherTimer.Interval = TimeSpan.FromSeconds(0.0005)
             dispatcherTimer.Start()
+            fadeTimer = dispatcherTimer
         End If
         If timer = 0 Then
             CType(sender, System.Windows.Threading.DispatcherTimer).Stop()
