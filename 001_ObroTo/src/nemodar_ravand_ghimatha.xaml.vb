@@ -56,7 +56,7 @@ Public Class nemodar_ravand_ghimatha
 
             Dim qList = tabl.Select.ToList
             For Each row In qList
-                frosh.Points.Add(New SeriesPoint(row.ItemArray(1).ToString, System.Convert.ToDouble(row.ItemArray(2).ToString)))
+                If Not IsDBNull(row.ItemArray(2)) Then frosh.Points.Add(New SeriesPoint(row.ItemArray(1).ToString, System.Convert.ToDouble(row.ItemArray(2).ToString)))
             Next
 
 
@@ -69,7 +69,7 @@ Public Class nemodar_ravand_ghimatha
 
             Dim qList1 = tabl.Select.ToList
             For Each row In qList1
-                kharid.Points.Add(New SeriesPoint(row.ItemArray(1).ToString, System.Convert.ToDouble(row.ItemArray(2).ToString)))
+                If Not IsDBNull(row.ItemArray(2)) Then kharid.Points.Add(New SeriesPoint(row.ItemArray(1).ToString, System.Convert.ToDouble(row.ItemArray(2).ToString)))
             Next
 
 
@@ -113,6 +113,7 @@ Public Class nemodar_ravand_ghimatha
         Dim win As New System.Drawing.Bitmap(rec.Width, rec.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim gr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(win)
         gr.CopyFromScreen(rec.X, rec.Y, 0, 0, rec.Size, System.Drawing.CopyPixelOperation.SourceCopy)
+        gr.Dispose()
         pc.Image = win
 
         With New System.Windows.Forms.SaveFileDialog
@@ -127,7 +128,10 @@ Public Class nemodar_ravand_ghimatha
                 pc.Image.Save(.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
             End If
 
+            .Dispose()
         End With
+        pc.Dispose()
+        win.Dispose()
 
     End Sub
 
