@@ -256,13 +256,21 @@ Public Class nesbatmali
         screenshot = New Bitmap(bounds.Width, bounds.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim getShot As Graphics = Graphics.FromImage(screenshot)
         getShot.CopyFromScreen(bounds.X, bounds.Y, 0, 0, bounds.Size, CopyPixelOperation.SourceCopy)
+        getShot.Dispose()
         picbox.Image = screenshot
         Dim dlg As New Windows.Forms.SaveFileDialog()
         dlg.Title = "Save File"
         dlg.FileName = "*.jpg"
         dlg.Filter = "Jpeg |*.jpg"
         ' Nothing is written if the dialog is cancelled.
-        If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then picbox.Image.Save(dlg.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        Try
+            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then picbox.Image.Save(dlg.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        Finally
+            picbox.Image = Nothing
+            screenshot.Dispose()
+            picbox.Dispose()
+            dlg.Dispose()
+        End Try
 
     End Sub
 End Class
