@@ -129,6 +129,7 @@ Partial Public Class pardakht_form
         If e.Key = Key.Enter And new_record = False Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
     End Sub
     Private Sub afzodan_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles afzodan1.Click, afzodan2.Click, afzodan3.Click, afzodan4.Click, afzodan5.Click, afzodan1.DragEnter, afzodan2.DragEnter, afzodan3.DragEnter, afzodan4.DragEnter
+        If TypeOf e Is System.Windows.DragEventArgs Then Exit Sub
 
         ' The date must fall within the fiscal year before anything is saved.
         If kontrol_tarikh_salmali(tarikh_persianDatePicker.text) = False Then
@@ -261,7 +262,7 @@ Partial Public Class pardakht_form
 
     End Sub
     Private Sub sabt_Click(sender As System.Object, e As System.Windows.RoutedEventArgs)
-        If grid.VisibleRowCount = 0 Then Exit Sub
+        If grid.VisibleRowCount = 0 Then sabt.ischecked = Not sabt.ischecked : Exit Sub
         Try
 
             If dasrasi_user.dasrasi_sabt_eslah(Me.Uid, grid.CurrentItem("tarikh"), grid.CurrentItem("kod_sandoghdar").ToString) = False Then
