@@ -89,7 +89,10 @@ Partial Public Class pardakht_form
 		combo_pardakhtkonandeh3.ItemsSource = databasetable(sharte_sql).DefaultView
 
 		grid2.ItemsSource = databasetable(" select * from dbo.asnad_daryafti_sandogh()")
-		grid.ItemsSource = databasetable(" select * from dbo.pardakht_shomareh('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')")
+		Try
+			grid.ItemsSource = databasetable(" select * from dbo.pardakht_shomareh('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')")
+		Catch ex As Exception
+		End Try
 	End Sub
 
 	Private Sub combo_shomareh_SelectionChanged()
@@ -221,7 +224,7 @@ Partial Public Class pardakht_form
 			' never sets factor_new back to False.
 			If Not grid.GetCellValue(0, "id") > 0 Then factor_new = True
 		Catch ex As Exception
-			msgbox1("مشکل در اطلاعات  فاکتور " & shomareh.Text & " تاریخ " & tarikh, "پیام سیستم", 1)
+			msgbox1("مشکل در اطلاعات  فاکتور " & shomareh.Text & " تاریخ " & tarikh_persianDatePicker.text, "پیام سیستم", 1)
 		End Try
 		' The key is stored even after a failed load, so pressing Enter again on the same pair
 		' does nothing until the date or number changes.
@@ -245,7 +248,7 @@ Partial Public Class pardakht_form
 		If noe_pardakht_item = "پرداخت - صدور چک" Then name_hesab_daftar = combo_pardakhtkonandeh2.Text
 		If noe_pardakht_item = "پرداخت - حواله یا کارت به کارت" Then name_hesab_daftar = combo_pardakhtkonandeh3.Text
 		' This needs a current row in grid2.
-		If noe_pardakht_item = "پرداخت - تحویل چک سایر اشخاص" Then name_hesab_daftar = CType(grid2.CurrentItem, DataRowView)("pardakht_konandeh_name")
+		If noe_pardakht_item = "پرداخت - تحویل چک سایر اشخاص" AndAlso grid2.CurrentItem IsNot Nothing Then name_hesab_daftar = CType(grid2.CurrentItem, DataRowView)("pardakht_konandeh_name")
 		If noe_pardakht_item = "پرداخت ارزی" Then name_hesab_daftar = combo_daryaftkonandeh1.Text
 
 		' _Content is kept so that exit_form can restore this screen. If access is denied below,
@@ -425,13 +428,13 @@ Partial Public Class pardakht_form
 	End Sub
 
 	Private Sub sharh_save_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles sharh_save.MouseDown
-		' Only the first 25 characters are stored. The delete below matches the full text.
+		' Only the first 25 characters are stored. The delete below matches the same 25 characters.
 		Dim sql As String = "insert sharh_pishfarz (name) VALUES(N'" & Replace(Left(sharh1.Text, 25), "'", "''") & "')"
 		sqlExecute(sql)
 		payam_msgbox("شرح پیش فرض ذخیره شد")
 	End Sub
 	Private Sub sharh_del_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles sharh_del.MouseDown
-		Dim sql As String = "delete sharh_pishfarz  where name=N'" & Replace(sharh1.Text, "'", "''") & "'"
+		Dim sql As String = "delete sharh_pishfarz  where name=N'" & Replace(Left(sharh1.Text, 25), "'", "''") & "'"
 		sqlExecute(sql)
 		payam_msgbox("شرح پیش فرض حذف شد")
 	End Sub
