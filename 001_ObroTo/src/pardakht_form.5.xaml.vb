@@ -81,6 +81,7 @@ Partial Public Class pardakht_form
                 End If
             End Using
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
