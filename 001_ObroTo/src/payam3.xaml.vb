@@ -43,13 +43,13 @@ Public Class payam3
         End Set
     End Property
 
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
     Public Property msgowner() As String
         Get
             Return _msgowner
         End Get
         Set(ByVal value As String)
-            _msg = msgowner
+            _msgowner = value
         End Set
     End Property
 
