@@ -20,9 +20,9 @@ Public Class payam_eslah
         _noe = noe
         text_payam.Text = _payam
         textbox_titl.Text = _titl
-        ' This default equals the hazf button's code, so closing the window without pressing a
-        ' button reads the same as choosing it.
-        msg = "6"
+        ' This default equals the cancel code, so closing the window without pressing a
+        ' button reads the same as cancelling.
+        msg = "0"
 
     End Sub
 
@@ -36,13 +36,13 @@ Public Class payam_eslah
         End Set
     End Property
 
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
     Public Property msgowner() As String
         Get
             Return _msgowner
         End Get
         Set(ByVal value As String)
-            _msg = msgowner
+            _msgowner = value
         End Set
     End Property
 
