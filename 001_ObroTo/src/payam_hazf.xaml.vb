@@ -12,7 +12,7 @@ Public Class payam_hazf
     Private ReadOnly _payam As String
     Private ReadOnly _titl As String
     Private ReadOnly _noe As Integer
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
     ''' <summary>
     ''' "6" means delete and "0" means cancel.
     ''' </summary>
@@ -22,7 +22,7 @@ Public Class payam_hazf
             Return _msgowner
         End Get
         Set(ByVal value As String)
-            msg = msgowner
+            _msgowner = value
         End Set
     End Property
     Sub New(payam As String, noe As Integer, titl As String)
@@ -35,9 +35,9 @@ Public Class payam_hazf
         ' Add any initialization after the InitializeComponent() call.
         text_payam.Text = _payam
         textbox_titl.Text = _titl
-        ' Delete is the default result, so if the window is closed without a button or Escape, msg
-        ' stays "6".
-        msg = "6"
+        ' Cancel is the default result, so if the window is closed without a button or Escape, msg
+        ' stays "0".
+        msg = "0"
     End Sub
 
     Private Sub cancel_button_Click(sender As Object, e As RoutedEventArgs) Handles cancel_button.Click
