@@ -16,11 +16,16 @@ Module pc_poz_model
     Private _continue As Boolean
     Private ReadOnly textBox13 As String
     Private ReadOnly kk As New Object
+    Private rcvPort As Integer
     Public Sub parsian_poz(ByVal ril As String, ByVal name_port As String, ByVal payam_roz As String, ByVal kharidar_sh_factor As String)
         Dim msg As [Byte]()
         Dim data As String
         Dim st As StringComparer = StringComparer.OrdinalIgnoreCase
-        Dim readThread As New Threading.Thread(AddressOf checkRcv)
+        Static readThread As New Threading.Thread(AddressOf checkRcv)
+        If (readThread.ThreadState And Threading.ThreadState.Unstarted) <> 0 Then
+            readThread.IsBackground = True
+            readThread.Start()
+        End If
         ' name_port is expected as "COM" plus digits; Mid from position 4 keeps the digits, so
         ' "COM3" gives 3. A non-numeric suffix makes CInt throw before anything is sent.
         Dim port_number As Integer = CInt(Mid(name_port, 4))
@@ -119,11 +124,11 @@ Module pc_poz_model
             Coms(port_number).DiscardOutBuffer()
             Coms(port_number).ReadTimeout = 2 * 60 * 1000
             Coms(port_number).Write(msg, 0, msg.Length)
-            ' Wakes a thread blocked in checkRcv. A pulse with no waiter is lost.
+            ' Wakes the thread waiting in checkRcv and tells it which port to read.
             SyncLock kk
+                rcvPort = port_number
                 Monitor.PulseAll(kk)
             End SyncLock
-            Coms(port_number).Close()
         Catch
             module_payamha.payam_msgbox("Com Port " & port_number & " Data Can not Be Sent.")
         End Try
@@ -131,11 +136,16 @@ Module pc_poz_model
     End Sub
 
     Private Sub checkRcv()
-        Dim port_number As Integer = 3
+        Dim port_number As Integer
         While (True)
             SyncLock kk
-                ' Monitor.Wait releases kk while blocked and holds it again on waking.
-                Monitor.Wait(kk)
+                ' Monitor.Wait releases kk while blocked and holds it again on waking. rcvPort
+                ' stays set until it is read here, so a pulse sent before this wait is not lost.
+                While rcvPort = 0
+                    Monitor.Wait(kk)
+                End While
+                port_number = rcvPort
+                rcvPort = 0
             End SyncLock
 
             Dim tmp As Byte() = New Byte(4 - 1) {}
@@ -154,7 +164,7 @@ Module pc_poz_model
                 End While
 
                 ' The prefix is ASCII decimal, so "0123" gives 123. Any parse or read failure is
-                ' swallowed by the Catch, and the loop goes back to waiting.
+                ' reported by the Catch, and the loop goes back to waiting.
                 Dim length As Integer = [Int32].Parse(System.Text.Encoding.ASCII.GetString(tmp))
                 Coms(port_number).ReceivedBytesThreshold = length
                 lengthBytes = New Byte(length - 1) {}
@@ -167,14 +177,26 @@ Module pc_poz_model
                         Exit While
                     End If
                 End While
-                module_payamha.payam_msgbox((New Intek.PcPosLibrary.BTLV).Open(textBox13.Substring(5)).Print(""))
+                payam_ui((New Intek.PcPosLibrary.BTLV).Open(System.Text.Encoding.GetEncoding(1256).GetString(lengthBytes).Substring(5)).Print(""))
 
                 Coms(port_number).Close()
                 Coms(port_number).Open()
 
             Catch e As Exception
+                payam_ui(e.Message)
             End Try
         End While
+    End Sub
+
+    ''' <summary>
+    ''' checkRcv runs on its own thread, which cannot open a window, so the message is shown on the
+    ''' application's thread. If even that fails, the message is dropped and the reader goes on.
+    ''' </summary>
+    Private Sub payam_ui(ByVal matn As String)
+        Try
+            System.Windows.Application.Current.Dispatcher.Invoke(Sub() module_payamha.payam_msgbox(matn))
+        Catch
+        End Try
     End Sub
 
 End Module
