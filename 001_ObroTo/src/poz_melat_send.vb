@@ -89,6 +89,7 @@ Public Class poz_melat_send
             Try
                 scale.Send(msg)
             Catch ex As Exception
+                payam_msgbox("شبکه داخلی قطع است")
             End Try
         Catch ex As Exception
             payam_msgbox("سرویس پوز پی سی  غیر فعال شده است " & vbCrLf &
@@ -200,7 +201,8 @@ Public Class poz_melat_send
                 Exit Sub
             End If
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
+            Exit Sub
         End Try
         Try
             Dim tarikh = _tarikh_kharid
@@ -250,9 +252,11 @@ Public Class poz_melat_send
             Try
                 ' Left returns the whole name when it is shorter than 30 characters.
                 bank_name = Left(bank_name, 30)
-                ' If the insert throws, execution still goes on to sabt_daryaft.
+                ' If the insert throws, the method stops before sabt_daryaft.
                 Dim ok = StoredProcedures.daryaft_insert(CInt(shomareh_ghabz_daryaft), tarikh_daryaft, codemasul_daryaft, noe_card, shomare_factor, kod_khadamat, tozihat, CStr(0), ril_daryaft, maylaghe, shomare_seri_card, shomare_sayad_card, tarikh_seri_card, bank_name, shomare_hesab, "", "0") 'sabt kon
             Catch ex As Exception
+                payam_msgbox(ex.Message)
+                Exit Sub
             End Try
             maylaghe = 0
             sabt_daryaft(tarikh_daryaft, shomareh_ghabz_daryaft)
@@ -294,6 +298,7 @@ Public Class poz_melat_send
             Next
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
