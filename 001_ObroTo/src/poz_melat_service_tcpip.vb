@@ -16,8 +16,8 @@ port_begin:
         trn.PC_PORT_ReadTimeout = 180000
 
         ' Convert.ToInt64 rounds halves to even, so 1500.5 becomes 1500 and 1501.5 becomes 1502.
-        ' CInt then throws above 2,147,483,647, and nothing here catches it.
-        Dim doll_cent = CStr(CInt(Convert.ToInt64(ril)))
+        ' The Long value is then sent on as text, with no narrowing to Integer.
+        Dim doll_cent = CStr(Convert.ToInt64(ril))
         retValue = trn.Debits_Goods_And_Service(doll_cent, "", "")
         If retValue = Transaction.return_codes.to_POSPC_Complete Then
             Return True
@@ -58,7 +58,7 @@ pos_begin:
         Dim trn As New POS_PC.Transaction
         Dim retValue As POS_PC.Transaction.return_codes = Transaction.return_codes.te_POSPC_DeviceNotReady
 
-        Dim doll_cent = CStr(CInt(Convert.ToInt64(ril)))
+        Dim doll_cent = CStr(Convert.ToInt64(ril))
         retValue = trn.Debits_Goods_And_Service(doll_cent, "", "")
         If retValue = Transaction.return_codes.to_POSPC_Complete Then
             Return True
