@@ -1705,12 +1705,12 @@ Partial Class print_faktor_a5_ofoghi_daraei
         Me.XrLabel18.StylePriority.UseFont = False
         Me.XrLabel18.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:#,#}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel18.Summary = XrSummary1
         Me.XrLabel18.Text = "XrLabel18"
         Me.XrLabel18.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrLabel18.WordWrap = False
-        Me.XrLabel18.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel18.XlsxFormatString = "#,##0"
         '
         'jam_khales
         '
@@ -1728,12 +1728,12 @@ Partial Class print_faktor_a5_ofoghi_daraei
         Me.jam_khales.StylePriority.UseFont = False
         Me.jam_khales.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:#,#}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_khales.Summary = XrSummary2
         Me.jam_khales.Text = "jam_khales"
         Me.jam_khales.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.jam_khales.WordWrap = False
-        Me.jam_khales.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_khales.XlsxFormatString = "#,##0"
         '
         'XrLabel15
         '
@@ -1751,12 +1751,12 @@ Partial Class print_faktor_a5_ofoghi_daraei
         Me.XrLabel15.StylePriority.UseFont = False
         Me.XrLabel15.StylePriority.UseTextAlignment = False
         XrSummary3.FormatString = "{0:#,#}"
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel15.Summary = XrSummary3
         Me.XrLabel15.Text = "XrLabel15"
         Me.XrLabel15.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrLabel15.WordWrap = False
-        Me.XrLabel15.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel15.XlsxFormatString = "#,##0"
         '
         'XrLabel13
         '
@@ -1834,12 +1834,12 @@ Partial Class print_faktor_a5_ofoghi_daraei
         Me.jam_kol.StylePriority.UseFont = False
         Me.jam_kol.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:#,#}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_kol.Summary = XrSummary4
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.jam_kol.WordWrap = False
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,##0"
         '
         'jam
         '
@@ -1857,12 +1857,12 @@ Partial Class print_faktor_a5_ofoghi_daraei
         Me.jam.StylePriority.UseFont = False
         Me.jam.StylePriority.UseTextAlignment = False
         XrSummary5.FormatString = "{0:#,#}"
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam.Summary = XrSummary5
         Me.jam.Text = "jam"
         Me.jam.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
         Me.jam.WordWrap = False
-        Me.jam.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam.XlsxFormatString = "#,##0"
         '
         'XrLabel20
         '
