@@ -1201,11 +1201,11 @@ Partial Class print_faktor_a5_ofoghi_trol
         Me.jam_kol.StylePriority.UseFont = False
         Me.jam_kol.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:#,#}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_kol.Summary = XrSummary2
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,#"
         '
         'XrLabel8
         '
@@ -1226,11 +1226,11 @@ Partial Class print_faktor_a5_ofoghi_trol
         Me.XrLabel8.StylePriority.UseFont = False
         Me.XrLabel8.StylePriority.UseTextAlignment = False
         XrSummary3.FormatString = "{0:#,#}"
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel8.Summary = XrSummary3
         Me.XrLabel8.Text = "XrLabel8"
         Me.XrLabel8.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.XrLabel8.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel8.XlsxFormatString = "#,#"
         '
         'XrLabel20
         '
