@@ -1665,7 +1665,7 @@ Partial Class print_faktor_tala
         Me.XrLabel6.Text = "jam"
         Me.XrLabel6.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
         Me.XrLabel6.WordWrap = False
-        Me.XrLabel6.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel6.XlsxFormatString = "#,##0.00"
         '
         'tozihat
         '
@@ -1741,7 +1741,7 @@ Partial Class print_faktor_tala
         Me.XrLabel18.Text = "XrLabel18"
         Me.XrLabel18.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrLabel18.WordWrap = False
-        Me.XrLabel18.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel18.XlsxFormatString = "#,##0"
         '
         'jam_khales
         '
@@ -1767,7 +1767,7 @@ Partial Class print_faktor_tala
         Me.jam_khales.Text = "jam_khales"
         Me.jam_khales.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.jam_khales.WordWrap = False
-        Me.jam_khales.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_khales.XlsxFormatString = "#,##0"
         '
         'XrLabel15
         '
@@ -1793,7 +1793,7 @@ Partial Class print_faktor_tala
         Me.XrLabel15.Text = "XrLabel15"
         Me.XrLabel15.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrLabel15.WordWrap = False
-        Me.XrLabel15.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.XrLabel15.XlsxFormatString = "#,##0"
         '
         'XrLabel13
         '
@@ -1883,7 +1883,7 @@ Partial Class print_faktor_tala
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.jam_kol.WordWrap = False
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,##0"
         '
         'jam
         '
@@ -1910,7 +1910,7 @@ Partial Class print_faktor_tala
         Me.jam.Text = "jam"
         Me.jam.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
         Me.jam.WordWrap = False
-        Me.jam.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam.XlsxFormatString = "#,##0"
         '
         'XrLabel20
         '
