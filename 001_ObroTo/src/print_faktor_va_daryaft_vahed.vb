@@ -55,8 +55,8 @@ Partial Public Class print_faktor_va_daryaft_vahed
     ''' </summary>
     Private Sub mandeh_hrof()
         ' Thousands separators are removed first, so "1,250,000" reads as 1250000. Empty or
-        ' non-numeric text makes CInt throw.
-        Dim mandeh As Integer = CInt(Replace(mandeh1.Text, ",", ""))
+        ' non-numeric text makes CLng throw.
+        Dim mandeh As Long = CLng(Replace(mandeh1.Text, ",", ""))
         If mandeh < 0 Then
             ' The words use the absolute value, so -5000 is spelled as 5000 and the suffix carries
             ' the sign.
