@@ -1098,11 +1098,11 @@ Partial Class print_faktor_va_daryaft_vahed2
         Me.jam_joze.StylePriority.UseFont = False
         Me.jam_joze.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:#,#}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_joze.Summary = XrSummary4
         Me.jam_joze.Text = "jam_tedad_kol"
         Me.jam_joze.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_joze.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_joze.XlsxFormatString = "#,#"
         '
         'XrLabel28
         '
@@ -1488,11 +1488,11 @@ Partial Class print_faktor_va_daryaft_vahed2
         Me.jam_kol.StylePriority.UseFont = False
         Me.jam_kol.StylePriority.UseTextAlignment = False
         XrSummary5.FormatString = "{0:#,#}"
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_kol.Summary = XrSummary5
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,#"
         '
         'jam_tedad_kol
         '
@@ -1514,11 +1514,11 @@ Partial Class print_faktor_va_daryaft_vahed2
         Me.jam_tedad_kol.StylePriority.UseFont = False
         Me.jam_tedad_kol.StylePriority.UseTextAlignment = False
         XrSummary6.FormatString = "{0:#,#}"
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_tedad_kol.Summary = XrSummary6
         Me.jam_tedad_kol.Text = "jam_tedad_kol"
         Me.jam_tedad_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_tedad_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_tedad_kol.XlsxFormatString = "#,#"
         '
         'XrLabel20
         '
