@@ -1043,7 +1043,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.j_kol.Summary = XrSummary2
         Me.j_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_kol.XlsxFormatString = "#,#"
         '
         'j_takhfif
         '
@@ -1067,7 +1067,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.j_takhfif.Summary = XrSummary3
         Me.j_takhfif.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_takhfif.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_takhfif.XlsxFormatString = "(#,#)"
         '
         'jam_meghdar
         '
@@ -1093,7 +1093,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         Me.jam_meghdar.Summary = XrSummary4
         Me.jam_meghdar.Text = "jam_tedad_kol"
         Me.jam_meghdar.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_meghdar.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_meghdar.XlsxFormatString = "#,#"
         '
         'XrLabel8
         '
@@ -1168,7 +1168,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         Me.jam_joze.Summary = XrSummary5
         Me.jam_joze.Text = "jam_tedad_kol"
         Me.jam_joze.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_joze.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_joze.XlsxFormatString = "#,#"
         '
         'XrLabel28
         '
@@ -1535,7 +1535,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         Me.jam_kol.Summary = XrSummary6
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,#"
         '
         'jam_tedad_kol
         '
@@ -1561,7 +1561,7 @@ Partial Public Class print_faktor_va_daryaft_vahed2_takhfif
         Me.jam_tedad_kol.Summary = XrSummary7
         Me.jam_tedad_kol.Text = "jam_tedad_kol"
         Me.jam_tedad_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_tedad_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_tedad_kol.XlsxFormatString = "#,#"
         '
         'XrLabel20
         '
