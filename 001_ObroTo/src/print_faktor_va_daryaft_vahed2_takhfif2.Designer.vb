@@ -1588,10 +1588,10 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.j_kol.StylePriority.UseFont = False
         Me.j_kol.StylePriority.UseTextAlignment = False
         XrSummary17.FormatString = "{0:#,#}"
-        XrSummary17.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary17.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.j_kol.Summary = XrSummary17
         Me.j_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_kol.XlsxFormatString = "#,#"
         '
         'j_takhfif
         '
@@ -1612,11 +1612,11 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.j_takhfif.StylePriority.UseFont = False
         Me.j_takhfif.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:#,#}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.j_takhfif.Summary = XrSummary1
         Me.j_takhfif.Text = "j_takhfif"
         Me.j_takhfif.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_takhfif.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_takhfif.XlsxFormatString = "#,#"
         '
         'jam_meghdar
         '
@@ -1638,11 +1638,11 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.jam_meghdar.StylePriority.UseFont = False
         Me.jam_meghdar.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:n2}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_meghdar.Summary = XrSummary2
         Me.jam_meghdar.Text = "jam_meghdar"
         Me.jam_meghdar.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_meghdar.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_meghdar.XlsxFormatString = "#,##0.00"
         '
         'jam_joze
         '
@@ -1664,11 +1664,11 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.jam_joze.StylePriority.UseFont = False
         Me.jam_joze.StylePriority.UseTextAlignment = False
         XrSummary18.FormatString = "{0:n2}"
-        XrSummary18.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary18.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_joze.Summary = XrSummary18
         Me.jam_joze.Text = "jam_tedad_kol"
         Me.jam_joze.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_joze.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_joze.XlsxFormatString = "#,##0.00"
         '
         'XrLabel11
         '
@@ -1897,11 +1897,11 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.jam_kol.StylePriority.UseFont = False
         Me.jam_kol.StylePriority.UseTextAlignment = False
         XrSummary19.FormatString = "{0:#,#}"
-        XrSummary19.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary19.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_kol.Summary = XrSummary19
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,#"
         '
         'jam_tedad_kol
         '
@@ -1923,11 +1923,11 @@ Partial Class print_faktor_va_daryaft_vahed2_takhfif2
         Me.jam_tedad_kol.StylePriority.UseFont = False
         Me.jam_tedad_kol.StylePriority.UseTextAlignment = False
         XrSummary20.FormatString = "{0:#,#}"
-        XrSummary20.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary20.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.jam_tedad_kol.Summary = XrSummary20
         Me.jam_tedad_kol.Text = "jam_tedad_kol"
         Me.jam_tedad_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_tedad_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_tedad_kol.XlsxFormatString = "#,#"
         '
         'XrLabel20
         '
