@@ -26,6 +26,12 @@ Public Class print_from_daraei_gozaresh_frosh
 
     End Sub
 
+    Private Sub me_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+        If Not Me.xpsDoc Is Nothing Then
+            Me.xpsDoc.Close()
+        End If
+    End Sub
+
     Private Sub data_excel()
         Dim exwb As Microsoft.Office.Interop.Excel.Workbook = Nothing
         Dim address As String = Server_dir() & "\DataModel\gozareshat.xlsx"   ' آدرس دفتر کار در Excel  
@@ -96,8 +102,8 @@ Public Class print_from_daraei_gozaresh_frosh
                 Dim sotoon_akhar As String = "CM"
                 oSheet.PageSetup.PrintArea = "$A$1:$" & sotoon_akhar & "$" & shomare_list_jari * shomare_radif_einfo
                 shomare_list_jari = 0
-                Dim jam_frosh_khales As Integer = 0
-                Dim jam_afzodeh As Integer = 0
+                Dim jam_frosh_khales As Decimal = 0
+                Dim jam_afzodeh As Decimal = 0
                 Dim shomare_radif_shoro As Integer = 0
                 Dim shomare_radif_list As Integer = shomare_radif_shoro_adad
                 For jari_list As Integer = 0 To tedadradif - 1 Step shomare_radif_adad
@@ -195,7 +201,10 @@ Public Class print_from_daraei_gozaresh_frosh
                 exwb.Close(False)
                 exwb = Nothing
             End If
-            If Not Me.xpsDoc Is Nothing Then
+            If Not excelApplication Is Nothing Then
+                excelApplication.Quit()
+            End If
+            If Not Me.xpsDoc Is Nothing AndAlso Me.DocumentViewer1.Document Is Nothing Then
                 Me.xpsDoc.Close()
             End If
             GC.Collect() ' force final cleanup!
