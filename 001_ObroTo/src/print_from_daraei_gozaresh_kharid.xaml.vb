@@ -14,6 +14,9 @@ Public Class print_from_daraei_gozaresh_kharid
         Dim w As New WaitWind
         data_excel()
     End Sub
+    Private Sub me_Unloaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Unloaded
+        If xpsDoc IsNot Nothing Then xpsDoc.Close()
+    End Sub
     Private Sub data_excel()
         Dim excelBook As Microsoft.Office.Interop.Excel.Workbook = Nothing
         ' The .xlsx template is preferred; the .xls one is used only when it is absent.
@@ -94,8 +97,8 @@ Public Class print_from_daraei_gozaresh_kharid
             excelSheet.PageSetup.PrintArea = "$A$1:$" & last_col & "$" & (radif * tedad_radif)
 
             radif = 0
-            Dim jameh_khales As Integer = 0
-            Dim afzodeh As Integer = 0
+            Dim jameh_khales As Decimal = 0
+            Dim afzodeh As Decimal = 0
             Dim row_ As Integer = 0
             Dim header_row As Integer = shr_start_row
             For j As Integer = 0 To (numrows - 1) Step shr_total_row
@@ -147,7 +150,7 @@ Public Class print_from_daraei_gozaresh_kharid
                 Next
                 radif = radif + 1
                 ' Footer values go on the row after the page's last data row.
-                excelSheet.Cells(effective_row + 1, shr_start_col + 8).value = Math.Round(numrows / shr_total_row, 0)
+                excelSheet.Cells(effective_row + 1, shr_start_col + 8).value = Math.Ceiling(numrows / shr_total_row)
                 excelSheet.Cells(effective_row + 1, shr_start_col + 9).value = radif
 
                 excelSheet.Cells(effective_row + 1, shr_start_col + 10).value = jameh_khales
@@ -206,7 +209,8 @@ Public Class print_from_daraei_gozaresh_kharid
                 excelBook = Nothing
             End If
 
-            If xpsDoc IsNot Nothing Then xpsDoc.Close()
+            excelApplication.Quit()
+            If xpsDoc IsNot Nothing AndAlso DocumentViewer1.Document Is Nothing Then xpsDoc.Close()
             ' Collecting twice lets finalizers release the Excel COM objects still held.
             GC.Collect()
             GC.WaitForPendingFinalizers()
