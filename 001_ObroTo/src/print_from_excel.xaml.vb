@@ -55,6 +55,12 @@ Public Class print_from_excel
         data_excel()
 
     End Sub
+    Private Sub me_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+        If Not xpsDoc Is Nothing Then
+            xpsDoc.Close()
+            xpsDoc = Nothing
+        End If
+    End Sub
     Private Sub data_excel()
 
         Dim m_WorkBook As Workbook = Nothing
@@ -87,6 +93,9 @@ Public Class print_from_excel
 
             Dim query As String = "SELECT  * from  frosh_faktor('" & Convert.ToInt32(module_dadeha.shomareh_factor_frosh) & "','" & Replace(module_dadeha.tarikh_factor_frosh, "'", "''") & "')  "
             Dim data_table As System.Data.DataTable = takdata_execute_table.databasetable(query)
+            If data_table Is Nothing OrElse data_table.Rows.Count = 0 Then
+                Exit Sub
+            End If
 
             Dim query1 As String = " select dbo.motalebat_ril_ashkhas('" & Convert.ToInt32(data_table.Rows(0).Item("kod_kharidar").ToString) & "','" & Replace(data_table.Rows(0).Item("tarikh_frosh").ToString, "'", "''") & "')"
             Dim motalebat As String = takdata_execute_table.tak_Data(query1)
@@ -253,7 +262,7 @@ Public Class print_from_excel
                 m_WorkBook.Close(SaveChanges:=False)
                 m_WorkBook = Nothing
             End If
-            If Not xpsDoc Is Nothing Then
+            If Not xpsDoc Is Nothing AndAlso module_dadeha.chap_auto = True Then
                 xpsDoc.Close()
             End If
 
