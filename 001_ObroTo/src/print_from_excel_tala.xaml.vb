@@ -47,6 +47,11 @@ Public Class print_from_excel_tala
         data_excel()
 
     End Sub
+    Private Sub me_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        If Not xpsDoc Is Nothing Then
+            xpsDoc.Close()
+        End If
+    End Sub
     Private Sub data_excel()
         Dim xlBook As Excel.Workbook = Nothing
         ' The .xlsx template is preferred and .xls is the fallback. If neither exists, Open throws
@@ -101,7 +106,7 @@ Public Class print_from_excel_tala
                 noe_factor_frosh = "SELECT  * from  frosh_faktor('" & Convert.ToInt32(shomareh_factor_frosh) & "','" & Replace(tarikh_factor_frosh, "'", "''") & "')  where not kala_name like N'%مالیات%'  "
                 dt = takdata_execute_table.databasetable(noe_factor_frosh)
             End If
-            If name_sheet = "model3" Then
+            If name_sheet = "model3" AndAlso dt.Rows.Count > 0 Then
 
                 noe_factor_frosh = "select tarikh_frosh,frosh_shomareh_factor,kharidar_name,kod_kharidar,anbar_name,kod_anbardar,full_kod,kala_name,tedad,ayar_tala,vazn,standard_vazn,weight_name,ojrat_ril,ojrat_darsad_tala,ril,darsad_sood,arzesh_roz_tala,arzesh_kol,image_kod " & _
                     "FROM   dbo.frosh_faktor('" & Convert.ToInt32(shomareh_factor_frosh) & "','" & Replace(tarikh_factor_frosh, "'", "''") & "') AS frosh_faktor_1  " & _
@@ -112,6 +117,9 @@ Public Class print_from_excel_tala
 
 
 
+            If dt.Rows.Count = 0 Then
+                Exit Sub
+            End If
             ' All buyer data comes from the first invoice row, so every line is assumed to belong
             ' to the same buyer and date.
             Dim motalebat_ril_ashkhas As Double = Convert.ToDouble(takdata_execute_table.tak_Data(" select dbo.motalebat_ril_ashkhas('" & Convert.ToInt32(dt.Rows(0)("kod_kharidar").ToString) & "','" & Replace(dt.Rows(0)("tarikh_frosh").ToString, "'", "''") & "')"))
@@ -173,7 +181,7 @@ Public Class print_from_excel_tala
             ' Column letter two to the left of the settings column closes the print area. For
             ' example, 20 gives Mid position 18, "r", so column R, and 30 gives "AB". Excel
             ' accepts the lowercase letters.
-            If xrow_print > 26 Then
+            If xrow_print > 28 Then
                 last_col = "A" & Mid("ABCDEFGHIJKLMNOPqrstuvwxyz", xrow_print - 2 - 26, 1)
             Else
                 last_col = Mid("ABCDEFGHIJKLMNOPqrstuvwxyz", xrow_print - 2, 1)
@@ -320,7 +328,8 @@ Public Class print_from_excel_tala
                 xlBook.Close(False) ' close doc
                 xlBook = Nothing
             End If
-            If Not xpsDoc Is Nothing Then
+            excelApplication.Quit()
+            If Not xpsDoc Is Nothing AndAlso chap_auto = True Then
                 xpsDoc.Close()
             End If
             ' Collecting twice lets the COM wrappers for the workbook and sheets be finalized, so
