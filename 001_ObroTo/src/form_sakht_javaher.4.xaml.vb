@@ -47,8 +47,10 @@ Partial Public Class form_sakht_javaher
         Dim sql As String = "update javaher_sang set " & e.Column.FieldName & " = N'" & Replace(e.Value & "", "'", "''") & "' where id = " & grid_sang.CurrentItem("id").ToString
 
         Try
-            takdata_execute_table.sqlExecute(sql)
+            ' sqlExecute hides every error, so tak_Data runs the update and a failure is shown.
+            takdata_execute_table.tak_Data(sql)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
         If e.Column.FieldName = "name_sang" Then
@@ -85,8 +87,9 @@ Partial Public Class form_sakht_javaher
         End If
         Dim sql As String = "update javaher_sang set " & e.Column.FieldName & " = N'" & Replace(e.Value & "", "'", "''") & "' where id = " & grid_ojrat.CurrentItem("id").ToString
         Try
-            takdata_execute_table.sqlExecute(sql)
+            takdata_execute_table.tak_Data(sql)
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
