@@ -193,7 +193,7 @@ Partial Public Class form_tolid
             Dim o_noe_kharid As Object, o_vazn As Object
 
             Dim noe0 As Integer = 0
-            If grid.CurrentItem("shomareh_factor_froshandeh").ToString > "4" Then
+            If num(grid.CurrentItem("shomareh_factor_froshandeh").ToString) > 4 Then
                 combo_noe_resid.SelectedValue = grid.CurrentItem("kod_froshandeh")
                 combo_noe_anbar.SelectedValue = grid.CurrentItem("kod_anbar")
                 fi.EditValue = grid.CurrentItem("fi_kharid")
@@ -439,7 +439,7 @@ Partial Public Class form_tolid
             grid_update()
             Return True
         Else
-            Return True
+            Return False
         End If
 
     End Function
@@ -476,10 +476,10 @@ Partial Public Class form_tolid
 
         Try
 
-
-            sqlExecute(query)
+            ' sqlExecute hides every error, so tak_Data runs the procedure and a failure is shown.
+            tak_Data(query)
         Catch ex As Exception
-
+            module_payamha.msgbox1(ex.Message, "پیام سیستم", 1)
         End Try
         grid_update()
     End Sub
@@ -754,7 +754,6 @@ Partial Public Class form_tolid
 
             printp.PrintingSystem.Document.AutoFitToPagesWidth = 1
             printp.ShowRibbonPreviewDialog()
-            printp.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
 
         End Using
 
@@ -908,15 +907,16 @@ Partial Public Class form_tolid
     End Sub
 
     Private Sub tagit_tarikh_shomareh()
-        If sabt.ischecked Then module_payamha.msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1)
+        If sabt.ischecked Then module_payamha.msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", "", 1) : Exit Sub
         If Not module_payamha.msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") = 6 Then Exit Sub
         Dim tarikh_ghabli As Object = grid.CurrentItem("tarikh")
         Dim shomareh_ghabli As Object = grid.CurrentItem("shomareh_factor")
         Dim query As String = "update kharid set tarikh='" & sql_matn(tarikh_persianDatePicker.text) & "',shomareh_factor= '" & sql_matn(shomareh.Text) & "'   where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & sql_matn(Convert.ToString(tarikh_ghabli)) & "' and shomareh_factor= '" & sql_matn(Convert.ToString(shomareh_ghabli)) & "'  and kharid.tolidi ='true' "
         Try
-            sqlExecute(query)
+            tak_Data(query)
         Catch ex As Exception
-
+            module_payamha.msgbox1(ex.Message, "پیام سیستم", 1)
+            Exit Sub
         End Try
         tarikh_shomareh_old = ""
         module_payamha.msgbox1("تغییرات تاریخ و شماره  انجام شد", "", 0)
