@@ -158,7 +158,7 @@ a:
         Try
             row_chang = view.FocusedRowHandle
 
-            textbox_sharh.Text = DirectCast(grid.CurrentItem, DataRowView)("name")
+            textbox_sharh.Text = DirectCast(grid.CurrentItem, DataRowView)("name").ToString()
             textbox_zarib.Text = DirectCast(grid.CurrentItem, DataRowView)("zarib_tabdil_vazn_to_garam").ToString()
 
         Catch ex As Exception
