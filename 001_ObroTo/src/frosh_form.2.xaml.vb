@@ -109,6 +109,7 @@ Partial Public Class frosh_form
         Try
 
             Dim eslah_shodeh As Boolean = False
+            Dim merge_del As String = ""
 
             Dim tab_index_faghat_shenasayi As Integer = tab_index
             ' Tab 4 is handled as tab 3.
@@ -294,12 +295,13 @@ Partial Public Class frosh_form
                         arzesh_kol = arzesh_kol + grid.GetCellValue(i, "arzesh_kol")
                         Dim frosh_id As Integer = grid.GetCellValue(i, "id")
                         Dim str_del As String = "delete  frosh  where id = " & frosh_id.ToString
-                        takdata_execute_table.sqlExecute(str_del)
+                        merge_del = merge_del & str_del & " "
                     End If
                 Next
-                ' A merged total of zero or less inserts nothing; the deleted rows stay deleted
-                ' and the grid is reloaded.
+                ' A merged total of zero or less inserts nothing; the merged rows are deleted
+                ' and the grid is reloaded. Otherwise they are deleted once the insert is done.
                 If tedad_kol <= 0 Then
+                    If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del)
 
                     grid_update()
                     Return False
@@ -369,6 +371,7 @@ Partial Public Class frosh_form
             End Try
 
             If ready = True Then
+                If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del)
                 ' After an insert the invoice number is reloaded from this user's factor_use_user.
                 shomareh.Text = takdata_execute_table.tak_Data("select top(1) factor_use_user from  acc_user where id=" & id_user).ToString
 
@@ -407,11 +410,12 @@ Partial Public Class frosh_form
                 text_barcode.Text = ""
                 Return True
             End If
-            Return True
+            Return False
         Catch ex As Exception
+            payam_msgbox(ex.Message)
             tedad_entekhab = 0
             text_barcode.Text = ""
-            Return True
+            Return False
         End Try
 
     End Function
