@@ -87,6 +87,7 @@ Partial Public Class frosh_form
 
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -113,23 +114,23 @@ Partial Public Class frosh_form
                 t_faktor = tarikh_persianDatePicker.text
                 sh_faktor = shomareh.Text.Replace("'", "''")
 
-                If is_sharh_faktor And sharh_kala_dar_in_kharid.Text <> CType(grid.CurrentItem, DataRowView).Item("sharh_kala_dar_in_kharid") Then
+                If is_sharh_faktor And sharh_kala_dar_in_kharid.Text <> CType(grid.CurrentItem, DataRowView).Item("sharh_kala_dar_in_kharid").ToString Then
                     If module_payamha.msgbox_eslah("آيا مايليد این شرح در کل فاکتور ثبت شود ؟ ", 4, "تغییرات شرح فاکتور فروش") = vbYes Then
                         Dim textsql = "update frosh set sharh_kala_dar_in_kharid =N'" & Mid(sharh_kala_dar_in_kharid.Text, 1, 70).Replace("'", "''") & "' where ( tarikh_frosh ='" & t_faktor & "' and frosh_shomareh_factor ='" & sh_faktor & "')"
-                        takdata_execute_table.sqlExecute(textsql)
+                        takdata_execute_table.tak_Data(textsql)
 
                         grid_update()
                     End If
-                ElseIf Not is_sharh_faktor And sabt.ischecked And sharh_kala_dar_in_kharid.Text <> CType(grid.CurrentItem, DataRowView).Item("sharh_kala_dar_in_kharid") Then
+                ElseIf Not is_sharh_faktor And sabt.ischecked And sharh_kala_dar_in_kharid.Text <> CType(grid.CurrentItem, DataRowView).Item("sharh_kala_dar_in_kharid").ToString Then
                     If module_payamha.msgbox_eslah("آيا مايليد شرح این کالا تغییر داده شود ؟ ", 4, "تغییرات شرح  فروش") = vbYes Then
                         Dim text_sql = "update frosh set sharh_kala_dar_in_kharid =N'" & Mid(sharh_kala_dar_in_kharid.Text, 1, 70).Replace("'", "''") & "' where  id='" & CType(grid.CurrentItem, DataRowView).Item("id") & "'"
-                        takdata_execute_table.sqlExecute(text_sql)
+                        takdata_execute_table.tak_Data(text_sql)
                     End If
                 End If
             End If
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub image_takhfif_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles image_takhfif.MouseDown
@@ -218,11 +219,9 @@ Partial Public Class frosh_form
         Try
             If Not dasrasi_user.dasrasi_sabt_eslah(Me.Uid, CType(grid.CurrentItem, DataRowView).Item("tarikh_frosh").ToString, CType(grid.CurrentItem, DataRowView).Item("kod_anbardar").ToString) Then
                 payam_msgbox("امکان برگشت ثبت برای شما تعریف نشده")
-                sabt.ischecked = Not sabt.ischecked
                 Exit Sub
             End If
         Catch ex As Exception
-            sabt.ischecked = Not sabt.ischecked
             Exit Sub
         End Try
 
@@ -264,7 +263,7 @@ Partial Public Class frosh_form
         Dim sh_faktor As String = shomareh.Text.Replace("'", "''")
         Try
             If grid.VisibleRowCount > 0 Then
-                newformdaryaft.ril_daryaft = tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where tarikh_frosh ='" & tarikh_persianDatePicker.text & "'  and frosh_shomareh_factor ='" & sh_faktor & "'")
+                newformdaryaft.ril_daryaft = tak_Data("SELECT SUM(CASE WHEN frosh_ba_tala = 'true' THEN arzesh_kol ELSE  case when isnull(ojrat_ril,0)>0  then  ojrat_ril  else arzesh_kol end END) AS arzesh_kol from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and frosh_shomareh_factor ='" & sh_faktor & "'  and   noe_frosh in (3,9)  ")
             End If
         Catch ex As Exception
 
