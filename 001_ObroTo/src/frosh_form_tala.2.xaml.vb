@@ -65,7 +65,8 @@ Partial Public Class frosh_form_tala
                             Exit Function
                         End If
                         Dim sql As String = "update frosh set kod_kharidar ='" & Replace(Convert.ToString(comboashkhas.value_combo), "'", "''") & "' where tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and noe_frosh<>8  "
-                        sqlExecute(sql)
+                        ' sqlExecute hides every error, so tak_Data runs it and a failure reaches the Catch below.
+                        tak_Data(sql)
                         payam_msgbox("  نام خریدار  از   " & CType(grid.CurrentItem, System.Data.DataRowView)("kharidar_name") & " به نام " & comboashkhas.Text & "  تغییر داده شد  ")
                         grid.ItemsSource = databasetable(" select * from dbo.frosh_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')  where not isnull(noe_ashkhas,0) =71 ")
                         Exit Function
@@ -75,7 +76,8 @@ Partial Public Class frosh_form_tala
                 End If
             End If
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم", vbOKOnly)
+            Return False
         End Try
 
         Try
@@ -354,7 +356,8 @@ Partial Public Class frosh_form_tala
             Return True
 
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام سیستم", vbOKOnly)
+            Return False
         End Try
 
         Return True
