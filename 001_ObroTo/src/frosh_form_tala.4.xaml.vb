@@ -210,9 +210,6 @@ nextt:
         ' Enter sends a Tab key press (virtual key 9) and moves to the next field, but only when
         ' editing an existing record outside single-unit mode.
         If e.Key = System.Windows.Input.Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
-
-
-        If e.Key = System.Windows.Input.Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
     End Sub
 
     Private Sub darsad_amani_GotFocus(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles darsad_amani.GotFocus
@@ -238,9 +235,10 @@ nextt:
             ' lower are never changed.
             Dim sqlstring As String = "update frosh set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' ,frosh_ba_tala='False' where  noe_frosh>1 and  id = " & _id
             Try
-                sqlExecute(sqlstring)
+                ' sqlExecute hides every error, so tak_Data runs it and a failure is shown.
+                tak_Data(sqlstring)
             Catch ex As Exception
-
+                msgbox1(ex.Message, "پیام سیستم", 0)
             End Try
 
             grid.ItemsSource = databasetable(" select * from dbo.frosh_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')  where not isnull(noe_ashkhas,0) =71 ")
@@ -251,9 +249,10 @@ nextt:
             ' invoice.
             Dim sqlstring As String = "update  frosh  set darsad_arzesh_amani='" & Replace(darsad_amani.Text, "'", "''") & "'   where     noe_frosh<>8   and  noe_frosh>1  and  tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
             Try
-                sqlExecute(sqlstring)
+                ' sqlExecute hides every error, so tak_Data runs it and a failure is shown.
+                tak_Data(sqlstring)
             Catch ex As Exception
-
+                msgbox1(ex.Message, "پیام سیستم", 0)
             End Try
             grid.ItemsSource = databasetable(" select * from dbo.frosh_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')  where not isnull(noe_ashkhas,0) =71 ")
 
