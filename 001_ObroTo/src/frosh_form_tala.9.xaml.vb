@@ -172,7 +172,7 @@ Partial Public Class frosh_form_tala
             nerkh_frosh_javaher(4)
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -207,7 +207,9 @@ Partial Public Class frosh_form_tala
             End If
             Dim id_sanad As String = "0"
             Try
-                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',1,0,0,0) ; select SCOPE_IDENTITY()").ToString()
+                ' The row takes the id of the order purchase that namaysh_javaher filters by (none
+                ' when the item has no such purchase), so it stays in the list after a reload.
+                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & matn_sql(_codjavaher) & "',1,0,0,0,(select top(1) id  FROM  dbo.kharid  WHERE  kod_kala=@kod_kala and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid=@sharh)) ; select SCOPE_IDENTITY()", New SqlParameter("@kod_kala", Convert.ToString(grid.CurrentItem("kod_kala"))), New SqlParameter("@sharh", Convert.ToString(grid.CurrentItem("sharh_kala_dar_in_kharid")))).ToString()
             Catch ex As Exception
                 payam_msgbox(ex.Message)
                 Exit Sub
@@ -222,10 +224,10 @@ Partial Public Class frosh_form_tala
             e.Column.FieldName & " = N" & "'" & Replace(Convert.ToString(e.Value), "'", "''") & "'" & " where id = " & grid_sang.CurrentItem("id").ToString()
 
         Try
-
-            sqlExecute(_ekhtiari)
+            ' sqlExecute hides every error, so tak_Data runs it and a failure is shown.
+            tak_Data(_ekhtiari)
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
         If e.Column.FieldName = "name_sang" Then
             combo_sang.ItemsSource = databasetable("SELECT  name_sang  as نام FROM javaher_sang where noe=1 union select name  from kala   where groh_kala_id in (select  id from tafzil where  isnull(noe_tala,0)  in (0,2) )")
@@ -260,7 +262,9 @@ Partial Public Class frosh_form_tala
             End If
             Dim id_sanad As String = "0"
             Try
-                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril)  VALUES   ('" & matn_sql(_codjavaher) & "',2,0,0,0) ; select SCOPE_IDENTITY()").ToString()
+                ' The row takes the id of the order purchase that namaysh_javaher filters by (none
+                ' when the item has no such purchase), so it stays in the list after a reload.
+                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & matn_sql(_codjavaher) & "',2,0,0,0,(select top(1) id  FROM  dbo.kharid  WHERE  kod_kala=@kod_kala and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid=@sharh)) ; select SCOPE_IDENTITY()", New SqlParameter("@kod_kala", Convert.ToString(grid.CurrentItem("kod_kala"))), New SqlParameter("@sharh", Convert.ToString(grid.CurrentItem("sharh_kala_dar_in_kharid")))).ToString()
             Catch ex As Exception
                 payam_msgbox(ex.Message)
                 Exit Sub
@@ -275,10 +279,10 @@ Partial Public Class frosh_form_tala
         e.Column.FieldName & " = N" & "'" & Replace(Convert.ToString(e.Value), "'", "''") & "'" & " where id = " & grid_ojrat.CurrentItem("id").ToString()
 
         Try
-
-            sqlExecute(_ekhtiari)
+            ' sqlExecute hides every error, so tak_Data runs it and a failure is shown.
+            tak_Data(_ekhtiari)
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
 
