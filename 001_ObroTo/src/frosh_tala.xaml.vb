@@ -34,6 +34,7 @@ Partial Public Class frosh_form_tala
             name_hesab_daftar = comboashkhas.Text
             kode_hesab_daftar = comboashkhas.value_combo
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -184,7 +185,8 @@ Partial Public Class frosh_form_tala
 
             If DirectCast(e.Column, ColumnBase).FieldName = "sharh_kala_dar_in_kharid" Then
                 Dim t As String = "update frosh set sharh_kala_dar_in_kharid = N'" & Replace(Convert.ToString(e.Value), "'", "''") & "' where id = " & __id
-                takdata_execute_table.sqlExecute(t)
+                ' sqlExecute hides every error, so tak_Data runs it and a failure reaches the Catch.
+                takdata_execute_table.tak_Data(t)
                 sharh_kala_dar_in_kharid.Text = e.Value
                 Exit Sub
             End If
@@ -198,7 +200,7 @@ Partial Public Class frosh_form_tala
                 Dim arzesh_kol_takhfif As Double = (DirectCast(grid.CurrentItem, DataRowView)("jam_ghabl_az_takhfif") - (DirectCast(grid.CurrentItem, DataRowView)("jam_ghabl_az_takhfif") * ((CDbl(e.Value.ToString)) / 100)))
                 grid.SetCellValue(view.FocusedRowHandle, "arzesh_kol", arzesh_kol_takhfif)
                 Dim t As String = "update frosh set darsad_takhfif = N'" & Replace(Convert.ToString(e.Value), "'", "''") & "',arzesh_kol='" & arzesh_kol_takhfif & "' where id = " & __id
-                takdata_execute_table.sqlExecute(t)
+                takdata_execute_table.tak_Data(t)
                 Exit Sub
             End If
 
@@ -224,6 +226,7 @@ Partial Public Class frosh_form_tala
                 End If
             End If
         Catch Eix As Exception
+            payam_msgbox(Eix.Message)
         End Try
 
     End Sub
@@ -320,6 +323,7 @@ Partial Public Class frosh_form_tala
                 If grid_noe_tab < 4 Then tab_control.SelectedIndex = noe
             Catch ex As Exception
                 Grid_SelectedI_temChanged = False
+                payam_msgbox(ex.Message)
             End Try
 
             Grid_SelectedI_temChanged = False
