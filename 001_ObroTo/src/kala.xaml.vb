@@ -177,7 +177,9 @@ Public Class kala
             End Try
         ElseIf e.Key = Key.Back Or e.Key = Key.Delete Then
             Me.text_box_name_kala.Text = ""
-            not_chang = True
+            ' KeyUp comes after the deletion's TextChanged, so the flag is cleared here rather
+            ' than set; set, it would skip completion of the next typed character.
+            not_chang = False
         End If
 
     End Sub
@@ -372,6 +374,10 @@ Public Class kala
     End Sub
 
     Private Sub image_jostejo2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles image_jostejo2.MouseDown
+        ' The same window is shown on every click, so its handlers are removed before they are added.
+        RemoveHandler _kala_windows.PhotosListBox.MouseDoubleClick, AddressOf sabad_select
+        RemoveHandler _kala_windows.button_chap_naghdi_jadid.Click, AddressOf chap_naghdi_jadid
+        RemoveHandler _kala_windows.image_hazf.MouseDown, AddressOf hazf_record_ghabli
         AddHandler _kala_windows.PhotosListBox.MouseDoubleClick, AddressOf sabad_select
         AddHandler _kala_windows.button_chap_naghdi_jadid.Click, AddressOf chap_naghdi_jadid
 
@@ -406,6 +412,10 @@ Public Class kala
     End Sub
 
     Private Sub save_button2_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles save_button2.Click
+        If ComboBoxEdit_groh.SelectedItemValue Is Nothing Or ComboBoxEdit_dasteh.SelectedItemValue Is Nothing Or ComboBoxEdit_vahed.SelectedItemValue Is Nothing Then
+            payam_msgbox("اطلاعات کامل نیست")
+            Exit Sub
+        End If
         ' The Return or Escape that follows a save is swallowed once by the KeyDown handler, so it
         ' does not overwrite the new item with the grid's current row.
         insert_new_record = True
