@@ -183,7 +183,8 @@ ad:
 
         Dim str = "update kharid set " & col_chang_name & "='" & Replace(tarikh, "'", "''") & "' where id = " & _id
         Try
-            takdata_execute_table.sqlExecute(str)
+            ' sqlExecute hides every error, so tak_Data runs it and a failure reaches the Catch.
+            takdata_execute_table.tak_Data(str)
         Catch ex As Exception
             module_payamha.payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)
