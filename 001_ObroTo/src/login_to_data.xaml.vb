@@ -115,6 +115,10 @@ Public Class Login_to_data
         Dim t As String
         Try
             t = get_Data("select 'dravirix' as name ", Connection_String)
+            If t = "" Then
+                payam_msgbox("لطفا نام سرور را تغییر دهید")
+                Exit Sub
+            End If
 
             Me.text_payam.Text = "با بانک مستر ارتباط برقرار شد  -1"
 
@@ -211,10 +215,11 @@ Public Class Login_to_data
 
     Function get_Data(ByVal selectCommand As String, ByVal Connection_String As String) As String
         Dim MyDataReader As SqlDataReader
+        Dim myConnection As SqlConnection = Nothing
         get_Data = ""
         Try
 
-            Dim myConnection As New SqlConnection(Connection_String)
+            myConnection = New SqlConnection(Connection_String)
             If myConnection.State <> ConnectionState.Open Then
                 myConnection.Open()
             End If
@@ -242,6 +247,10 @@ Public Class Login_to_data
 
             get_Data = ""
 
+        Finally
+            If myConnection IsNot Nothing Then
+                myConnection.Dispose()
+            End If
         End Try
 
     End Function
@@ -388,8 +397,8 @@ Public Class Login_to_data
         If scrom <> 6 Then Exit Sub
         Dim file_backup As String = Open_Files_backup_k()
         If file_backup = "" Or file_backup = "backup" Then Exit Sub
-        Dim cn As SqlConnection
-        Dim cmd As SqlCommand
+        Dim cn As SqlConnection = Nothing
+        Dim cmd As SqlCommand = Nothing
         Dim updatestr As String
 
         Try
@@ -428,6 +437,12 @@ Public Class Login_to_data
                 payam_msgbox(ex.Message)
             End Try
         Catch ex As Exception
+            If cmd IsNot Nothing Then
+                cmd.Dispose()
+            End If
+            If cn IsNot Nothing Then
+                cn.Dispose()
+            End If
             payam_msgbox(ex.Message)
             Try
             Catch ex1 As Exception
@@ -440,11 +455,12 @@ Public Class Login_to_data
     Function takData(ByVal selectCommand As String, ByVal Conn As String) As Object
 
         Dim MyDataReader As SqlDataReader
+        Dim myConnection As SqlConnection = Nothing
 
         Try
 
             'Creando el objeto de conexión
-            Dim myConnection As New SqlConnection(Conn)
+            myConnection = New SqlConnection(Conn)
             If myConnection.State <> ConnectionState.Open Then
                 myConnection.Open()
             End If
@@ -469,6 +485,10 @@ Public Class Login_to_data
 
         Catch err As SqlException
 
+        Finally
+            If myConnection IsNot Nothing Then
+                myConnection.Dispose()
+            End If
         End Try
 
         Return ""
@@ -586,7 +606,7 @@ Public Class Login_to_data
                 svc.Stop()
                 svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
                 svc.Start()
-                svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.StartPending)
+                svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                 payam_msgbox("سرویس اس کیو ال فعال گردید . لطفا چند لحظه صبر کنید ")
 
             Else
