@@ -127,6 +127,7 @@ Partial Public Class masraf_tolid
             combo_noe_anbar.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.anbar").DefaultView
             If shomareh_factor_frosh > "" Then
                 faktor_moshakhas()
+                start = False
                 Try
 
                 Catch ex As Exception
@@ -572,10 +573,11 @@ Partial Public Class masraf_tolid
                 End Try
                 Return True
             Else
-                Return True
+                Return False
             End If
-        Catch
-            Return True
+        Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
 
         End Try
     End Function
@@ -773,7 +775,7 @@ Partial Public Class masraf_tolid
         End If
 
         If sabt.ischecked = False Then
-            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) ")
+            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor=" & StoredProcedures.num(shomareh.Text) & "  and (noe IN (2, 88)) ")
             sql = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & _
                   Convert.ToInt32(shomareh.Text) & "  and noe_frosh=7   "
 
@@ -921,7 +923,7 @@ Partial Public Class masraf_tolid
     Private my_Content As Object
     Private Sub namayesh_sanad_LostFocus(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles namayesh_sanad.LostFocus
         shomareh_factor_frosh = shomareh.Text
-        tarikh_factor_frosh = tarikh.ToString
+        tarikh_factor_frosh = tarikh_persianDatePicker.text
 
     End Sub
 
@@ -1108,7 +1110,7 @@ Partial Public Class masraf_tolid
         Dim tarikh_ As String
         If e.Key = Input.Key.Return Then
             If new_record = False Then tarikh_persianDatePicker.Focus()
-            tarikh_ = takdata_execute_table.tak_Data(" select top(1)  tarikh_frosh  from frosh  where  bayegani='" & sal_mali & "' and  frosh_shomareh_factor ='" & Replace(shomareh.Text, "'", "''") & "' ")
+            tarikh_ = takdata_execute_table.tak_Data(" select top(1)  tarikh_frosh  from frosh  where  bayegani='" & sal_mali & "' and  noe_frosh=7 and  frosh_shomareh_factor ='" & Replace(shomareh.Text, "'", "''") & "' ")
             If tarikh_ > "" Then
                 shomareh_factor_frosh = shomareh.Text
                 tarikh_persianDatePicker.text = tarikh_
@@ -1157,7 +1159,7 @@ Partial Public Class masraf_tolid
     Private Sub tagit_tarikh_shomareh()
         If sabt.ischecked = True Then
             msgbox1("در صورت تمایل  به  تغییر تاریخ و شماره  بایستی  فاکتور را از ثبت خارج کنید", , 1)
-
+            Exit Sub
         End If
 
         Dim md As Boolean = msgbox_hazf("آیا مایلید شماره و تاریخ فاکتور تغییر کند", 4, "تغییر شماره و تاریخ فاکتور") = 6
@@ -1172,9 +1174,12 @@ Partial Public Class masraf_tolid
         sql_minor = "update frosh set tarikh_frosh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "',frosh_shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'  where tarikh_frosh='" & Replace(Convert.ToString(tarikh_minor), "'", "''") & "' and frosh_shomareh_factor= '" & Replace(Convert.ToString(shomareh_minor), "'", "''") & "'    and noe_frosh=7   "
         Try
 
-            takdata_execute_table.sqlExecute(sql_minor)
+            ' sqlExecute hides every error, so tak_Data runs the update and a failure is shown.
+            takdata_execute_table.tak_Data(sql_minor)
 
         Catch ex As Exception
+            msgbox1(ex.Message, "پیام سیستم", 1)
+            Exit Sub
         End Try
 
         tarikh_shomareh_old = ""
