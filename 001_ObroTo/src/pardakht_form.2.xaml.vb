@@ -80,6 +80,7 @@ Partial Public Class pardakht_form
         Dim noe_daryaft_konandeh_name As String
         Dim sharh As String
         Dim ril As Double
+        Dim ril_kasr As Double = 0
         Dim Shomar_haye_chek As String
         Dim Shomareh_pay As String
         Dim bank As String
@@ -116,7 +117,7 @@ Partial Public Class pardakht_form
                     Me.ril1.EditValue = ril_bargashti
                     Return False
                 End If
-                ril_bargashti = ril_bargashti - Me.ril1.EditValue
+                ril_kasr = Me.ril1.EditValue
 
 
             End If
@@ -157,7 +158,7 @@ Partial Public Class pardakht_form
                     Me.ril2.EditValue = ril_bargashti
                     Return False
                 End If
-                ril_bargashti = ril_bargashti - Me.ril2.EditValue
+                ril_kasr = Me.ril2.EditValue
 
             End If
 
@@ -177,7 +178,12 @@ Partial Public Class pardakht_form
             Shomar_haye_chek = ""
 
             Tarikh_pass_chek = Me.tarikhchek.text
-            shomareh_pardakht_konandeh = Me.combo_pardakhtkonandeh2.SelectedValue.ToString
+            Try
+                shomareh_pardakht_konandeh = Me.combo_pardakhtkonandeh2.SelectedValue.ToString
+            Catch ex As Exception
+                payam_msgbox("پرداخت کننده مشخص نیست")
+                Return False
+            End Try
             shomareh_daryaft_konandeh = Me.combo_daryaftkonandeh1.value_combo
             Me.focus2.Focus()
 
@@ -192,7 +198,7 @@ Partial Public Class pardakht_form
                     Me.ril3.EditValue = ril_bargashti
                     Return False
                 End If
-                ril_bargashti = ril_bargashti - Me.ril3.EditValue
+                ril_kasr = Me.ril3.EditValue
 
             End If
 
@@ -232,17 +238,6 @@ Partial Public Class pardakht_form
 
         If noe_pardakht_item = "پرداخت -  تحویل چک سایر اشخاص" Then
 
-            If _sharh > "" Then
-                ' For others' cheques the amount comes from the selected grid2 row, not from a
-                ' text field.
-                If ril_bargashti < System.Convert.ToDouble((DirectCast(grid2.CurrentItem, DataRowView))("ril")) Then
-                    payam_msgbox("مبلغ پرداخت شده از وجه برگشتی بزرگتر است")
-                    Return False
-                End If
-
-                ril_bargashti = ril_bargashti - System.Convert.ToDouble((DirectCast(grid2.CurrentItem, DataRowView))("ril"))
-
-            End If
             ' A handed-over cheque cannot be edited in place. It must be deleted and entered
             ' again.
             If eslahieh Then
@@ -261,7 +256,7 @@ Partial Public Class pardakht_form
             End If
 
             ' Any failure reading the selected grid2 row, such as no row being selected, ends the
-            ' save silently.
+            ' save with a message.
             Try
 
                 sharh = ghaleb & " طی چک اشخاص (" & (DirectCast(grid2.CurrentItem, DataRowView))("pardakht_konandeh_name") & ")" &
@@ -276,9 +271,19 @@ Partial Public Class pardakht_form
                 shomareh_daryaft_konandeh = Me.combo_daryaftkonandeh1.value_combo
                 Me.focus4.Focus()
             Catch ex As Exception
-
+                payam_msgbox("چک مورد نظر را انتخاب کنید")
                 Return False
             End Try
+
+            If _sharh > "" Then
+                ' For others' cheques the amount comes from the selected grid2 row, not from a
+                ' text field.
+                If ril_bargashti < ril Then
+                    payam_msgbox("مبلغ پرداخت شده از وجه برگشتی بزرگتر است")
+                    Return False
+                End If
+                ril_kasr = ril
+            End If
 
         End If
 
@@ -362,6 +367,9 @@ Partial Public Class pardakht_form
         End Try
 
         If proc_ Then
+            If _sharh > "" Then
+                ril_bargashti = ril_bargashti - ril_kasr
+            End If
             If noe_daryaft_konandeh = 4 Then
                 ' Marks the received cheque in daryaft with the payee and handover date, and grid2
                 ' is then reloaded.
