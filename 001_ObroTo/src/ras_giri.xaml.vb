@@ -84,9 +84,12 @@ Public Class ras_giri
             Else
                 label_jarimeh_daramad.Content = "ریال پاداش  "
             End If
-            ' With no rows kol_ril is 0, and Double division yields NaN or Infinity instead of
-            ' throwing.
-            text_rasi.EditValue = (ril_kol_roz - ril_kol_ashkhas) / kol_ril
+            ' With no rows kol_ril is 0; Double division would show NaN or Infinity, so 0 is shown.
+            If kol_ril = 0 Then
+                text_rasi.EditValue = 0
+            Else
+                text_rasi.EditValue = (ril_kol_roz - ril_kol_ashkhas) / kol_ril
+            End If
             Exit Sub
         Catch ex As Exception
         End Try
