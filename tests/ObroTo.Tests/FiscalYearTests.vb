@@ -11,4 +11,19 @@ Public Class FiscalYearTests
         Assert.False(ObroTo.controlha.kontrol_tarikh_salmali("1403/07/01"))
     End Sub
 
+    ' A receipt's date is checked by ok_tarikh before it is saved (frosh_form, frosh_restoran.5).
+    <Fact>
+    Public Sub date_check_follows_the_solar_calendar()
+        Assert.True(ObroTo.Module_dataclass.ok_tarikh("1408/12/30"))
+        Assert.False(ObroTo.Module_dataclass.ok_tarikh("1407/12/30"))
+        Assert.False(ObroTo.Module_dataclass.ok_tarikh("1403/13/01"))
+        Assert.False(ObroTo.Module_dataclass.ok_tarikh("14a3/01/01"))
+    End Sub
+
+    ' The cold-store rent counts days between two dates turned Gregorian by ENGDATE.
+    <Fact>
+    Public Sub wrapped_day_stays_inside_the_month()
+        Assert.Equal(New Date(2024, 4, 30), ObroTo.module_payamha.ENGDATE("1403/02/11"))
+    End Sub
+
 End Class
