@@ -128,21 +128,23 @@ Private old_text As String
                 ' Digits are matched as a prefix of the code first, then of the mobile number; the
                 ' first visible row that matches wins.
                 For ax = 0 To grid.VisibleRowCount - 1
+                    Dim rh As Integer = grid.GetRowHandleByVisibleIndex(ax)
+                    If grid.IsGroupRowHandle(rh) Then Continue For
 
 
-                    kod_ashkhas = grid.GetCellValue(ax, "id").ToString
-                    mobile_ashkhas = grid.GetCellValue(ax, "mobile_1")
+                    kod_ashkhas = grid.GetCellValue(rh, "id").ToString
+                    mobile_ashkhas = grid.GetCellValue(rh, "mobile_1")
 
                     If (Left(kod_ashkhas, Len(textjostejo)) = textjostejo) Then
 
-                        _name_ashkhas = grid.GetCellValue(ax, "name").ToString
+                        _name_ashkhas = grid.GetCellValue(rh, "name").ToString
                         _kod_ashkhas = kod_ashkhas
                         text_box_name_ashkhas.Text = kod_ashkhas
                         Exit For
 
                     ElseIf (Left(mobile_ashkhas, Len(textjostejo)) = textjostejo) Then
 
-                        _name_ashkhas = grid.GetCellValue(ax, "name").ToString
+                        _name_ashkhas = grid.GetCellValue(rh, "name").ToString
                         _kod_ashkhas = kod_ashkhas
                         text_box_name_ashkhas.Text = kod_ashkhas
 
@@ -162,15 +164,17 @@ Private old_text As String
             Else
 
                 For ax = 0 To grid.VisibleRowCount - 1
+                    Dim rh As Integer = grid.GetRowHandleByVisibleIndex(ax)
+                    If grid.IsGroupRowHandle(rh) Then Continue For
                     ' Spaces are removed on both sides, so typing "alireza" matches the name "ali
                     ' reza".
-                    musavi = Replace(grid.GetCellValue(ax, "name"), " ", "")
+                    musavi = Replace(grid.GetCellValue(rh, "name"), " ", "")
                     textjostejo = Replace(textjostejo, " ", "")
                     If (Left(musavi, Len(textjostejo)) = textjostejo) Then
 
-                        _kod_ashkhas = grid.GetCellValue(ax, "id").ToString
-                        _name_ashkhas = grid.GetCellValue(ax, "name")
-                        text_box_name_ashkhas.Text = grid.GetCellValue(ax, "name")
+                        _kod_ashkhas = grid.GetCellValue(rh, "id").ToString
+                        _name_ashkhas = grid.GetCellValue(rh, "name")
+                        text_box_name_ashkhas.Text = grid.GetCellValue(rh, "name")
                         Exit For
                     End If
 
@@ -413,8 +417,10 @@ Private old_text As String
     ''' </summary>
     Function kod_fix() As String
         For ax As Integer = 0 To grid.VisibleRowCount - 1
-            If grid.GetCellValue(ax, "name") = text_box_jostejo.Text Then
-                Return grid.GetCellValue(ax, "id")
+            Dim rh As Integer = grid.GetRowHandleByVisibleIndex(ax)
+            If grid.IsGroupRowHandle(rh) Then Continue For
+            If grid.GetCellValue(rh, "name") = text_box_jostejo.Text Then
+                Return grid.GetCellValue(rh, "id")
             End If
         Next
         Return ""

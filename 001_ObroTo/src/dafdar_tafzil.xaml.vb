@@ -95,10 +95,10 @@ Public Class dafdar_tafzil
             sql_where_daftar = "select * from dbo.vouch_filter_for_dafater('" & moein_id & "','" & tafzili_id & "',0,0)"
         End If
         grid.ItemsSource = takdata_execute_table.databasetable(sql_where_daftar)
-        ' Running balance over rows in visible order: debit 100 then credit 30 gives 70, and a
+        ' Running balance over all rows in grid order: debit 100 then credit 30 gives 70, and a
         ' further credit 50 gives 20. It is written only here, so re-sorting or filtering the grid
         ' later leaves the stale values in place.
-        For row_ = 0 To grid.VisibleRowCount - 1
+        For row_ = 0 To grid.DataController.VisibleListSourceRowCount - 1
             sum_ = sum_ + grid.GetCellValue(row_, grid.Columns("debit")) - grid.GetCellValue(row_, grid.Columns("credit"))
             grid.SetCellValue(row_, "mandeh", sum_)
         Next

@@ -297,7 +297,7 @@ Partial Public Class form_asnad
 
                     grid_update()
                     If jam = 0 Then
-                        For i As Integer = 0 To grid.VisibleRowCount - 1
+                        For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
                             Dim bedehkare As Double = num(grid.GetCellValue(i, "debit").ToString())
                             Dim bestankare As Double = num(grid.GetCellValue(i, "credit").ToString())
                             jam = jam + bedehkare - bestankare
@@ -361,7 +361,7 @@ Partial Public Class form_asnad
 
         If msgbox_hazf("آيا مايليد این  سند حذف شود", MessageBoxButton.YesNo, "حذف کل سند") = MessageBoxResult.Yes Then
             Try
-                For i As Integer = 0 To grid.VisibleRowCount - 1
+                For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
 
 
                     Dim ss As String = "delete  hesab_asnad_auto  where id = " & grid.GetCellValue(i, "id").ToString
@@ -610,7 +610,7 @@ Partial Public Class form_asnad
             sabt.ischecked = False
             Exit Sub
         End If
-        For i As Integer = 0 To grid.VisibleRowCount - 1
+        For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
             Dim bedehkare As Double = num(grid.GetCellValue(i, "debit").ToString())
             Dim bestankare As Double = num(grid.GetCellValue(i, "credit").ToString())
             jam = jam + bedehkare - bestankare
@@ -859,7 +859,7 @@ Partial Public Class form_asnad
 
             grid_update()
             jam = 0
-            For i As Integer = 0 To grid.VisibleRowCount - 1
+            For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
                 bedehkar = num(grid.GetCellValue(i, "debit").ToString())
                 bestankar = num(grid.GetCellValue(i, "credit").ToString())
                 jam = jam + bedehkar - bestankar
@@ -1290,7 +1290,7 @@ Partial Public Class form_asnad
         Handles form_frosh_kharid_sayer1.MouseDown
         Dim ril As Double
         If Not grid.VisibleRowCount >= 1 Or form_frosh_kharid_sayer1.popup_open Then Exit Sub
-        For i As Integer = 0 To grid.VisibleRowCount - 1
+        For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
             Dim jam As Double = num(grid.GetCellValue(i, "debit").ToString())
             ril += jam
         Next

@@ -241,7 +241,7 @@ Partial Public Class frosh_restoran
             If Not combokalatext = "سایر اقلام" And ghimat_khodkar = False And tab_index_true = 3 And Not save And _noe_daraei = 0 And Not noe_faaliat = 2 And noe_group_frosh And Not Microsoft.VisualBasic.Left(kod_kala, 3) = "999" Then
 
 
-                For i = 0 To grid.VisibleRowCount - 1
+                For i = 0 To grid.DataController.VisibleListSourceRowCount - 1
 
                     If grid.GetCellValue(i, "kod_kala") = kod_kala And grid.GetCellValue(i, "kod_anbar") = kod_anbar Then
 

@@ -77,9 +77,9 @@ Public Class frosh_sabt_mojadad
 
             ww = New WaitWind
             Dim aj As Integer = view.FocusedRowHandle
-            ' Runs from the focused row to the last visible row, so invoices above the selection
-            ' are skipped. The upper bound is read once, before the loop starts.
-            For aj = aj To grid.VisibleRowCount - 1
+            ' Runs from the focused row to the last data row in grid order, so invoices above the
+            ' selection are skipped. The upper bound is read once, before the loop starts.
+            For aj = aj To grid.DataController.VisibleListSourceRowCount - 1
 
                 sqlExecute("exec ghimat_tamam_shodeh_update " & grid.GetCellValue(aj, "id").ToString)
 

@@ -82,17 +82,19 @@ Public Class kala
 
             If numer_or_string(new_value) Then
                 For i = 0 To grid.VisibleRowCount - 1
-                    old_kod_kala = grid.GetCellValue(i, "full_kod")
-                    old_barcode = grid.GetCellValue(i, "barcode")
+                    Dim rh As Integer = grid.GetRowHandleByVisibleIndex(i)
+                    If grid.IsGroupRowHandle(rh) Then Continue For
+                    old_kod_kala = grid.GetCellValue(rh, "full_kod")
+                    old_barcode = grid.GetCellValue(rh, "barcode")
                     ' The code prefix is tried before the barcode on each row, and the first
                     ' visible row that matches either one wins.
                     If Left(old_kod_kala, Len(new_value)) = new_value Then
-                        Name_kala = grid.GetCellValue(i, "name").ToString
+                        Name_kala = grid.GetCellValue(rh, "name").ToString
                         kod_kala = old_kod_kala
                         Me.text_box_name_kala.Text = old_kod_kala
                         Exit For
                     ElseIf Left(old_barcode, Len(new_value)) = new_value Then
-                        Name_kala = grid.GetCellValue(i, "name").ToString
+                        Name_kala = grid.GetCellValue(rh, "name").ToString
                         kod_kala = old_kod_kala
                         Me.text_box_name_kala.Text = old_kod_kala
                         Exit For
@@ -107,15 +109,17 @@ Public Class kala
             Else
 
                 For i = 0 To grid.VisibleRowCount - 1
-                    old_name = CStr(grid.GetCellValue(i, "name"))
+                    Dim rh As Integer = grid.GetRowHandleByVisibleIndex(i)
+                    If grid.IsGroupRowHandle(rh) Then Continue For
+                    old_name = CStr(grid.GetCellValue(rh, "name"))
                     ' Spaces are dropped on both sides before comparing, so typing "ab c" matches
                     ' a name starting "abc".
                     old_name = Replace(old_name, " ", "")
                     new_value = Replace(new_value, " ", "")
                     If Left(old_name, Len(new_value)) = new_value Then
-                        kod_kala = grid.GetCellValue(i, "full_kod").ToString
-                        Name_kala = grid.GetCellValue(i, "name")
-                        Me.text_box_name_kala.Text = grid.GetCellValue(i, "name")
+                        kod_kala = grid.GetCellValue(rh, "full_kod").ToString
+                        Name_kala = grid.GetCellValue(rh, "name")
+                        Me.text_box_name_kala.Text = grid.GetCellValue(rh, "name")
                         Exit For
                     End If
                 Next i
@@ -303,10 +307,12 @@ Public Class kala
     Public Function kod_fix() As String
         Dim i As Integer
         For i = 0 To grid.VisibleRowCount - 1
+            Dim rh As Integer = grid.GetRowHandleByVisibleIndex(i)
+            If grid.IsGroupRowHandle(rh) Then Continue For
             ' Returns the code of the first visible row whose name equals the box text exactly, or
             ' "" when none does.
-            If grid.GetCellValue(i, "name") = text_box_jostejo.Text Then
-                Return (grid.GetCellValue(i, "full_kod"))
+            If grid.GetCellValue(rh, "name") = text_box_jostejo.Text Then
+                Return (grid.GetCellValue(rh, "full_kod"))
             End If
         Next
         Return ""

@@ -159,8 +159,8 @@ Public Class sorat_javaherat_sakhteh_shodeh
             End If
             Dim kod_noe_kharid As String = "2"
             Dim faktor_frosh_insert As Boolean
-            For i As Integer = 0 To grid.VisibleRowCount - 1
-                view.MoveFocusedRow(i)
+            For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
+                view.FocusedRowHandle = i
                 grid.SelectItem(view.FocusedRowHandle)
                 If grid.GetCellValue(i, "entekhab") = "True" Then
                     If comboashkhas.value_combo <= 0 Then
