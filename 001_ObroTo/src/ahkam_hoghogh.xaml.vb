@@ -271,6 +271,8 @@ Public Class ahkam_hoghogh
     Private Sub save_chang()
         If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) = False Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            put_back()
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If col_chang_name = Nothing Then Exit Sub
@@ -278,10 +280,10 @@ Public Class ahkam_hoghogh
 
         Dim sql_update As String = "update hoghogh_ahkam set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & __id
         Try
-            sqlExecute(sql_update)
+            tak_Data(sql_update)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            put_back()
 
             grid.RefreshRow(row_chang)
 
@@ -289,6 +291,13 @@ Public Class ahkam_hoghogh
 
         grid.RefreshRow(row_chang)
 
+    End Sub
+    ' Puts back the unsaved cell, and the sum it changed, through the row: SetCellValue would
+    ' raise CellValueChanged and save_chang again.
+    Private Sub put_back()
+        Dim row As DataRowView = CType(grid.GetRow(row_chang), DataRowView)
+        row(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+        If Microsoft.VisualBasic.Left(col_chang_name, 4) = "item" Then row("jam") = num(row("jam").ToString) - num(new_value) + num(old_value)
     End Sub
     Private Sub _delete()
 

@@ -112,6 +112,9 @@ Partial Public Class amval
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
 

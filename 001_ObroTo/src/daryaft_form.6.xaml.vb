@@ -81,7 +81,7 @@ Partial Public Class daryaft_form
     End Sub
 
     Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = System.Windows.Input.Key.Delete Then
+        If e.Key = System.Windows.Input.Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             _delete()
         End If
     End Sub

@@ -100,6 +100,9 @@ Public Class moein_form
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Uid, tarikh_roz) Then
             payam_msgbox("این امکان  برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
 
         Else
             Dim idd = grid.GetCellValue(row_chang, "id")

@@ -97,7 +97,7 @@ Public Class tabdili_tolid
 
     End Sub
     Private Sub view_PreviewKeyDown1(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             del_record_MouseDown(Nothing, Nothing)
         End If
     End Sub

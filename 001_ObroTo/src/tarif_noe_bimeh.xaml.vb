@@ -148,7 +148,7 @@ Partial Public Class tarif_noe_bimeh
         grid.ItemsSource = databasetable("select 	*  from hoghogh_zarib_bimeh").DefaultView
     End Sub
     Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             If Not dasrasi_user.dasrasi_sabt_delete(Me.Uid, tarikh_roz, id_user) Then
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Exit Sub
@@ -255,6 +255,9 @@ Partial Public Class tarif_noe_bimeh
     Private Sub save_chang()
         If Not dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
 

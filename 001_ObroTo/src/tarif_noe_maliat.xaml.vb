@@ -27,7 +27,7 @@ Public Class tarif_noe_maliat
         grid.ItemsSource = databasetable("select 	*  from hoghogh_zarib_maliat").DefaultView
     End Sub
     Private Sub view_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             If Not dasrasi_sabt_delete(Uid, tarikh_roz, id_user) Then
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Return
@@ -111,6 +111,9 @@ Public Class tarif_noe_maliat
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Return
         End If
 

@@ -14,7 +14,7 @@ Public Class yaddasht
     Private old_value As String
     Private new_value As String
     Private col_chang_name As String
-    Private ReadOnly row_chang As Integer
+    Private row_chang As Integer
     Private __id As String
     Dim new_record As Boolean
 #End Region
@@ -50,7 +50,7 @@ Public Class yaddasht
         End Try
     End Sub
     Private Sub view_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             If Not dasrasi_sabt_delete(Uid, tarikh_roz, CStr(id_user)) Then
                 payam_msgbox("این امکان برای شما تعریف نشده")
                 Exit Sub
@@ -100,6 +100,7 @@ Public Class yaddasht
         Try
             old_value = e.OldValue.ToString
             new_value = e.Value.ToString
+            row_chang = e.RowHandle
             col_chang_name = CType(e.Column, GridColumn).FieldName
             save_chang()
         Catch ex As Exception
@@ -108,6 +109,9 @@ Public Class yaddasht
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If col_chang_name = Nothing Then
