@@ -247,11 +247,11 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
 
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             If InStr(vazn, "/") > 0 Then payam_msgbox("لطفا ممیز سیستم را در کنترل پنل  تغییر دهید در آدرس change date,time,or number format>format>persian>addittional setting>     National =ابتدا ریست و بعدا آخرین گزینه ")
 
             Return False
@@ -338,7 +338,7 @@ Module StoredProcedures
                    "VALUES ( " & shomareh_ghabz_daryaft & ",'" & sql_text(tarikh_ghabz_daryaft) & "','" & sql_text(kod_pardakht_konandeh) & "'," & noe_daryaft & ",'" & _
                    sql_text(tarikh) & "','" & shomareh_frosh & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & "," & ril_taffikh_ezafeh_kasri & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_daryaf_konandeh) & "',@kod_sandoghdar, '" & sal_mali & "','" & sql_text(sryal_chek) & "','" & sql_text(noe_ashkhas) & "' )"
         Try
-            sqlExecute(sql_str, New SqlParameter("@kod_sandoghdar", id_user))
+            tak_Data(sql_str, New SqlParameter("@kod_sandoghdar", id_user))
             Return True
         Catch ex As Exception
             Return False

@@ -301,7 +301,7 @@ Partial Public Class daryaft_form
 
     Private Sub sharh_del_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles sharh_del.MouseDown
         Dim sharh_pishfarz As String
-        sharh_pishfarz = "delete sharh_pishfarz  where name=N'" & Replace(sharh_babat.Text, "'", "''") & "'"
+        sharh_pishfarz = "delete sharh_pishfarz  where name=N'" & Replace(Left(sharh_babat.Text, 25), "'", "''") & "'"
         sqlExecute(sharh_pishfarz)
         payam_msgbox("شرح پیش فرض حذف شد")
     End Sub

@@ -294,7 +294,7 @@ Partial Public Class frosh_form
     Private Sub namayesh_sanad_LostFocus(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
 
         shomareh_factor_frosh = shomareh.Text
-        tarikh_factor_frosh = tarikh.ToString
+        tarikh_factor_frosh = tarikh_persianDatePicker.text
     End Sub
     Private Sub group_grid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)
         If sabt.ischecked = True Then

@@ -45,7 +45,7 @@ Partial Public Class frosh_form_tala
 
     Private Sub namayesh_sanad_LostFocus(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles namayesh_sanad.LostFocus
         shomareh_factor_frosh = shomareh.Text
-        tarikh_factor_frosh = tarikh.ToString
+        tarikh_factor_frosh = tarikh_persianDatePicker.text
     End Sub
     Private Sub group_grid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles group_grid.PreviewKeyDown
         If sabt.ischecked Then Exit Sub

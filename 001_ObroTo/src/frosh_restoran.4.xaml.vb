@@ -155,10 +155,10 @@ Partial Public Class frosh_restoran
         Try
 
             kod_kala = sender.kodkala
-            payam("کالای " & sender.text_kala.Text & " از این بخش حذف شد . در صورت اتمام حذف در بخش آیتم ها , تیک حذف کالا را بردارید   ", "", 1)
 
             Dim sql As String = "delete  kala_fehrest where  tab='" & index_tab & "'  and kod_kala ='" & Replace(kod_kala & "", "'", "''") & "' "
-            takdata_execute_table.sqlExecute(sql)
+            takdata_execute_table.tak_Data(sql)
+            payam("کالای " & sender.text_kala.Text & " از این بخش حذف شد . در صورت اتمام حذف در بخش آیتم ها , تیک حذف کالا را بردارید   ", "", 1)
 
 
             fehrest_kala()

@@ -106,10 +106,10 @@ Partial Public Class marjoei_moshtari
                 If comboashkhas.value_combo <> grid.CurrentItem("kod_froshandeh") And sabt.ischecked = False Then
                     Dim eslah As Boolean = msgbox_eslah(" آیا مایلید نام خریدار  از   " & grid.CurrentItem("frosher_name") & " به نام " & comboashkhas.Text & "  تغییر داده شود ؟  ", 4, "تغییر نام خریدار") = System.Windows.Forms.DialogResult.Yes
                     If eslah Then
-                        ' Changes every line with this date and invoice number whose
-                        ' kod_noe_kharid is 0 to 3, not just the selected line. A non-numeric
+                        ' Changes every return line (nahveh_tasvieh 13) with this date and invoice
+                        ' number whose kod_noe_kharid is 0 to 3, not just the selected line. A non-numeric
                         ' invoice number makes Convert.ToInt32 throw here.
-                        Dim str As String = "update kharid set kod_froshandeh ='" & Replace(comboashkhas.value_combo, "'", "''") & "' where tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and   kod_noe_kharid in(0,1,2,3)  "
+                        Dim str As String = "update kharid set kod_froshandeh ='" & Replace(comboashkhas.value_combo, "'", "''") & "' where tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and   kod_noe_kharid in(0,1,2,3) and nahveh_tasvieh=13  "
                         Call takdata_execute_table.sqlExecute(str)
                         payam_msgbox("  نام فروشنده  از   " & grid.CurrentItem("frosher_name") & " به نام " & comboashkhas.Text & "  تغییر داده شد  ")
                         grid_update()
