@@ -507,7 +507,7 @@ Partial Public Class MainViewPage
             Dim o = New System.Windows.Forms.ColorDialog
             o.AllowFullOpen = True
             Dim abxc As System.Windows.Forms.ColorDialog = o
-            abxc.ShowDialog()
+            If abxc.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim h As Color = New Color
             Dim K As Color = h

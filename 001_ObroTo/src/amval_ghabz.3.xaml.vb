@@ -250,7 +250,7 @@ Partial Public Class amval_ghabz
                     sqlExecute("delete  frosh  where id = " & id_hazf.ToString)
                 Next
                 If factor_new = False Then
-                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_persianDatePicker.text & "'  and (noe IN (2, 88)) ")
+                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) ")
                     factor_new = True
                 End If
                 Try
@@ -280,7 +280,8 @@ Partial Public Class amval_ghabz
         Dim tarikh_factor As String = str_num(tarikh_persianDatePicker.text)
         Dim sqlstr As String = " afzodanihaye_kharid_frosh 2,'" & Replace(shomareh_factor, "'", "''") & "' ,'" & Replace(tarikh_factor, "'", "''") & "' "
         Try
-            sqlExecute(sqlstr)
+            ' sqlExecute hides every error, so tak_Data runs the procedure and a failure is shown.
+            tak_Data(sqlstr)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             Return False

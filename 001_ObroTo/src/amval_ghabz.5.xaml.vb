@@ -348,7 +348,7 @@ Partial Public Class amval_ghabz
         Dim qwery As String
         qwery = "update frosh set tarikh_frosh='" & tarikh_persianDatePicker.text.Replace("'", "''") & "',frosh_shomareh_factor= '" & shomareh.Text.Replace("'", "''") & "'  where tarikh_frosh='" & tarikh_frosh & "' and frosh_shomareh_factor= '" & shomarehh & "'    and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    "
         Try
-            takdata_execute_table.sqlExecute(qwery)
+            takdata_execute_table.tak_Data(qwery)
         Catch exp As Exception
             msgbox1(exp.Message, "پیام سیستم", 1)
             Exit Sub

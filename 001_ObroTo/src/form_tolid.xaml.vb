@@ -461,7 +461,7 @@ Partial Public Class form_tolid
         If combo_noe_resid.SelectedIndex = 0 Then
 
             sqlExecute("delete  frosh  where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz =" & grid.CurrentItem("id") & "")
-            sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & tarikh_persianDatePicker.text & "'  and (noe IN (2, 88)) ")
+            sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and (noe IN (2, 88)) ")
         End If
     End Sub
     Private Sub save_insert_afzayesh_kahesh()

@@ -9,7 +9,7 @@ Imports DevExpress.Xpf.LayoutControl
 Imports System.Windows.Input
 Public Class payam_frosh_bargashti
     Private ReadOnly _name_kala As String
-    Private ReadOnly _msgowner As String
+    Private _msgowner As String
     ''' <summary>
     ''' Result the caller reads after the window hides: the picker's date text on confirm, or an
     ''' empty string on cancel or Escape.
@@ -20,7 +20,7 @@ Public Class payam_frosh_bargashti
             Return _msgowner
         End Get
         Set(ByVal value As String)
-            msg = msgowner
+            _msgowner = value
         End Set
     End Property
     Sub New(name_kala As String)

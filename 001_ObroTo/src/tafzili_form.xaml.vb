@@ -163,10 +163,11 @@ Public Class tafzili_form
         If col_chang_name = "id" Then _id = old_value
         sqlup = "update tafzil set " & col_chang_name & "=N'" & Replace(new_value, "'", "''") & "' where id = N'" & sql_text(_id) & "'"
         Try
-            sqlExecute(sqlup)
+            tak_Data(sqlup)
         Catch ex As Exception
             payam_msgbox(ex.Message)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)

@@ -337,8 +337,8 @@ Module test_database
             End Try
 
             sc.Start()
-            ' Returns once the start begins, not when the service is running.
-            sc.WaitForStatus(ServiceProcess.ServiceControllerStatus.StartPending)
+            ' Waits up to 30 s for the service to run; a timeout lands in the Catch below.
+            sc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
             payam_msgbox(s & "  سرویس اس کیو ال  فعال شد  ")
         Catch ex As Exception
             ' Any failure, such as a missing service or denied access, lands here, and

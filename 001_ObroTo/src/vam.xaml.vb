@@ -218,10 +218,10 @@ Public Class vam
         If col_chang_name = "id" Then __id = old_value
         _sql = "update hoghogh_vam set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & __id
         Try
-            sqlExecute(_sql)
+            tak_Data(_sql)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
 
             grid.RefreshRow(row_chang)
         End Try
