@@ -301,7 +301,6 @@ Partial Public Class marjoei_moshtari
             printTool.PrintingSystem.Document.AutoFitToPagesWidth = 1
 
             printTool.ShowRibbonPreviewDialog()
-            printTool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
     End Sub
 #End Region

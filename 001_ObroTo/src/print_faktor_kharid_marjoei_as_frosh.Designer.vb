@@ -906,7 +906,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.j_kol.Summary = XrSummary1
         Me.j_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_kol.XlsxFormatString = "#,##0"
         '
         'j_takhfif
         '
@@ -931,7 +931,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         Me.j_takhfif.Summary = XrSummary2
         Me.j_takhfif.Text = "j_takhfif"
         Me.j_takhfif.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.j_takhfif.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.j_takhfif.XlsxFormatString = "#,##0"
         '
         'jam_meghdar
         '
@@ -957,7 +957,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         Me.jam_meghdar.Summary = XrSummary3
         Me.jam_meghdar.Text = "jam_meghdar"
         Me.jam_meghdar.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_meghdar.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_meghdar.XlsxFormatString = "#,##0.00"
         '
         'jam_joze
         '
@@ -983,7 +983,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         Me.jam_joze.Summary = XrSummary4
         Me.jam_joze.Text = "jam_tedad_kol"
         Me.jam_joze.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_joze.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_joze.XlsxFormatString = "#,##0.00"
         '
         'XrLabel11
         '
@@ -1216,7 +1216,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         Me.jam_kol.Summary = XrSummary5
         Me.jam_kol.Text = "jam_kol"
         Me.jam_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
-        Me.jam_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_kol.XlsxFormatString = "#,##0"
         '
         'jam_tedad_kol
         '
@@ -1242,7 +1242,7 @@ Partial Class print_faktor_kharid_marjoei_as_frosh
         Me.jam_tedad_kol.Summary = XrSummary6
         Me.jam_tedad_kol.Text = "jam_tedad_kol"
         Me.jam_tedad_kol.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.jam_tedad_kol.XlsxFormatString = """Total order cost for this page: ""$0.00"
+        Me.jam_tedad_kol.XlsxFormatString = "#,##0"
         '
         'XrLabel20
         '

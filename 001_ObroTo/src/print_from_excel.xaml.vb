@@ -262,6 +262,7 @@ Public Class print_from_excel
                 m_WorkBook.Close(SaveChanges:=False)
                 m_WorkBook = Nothing
             End If
+            excelApplication.Quit()
             If Not xpsDoc Is Nothing AndAlso module_dadeha.chap_auto = True Then
                 xpsDoc.Close()
             End If

@@ -153,11 +153,10 @@ Public Class traz_kol_moein_tafzili
         ' Runs again the query last used to fill the top grid.
         prt.DataSource = databasetable(sql_str_kol)
         Dim Report As XtraReport = prt
-        ' Using disposes the print tool once both preview calls return.
+        ' Using disposes the print tool once the modal preview is closed.
         Using printtool As New ReportPrintTool(Report)
             printtool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             printtool.ShowRibbonPreviewDialog()
-            printtool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
     End Sub
 
@@ -173,7 +172,6 @@ Public Class traz_kol_moein_tafzili
         Using printtool As New ReportPrintTool(Report)
             printtool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             printtool.ShowRibbonPreviewDialog()
-            printtool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
     End Sub
 
@@ -187,7 +185,6 @@ Public Class traz_kol_moein_tafzili
         Dim Report As XtraReport = prt
         Using printtool As New ReportPrintTool(Report)
             printtool.ShowRibbonPreviewDialog()
-            printtool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
     End Sub
 

@@ -175,7 +175,6 @@ Public Class traz_kol_moein_tafzili_old
         Using tool As ReportPrintTool = New ReportPrintTool(xReport)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()
-            tool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
         '******************
     End Sub
@@ -192,7 +191,6 @@ Public Class traz_kol_moein_tafzili_old
         Using tool As ReportPrintTool = New ReportPrintTool(xReport)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()
-            tool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
 
     End Sub
@@ -209,7 +207,6 @@ Public Class traz_kol_moein_tafzili_old
         Using tool As ReportPrintTool = New ReportPrintTool(xReport)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()
-            tool.ShowRibbonPreview(DevExpress.LookAndFeel.UserLookAndFeel.Default)
         End Using
 
     End Sub

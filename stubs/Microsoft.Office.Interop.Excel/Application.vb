@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft.Office.Interop.Excel (Application, Workbooks): Excel itself, reduced to
-' opening workbook files. The workbook work is done by ClosedXML on the .xlsx file; no Excel
-' process is started.
+' opening workbook files and quitting. The workbook work is done by ClosedXML on the .xlsx file;
+' no Excel process is started.
 
 Namespace Global.Microsoft.Office.Interop.Excel
 
@@ -12,6 +12,13 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         ''' <summary>The workbooks this application has open.</summary>
         Public ReadOnly Property Workbooks As Workbooks
+
+        ''' <summary>
+        ''' Quits the application: its open workbooks are closed and their unsaved changes dropped.
+        ''' </summary>
+        Public Sub Quit()
+            Workbooks.CloseAll()
+        End Sub
 
     End Class
 
@@ -36,6 +43,13 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         Friend Sub Remove(ByVal book As Workbook)
             _open.Remove(book)
+        End Sub
+
+        ''' <summary>Closes every open workbook without saving it.</summary>
+        Friend Sub CloseAll()
+            For Each book As Workbook In _open.ToArray()
+                book.Close(False)
+            Next
         End Sub
 
     End Class
