@@ -126,10 +126,10 @@ Partial Public Class amval
 
 
         Try
-            sqlExecute(my_sql)
+            tak_Data(my_sql)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)

@@ -127,11 +127,12 @@ Public Class amval_nerkh_estehlak
         udp_str = "update amval_nerkh set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & _id
 
         Try
-            sqlExecute(udp_str)
+            tak_Data(udp_str)
 
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", MsgBoxStyle.ApplicationModal)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            item_chang = True
+            grid.SetCellValue(row_chang, col_chang_name, If(old_value = "", Nothing, old_value))
             grid.RefreshRow(row_chang)
         End Try
 

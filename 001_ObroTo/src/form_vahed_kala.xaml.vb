@@ -141,7 +141,7 @@ a:
         Dim _qword As String
         _qword = "update vahed_meghdari set " + col_chang_name + "='" + new_value.Replace("'", "''") + "' where id = " + _id
         Try
-            takdata_execute_table.sqlExecute(_qword)
+            takdata_execute_table.tak_Data(_qword)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)

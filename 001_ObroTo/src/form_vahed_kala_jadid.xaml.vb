@@ -104,7 +104,7 @@ Public Class form_vahed_kala_jadid
         Dim comand As String = "update vahed_meghdari set " & col_chang_name & _
                    "='" & Replace(new_value, "'", "''") & "' where id = " & _id
         Try
-            takdata_execute_table.sqlExecute(comand)
+            takdata_execute_table.tak_Data(comand)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)

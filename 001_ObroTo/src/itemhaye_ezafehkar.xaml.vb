@@ -242,10 +242,10 @@ Partial Public Class itemhaye_ezafehkar
         If col_chang_name = "id" Then __id = old_value
         Dim sq As String = "update hoghogh_itemhayeh_mashmol_ezafehkar set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & __id
         Try
-            sqlExecute(sq)
+            tak_Data(sq)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)

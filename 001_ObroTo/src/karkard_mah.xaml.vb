@@ -159,10 +159,10 @@ Partial Public Class karkard_mah
         sql = "update hoghogh_karkard set " & col_chang_name & "='" & Replace(new_value, "'", "''") _
                 & "' where id = " & __id
         Try
-            takdata_execute_table.sqlExecute(sql)
+            takdata_execute_table.tak_Data(sql)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)

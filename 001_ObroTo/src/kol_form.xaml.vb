@@ -119,6 +119,9 @@ Public Class kol_form
     Dim id_moein As Object, strsql As String
     If dasrasi_user.dasrasi_sabt_save(Uid, tarikh_roz) = False Then
       payam_msgbox("این امکان  برای شما تعریف نشده")
+      ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+      CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+      grid.RefreshRow(row_chang)
       Exit Sub
     End If
 
@@ -169,10 +172,10 @@ Public Class kol_form
       strsql = "update hesab_kol set " & col_chang_name & "='" & sql_text(new_value) & "' where id = " & id_moein
 
       Try
-        sqlExecute(strsql)
+        tak_Data(strsql)
       Catch ex As Exception
         payam_msgbox(ex.Message)
-        grid.SetCellValue(row_chang, col_chang_name, old_value)
+        CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
         grid.RefreshRow(row_chang)
       End Try
 

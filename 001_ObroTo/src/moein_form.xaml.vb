@@ -152,10 +152,10 @@ Public Class moein_form
                 dastvair = "update hesab_moi set " & col_chang_name & "='" & new_value.Replace("'", "''") & "' where id = " & idd
 
                 Try
-                    sqlExecute(dastvair)
+                    tak_Data(dastvair)
                 Catch ex As Exception
                     payam_msgbox(ex.Message)
-                    grid.SetCellValue(row_chang, col_chang_name, old_value)
+                    CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
                     grid.RefreshRow(row_chang)
                 End Try
                 grid.RefreshRow(row_chang)

@@ -6,8 +6,8 @@ Imports System.Windows
 Public Class tabdili_tolid
     Private ReadOnly ww As New Win_Nemoneh
     Const VK_TAB As Byte = &H9
-    Dim new_value, col_chang_name As String
-    Dim _id As Integer
+    Dim old_value, new_value, col_chang_name As String
+    Dim _id, row_chang As Integer
 
 
     Dim cheng_cel As Boolean
@@ -150,6 +150,8 @@ Public Class tabdili_tolid
                 new_value = ""
             End Try
             col_chang_name = e.Column.FieldName
+            old_value = Convert.ToString(e.OldValue)
+            row_chang = e.RowHandle
             save_chang()
 
         Catch ex As Exception
@@ -159,6 +161,9 @@ Public Class tabdili_tolid
     Private Sub save_chang()
         If dasrasi_user.dasrasi_sabt_eslah(Me.Uid, tarikh_roz, id_user) = False Then
             payam_msgbox("امکان تغییر برای شما تعریف نشده")
+            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            grid.RefreshRow(row_chang)
             Exit Sub
         End If
 
@@ -166,9 +171,11 @@ Public Class tabdili_tolid
 
             Dim sqlq As String = "update tabdili_tolid set " + col_chang_name + "='" + Replace(new_value, "'", "''") + "' where id = " & _id
             Try
-                takdata_execute_table.sqlExecute(sqlq)
+                takdata_execute_table.tak_Data(sqlq)
             Catch ex As Exception
                 payam_msgbox(ex.Message)
+                CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+                grid.RefreshRow(row_chang)
             End Try
 
         End If

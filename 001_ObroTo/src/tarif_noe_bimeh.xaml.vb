@@ -266,11 +266,11 @@ Partial Public Class tarif_noe_bimeh
 
         Dim sql As String = "update hoghogh_zarib_bimeh set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & __id
         Try
-            sqlExecute(sql)
+            tak_Data(sql)
 
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)

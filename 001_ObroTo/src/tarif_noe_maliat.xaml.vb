@@ -121,10 +121,10 @@ Public Class tarif_noe_maliat
         If col_chang_name = "id" Then __id = old_value
         Dim S As String = "update hoghogh_zarib_maliat set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & __id
         Try
-            sqlExecute(S)
+            tak_Data(S)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value) 'برگشت بعد از خطا
+            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value)) 'برگشت بعد از خطا
             grid.RefreshRow(row_chang)
         End Try
         grid.RefreshRow(row_chang)
