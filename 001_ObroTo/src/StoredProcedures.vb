@@ -175,10 +175,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 
@@ -302,11 +302,11 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
 
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             If InStr(vazn, "/") > 0 Then payam_msgbox("لطفا ممیز سیستم را در کنترل پنل  تغییر دهید در آدرس change date,time,or number format>format>persian>addittional setting>     National =ابتدا ریست و بعدا آخرین گزینه ")
 
             Return False
@@ -370,7 +370,7 @@ Module StoredProcedures
                    "VALUES ( " & shomareh_ghabz_pardakht & ",'" & sql_text(tarikh_ghabz_pardakht) & "','" & sql_text(kod_daryaf_konandeh) & "'," & noe_pardakht & ",'" & _
                    sql_text(tarikh) & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_pardakht_konandeh) & "','" & sql_text(kod_sandogh_dar) & "','" & sal_mali & "','" & sql_text(vajhe_bargashti) & "','" & sql_text(noe_ashkhas) & "' )"
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
             Return False
@@ -429,10 +429,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 
@@ -446,10 +446,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 
@@ -462,10 +462,10 @@ Module StoredProcedures
 
 
         Try
-            sqlExecute(sql_str)
+            tak_Data(sql_str)
             Return True
         Catch ex As Exception
-            If CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 229 Then msgbox1("انجام عملیات فوق برای سطح دسترسی شما تعریف نشده است .", "پیام سیستم", 0)
             Return False
         End Try
 

@@ -353,7 +353,7 @@ Partial Public Class frosh_form_tala
                 End Try
                 Return True
             End If
-            Return True
+            Return False
 
         Catch ex As Exception
             msgbox1(ex.Message, "پیام سیستم", vbOKOnly)

@@ -567,7 +567,7 @@ Public Class jabejaei_anbar
                 Return True
             End If
 
-            Return True
+            Return False
 
         Catch ex As Exception
             payam_msgbox(ex.Message)

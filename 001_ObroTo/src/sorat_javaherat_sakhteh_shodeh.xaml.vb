@@ -177,7 +177,7 @@ Public Class sorat_javaherat_sakhteh_shodeh
                     End If
                     Dim kod_anbar As Object = grid.GetCellValue(i, "kod_anbar")
                     faktor_frosh_insert = StoredProcedures.frosh_insert(kod_noe_kharid, tarikh_roz_sal(), comboashkhas.value_combo.ToString, shomare_factor_frosh, "0", "0", "0", id_user, id_user, id_user, "", "", grid.GetCellValue(i, "kod_anbar").ToString, grid.GetCellValue(i, "kod_kala"), grid.GetCellValue(i, "sharh_kala_dar_in_kharid").ToString, grid.GetCellValue(i, "vazn_tala").ToString, grid.GetCellValue(i, "tedad").ToString, grid.GetCellValue(i, "ayar_tala").ToString, grid.GetCellValue(i, "vazn_tala").ToString, grid.GetCellValue(i, "frosh_kol").ToString, "0", ghimat_roz_tala.Text, frosh_kol.ToString, "0", check_ba_tala.IsChecked.ToString, "0")
-                    sqlExecute("update kharid set shomareh_factor_froshandeh=1 where  id='" & grid.GetCellValue(i, "id") & "'")
+                    If faktor_frosh_insert Then sqlExecute("update kharid set shomareh_factor_froshandeh=1 where  id='" & grid.GetCellValue(i, "id") & "'")
 
                 End If
 
