@@ -324,6 +324,7 @@ Partial Public Class anbar_gardani
                            kod_kala,
                            "",
                            jamm_factor, tedad_kharid, jamm_factor_poshtiban_user_raw, jamm_factor_poshtiban_user, moadel_user, darsad_takhfif_user, mablag_kol, arzesh_kol, hazine_hamlo, kod_hesab, kod_shabake, dakhel_factor_mojodi)
+                If hasel_insert = False Then payam_msgbox("ثبت اضافات انبارگردانی انجام نشد") : Exit Sub
             Next
         Catch ex As Exception
             ' A failure stops the remaining rows, but rows already inserted stay posted.
@@ -388,13 +389,14 @@ Partial Public Class anbar_gardani
                                                            shamareh_factor, "", "0", "0", id_user_virayesh, id_user_barnameh, id_user_sodor,
                                                            "", matn_sharh, kod_anbar_raw.ToString, kod_kala_raw, sharh_factor, arzesh_afzoudeh_raw.ToString, tedad_kharid_raw.ToString, jamm_etebari_factor_raw.ToString,
                                                            moadel_user_raw.ToString, mahsoul_kar_shodeh_raw.ToString, mablagh_user_raw.ToString, "0", arzesh_kol_raw.ToString, "0", factor_dar_daste_bargashati.ToString, "0", "25")
+                    If hasel_fact_html = False Then payam_msgbox("ثبت کسورات انبارگردانی انجام نشد") : Exit Sub
                 Next
             Catch ex As Exception
                 payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
                 Exit Sub
             End Try
-            ' hasel_fact_html holds only the result of the last insert. When it is True, automatic
-            ' document rows of type 2 or 88 for this year and date are deleted.
+            ' Every insert has succeeded here, so automatic document rows of type 2 or 88 for
+            ' this year and date are deleted.
             If hasel_fact_html = True Then
                 sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_factor & "'  and (noe IN (2, 88)) ")
             End If

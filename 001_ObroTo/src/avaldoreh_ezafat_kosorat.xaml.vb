@@ -296,6 +296,7 @@ Public Class avaldoreh_ezafat_kosorat
         Try
             Dim ok = buoght_insert(tartib, tarikh, bayegani, kod_factor_yar, kod_user, "", id_user, 0, "01", kod_detail, mojodi_aval_doreh, 0, id_user_eslah, id_user_tayid, id_user_hazf, "", tarikh_tayid, kod_anbar, kod_kala, factor_yar_kod_kol,
             takhfif, mablagh_factor, arzesh_nakhales, arzesh_kol, tedad_farei, tedad_hajmi, tedad_vazni, gheymat_vahed, arzesh_afzoodeh, arzesh, tarkibi, kam, "0")
+            If ok = False Then payam_msgbox("ثبت اول دوره انجام نشد") : Return False
         Catch ex As Exception
             payam_msgbox("یکی از فیلد ها  تکمیل  نشده است") : Return False
         End Try
@@ -354,7 +355,7 @@ Public Class avaldoreh_ezafat_kosorat
         If ok Then
             Return True
         Else
-            Return True
+            payam_msgbox("ثبت اضافات انجام نشد") : Return False
         End If
     End Function
 
@@ -408,7 +409,7 @@ Public Class avaldoreh_ezafat_kosorat
                 takdata_execute_table.sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_roz_sal() & "'  and (noe IN (2, 88)) ")
                 Return True
             End If
-            Return True
+            payam_msgbox("ثبت کسورات انجام نشد") : Return False
         Catch ex As Exception
             payam_msgbox("یکی از فیلد ها  تکمیل  نشده است") : Return False
         End Try

@@ -259,7 +259,6 @@ Partial Public Class form_asnad
                 Return False
             Else
 
-                jam += bedehkar - bestankar
                 Dim bool_var As Boolean
 
                 Try
@@ -273,6 +272,8 @@ Partial Public Class form_asnad
                     Return False
 
                 End Try
+                If bool_var = False Then payam_msgbox("ثبت سند انجام نشد") : Return False
+                jam += bedehkar - bestankar
                 If bool_var Then
                     If factor_new Then
                         shomareh_update_data()

@@ -34,6 +34,7 @@ Public Class frosh_bargashti
                             ' For example, 150000 and 50000 give 200000.
                             arzesh_ += arzesh_kol
                             Dim q As Boolean = StoredProcedures.buoght_insert("3", Module1.tarikh_roz_sal(), shomareh_b, kod_kharid, "", 13, Module_dadeha.id_user, 0, "01", "", "False", 0, Module_dadeha.id_user, Module_dadeha.id_user, Module_dadeha.id_user, "", "", kod_anbar_, kod_kala_, "برگشتی از ف ش" & shomareh & "در" & Right(tarikh, 5), 0, tedad_, "0", "0", "0", "0", "0", arzesh_kol, 0, 0, 0, True, "0")
+                            If q = False Then module_payamha.payam_msgbox("ثبت برگشت کالا انجام نشد") : Exit Sub
                         Catch ex As Exception
 
                         End Try
@@ -44,7 +45,7 @@ Public Class frosh_bargashti
                     Dim shomareh_pardakht_ As Integer = Convert.ToInt32(takdata_execute_table.tak_Data(" select isnull(( select top(1) shomareh  from pardakht  where bayegani ='" & Module_dadeha.sal_mali & "'   order by tarikh desc ,shomareh desc ),0) ")) + 1
                     Dim kod_kahid_ = CType(grid.CurrentItem, DataRowView)("kod_kharidar")
                     Dim q As Boolean = StoredProcedures.pardakht_insert(Convert.ToInt32(shomareh_pardakht_), Module1.tarikh_roz_sal(), kod_kahid_, "1", Module1.tarikh_roz_sal(), "پرداخت وجه نقد بابت اقلام برگشتی از ف ش" & shomareh & "در" & Right(tarikh, 5), "0", arzesh_, "", "", "", "", Module_dadeha.id_user, Module_dadeha.id_user, "0", "")
-                    module_payamha.payam_msgbox("پرداخت مبلغ " & Module1.format_number_ril(arzesh_) & " ریال ثبت شد 0")
+                    If q Then module_payamha.payam_msgbox("پرداخت مبلغ " & Module1.format_number_ril(arzesh_) & " ریال ثبت شد 0") Else module_payamha.payam_msgbox("ثبت پرداخت انجام نشد . مبلغ برگشتی به حساب بستانکار مشتری منظور شد")
                 Else
                     ' Answering No keeps the returned-goods purchase, so the amount stays as
                     ' credit owed to the customer.

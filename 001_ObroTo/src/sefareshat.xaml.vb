@@ -1063,6 +1063,7 @@ Public Class sefareshat
                             Dim kod_tamirkar = grid.GetCellValue(i, "kod_tamirkar")
                             Dim noe_frosh = IIf(Left(kala, 3) = "999", 9, 3)
                             asas_tahvil_insert = StoredProcedures.frosh_insert(noe_frosh, tarikh_, mshtari.ToString, shomareh_, "0", "0", "0", id_user, id_user, id_user, "", "", anbar_.ToString, kala, sharh, vazn.ToString, tedad.ToString, "0", "0", "0", "0", "0", arzesh.ToString, "0", "True", "0")
+                            If asas_tahvil_insert = False Then payam_msgbox("ثبت فاکتور فروش انجام نشد") : Exit For
                             Dim id_frosh As Integer = tak_Data_int(" select isnull((select max(id) from frosh where kod_anbardar ='" & (id_user) & "'),0) ")
                             If noe_frosh = 9 And kod_tamirkar > "0" Then
                                 takdata_execute_table.sqlExecute("update frosh set javaher_ril=" & arzesh.ToString & " ,kod_bed_bes_va_raygan='" & matn_sql(kod_tamirkar.ToString) & "' where id=" & id_frosh)
@@ -1071,6 +1072,7 @@ Public Class sefareshat
                         End If
                     Next
                     grid.ItemsSource = takdata_execute_table.databasetable("select * from dbo.sefareshat('" & sal_mali & "', 0)")
+                    If asas_tahvil_insert = False Then Exit Sub
                 Else
                     Exit Sub
                 End If
