@@ -250,7 +250,7 @@ Partial Public Class amval_ghabz
                     sqlExecute("delete  frosh  where id = " & id_hazf.ToString)
                 Next
                 If factor_new = False Then
-                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) ")
+                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor=" & StoredProcedures.num(shomareh_factor) & "  and (noe IN (2, 88)) ")
                     factor_new = True
                 End If
                 Try

@@ -303,7 +303,7 @@ Partial Public Class amval_ghabz
 
             If sabt.ischecked = False Then
 
-                sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" + tarikh_persianDatePicker.text + "'  and (noe IN (2, 88)) ")
+                sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" + tarikh_persianDatePicker.text + "'  and shomareh_factor=" + Convert.ToInt32(shomareh.Text).ToString + "  and (noe IN (2, 88)) ")
                 sql = "update  frosh  set sabt_hesabdari ='" + sabt.ischecked.ToString + "' where tarikh_frosh ='" + tarikh_persianDatePicker.text + "' and  frosh_shomareh_factor  = " + Convert.ToInt32(shomareh.Text).ToString +
                                 "  and  not noe_frosh in(7,8) and isnull(noe_ashkhas,0) =71    "
 

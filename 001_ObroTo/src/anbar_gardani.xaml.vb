@@ -395,10 +395,10 @@ Partial Public Class anbar_gardani
                 payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
                 Exit Sub
             End Try
-            ' Every insert has succeeded here, so automatic document rows of type 2 or 88 for
-            ' this year and date are deleted.
+            ' Every insert has succeeded here, so automatic document rows of type 2 or 88 of
+            ' this issue (year, date and number) are deleted.
             If hasel_fact_html = True Then
-                sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_factor & "'  and (noe IN (2, 88)) ")
+                sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_factor & "'  and shomareh_factor=" & num(shamareh_factor) & "  and (noe IN (2, 88)) ")
             End If
             payam_msgbox("..کسورات انبارگردانی در تاریخ " & tarikh_factor & " طی شماره " & shamareh_factor & " در حواله انبار مصرفی صادر گردید")
         Catch ex As Exception

@@ -404,9 +404,9 @@ Public Class avaldoreh_ezafat_kosorat
 
             If ok Then
 
-                ' The automatic accounting entries of types 2 and 88 for today are deleted only
-                ' after a successful insert.
-                takdata_execute_table.sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_roz_sal() & "'  and (noe IN (2, 88)) ")
+                ' The automatic accounting entries of types 2 and 88 of today's consumption invoice
+                ' are deleted only after a successful insert.
+                takdata_execute_table.sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & tarikh_roz_sal() & "'  and shomareh_factor=" & num(shomareh_factor) & "  and (noe IN (2, 88)) ")
                 Return True
             End If
             payam_msgbox("ثبت کسورات انجام نشد") : Return False

@@ -330,8 +330,8 @@ Public Class form_tarikh_mizan_tolid_part
     Private Sub hazf_mavad_masrafi()
         Dim id_kharid = tak_Data("select id from  kharid  where bayegani ='" & sal_mali & "'  and tolidi=1  and kod_kala='" & grid.CurrentItem.Item("kod_kala_tolidi").ToString & "' and  kod_javaher>'0' and  kod_javaher='" & grid.CurrentItem.Item("serial_tolid").ToString & "'")
         sqlExecute("delete  kharid  where bayegani ='" & sal_mali & "'  and tolidi=1  and kod_kala='" & grid.CurrentItem.Item("kod_kala_tolidi").ToString & "' and  kod_javaher>'0' and  kod_javaher='" & grid.CurrentItem.Item("serial_tolid").ToString & "'")
+        sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & grid.CurrentItem.Item("tarikh_tolid") & "'  and shomareh_factor in (select frosh_shomareh_factor from frosh where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz =" & grid.CurrentItem.Item("serial_tolid") & ")  and (noe IN (2, 88)) ")
         sqlExecute("delete  frosh  where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz =" & grid.CurrentItem.Item("serial_tolid") & "")
-        sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & grid.CurrentItem.Item("tarikh_tolid") & "'  and (noe IN (2, 88)) ")
         sqlExecute("delete hesab_asnad_auto where bayegani ='" & sal_mali & "' and noe=1 and id_other>0 and  id_other =" & id_kharid & " and   tarikh ='" & grid.CurrentItem.Item("tarikh_tolid").ToString & "'")
 
     End Sub

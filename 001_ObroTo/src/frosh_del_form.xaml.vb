@@ -745,7 +745,7 @@ Public Class frosh_del_form
         Dim shomareh_old As Object
         tarikh_old = CType(grid.CurrentItem, System.Data.DataRowView).Item("tarikh_frosh")
         shomareh_old = CType(grid.CurrentItem, System.Data.DataRowView).Item("frosh_shomareh_factor")
-        sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor in('" & Replace(Convert.ToString(tarikh_old), "'", "''") & "','" & Replace(tarikh_persianDatePicker.Text, "'", "''") & "')  and (noe IN (2, 88)) ")
+        sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   ((tarikh_factor='" & Replace(Convert.ToString(tarikh_old), "'", "''") & "' and shomareh_factor=" & Convert.ToInt32(shomareh_old) & ") or (tarikh_factor='" & Replace(tarikh_persianDatePicker.Text, "'", "''") & "' and shomareh_factor=" & Convert.ToInt32(shomareh.Text) & "))  and (noe IN (2, 88)) ")
         tarikh_new = "update frosh set tarikh_frosh='" & Replace(tarikh_persianDatePicker.Text, "'", "''") & "',frosh_shomareh_factor= '" &
                          Replace(shomareh.Text, "'", "''") & "'  where tarikh_frosh='" & Replace(Convert.ToString(tarikh_old), "'", "''") & "' and frosh_shomareh_factor= '" & Replace(Convert.ToString(shomareh_old), "'", "''") & "'"
         Try

@@ -379,9 +379,9 @@ Partial Public Class frosh_form
 
                 If factor_new = False Then
                     ' Runs once per invoice: factor_new is set right after, so later lines do not
-                    ' clear hesab_asnad_auto again. Only noe 2 and 88 rows for this year and date
-                    ' are removed.
-                    takdata_execute_table.sqlExecute("delete hesab_asnad_auto where bayegani='" & sql_literal(sal_mali) & "' and  tarikh_factor ='" & sql_literal(tarikh_persianDatePicker.text) & "'  and (noe IN (2, 88)) ")
+                    ' clear hesab_asnad_auto again. Only this invoice's noe 2 and 88 rows for this
+                    ' year and date are removed.
+                    takdata_execute_table.sqlExecute("delete hesab_asnad_auto where bayegani='" & sql_literal(sal_mali) & "' and  tarikh_factor ='" & sql_literal(tarikh_persianDatePicker.text) & "'  and shomareh_factor=" & StoredProcedures.num(shomareh_factor_eslah) & "  and (noe IN (2, 88)) ")
                     factor_new = True
                 End If
                 ' Credit is checked only for buyers with ril_etebar above 0, and only warns.

@@ -107,8 +107,8 @@ Partial Public Class frosh_form
             shomareh.Text = shomareh_jadid
             tarikh_persianDatePicker.text = tarikh_jadid
             ' Must run after the date picker is set, because it reads the new date from there to
-            ' clear automatic ledger rows for both dates.
-            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor in('" & sql_matn(tarikh_old) & "','" & sql_matn(tarikh_persianDatePicker.text) & "')  and (noe IN (2, 88)) ")
+            ' clear the invoice's automatic ledger rows under its old and its new date and number.
+            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   ((tarikh_factor='" & sql_matn(tarikh_old) & "' and shomareh_factor=" & Convert.ToInt32(shomareh_old) & ") or (tarikh_factor='" & sql_matn(tarikh_persianDatePicker.text) & "' and shomareh_factor=" & shomareh_jadid & "))  and (noe IN (2, 88)) ")
             Dim sql_update As String = "update frosh set tarikh_frosh='" & sql_matn(tarikh_jadid) & "',frosh_shomareh_factor= '" & shomareh_jadid & "'  where  bayegani ='" & Module_dadeha.sal_mali & "' and tarikh_frosh='" & sql_matn(tarikh_old) & "' and frosh_shomareh_factor= '" & sql_matn(shomareh_old) & "'    and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             Try
                 takdata_execute_table.tak_Data(sql_update)

@@ -12,12 +12,6 @@ Partial Public Class frosh_form_tala
 
         If popupWindow.IsOpen Then popupWindow.IsOpen = False
 
-        If model > 0 Then
-            Dim tak As String
-            model = 0
-            tak = tak_Data("select top(1) id  FROM  dbo.kharid  WHERE  kod_kala='" + Replace(Convert.ToString(combokala.value_combo), "'", "''") + "' and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid='" + Replace(sharh_kala_dar_in_kharid.Text, "'", "''") + "' ")
-            If tak > "" Then sqlExecute("update kharid set shomareh_factor_froshandeh=1 where  id='" + tak + "'")
-        End If
 
         If combokala.value_combo < "1" Then
             payam_msgbox("کد کالا نامشخص است")
@@ -332,9 +326,16 @@ Partial Public Class frosh_form_tala
             End Try
 
             If forsh_estesna Then
+                ' The built jewel is marked sold only once its sale line is saved.
+                If model > 0 Then
+                    Dim tak As String
+                    model = 0
+                    tak = tak_Data("select top(1) id  FROM  dbo.kharid  WHERE  kod_kala='" + Replace(Convert.ToString(combokala.value_combo), "'", "''") + "' and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid='" + Replace(sharh_kala_dar_in_kharid.Text, "'", "''") + "' ")
+                    If tak > "" Then sqlExecute("update kharid set shomareh_factor_froshandeh=1 where  id='" + tak + "'")
+                End If
                 shomareh.Text = tak_Data("select top(1) factor_use_user from  acc_user where id=" & id_user).ToString
                 If factor_new = False Then
-                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) ")
+                    sqlExecute("delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor=" & num(shomareh_factor_frosh) & "  and (noe IN (2, 88)) ")
                     factor_new = True
                 End If
                 If id_delete Then

@@ -113,9 +113,9 @@ nextt:
 
         If CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht").ToString > "" Then
             If msgbox_hazf("این کالا در تاریخ " & CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht") & " برگشت شده است . آیا مایلید برگشتی آن لغو شود ؟", 4, "لغو برگشت از فروش") = vbYes Then
-                ' This removes every automatic document of types 2 and 88 on the return date, not
-                ' only this item's.
-                sqlExecute("delete hesab_asnad_auto where   tarikh ='" & Replace(CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht").ToString, "'", "''") & "'   and (noe IN (2, 88)) ")
+                ' This removes this item's return document (noe 88, id_other = the sale line) on the
+                ' return date.
+                sqlExecute("delete hesab_asnad_auto where   tarikh ='" & Replace(CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht").ToString, "'", "''") & "'   and id_other=" & CType(grid.CurrentItem, System.Data.DataRowView)("id") & "  and (noe IN (2, 88)) ")
 
                 Dim sqlstring = "update frosh set  tarikh_bargasht =''  where   id = " & CType(grid.CurrentItem, System.Data.DataRowView)("id")
                 sqlExecute(sqlstring)
@@ -143,9 +143,9 @@ nextt:
             sqlExecute(sqlstring)
             Dim vazne_bargashti As Double = num(vazn.Text)
             If Me.vazn.Text = "0" And LTrim(Me.tedad.Text) > "" Then vazne_bargashti = num(Me.tedad.Text)
-            ' Automatic documents of types 2 and 88 are removed on both the return date and the
-            ' invoice date.
-            sqlExecute("delete hesab_asnad_auto where  ( tarikh ='" & Replace(tarikh_bargasht, "'", "''") & "'  or  tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' ) and (noe IN (2, 88)) ")
+            ' This invoice's automatic documents of types 2 and 88 are removed on both the return
+            ' date and the invoice date.
+            sqlExecute("delete hesab_asnad_auto where  ( tarikh ='" & Replace(tarikh_bargasht, "'", "''") & "'  or  tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' ) and shomareh_factor=" & Convert.ToInt32(shomareh.Text) & " and (noe IN (2, 88)) ")
 
 
         End If
@@ -312,9 +312,9 @@ nextt:
 
         If sabt.ischecked = False Then
 
-            ' Unposting removes all automatic documents of types 2 and 88 for this fiscal year and
-            ' date, across all invoices on that date.
-            sqlExecute("delete hesab_asnad_auto where  bayegani='" & Replace(sal_mali, "'", "''") & "' and   tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) ")
+            ' Unposting removes this invoice's automatic documents of types 2 and 88 for this
+            ' fiscal year and date; the other invoices of that date keep theirs.
+            sqlExecute("delete hesab_asnad_auto where  bayegani='" & Replace(sal_mali, "'", "''") & "' and   tarikh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor=" & Convert.ToInt32(shomareh.Text) & "  and (noe IN (2, 88)) ")
             Dim sqlstring As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and noe_frosh<>8  "
 
             sqlExecute(sqlstring)

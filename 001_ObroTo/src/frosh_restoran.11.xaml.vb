@@ -257,9 +257,9 @@ Partial Public Class frosh_restoran
             End If
             form_frosh.shomareh.Text = shomareh_jadid
             form_frosh.tarikh_persianDatePicker.text = tarikh_jadid
-            ' Deletes noe 2 and 88 auto entries on both the old and the new date, since rows on
-            ' both days change.
-            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor in('" & sql_matn(tarikh_old) & "','" & sql_matn(form_frosh.tarikh_persianDatePicker.text) & "')  and (noe IN (2, 88)) ")
+            ' Deletes the invoice's noe 2 and 88 auto entries under its old and its new date and
+            ' number, since rows under both change.
+            takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   ((tarikh_factor='" & sql_matn(tarikh_old) & "' and shomareh_factor=" & Convert.ToInt32(shomareh_old) & ") or (tarikh_factor='" & sql_matn(form_frosh.tarikh_persianDatePicker.text) & "' and shomareh_factor=" & shomareh_jadid & "))  and (noe IN (2, 88)) ")
             sql = "update frosh set tarikh_frosh='" & sql_matn(tarikh_jadid) & "',frosh_shomareh_factor= '" & shomareh_jadid & "'  where  bayegani ='" & Module_dadeha.sal_mali & "' and tarikh_frosh='" & sql_matn(tarikh_old) & "' and frosh_shomareh_factor= '" & sql_matn(shomareh_old) & "'    and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             Try
                 ' tak_Data, unlike sqlExecute, throws when the update fails.

@@ -336,7 +336,7 @@ Partial Public Class frosh_restoran
                     grid_update()
 
                     If factor_new = False Then
-                        sqlTxt = "delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and (noe IN (2, 88)) "
+                        sqlTxt = "delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'  and shomareh_factor=" & StoredProcedures.num(shomareh_factor) & "  and (noe IN (2, 88)) "
                         takdata_execute_table.sqlExecute(sqlTxt)
                         factor_new = True
                     End If

@@ -209,7 +209,7 @@ Partial Public Class frosh_restoran
                 Try
                     Dim s As String
                     s = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
-                    sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and (noe IN (2, 88)) ")
+                    sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & tarikh_persianDatePicker.text.Replace("'", "''") & "'  and shomareh_factor=" & Convert.ToInt32(shomareh.Text) & "  and (noe IN (2, 88)) ")
                     sqlExecute(s)
                 Catch ex As Exception
                     sabt.ischecked = Not sabt.ischecked

@@ -892,7 +892,7 @@ Public Class jabejaei_anbar
 
             If Not sabt.ischecked Then
 
-                takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and (noe IN (2, 88)) ")
+                takdata_execute_table.sqlExecute("delete hesab_asnad_auto where  bayegani='" & Module_dadeha.sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_factor=" & Convert.ToInt32(shomareh.Text) & "  and (noe IN (2, 88)) ")
 
                 Dim sq As String = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "' where tarikh_frosh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8)  and noe_frosh='333' and bayegani='" & Module_dadeha.sal_mali & "' "
 

@@ -551,7 +551,7 @@ Partial Public Class masraf_tolid
             If include_factor = True Then
                 If factor_new = False Then
                     takdata_execute_table.sqlExecute(" delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' " & _
-                               " and (noe IN (2, 88)) ")
+                               " and shomareh_factor=" & StoredProcedures.num(shomareh_factor) & " and (noe IN (2, 88)) ")
                     factor_new = True
                 End If
 

@@ -497,8 +497,8 @@ Public Class tolid_gozaresh_poshak_form
             Dim asn_id As String = tak_Data("select id from  kharid  where bayegani ='" & sal_mali & "'  and tolidi=1  and kod_kala='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("kod_kala")) & "' and  kod_javaher>'0' and  kod_javaher='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("serial_tolid")) & "'")
             sqlExecute("delete  kharid  where bayegani ='" & sal_mali & "'  and tolidi=1  and kod_kala='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("kod_kala")) & "' and  kod_javaher>'0' and  kod_javaher='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("serial_tolid")) & "'")
             Dim tarikh_frosh As String = tak_Data("select tarikh_frosh from frosh  where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz ='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("serial_tolid")) & "'")
+            sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_frosh) & "'  and shomareh_factor in (select frosh_shomareh_factor from frosh where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz ='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("serial_tolid")) & "')  and (noe IN (2, 88)) ")
             sqlExecute("delete  frosh  where bayegani ='" & sal_mali & "' and noe_frosh=7 and fild_baz ='" & sql_matn(CType(grid5.CurrentItem, DataRowView)("serial_tolid")) & "'")
-            sqlExecute("delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and   tarikh_factor ='" & sql_matn(tarikh_frosh) & "'  and (noe IN (2, 88)) ")
             sqlExecute("delete hesab_asnad_auto where bayegani ='" & sal_mali & "' and noe=1 and id_other>0 and  id_other ='" & sql_matn(asn_id) & "' and   tarikh ='" & sql_matn(tarikh_frosh) & "'")
 
         End If
