@@ -77,6 +77,7 @@ Partial Public Class frosh_form_tala
         Try
             Dim tab_index_sql As String = Convert.ToString(tab_index)
             Dim id_delete As Boolean
+            Dim merge_del As String = ""
             Dim noe_frosh As Object
 
             If tab_index = 2 Then tab_index_sql = 3
@@ -299,10 +300,11 @@ Partial Public Class frosh_form_tala
                         arzesh_pish += grid.GetCellValue(i, "arzesh_kol")
                         Dim id As Integer = grid.GetCellValue(i, "id")
                         Dim sql As String = "delete  frosh  where id = " + id.ToString
-                        sqlExecute(sql)
+                        merge_del = merge_del & sql & " "
                     End If
                 Next
                 If tedad_val <= 0 Then
+                    If merge_del <> "" Then sqlExecute(merge_del)
                     grid.ItemsSource = databasetable(" select * from dbo.frosh_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & Replace(tarikh_persianDatePicker.text, "'", "''") & "')   where not isnull(noe_ashkhas,0) =71 ")
                     Return False
                 End If
@@ -326,6 +328,7 @@ Partial Public Class frosh_form_tala
             End Try
 
             If forsh_estesna Then
+                If merge_del <> "" Then sqlExecute(merge_del)
                 ' The built jewel is marked sold only once its sale line is saved.
                 If model > 0 Then
                     Dim tak As String

@@ -336,6 +336,7 @@ Public Class jabejaei_anbar
             End If
             If num(arzesh.Text) > 999000000000.0 Then msgbox1("عدد وارد شده را کنترل کنید", "پیام سیستم", 0) : Return False
             Dim __eslah As Boolean
+            Dim merge_del As String = "", merge_del_kharid As String = ""
             If Not grid.GetCellValue(0, "id") = Nothing Then
                 If checbox_eslah.IsChecked = True Then
                     If msgbox_eslah("آيا مايليد این  رکورد اصلاح شود", vbYesNo, "اصلاح رکورد") = vbYes Then
@@ -483,14 +484,15 @@ Public Class jabejaei_anbar
 
                         sqll = "delete  frosh  where id = " & id_row.ToString
 
-                        takdata_execute_table.sqlExecute(sqll)
-                        takdata_execute_table.sqlExecute("delete  kharid  where kod_noe_kharid='333' and  sharh_kala_dar_in_kharid = '" & sql_matn(sharh) & "'")
+                        merge_del = merge_del & sqll & " "
+                        merge_del_kharid = merge_del_kharid & "delete  kharid  where kod_noe_kharid='333' and  sharh_kala_dar_in_kharid = '" & sql_matn(sharh) & "' "
 
                     End If
 
                 Next
 
                 If tedad_kol_e <= 0 Then
+                    If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del & merge_del_kharid)
                     grid_update()
                     Return False
                 End If
@@ -548,6 +550,9 @@ Public Class jabejaei_anbar
                 Dim sh_frosh As Integer = tak_Data_int(" select isnull((select max(id) from frosh where  bayegani='" & Module_dadeha.sal_mali & "' and kod_anbardar ='" & Convert.ToString(id_user) & "'),0) ")
                 Dim kol_arzesh As String = takdata_execute_table.tak_Data("select arzesh_kol from frosh  where id=" & sh_frosh)
                 Dim sharh_kala = takdata_execute_table.tak_Data(" select isnull((select max(convert(money,sharh_kala_dar_in_kharid)) from frosh   WHERE  bayegani='" & Module_dadeha.sal_mali & "' and  noe_frosh ='333' and ISNUMERIC(sharh_kala_dar_in_kharid)= 1 ),0)+1")
+                ' The merged lines go once the new line is saved, their purchase side once its
+                ' purchase is saved; sharh_kala is taken first, so it is above every merged one.
+                If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del)
 
                 frosh_ok = buoght_insert(333, tarikh_e, shomareh_factor_e, combo_noe_anbar_az.SelectedValue, ser, "0", id_user,
                                      0, "01", dasteh_kala_e,
@@ -556,7 +561,7 @@ Public Class jabejaei_anbar
                                      "", sanad_op, combo_noe_anbar_to.SelectedValue, kala_kod_e, sharh_kala, kol_vazn_e, tedad_kol_e,
                                      ojrat_ril_e, arzesh_kol_e, Ojrat_fi_e, fi_e, arzesh_roz_tala_e, kol_arzesh, vazn_kol_e,
                                      vazn_tamam_shodeh_e, kod_sandogh_dar_e, use_rial, "0")
-
+                If frosh_ok And merge_del_kharid <> "" Then takdata_execute_table.sqlExecute(merge_del_kharid)
 
                 takdata_execute_table.sqlExecute("update frosh set sharh_kala_dar_in_kharid='" & sharh_kala & "' where id=" & sh_frosh)
                 Try
@@ -564,7 +569,7 @@ Public Class jabejaei_anbar
                 Catch ex As Exception
                     msgbox1("مشکل 2001 - فروش", "", 1)
                 End Try
-                Return True
+                Return frosh_ok
             End If
 
             Return False

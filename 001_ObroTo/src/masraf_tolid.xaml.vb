@@ -386,6 +386,7 @@ Partial Public Class masraf_tolid
         Dim md As Boolean
         Dim __fi As Double
         Dim tedad_mojodi As Double
+        Dim merge_del As String = ""
 
         Try
 
@@ -515,10 +516,11 @@ Partial Public Class masraf_tolid
                         fff = fff + grid.GetCellValue(r, "arzesh_kol")
                         Dim id As Integer = grid.GetCellValue(r, "id")
                         Dim sql = "delete  frosh  where id = " & id.ToString
-                        takdata_execute_table.sqlExecute(sql)
+                        merge_del = merge_del & sql & " "
                     End If
                 Next
                 If tedad_kol <= 0 Then
+                    If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del)
 
                     grid.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.tolid_masraf_faktor('" & Convert.ToInt32(shomareh_factor) & "','" & Replace(tarikh, "'", "''") & "')")
 
@@ -549,6 +551,7 @@ Partial Public Class masraf_tolid
 
 
             If include_factor = True Then
+                If merge_del <> "" Then takdata_execute_table.sqlExecute(merge_del)
                 If factor_new = False Then
                     takdata_execute_table.sqlExecute(" delete hesab_asnad_auto where bayegani='" & sal_mali & "' and  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' " & _
                                " and shomareh_factor=" & StoredProcedures.num(shomareh_factor) & " and (noe IN (2, 88)) ")
