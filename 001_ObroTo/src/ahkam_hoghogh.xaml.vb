@@ -272,7 +272,6 @@ Public Class ahkam_hoghogh
         If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) = False Then
             payam_msgbox("این امکان برای شما تعریف نشده")
             put_back()
-            grid.RefreshRow(row_chang)
             Exit Sub
         End If
         If col_chang_name = Nothing Then Exit Sub
@@ -285,19 +284,16 @@ Public Class ahkam_hoghogh
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
             put_back()
 
-            grid.RefreshRow(row_chang)
-
         End Try
 
         grid.RefreshRow(row_chang)
 
     End Sub
-    ' Puts back the unsaved cell, and the sum it changed, through the row: SetCellValue would
-    ' raise CellValueChanged and save_chang again.
+    ' Puts back the unsaved cell and the sum it changed (through the row, like bargasht_cell).
     Private Sub put_back()
         Dim row As DataRowView = CType(grid.GetRow(row_chang), DataRowView)
-        row(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
         If Microsoft.VisualBasic.Left(col_chang_name, 4) = "item" Then row("jam") = num(row("jam").ToString) - num(new_value) + num(old_value)
+        bargasht_cell(grid, row_chang, col_chang_name, old_value)
     End Sub
     Private Sub _delete()
 

@@ -62,7 +62,7 @@ Partial Public Class form_kharid_tala
 
             id_sang = "0"
             Try
-                id_sang = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',1,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ; SELECT CAST(SCOPE_IDENTITY() AS int)") & ""
+                id_sang = javaher_sang_jadid(1)
             Catch ex As Exception
                 module_payamha.payam_msgbox(ex.Message)
                 Exit Sub
@@ -125,7 +125,7 @@ Partial Public Class form_kharid_tala
 
             id_ojrat = "0"
             Try
-                id_ojrat = takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "',2,0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ; SELECT CAST(SCOPE_IDENTITY() AS int)") & ""
+                id_ojrat = javaher_sang_jadid(2)
             Catch ex As Exception
                 module_payamha.payam_msgbox(ex.Message)
                 Exit Sub
@@ -149,6 +149,11 @@ Partial Public Class form_kharid_tala
             module_payamha.payam_msgbox(ex.Message)
         End Try
     End Sub
+
+    ''' <summary>Inserts an empty stone (noe 1) or labour (noe 2) row of the jewel under the current purchase line and returns its id.</summary>
+    Private Function javaher_sang_jadid(ByVal noe As Integer) As String
+        Return takdata_execute_table.tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" + Replace(_codjavaher & "", "'", "''") + "'," & noe & ",0,0,0," & CType(grid.CurrentItem, System.Data.DataRowView)("id") & ") ; SELECT CAST(SCOPE_IDENTITY() AS int)") & ""
+    End Function
 
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
         takdata_execute_table.sqlExecute("update kala set sharh = N'" + Replace(Microsoft.VisualBasic.Left(textbox_sharh_javaher.Text, 30), "'", "''") + "' where  full_kod= '" + Replace(_codjavaher & "", "'", "''") + "'  ")

@@ -207,9 +207,7 @@ Partial Public Class frosh_form_tala
             End If
             Dim id_sanad As String = "0"
             Try
-                ' The row takes the id of the order purchase that namaysh_javaher filters by (none
-                ' when the item has no such purchase), so it stays in the list after a reload.
-                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & matn_sql(_codjavaher) & "',1,0,0,0,(select top(1) id  FROM  dbo.kharid  WHERE  kod_kala=@kod_kala and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid=@sharh)) ; select SCOPE_IDENTITY()", New SqlParameter("@kod_kala", Convert.ToString(grid.CurrentItem("kod_kala"))), New SqlParameter("@sharh", Convert.ToString(grid.CurrentItem("sharh_kala_dar_in_kharid")))).ToString()
+                id_sanad = javaher_sang_jadid(1)
             Catch ex As Exception
                 payam_msgbox(ex.Message)
                 Exit Sub
@@ -262,9 +260,7 @@ Partial Public Class frosh_form_tala
             End If
             Dim id_sanad As String = "0"
             Try
-                ' The row takes the id of the order purchase that namaysh_javaher filters by (none
-                ' when the item has no such purchase), so it stays in the list after a reload.
-                id_sanad = tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & matn_sql(_codjavaher) & "',2,0,0,0,(select top(1) id  FROM  dbo.kharid  WHERE  kod_kala=@kod_kala and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid=@sharh)) ; select SCOPE_IDENTITY()", New SqlParameter("@kod_kala", Convert.ToString(grid.CurrentItem("kod_kala"))), New SqlParameter("@sharh", Convert.ToString(grid.CurrentItem("sharh_kala_dar_in_kharid")))).ToString()
+                id_sanad = javaher_sang_jadid(2)
             Catch ex As Exception
                 payam_msgbox(ex.Message)
                 Exit Sub
@@ -287,6 +283,15 @@ Partial Public Class frosh_form_tala
 
 
     End Sub
+
+    ''' <summary>
+    ''' Inserts an empty stone (noe 1) or labour (noe 2) row of the jewel and returns its id. The row
+    ''' takes the id of the order purchase that namaysh_javaher filters by (none when the item has
+    ''' no such purchase), so it stays in the list after a reload.
+    ''' </summary>
+    Private Function javaher_sang_jadid(ByVal noe As Integer) As String
+        Return tak_Data("INSERT INTO javaher_sang    (id_javaher,noe,vazn,tedad,ril,id_kharid)  VALUES   ('" & matn_sql(_codjavaher) & "'," & noe & ",0,0,0,(select top(1) id  FROM  dbo.kharid  WHERE  kod_kala=@kod_kala and  kod_noe_kharid =30 and sharh_kala_dar_in_kharid=@sharh)) ; select SCOPE_IDENTITY()", New SqlParameter("@kod_kala", Convert.ToString(grid.CurrentItem("kod_kala"))), New SqlParameter("@sharh", Convert.ToString(grid.CurrentItem("sharh_kala_dar_in_kharid")))).ToString
+    End Function
 
     Private Sub textbox_sharh_javaher_LostFocus(sender As Object, e As RoutedEventArgs) Handles textbox_sharh_javaher.LostFocus
         sqlExecute("update kala set sharh = N'" & Replace(Left(textbox_sharh_javaher.Text, 30), "'", "''") & "' where  full_kod= '" & matn_sql(_codjavaher) & "'  ")

@@ -233,9 +233,7 @@ Partial Public Class itemhaye_ezafehkar
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Me.Uid, tarikh_roz) Then
             payam_msgbox("این امکان برای شما تعریف نشده")
-            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
             Exit Sub
         End If
         If col_chang_name = Nothing Then Exit Sub
@@ -245,8 +243,7 @@ Partial Public Class itemhaye_ezafehkar
             tak_Data(sq)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
         End Try
         grid.RefreshRow(row_chang)
     End Sub

@@ -119,9 +119,7 @@ Public Class kol_form
     Dim id_moein As Object, strsql As String
     If dasrasi_user.dasrasi_sabt_save(Uid, tarikh_roz) = False Then
       payam_msgbox("این امکان  برای شما تعریف نشده")
-      ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
-      CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-      grid.RefreshRow(row_chang)
+      bargasht_cell(grid, row_chang, col_chang_name, old_value)
       Exit Sub
     End If
 
@@ -175,8 +173,7 @@ Public Class kol_form
         tak_Data(strsql)
       Catch ex As Exception
         payam_msgbox(ex.Message)
-        CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-        grid.RefreshRow(row_chang)
+        bargasht_cell(grid, row_chang, col_chang_name, old_value)
       End Try
 
       grid.RefreshRow(row_chang)

@@ -100,9 +100,7 @@ Public Class moein_form
     Private Sub save_chang()
         If Not dasrasi_sabt_save(Uid, tarikh_roz) Then
             payam_msgbox("این امکان  برای شما تعریف نشده")
-            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
 
         Else
             Dim idd = grid.GetCellValue(row_chang, "id")
@@ -155,8 +153,7 @@ Public Class moein_form
                     tak_Data(dastvair)
                 Catch ex As Exception
                     payam_msgbox(ex.Message)
-                    CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-                    grid.RefreshRow(row_chang)
+                    bargasht_cell(grid, row_chang, col_chang_name, old_value)
                 End Try
                 grid.RefreshRow(row_chang)
 

@@ -161,9 +161,7 @@ Public Class tabdili_tolid
     Private Sub save_chang()
         If dasrasi_user.dasrasi_sabt_eslah(Me.Uid, tarikh_roz, id_user) = False Then
             payam_msgbox("امکان تغییر برای شما تعریف نشده")
-            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
             Exit Sub
         End If
 
@@ -174,8 +172,7 @@ Public Class tabdili_tolid
                 takdata_execute_table.tak_Data(sqlq)
             Catch ex As Exception
                 payam_msgbox(ex.Message)
-                CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-                grid.RefreshRow(row_chang)
+                bargasht_cell(grid, row_chang, col_chang_name, old_value)
             End Try
 
         End If

@@ -166,9 +166,7 @@ Public Class tafzili_form
             tak_Data(sqlup)
         Catch ex As Exception
             payam_msgbox(ex.Message)
-            ' Put back through the row: SetCellValue would raise CellValueChanged and save_chang again.
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
         End Try
         grid.RefreshRow(row_chang)
     End Sub

@@ -221,9 +221,8 @@ Public Class vam
             tak_Data(_sql)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            CType(grid.GetRow(row_chang), DataRowView)(col_chang_name) = If(old_value = "", DBNull.Value, CObj(old_value))
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
 
-            grid.RefreshRow(row_chang)
         End Try
 
         grid.RefreshRow(row_chang)
