@@ -112,11 +112,10 @@ Public Class motalebat_tala
         If sanad_frosh_mojod And takdata_execute_table.tak_Data("select isnull(sum(1),0) from frosh where bayegani='" & sal_mali & "' and  tarikh_frosh ='" & tarikh_roz & "' ") > "0" Or takdata_execute_table.tak_Data("select  isnull(sum(1),0) from hesab_asnad_auto  where  bayegani='" & sal_mali & "' and noe=2 and isnull(sabt_kol,0) =0 ") > 0 Then
             ' Lets the window process pending messages before the posting starts.
             System.Windows.Forms.Application.DoEvents()
-            Call sabt_automat.sanad_rozaneh_frosh()
+            If Not sabt_automat.sanad_rozaneh_frosh() Then Exit Sub
             takdata_execute_table.sqlExecute("exec dbo.asnad_shomareh_sanad_update 1")
             takdata_execute_table.sqlExecute("exec update_hesab_moein_bed_bes  ")
-            ' Sales are marked as posted only after every step above succeeds. An exception
-            ' earlier leaves them unmarked.
+            ' Sales are marked as posted only after the voucher step above succeeds.
             takdata_execute_table.sqlExecute("update frosh set sabt_hesabdari ='True'  where  bayegani = '" & sal_mali & "'")
             
 

@@ -42,10 +42,14 @@ Module sabt_automat
         Dim dt_view_Bargashty As List(Of DataRow) = takdata_execute_table.databasetable(sqlst).Select.ToList
 
         If noe_hesabdari = 1 Then
-            ' One procedure posts the whole year; afterwards only the listed purchase types are
-            ' marked as posted, with a null type counted as 0.
-            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_kharid_kol_froshgahi '" & sql_str(sal_mali) & "'")
-            takdata_execute_table.sqlExecute("update kharid set sabt_hesabdari =1 where bayegani ='" & sql_str(sal_mali) & "' and isnull(kod_noe_kharid,0) in (0,1,2,3,9,103)")
+            ' One procedure posts the whole year; once it succeeds only the listed purchase types
+            ' are marked as posted, with a null type counted as 0.
+            Try
+                takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_kharid_kol_froshgahi '" & sql_str(sal_mali) & "'", True)
+                takdata_execute_table.sqlExecute("update kharid set sabt_hesabdari =1 where bayegani ='" & sql_str(sal_mali) & "' and isnull(kod_noe_kharid,0) in (0,1,2,3,9,103)")
+            Catch ex As Exception
+                msgbox1(ex.Message, "پیام 26 سیستم", 1)
+            End Try
         Else
             ' Grouping by date and number gives one voucher call per invoice; opening-stock rows
             ' are left out.
@@ -58,12 +62,12 @@ Module sabt_automat
                 shomareh = sql_str(drow_tarikh_shomareh.ItemArray(1).ToString)
 
                 Dim sql_update_kharid As String
-                ' The invoice is marked before its voucher is made, so a failure below is only
-                ' shown and the invoice stays marked.
+                ' The invoice is marked only after its voucher is made: a failure reaches the Catch,
+                ' which shows it and leaves the invoice unmarked for the next run.
                 sql_update_kharid = "update  kharid  set sabt_hesabdari ='True' where  tarikh ='" & tarikh & "' and  shomareh_factor  = '" & shomareh & "'"
-                takdata_execute_table.sqlExecute(sql_update_kharid)
                 Try
-                    takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_kharid_kol 2,'" & tarikh & "','" & shomareh & "'")
+                    takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_kharid_kol 2,'" & tarikh & "','" & shomareh & "'", True)
+                    takdata_execute_table.sqlExecute(sql_update_kharid)
                 Catch ex As Exception
                     msgbox1(ex.Message, "پیام 26 سیستم", 1)
                 End Try
@@ -86,7 +90,7 @@ Module sabt_automat
                 ' Values are passed in the column order of the select at the top of this method;
                 ' reordering that select changes what the procedure receives.
                 sql_asnad_by_daryaft = "exec dbo.update_sanad_kharid_bargashti '" & tarikh_kharid1 & "','" & shomareh_kharid1 & "','" & tarikh_bargasht1 & "','" & kod_kala1 & "','" & kod_anbar1 & "'"
-                takdata_execute_table.sqlExecute_time(sql_asnad_by_daryaft)
+                takdata_execute_table.sqlExecute_time(sql_asnad_by_daryaft, True)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام 26 سیستم", 1)
             End Try
@@ -132,24 +136,27 @@ Module sabt_automat
     Public Sub sabt_automat_faktorha_daryaft()
         Dim sqlst As String
 
-        ' Only this first step catches its error; a failure in the next two ends the whole run.
-        Try : takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_kol_sabt_nashodeh") : Catch ex As Exception : msgbox1(ex.Message, "پیام 26 سیستم", 1) : End Try
-
-        takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_nazd_bank_kol ")
-        takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_vosul_shodeh_kol")
-        ' A receipt is marked by its fiscal year or by a transfer or collection date that falls
-        ' inside the current year.
-        sqlst = "update  daryaft  set sabt ='True' where bayegani='" & sql_str(sal_mali) & "' or  ( dbo.tarikh_in_salmali(isnull(tarikh_vagozari ,''))='true' or   dbo.tarikh_in_salmali(isnull(tarikh_vosul_vagozari ,''))='true'  ) "
-        takdata_execute_table.sqlExecute(sqlst)
+        ' The receipts are marked only when all three steps succeed; a failure is shown and they stay unmarked.
+        Try
+            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_kol_sabt_nashodeh", True)
+            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_nazd_bank_kol ", True)
+            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_daryaft_vosul_shodeh_kol", True)
+            ' A receipt is marked by its fiscal year or by a transfer or collection date that falls
+            ' inside the current year.
+            sqlst = "update  daryaft  set sabt ='True' where bayegani='" & sql_str(sal_mali) & "' or  ( dbo.tarikh_in_salmali(isnull(tarikh_vagozari ,''))='true' or   dbo.tarikh_in_salmali(isnull(tarikh_vosul_vagozari ,''))='true'  ) "
+            takdata_execute_table.sqlExecute(sqlst)
+        Catch ex As Exception
+            msgbox1(ex.Message, "پیام 26 سیستم", 1)
+        End Try
     End Sub
 
     Public Sub sabt_automat_faktorha_pardakht()
         Try
-            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_pardakht_kol  '" & sql_str(sal_mali) & "'")
+            takdata_execute_table.sqlExecute_time("exec dbo.update_asnad_pardakht_kol  '" & sql_str(sal_mali) & "'", True)
+            takdata_execute_table.sqlExecute("update  pardakht  set sabt ='True'  where bayegani='" & sql_str(sal_mali) & "' ")
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 26 سیستم", 1)
         End Try
-        takdata_execute_table.sqlExecute("update  pardakht  set sabt ='True'  where bayegani='" & sql_str(sal_mali) & "' ")
     End Sub
     Private Sub shomareh_gozari_asnad()
         Try
@@ -187,31 +194,28 @@ Module sabt_automat
             sqlst = "INSERT INTO dbo.kharid  (kod_noe_kharid,tarikh,shomareh_factor,barcode_froshandeh,barcode_kala,kod_anbardar ,kod_anbar,kod_kala,sharh_kala_dar_in_kharid,vazn,tedad,ayar_tala,standard_vazn,ojrat_ril,ojrat_darsad_tala,arzesh_kol,arzesh_roz_tala,kod_froshandeh,darsad_arzesh_amani,mojodi_aval_doreh,kharid_ba_tala,bayegani,kodjavaher) (SELECT  " & id_kharid_sakht_javaher & " ,tarikh,shomareh_factor,kod_javaher,kod_javaher, kod_anbardar,max(kod_anbar),kod_javaher,'مدل ' as sharh, SUM( CONVERT(money,barcode_froshandeh)) AS vazn,1 AS tedad, MAX(ayar_tala) AS ayar_tala,SUM(standard_vazn) AS standard_vazn,SUM(case when kod_noe_kharid in(33,35)  then  ril else 0 end)  AS ojrat_ril,max(ojrat_darsad_tala) as ojrat_darsad_tala, sum(ril) as arzesh_kol, max(arzesh_roz_tala) as arzesh_roz_tala  ,max(kod_mekhrajkar) as kod_froshandeh,max(darsad_arzesh_amani) as darsad_arzesh_amani ,max(case when mojodi_aval_doreh='true' then 1 else 0 end) as mojodi_aval_doreh ,max(case when kharid_ba_tala='true' then 1 else 0 end) as kharid_ba_tala ,'" & sql_str(sal_mali) & "' as bayegani,30 as kodjavaher FROM view_javaher()  where  kod_noe_kharid in(31,32,35,33) and kod_javaher='" & codejavaher & "' and shomareh_factor='" & Convert.ToInt32(shomareh) & "'  and tarikh='" & sql_str(tarikh) & "' GROUP BY tarikh, shomareh_factor, kod_javaher,kod_anbar , kod_anbardar, name_javaher, isnull(id_kharid,0))"
 
             Try
-                takdata_execute_table.sqlExecute(sqlst)
+                takdata_execute_table.tak_Data(sqlst)
                 'id kharid sakhteh shodeh
                 Dim asnad_id_kharid_sakht_javaher As String = takdata_execute_table.tak_Data("(select max(id) from kharid )")
                 ' char(6) pads the id, so id 1234 gives "مدل 1234  ".
-                takdata_execute_table.sqlExecute("update kharid set sharh_kala_dar_in_kharid='مدل '+convert (char(6),id)  where id=" & asnad_id_kharid_sakht_javaher)
+                takdata_execute_table.tak_Data("update kharid set sharh_kala_dar_in_kharid='مدل '+convert (char(6),id)  where id=" & asnad_id_kharid_sakht_javaher)
                 ' Subtracts the weight of type 32 and 35 parts in grams; a part of 5 units with
                 ' factor 0.2 removes 1, and a part with no unit uses factor 1.
                 sqlst = "update kharid set vazn=kharid.vazn-a.vazn from (SELECT  SUM(ISNULL(dbo.javaher.vazn, 0) * ISNULL(dbo.vahed_meghdari.zarib_tabdil_vazn_to_garam, 1)) AS vazn, max(bayegani) as bayegani,max(kod_javaher) as kod_javaher ,max(shomareh_factor) as  shomareh_factor FROM  dbo.javaher LEFT OUTER JOIN   dbo.kala ON dbo.javaher.kod_payeh_ojrat = dbo.kala.full_kod LEFT OUTER JOIN   dbo.vahed_meghdari ON dbo.kala.vahed_meghdari = dbo.vahed_meghdari.id  WHERE (dbo.javaher.bayegani = '" & sql_str(sal_mali) & "') AND (dbo.javaher.tarikh = '" & sql_str(tarikh) & "') AND (dbo.javaher.shomareh_factor = '" & Convert.ToInt32(shomareh) & "') AND (dbo.javaher.kod_noe_kharid in (32,35))  ) a where kharid.id=" & asnad_id_kharid_sakht_javaher & "  and   kharid.bayegani =a.bayegani and  kharid.kod_kala =a.kod_javaher and kharid.shomareh_factor =a.shomareh_factor  and kharid.kod_noe_kharid  ='30' "
-                takdata_execute_table.sqlExecute(sqlst)
+                takdata_execute_table.tak_Data(sqlst)
                 ' Links the parts to the new purchase row; the voucher step below reads this link.
                 sqlst = "update  javaher  set id_kharid = " & asnad_id_kharid_sakht_javaher & "   where kod_noe_kharid in(31,32,35,33) and kod_javaher='" & codejavaher & "' and  tarikh ='" & sql_str(tarikh) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh)
-                takdata_execute_table.sqlExecute(sqlst)
-                takdata_execute_table.sqlExecute("exec dbo.sang_javaher_afzodan_sakht_javaher '" & codejavaher & "'," & asnad_id_kharid_sakht_javaher & "")
+                takdata_execute_table.tak_Data(sqlst)
+                takdata_execute_table.tak_Data("exec dbo.sang_javaher_afzodan_sakht_javaher '" & codejavaher & "'," & asnad_id_kharid_sakht_javaher & "")
 
-                takdata_execute_table.sqlExecute("exec dbo.update_arzesh_frosh_javaher_sakhteh_shodeh '" & codejavaher & "','" & sql_str(tarikh) & "','" & Convert.ToInt32(shomareh) & "'")
+                takdata_execute_table.tak_Data("exec dbo.update_arzesh_frosh_javaher_sakhteh_shodeh '" & codejavaher & "','" & sql_str(tarikh) & "','" & Convert.ToInt32(shomareh) & "'")
             Catch ex As Exception
-
+                Throw
             End Try
             '#########################################
 
 
         Next
-        ' All parts are marked as saved even when a piece failed above.
-        sqlst = "update  javaher  set sabt ='True' where kod_noe_kharid in(31,32,35,33)  and tarikh ='" & sql_str(tarikh) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh)
-        takdata_execute_table.sqlExecute(sqlst)
         Try
             sqlst = "update  kharid  set sabt_hesabdari ='True' where  kod_noe_kharid in(30) and  tarikh ='" & sql_str(tarikh) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh)
             takdata_execute_table.sqlExecute(sqlst)
@@ -229,11 +233,13 @@ Module sabt_automat
                 End If
 
                 sqlst = "exec dbo.update_asnad_kharid 2," & dtable_javaher.Rows(index_row_count).Item("id_kharid") & "," & update_ozafat_sakht_dar_kharid_
-                takdata_execute_table.sqlExecute(sqlst)
+                takdata_execute_table.tak_Data(sqlst)
             Next
-
+            ' All parts are marked as saved only when every piece and its voucher above succeeded.
+            sqlst = "update  javaher  set sabt ='True' where kod_noe_kharid in(31,32,35,33)  and tarikh ='" & sql_str(tarikh) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh)
+            takdata_execute_table.sqlExecute(sqlst)
         Catch ex As Exception
-
+            msgbox1(ex.Message, "پیام 26 سیستم", 1)
         End Try
         Try
             ' ojrat_ril becomes total value minus weight times the day's gold price; 1000 - 2 ×
@@ -246,20 +252,26 @@ Module sabt_automat
     End Sub
 
 
-    Public Sub sanad_rozaneh_frosh()
-        If noe_hesabdari = 0 Then
-            takdata_execute_table.sqlExecute_time("exec dbo.update_sanad_frosh_rozaneh_tala '" & sql_str(sal_mali) & "'")
-        Else
-            ' The SQL text is read by name and the placeholder salmalijari is replaced with the
-            ' quoted fiscal year.
-            Dim str As String = Module1.file_dll_read("sanad_frosh_froshgahi")
-            str = Replace(str, "salmalijari", "'" & sql_str(sal_mali) & "'")
-            takdata_execute_table.sqlExecute_time(str)
-        End If
+    Public Function sanad_rozaneh_frosh() As Boolean
+        Try
+            If noe_hesabdari = 0 Then
+                takdata_execute_table.sqlExecute_time("exec dbo.update_sanad_frosh_rozaneh_tala '" & sql_str(sal_mali) & "'", True)
+            Else
+                ' The SQL text is read by name and the placeholder salmalijari is replaced with the
+                ' quoted fiscal year.
+                Dim str As String = Module1.file_dll_read("sanad_frosh_froshgahi")
+                str = Replace(str, "salmalijari", "'" & sql_str(sal_mali) & "'")
+                takdata_execute_table.sqlExecute_time(str, True)
+            End If
 
-        ' Every sale of the year is marked as posted after the voucher step, whichever mode ran.
-        takdata_execute_table.sqlExecute("update frosh set sabt_hesabdari ='True'  where  bayegani = '" & sql_str(sal_mali) & "'")
-    End Sub
+            ' Every sale of the year is marked as posted once the voucher step succeeds, whichever mode ran.
+            takdata_execute_table.sqlExecute("update frosh set sabt_hesabdari ='True'  where  bayegani = '" & sql_str(sal_mali) & "'")
+            Return True
+        Catch ex As Exception
+            msgbox1(ex.Message, "پیام 26 سیستم", 1)
+            Return False
+        End Try
+    End Function
 
     Public Sub sabt_asnad_kharid_frosh_daryaft_pardakht()
         Dim sqlst As String
@@ -306,7 +318,8 @@ Module sabt_automat
                 takdata_execute_table.sqlExecute("exec update_hesab_moein_bed_bes  ")
             End If
 
-            ' If any step above throws, the flags stay False and the next call tries again.
+            ' Each step above shows its own failure and leaves its documents unmarked, so a later full
+            ' posting picks them up; the flags stop this session from posting the rest again.
             update_frosh_ok = True
             update_kharid_ok = True
             update_daryaft_ok = True

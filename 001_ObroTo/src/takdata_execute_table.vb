@@ -172,7 +172,10 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
         End Try
 
     End Sub
-    Sub sqlExecute_time(ByVal Str__Sql As String)
+    ''' <summary>
+    ''' Runs a long statement (8-hour timeout). A failure is ignored, or reaches the caller when khata_bedeh is True.
+    ''' </summary>
+    Sub sqlExecute_time(ByVal Str__Sql As String, Optional ByVal khata_bedeh As Boolean = False)
 
         Try
             Using Conecto As New SqlConnection(Module_conection.ConnectionString)
@@ -188,7 +191,7 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
 
             End Using
         Catch ex As Exception
-
+            If khata_bedeh Then Throw
         End Try
 
     End Sub
