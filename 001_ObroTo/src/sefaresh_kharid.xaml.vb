@@ -73,11 +73,12 @@ Public Class sefaresh_kharid
         If e.Key = Key.Enter Then
             text_edit = True
             namayesh2()
+            text_edit = False
         End If
     End Sub
 
     Private Sub combo_noe_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles combo_noe.SelectionChanged
-        ' After Enter in text_adad, exactly one combo_noe change is skipped without reloading.
+        ' While Enter in text_adad is being handled, a combo_noe change is skipped without reloading.
         If text_edit = True Then
             text_edit = False
             Exit Sub
