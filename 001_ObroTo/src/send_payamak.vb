@@ -4,6 +4,7 @@ Imports System.IO
 
 Module send_payamak
 
+    ' payam comes URL-encoded (the sms screen escapes it); payamak_frosh escapes its own text.
     Public Function payamak_anboh(ByVal shomareh As String, ByVal payam As String) As String
         Dim paytakHost As String
         Dim adad1 As String
@@ -78,7 +79,7 @@ Module send_payamak
         Dim Uri As String
 
         Try
-            Uri = paytakHost + "?from=" + RTrim(LTrim(adad1)) + "&to=" + RTrim(LTrim(shomareh)) + "&msg=" + payam + "&uname=" + adad2 + "&pass=" + pass
+            Uri = paytakHost + "?from=" + RTrim(LTrim(adad1)) + "&to=" + RTrim(LTrim(shomareh)) + "&msg=" + System.Uri.EscapeDataString(payam) + "&uname=" + adad2 + "&pass=" + pass
             Dim from As String = read_Write_IniFile("sms", "fild1", "from", False) + "="
             Dim to1 As String = read_Write_IniFile("sms", "fild2", "to", False) + "="
             Dim msg As String = read_Write_IniFile("sms", "fild3", "msg", False) + "="
@@ -92,7 +93,7 @@ Module send_payamak
             Uri = Replace(Uri, "pass=", pass1)
 
             If InStr(paytakHost.ToLower, "http://ip.sms.ir") > 0 Then
-                Uri = paytakHost + "?user=" + adad2 + "&pass=" + pass + "&text=" + RTrim(LTrim(payam)) + "&to=" + RTrim(LTrim(shomareh)) + "&lineNo=" + RTrim(LTrim(adad1))
+                Uri = paytakHost + "?user=" + adad2 + "&pass=" + pass + "&text=" + System.Uri.EscapeDataString(RTrim(LTrim(payam))) + "&to=" + RTrim(LTrim(shomareh)) + "&lineNo=" + RTrim(LTrim(adad1))
             End If
 
             request = WebRequest.Create(Uri) 'Adress WebService
@@ -105,6 +106,9 @@ Module send_payamak
     End Function
 
     Public Function payamak_credit(host As String, originator As String, username As String, password As String, shomareh As String, payam As String) As String
+        Dim dataStream As Stream = Nothing
+        Dim response As WebResponse = Nothing
+        Dim reader As StreamReader = Nothing
 
         Try
             host = "http://203.0.113.10/class/sms/webservice/get_credit.php"
@@ -122,19 +126,19 @@ Module send_payamak
             ' Set the ContentLength property of the WebRequest.
             request.ContentLength = byteArray.Length
             ' Get the request stream.
-            Dim dataStream As Stream = request.GetRequestStream()
+            dataStream = request.GetRequestStream()
             ' Write the data to the request stream.
             dataStream.Write(byteArray, 0, byteArray.Length)
             ' Close the Stream object.
             dataStream.Close()
             ' Get the response.
-            Dim response As WebResponse = request.GetResponse()
+            response = request.GetResponse()
             ' Display the status.
             Console.WriteLine((CType(response, HttpWebResponse)).StatusDescription)
             ' Get the stream containing content returned by the server.
             dataStream = response.GetResponseStream()
             ' Open the stream using a StreamReader for easy access.
-            Dim reader As New StreamReader(dataStream)
+            reader = New StreamReader(dataStream)
             ' Read the content.
             Dim responseFromServer As String = reader.ReadToEnd()
             ' Display the content.
@@ -145,9 +149,13 @@ Module send_payamak
             response.Close()
 
             Debug.WriteLine(responseFromServer)
-            payamak_credit = "Response: "
+            payamak_credit = "Response: " + responseFromServer
         Catch e As Exception
             payamak_credit = e.Message
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If dataStream IsNot Nothing Then dataStream.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
     End Function
 End Module
