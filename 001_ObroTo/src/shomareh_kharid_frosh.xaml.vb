@@ -46,7 +46,7 @@ Public Class shomareh_kharid_frosh
             Next
             grid.Focus()
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
     Private Sub update_grid()
@@ -132,6 +132,7 @@ Public Class shomareh_kharid_frosh
             End If
 
         Catch ex As Exception
+            Exit Sub
         End Try
 
         entekhabEvent()
