@@ -42,7 +42,7 @@ Public Class sod_factor
             t6.Content = Module1.format_ril(sared)
             text_titr.Text = "سود و زیان فاکتور شماره  " & shomareh & " در تاریخ " & tarikh
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
         ' This runs after the Try, so an empty invoice number closes the window even when the
         ' query fails.
