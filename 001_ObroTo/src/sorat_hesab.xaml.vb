@@ -245,7 +245,7 @@ Public Class sorat_hesab
                     view.MoveFocusedRow(view.FocusedRowHandle + 1)
                     grid.SelectItem(view.FocusedRowHandle)
                 Next
-                tarikh_persianDatePicker.Text = (grid.GetCellValue(a + 1, "tarikh")).ToString
+                If grid.IsValidRowHandle(a + 1) Then tarikh_persianDatePicker.Text = (grid.GetCellValue(a + 1, "tarikh")).ToString
 
             Else
                 view.MoveFocusedRow(view.FocusedRowHandle + 1)
@@ -260,7 +260,7 @@ Public Class sorat_hesab
 
             End If
         Catch ex As System.Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -351,11 +351,13 @@ Public Class sorat_hesab
 
             If ersal_to_telegram = True Then
                 telegram_html(win_print_t)
+                win_print_t.XrPictureBox1.Image.Dispose()
                 Exit Sub
             End If
             Dim tool As New ReportPrintTool(win_print_t)
             tool.PrintingSystem.Document.AutoFitToPagesWidth = 1
             tool.ShowRibbonPreviewDialog()
+            win_print_t.XrPictureBox1.Image.Dispose()
 
 
         Catch ex As System.Exception
@@ -540,6 +542,8 @@ Public Class sorat_hesab
         shoroe_sal = sal_mali & "/" & sal_shoroe
 
         Dim mdate As New Class_date
+        If sal_payan_asli = "" Then sal_payan_asli = sal_payan
+        sal_payan = sal_payan_asli
         If mdate.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
         End If
@@ -565,6 +569,7 @@ Public Class sorat_hesab
         takdata_execute_table.sqlExecute(query)
         shoroe_sal = sal_mali & "/" & sal_shoroe
         Dim mdate As New Class_date
+        If sal_payan_asli > "" Then sal_payan = sal_payan_asli
 
         If mdate.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
@@ -589,6 +594,7 @@ Public Class sorat_hesab
     End Sub
 
     Dim sal_asli As String = ""
+    Dim sal_payan_asli As String = ""
     Dim kolsal As Integer = 0
     Private Sub Image_PreviewMouseDown_1(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
         If noe_sorat_kol_joze = 1 Then Exit Sub
