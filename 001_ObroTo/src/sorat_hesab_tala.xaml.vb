@@ -27,6 +27,10 @@ Public Class sorat_hesab_tala
     ''' Empty until the first year switch; afterwards holds the year to restore on Unloaded.
     ''' </summary>
     Private sal_asli As String = ""
+    ''' <summary>
+    ''' Empty until the first year switch; afterwards holds the year-end "mm/dd" from before it.
+    ''' </summary>
+    Private sal_payan_asli As String = ""
 #End Region
 
     Public Sub New()
@@ -358,8 +362,8 @@ Public Class sorat_hesab_tala
 
             scod = server_dir() & scod
             Try
-                ' Here a missing or unreadable picture only leaves the image empty. In the e-mail
-                ' handler a picture failure stops the whole operation without a message.
+                ' Here a missing or unreadable picture only leaves the image empty. The e-mail
+                ' handler does the same.
                 report.XrPictureBox1.Image = New System.Drawing.Bitmap(scod)
             Catch ex As Exception
 
@@ -513,7 +517,11 @@ Public Class sorat_hesab_tala
 
             scod = server_dir() & scod
 
-            report.XrPictureBox1.Image = New System.Drawing.Bitmap(scod)
+            Try
+                report.XrPictureBox1.Image = New System.Drawing.Bitmap(scod)
+            Catch ex As Exception
+
+            End Try
 
             report.XrLabel4.Text = tarikh_roz
 
@@ -671,6 +679,8 @@ Public Class sorat_hesab_tala
 
         shoroe_sal = sal_mali & "/" & sal_shoroe
         Dim date_pic = New Class_date
+        If sal_payan_asli = "" Then sal_payan_asli = sal_payan
+        sal_payan = sal_payan_asli
         ' In a non-leap year (Kabiseh returns 0) a 12/30 year end becomes 12/29. The shared
         ' sal_payan value itself is changed.
         If date_pic.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
@@ -707,6 +717,7 @@ Public Class sorat_hesab_tala
         shoroe_sal = sal_mali & "/" & sal_shoroe
 
         Dim date_pic = New Class_date
+        If sal_payan_asli <> "" Then sal_payan = sal_payan_asli
         If date_pic.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
         End If
