@@ -23,6 +23,7 @@ Public Class sorat_motalebat_shenavar
     End Sub
 
     Private Sub button_hazf_Click(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles button_hazf.Click
+        If grid.CurrentItem Is Nothing Then Exit Sub
         sqlExecute("delete hesab_aghsati where id='" & CType(grid.CurrentItem, System.Data.DataRowView)!id & "' ")
         If grid.IsValidRowHandle(view.FocusedRowHandle) Then view.DeleteRow(view.FocusedRowHandle)
     End Sub
@@ -46,7 +47,7 @@ Public Class sorat_motalebat_shenavar
         grid.ItemsSource = databasetable(" select * from dbo.sorat_motalebat_shenavar_aghsat(0)")
     End Sub
     Private Sub sorat_motalebat_shenavar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.PreviewKeyDown
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso grid.CurrentItem IsNot Nothing Then
             sqlExecute("delete hesab_aghsati where id='" & CType(grid.CurrentItem, System.Data.DataRowView)!id & "'")
             If grid.IsValidRowHandle(view.FocusedRowHandle) Then view.DeleteRow(view.FocusedRowHandle)
         End If
@@ -73,6 +74,10 @@ Public Class sorat_motalebat_shenavar
             Catch ex As Exception
 
             End Try
+            If combo_daryaft.SelectedIndex < 0 Then
+                payam_msgbox("نحوه دریافت را انتخاب کنید")
+                Exit Sub
+            End If
             Try
                 Dim tarikh_daryaft As String = tarikh_roz
                 Dim shomareh_daraft As String = 1
@@ -126,8 +131,10 @@ Public Class sorat_motalebat_shenavar
                     Try
                         kind_pardakht_daryaft_i = Left(kind_pardakht_daryaft_i, 30)
                         Dim x As Boolean = StoredProcedures.daryaft_insert(CInt(shomareh_ghabz_daryaft), tarikh, shomareh_hesab, noe_dastgah_tafzil_daryaft, kod_daryaft_daryaft, sharh_daryaft_daryaft, sharh_daryaft, 0, ril, karmozd_bank_, kind_pardakht_i, shomare_cheque_i, tarikh_vosol_cheque_i, kind_pardakht_daryaft_i, shom_hesab_, "", "0")
+                        If Not x Then Throw New Exception("دریافت ثبت نشد")
                     Catch ex As Exception
-
+                        payam_msgbox(ex.Message)
+                        Exit Sub
                     End Try
                     karmozd_bank_ = 0
                 End If
@@ -146,8 +153,10 @@ Public Class sorat_motalebat_shenavar
                     Try
                         kind_pardakht_daryaft_i = Left(kind_pardakht_daryaft_i, 30)
                         Dim x As Boolean = StoredProcedures.daryaft_insert(CInt(shomareh_ghabz_daryaft), tarikh, shomareh_hesab, noe_dastgah_tafzil_daryaft, kod_daryaft_daryaft, sharh_daryaft_daryaft, sharh_daryaft, 0, ril, karmozd_bank_, kind_pardakht_i, shomare_cheque_i, tarikh_vosol_cheque_i, kind_pardakht_daryaft_i, shom_hesab_, "", "0")
+                        If Not x Then Throw New Exception("دریافت ثبت نشد")
                     Catch ex As Exception
-
+                        payam_msgbox(ex.Message)
+                        Exit Sub
                     End Try
                     karmozd_bank_ = 0
                 End If
