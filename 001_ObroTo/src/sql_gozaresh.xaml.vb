@@ -111,6 +111,7 @@ Partial Public Class sql_gozaresh
         Try
             printgrid(grid, ListBox1.SelectedItem, "")
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -160,6 +161,7 @@ Partial Public Class sql_gozaresh
 
 
         Catch ex As Exception
+            payam_msgbox(ex.Message)
 
         End Try
 
@@ -206,6 +208,11 @@ Partial Public Class sql_gozaresh
                 pic.Image.Save(.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
             End If
         End With
+        fileDlg.Dispose()
+        memoryGraphics.Dispose()
+        pic.Image = Nothing
+        memoryImage.Dispose()
+        pic.Dispose()
     End Sub
 
     Private Sub tarikh_persianDatePicker_SelectedDateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles tarikh_persianDatePicker.SelectedDateChanged
