@@ -78,6 +78,7 @@ Public Class tabdili
 
     Private Sub del_record_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles del_record.MouseDown
         If dasrasi_sabt_delete(Me.Uid, tarikh_roz, id_user) = False Then payam_msgbox("این امکان برای شما تعریف نشده") : Return
+        If grid.CurrentItem Is Nothing Then Exit Sub
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", MessageBoxButton.YesNo, "حذف رکورد") <> MessageBoxResult.Yes Then Exit Sub
         Dim str_del_row As String = "delete  tabdili  where id = " & DirectCast(grid.CurrentItem, System.Data.DataRowView)("id").ToString()
         sqlExecute(str_del_row)
