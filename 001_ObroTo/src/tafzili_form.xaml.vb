@@ -90,11 +90,13 @@ Public Class tafzili_form
                 Exit Sub
             End If
             insert_data = "INSERT INTO tafzil (id,name,tepe) " _
-                & " VALUES ('" & kod_tafzil.EditValue & "',N'" & Replace(name_tafzil.Text, "'", "''") & "','" & tepe & "')"
-            sqlExecute(insert_data)
+                & " VALUES ('" & sql_text(kod_tafzil.EditValue) & "',N'" & Replace(name_tafzil.Text, "'", "''") & "','" & tepe & "')"
+            tak_Data(insert_data)
             grid_data()
-        Catch ex As Exception
+        Catch ex As SqlException When ex.Number = 2627
             payam_msgbox("کد تکراری است")
+        Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -338,6 +340,7 @@ Public Class tafzili_form
             End If
             grid_data()
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -352,12 +355,13 @@ Public Class tafzili_form
             input = Replace(CStr(input), "'", "''")
             num_id = num(tak_Data("select max(id) from tafzil where tepe=5"))
             For i = 0 To grid.VisibleRowCount - 1
-                If grid.GetCellValue(i, "select_fild") = 1 Then
+                Dim rh As Integer = grid.GetRowHandleByVisibleIndex(i)
+                If grid.GetCellValue(rh, "select_fild") = 1 Then
 
-                    If num(tak_Data("select sum(1)  from tafzil where tepe=5 and name =N'" & input & " - " & sql_text(grid.GetCellValue(i, "name")) & "'")) = 0 Then
+                    If num(tak_Data("select sum(1)  from tafzil where tepe=5 and name =N'" & input & " - " & sql_text(grid.GetCellValue(rh, "name")) & "'")) = 0 Then
                         num_id = num_id + 1
 
-                        sqlExecute("insert tafzil  select " & num_id & " , N'" & input & " - " & sql_text(grid.GetCellValue(i, "name")) & "', 5 , ''")
+                        sqlExecute("insert tafzil  select " & num_id & " , N'" & input & " - " & sql_text(grid.GetCellValue(rh, "name")) & "', 5 , ''")
                     End If
                 End If
             Next
