@@ -123,7 +123,11 @@ Public Class taghir_groh_dasteh_kala
                                     ' second argument pairs with chars 1–3 and the third with
                                     ' chars 4–6, so only the part being moved takes the new id.
                                     kodeh_entekhabi = Mid(gride.GetCellValue(jj, "full_kod").ToString, 4, 3)
-                                    takdata_execute_table.sqlExecute("exec dbo.taghir_groh_dasteh '" + Replace(kodeh_full, "'", "''") + "','" + Replace(kodeh_jadid, "'", "''") + "','" + Replace(kodeh_entekhabi, "'", "''") + "'")
+                                    Try
+                                        takdata_execute_table.tak_Data("exec dbo.taghir_groh_dasteh '" + Replace(kodeh_full, "'", "''") + "','" + Replace(kodeh_jadid, "'", "''") + "','" + Replace(kodeh_entekhabi, "'", "''") + "'")
+                                    Catch ex As Exception
+                                        module_payamha.msgbox1(ex.Message, "", 1)
+                                    End Try
 
 
                                 End If
@@ -131,7 +135,7 @@ Public Class taghir_groh_dasteh_kala
                             Next
 
                         Catch ex As Exception
-
+                            module_payamha.msgbox1(ex.Message, "", 1)
                         End Try
                     End If
 
@@ -186,13 +190,17 @@ Public Class taghir_groh_dasteh_kala
                                     ' Chars 1–3 are kept here ("123456789" gives "123"), and the
                                     ' new category id goes in third place.
                                     kodeh_entekhabi_dasteh = Mid(gride.GetCellValue(jj, "full_kod").ToString, 1, 3)
-                                    takdata_execute_table.sqlExecute("exec dbo.taghir_groh_dasteh '" + Replace(kodeh_full, "'", "''") + "','" + Replace(kodeh_entekhabi_dasteh, "'", "''") + "','" + Replace(kodeh_jadid_dasteh, "'", "''") + "'")
+                                    Try
+                                        takdata_execute_table.tak_Data("exec dbo.taghir_groh_dasteh '" + Replace(kodeh_full, "'", "''") + "','" + Replace(kodeh_entekhabi_dasteh, "'", "''") + "','" + Replace(kodeh_jadid_dasteh, "'", "''") + "'")
+                                    Catch ex As Exception
+                                        module_payamha.msgbox1(ex.Message, "", 1)
+                                    End Try
                                 End If
 
                             Next
 
                         Catch ex As Exception
-
+                            module_payamha.msgbox1(ex.Message, "", 1)
                         End Try
                     End If
 
