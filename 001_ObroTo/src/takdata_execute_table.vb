@@ -158,8 +158,9 @@ Module takdata_execute_table '---------------------------------یک عدد بر�
                 command.CommandTimeout = 3000
                 With command
                     .Connection.Open()
-                    .ExecuteNonQuery()
-                    msgbox1("فاکتور فوق با فاکتور شماره " & command.ExecuteReader.ToString & " جایگزین شد", "تغییر شماره فاکتور", 1)
+                    Dim shomare As String = Convert.ToString(.ExecuteScalar())
+                    ' No number comes back when the procedure refuses the date or finds it unchanged.
+                    If shomare <> "" Then msgbox1("فاکتور فوق با فاکتور شماره " & shomare & " جایگزین شد", "تغییر شماره فاکتور", 1)
                 End With
 
 

@@ -505,6 +505,8 @@ BEGIN
     COMMIT TRANSACTION
     -- voucher numbers follow the dates
     EXEC dbo.asnad_shomareh_sanad_update 1
+    -- the invoice keeps its number; the caller shows it
+    SELECT @shomareh
 END
 GO
 
