@@ -88,7 +88,7 @@ Public Class talaei_kardan_faktor
             ' the one shown when the button was pressed.
             Dim j_vazn_tala As Double = Convert.ToDouble(tala_vazn.Text)
             Dim j_meghdar_ril As Double = Convert.ToDouble(ril_faktor.Text)
-            tala_vazn.Text = (Convert.ToDouble(ril_faktor.Text) / (mazaneh_tala / 4.331519999999999)).ToString
+            tala_vazn.Text = (Convert.ToDouble(ril_faktor.Text) / (ghemat_tala / 4.331519999999999)).ToString
             sqlExecute("exec dbo.sanad_tabdilat_tala '" & shommareh_sanad & "','" & shomareh_update & "','" & sql_matn(tarikh_persianDatePicker.Text) & "','" & sal_mali.ToString & "','" & sql_matn(j_ashkhas) _
                        & "','" & j_vazn_tala & "','" & 750 & "','" & j_meghdar_ril & "','" & noe_sanad_tabadol & "','" & id_user.ToString & "','0'")
             payam_msgbox("سند تبادل ریالی  به طلا صادر شد  طی سند شماره  " & Convert.ToString(shomareh_update))
@@ -115,8 +115,12 @@ Public Class talaei_kardan_faktor
     End Sub
 
     Private Sub ril_faktor_LostFocus(sender As Object, e As Windows.RoutedEventArgs) Handles ril_faktor.LostFocus
-        ' An edited price is replaced by mazaneh_tala before the weight is recomputed.
-        tala_mazaneh.Text = mazaneh_tala.ToString
+        ' An edited price is replaced by the quoted price for this mode before the weight is recomputed.
+        If _noe = 1 Then
+            tala_mazaneh.Text = mazaneh_tala.ToString
+        Else
+            tala_mazaneh.Text = mazaneh_tala_frosh.ToString
+        End If
         Dim ghemat_tala As Double = num(tala_mazaneh.Text)
         tala_vazn.Text = (Convert.ToDouble(ril_faktor.Text) / (ghemat_tala / 4.331519999999999)).ToString
     End Sub
