@@ -202,7 +202,7 @@ Partial Public Class tarif_groh
             __id = old_value
         End If
 
-        sqL = "update hoghogh_groh set " + col_chang_name + "='" + Replace(new_value, "'", "''") + "'" _
+        sqL = "update hoghogh_groh set " + If(col_chang_name = "name", "name_groh", col_chang_name) + "='" + Replace(new_value, "'", "''") + "'" _
         + " where id_groh = " + __id
 
         Try
