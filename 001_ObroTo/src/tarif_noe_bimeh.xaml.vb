@@ -314,7 +314,7 @@ Partial Public Class tarif_noe_bimeh
 
     Private Sub grid_SelectedItemChanged(sender As Object, e As SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
-            combo_markaz.Text = tak_Data("SELECT name  FROM tafzil  where id='" & CType(grid.CurrentItem, System.Data.DataRowView).Item("kod_hesab_bimeh").ToString & "'")
+            combo_markaz.Text = tak_Data("SELECT name  FROM tafzil  where id='" & Replace(CType(grid.CurrentItem, System.Data.DataRowView).Item("kod_hesab_bimeh").ToString, "'", "''") & "'")
         Catch ex As Exception
 
         End Try
