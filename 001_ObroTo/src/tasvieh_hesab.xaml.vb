@@ -222,6 +222,11 @@ Public Class tasvieh_hesab
             End If
 
         Catch ex As Exception
+            lab_frosh.Content = ""
+            lab_kharid.Content = ""
+            lab_talab.Content = ""
+            lab_bedehi.Content = ""
+            payam_msgbox(ex.Message)
         End Try
      
     End Sub
