@@ -13,6 +13,7 @@ Public Class tasvieh_pardakht
         ' Insert code required on object creation below this point.
         If noe_user > 2 Then
             payam_msgbox("دسترسی برای شما تعریف نشده است ")
+            IsEnabled = False
         Else
             Uid = "فرم تسویه حساب"
         End If
@@ -152,6 +153,7 @@ Public Class tasvieh_pardakht
     Private cheng_cel As Boolean
 
     Private _kod_kala As String
+    Private _shomareh_factor As String
     Private Sub view_CellValueChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.CellValueChangedEventArgs) Handles view.CellValueChanged
         If cheng_cel Then
             cheng_cel = False
@@ -162,6 +164,7 @@ Public Class tasvieh_pardakht
             End If
             Try
                 _kod_kala = CType(CType(e, RowEventArgs).Row, System.Data.DataRowView)("id_pardakht").ToString
+                _shomareh_factor = CType(CType(e, RowEventArgs).Row, System.Data.DataRowView)("shomareh_factor").ToString
 
                 Try
                     new_value = CType(CType(e, CellValueEventArgs).Value, Object).ToString
@@ -202,10 +205,10 @@ Public Class tasvieh_pardakht
             Try
                 If col_chang_name = "ril_manzor_shodeh" Then
 
-                    sqlExecute("update tasvihe set " & _
+                    tak_Data("update tasvihe set " & _
                                "ril=N'" & _
                                Replace(new_value, "'", "''") & "'" & _
-                               " where id_pardakht = '" & matn_sql(_kod_kala) & "' and shomareh_froshandeh ='" & matn_sql(CType(grid.CurrentItem, System.Data.DataRowView)("shomareh_factor").ToString) & "'")
+                               " where id_pardakht = '" & matn_sql(_kod_kala) & "' and shomareh_froshandeh ='" & matn_sql(_shomareh_factor) & "'")
                     sqlExecute("delete tasvihe where ril=0 or ( bayegani='" & matn_sql(sal_mali) & "' and shomareh_froshandeh not in (select shomareh_factor from kharid where bayegani='" & matn_sql(sal_mali) & "' ))")
                            
 
@@ -240,7 +243,7 @@ Public Class tasvieh_pardakht
             Dim _kod_pardakht As String = CType(grid1.CurrentItem, System.Data.DataRowView)("id").ToString
             Dim _shomareh_fcator As String = CType(grid2.CurrentItem, System.Data.DataRowView)("shomareh_factor").ToString
 
-            sqlExecute("INSERT INTO tasvihe " & " (id_pardakht,bayegani,shomareh_froshandeh,ril) " & _
+            tak_Data("INSERT INTO tasvihe " & " (id_pardakht,bayegani,shomareh_froshandeh,ril) " & _
                    " VALUES(" & _
                   "'" & matn_sql(_kod_pardakht) & "'," & _
                   "'" & matn_sql(sal_mali) & "'," & _
@@ -254,7 +257,7 @@ Public Class tasvieh_pardakht
 
             namayesh_kharid()
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -289,7 +292,7 @@ osh:
                     If p_mablagh = f_mablag And p_tarikh >= f_tarikh Then
 
 
-                        sqlExecute("INSERT INTO tasvihe " & " (id_pardakht,bayegani,shomareh_froshandeh,ril) " & _
+                        tak_Data("INSERT INTO tasvihe " & " (id_pardakht,bayegani,shomareh_froshandeh,ril) " & _
                                     " VALUES(" & _
                                     "'" & matn_sql(p_id) & "'," & _
                                     "'" & matn_sql(sal_mali) & "'," & _
@@ -312,7 +315,7 @@ osh:
             Next
             payam_msgbox("تسویه اتومات انجام شد")
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
 
         End Try
 
@@ -372,11 +375,12 @@ osh:
 
 osh:
         Dim i As Integer
+        Dim n As Integer = grid.VisibleRowCount
         For i = 0 To grid.VisibleRowCount - 1
 
             grid.SetCellValue(i, "ril_manzor_shodeh", 0)
 
-            GoTo osh
+            If grid.VisibleRowCount < n Then GoTo osh
 
         Next
 
