@@ -40,7 +40,11 @@ Module telegram_model
             printscreen = New System.Drawing.Bitmap(areawidth, areaHeight)
             Dim position As New System.Drawing.Size(printscreen.Width, printscreen.Height)
             Dim graphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(printscreen)
-            graphics.CopyFromScreen(0, 0, 0, 0, position)
+            Try
+                graphics.CopyFromScreen(0, 0, 0, 0, position)
+            Finally
+                graphics.Dispose()
+            End Try
 
 
             Dim s As String = ""
@@ -49,7 +53,7 @@ Module telegram_model
 
                 ' Tries 1.png, then 2.png, then 3.png in Documents. A file that cannot be deleted,
                 ' for example one still open, moves on to the next name. If all three fail, s
-                ' stays empty, Save throws, and the outer Try ends the call without starting
+                ' stays empty, Save throws, and the outer Try shows the error without starting
                 ' Telegram.
                 s = String.Format(System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\1.png")
                 If System.IO.File.Exists(s) Then
@@ -87,17 +91,22 @@ Module telegram_model
 
             End Try
 
-            printscreen.Save(s)
+            Try
+                printscreen.Save(s)
+            Finally
+                printscreen.Dispose()
+            End Try
             Dim img As New BitmapImage
 
             img.BeginInit()
+            img.CacheOption = BitmapCacheOption.OnLoad
             img.UriSource = New Uri(s)
             img.EndInit()
             System.Windows.Clipboard.SetImage(img)
 
             ' Example: "C:\Apps\Telegram.exe***Telegram.exe" gives str_telegram
             ' "C:\Apps\Telegram.exe" and End_telegram "Telegram.exe". Without "***", InStr returns
-            ' 0 and Left throws, which the outer Try swallows.
+            ' 0 and Left throws, which the outer Try reports.
             Dim str_telegram As String = Left(telegram, InStr(telegram, "***") - 1)
             Dim End_telegram As String = Right(telegram, Len(telegram) - (Len(str_telegram) + 3))
 
@@ -119,7 +128,10 @@ Module telegram_model
 
             P.Start()
         Catch ex As Exception
-
+            If InStr(telegram, "***") = 0 Then
+                read_Write_IniFile("frosh", "telegram", "", True)
+            End If
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -213,7 +225,10 @@ Module telegram_model
 
             P.Start()
         Catch ex As Exception
-
+            If InStr(telegram, "***") = 0 Then
+                read_Write_IniFile("frosh", "telegram", "", True)
+            End If
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
