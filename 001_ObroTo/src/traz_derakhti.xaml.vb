@@ -152,14 +152,14 @@ Public Class traz_derakhti
            " dbo.hesab_kol ON LEFT(dbo.hesab_moi.id, 4) = dbo.hesab_kol.id LEFT OUTER JOIN " & _
            " dbo.hesab_groh ON LEFT(dbo.hesab_kol.id, 2) = dbo.hesab_groh.id  " & _
          "WHERE (dbo.hesab_asnad_auto.bayegani = N'" & sal_mali & "')  " & _
-         "GROUP BY dbo.name_mah(RIGHT(LEFT(dbo.hesab_asnad_auto.tarikh, 7), 2)), " & _
+         "GROUP BY " & _
          "dbo.hesab_groh.group_title, dbo.hesab_kol.kol_title, " & _
          "dbo.hesab_moi.moi_title, View_hesab_tafzili_1.name, " & _
          "dbo.View_hesab_tafzili.name, View_hesab_tafzili_2.name "
 
 
-        ' The GROUP BY still includes the month, so each account gives one row per month with
-        ' postings, and there is no month column.
+        ' The GROUP BY leaves out the month, so each account gives one row for the whole
+        ' sal_mali, and there is no month column.
         grid.ItemsSource = takdata_execute_table.databasetable(s).DefaultView
     End Sub
 
