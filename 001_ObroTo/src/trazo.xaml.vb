@@ -5,7 +5,7 @@ Class trazo
     Private Sub trazo_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' start_a ensures the Tick handler is attached only once, even if the control loads again.
         If start_a Then
-            Exit Sub
+            Timer.Start()
         Else
             AddHandler Timer.Tick, AddressOf Timer_Tick
             Timer.Interval = New TimeSpan(0, 0, 1)
