@@ -209,6 +209,8 @@ Public Class vam
         If dasrasi_user.dasrasi_sabt_save(Me.Uid, tarikh_roz) = False Then
 
             payam_msgbox("این امکان برای شما تعریف نشده")
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
+            new_value = old_value
             Exit Sub
 
         End If
@@ -243,7 +245,7 @@ Public Class vam
                 idx = view.FocusedRowHandle
                 grid.ItemsSource = databasetable("SELECT dbo.hoghogh_vam.*, dbo.ashkhas.name FROM  dbo.hoghogh_vam LEFT OUTER JOIN   dbo.ashkhas ON dbo.hoghogh_vam.id_ashkhas = dbo.ashkhas.id  ")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(idx - 1)
+                view.MoveFocusedRow(Math.Max(idx - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)
