@@ -98,18 +98,24 @@ End Sub
     Private Sub save_data()
         Try
 
-            For i As Integer = 0 To grid1.VisibleRowCount - 1
+            ' Every row of the table is written, also rows that a filter or the search panel hides.
+            For Each r As DataRow In CType(grid1.ItemsSource, DataTable).Select()
 
                 ' Zero-amount rows are not written, which matches the load-time cleanup.
-                If grid1.GetCellValue(i, "ril") <> 0 Then
-                    Dim sql = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) VALUES ('" & Replace(grid1.GetCellValue(i, "kod_kharidar") & "", "'", "''") & "','" & Replace(grid1.GetCellValue(i, "tarikh_sarresid") & "", "'", "''") & "','" & Replace(grid1.GetCellValue(i, "ril") & "", "'", "''") & "',2)"
-                    sqlExecute(sql)
+                If Not IsDBNull(r("ril")) AndAlso r("ril") <> 0 Then
+                    Dim sql = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) VALUES ('" & Replace(r("kod_kharidar") & "", "'", "''") & "','" & Replace(r("tarikh_sarresid") & "", "'", "''") & "','" & Replace(r("ril") & "", "'", "''") & "',2)"
+                    ' tak_Data lets an error through (sqlExecute hides it), so a row not written is shown.
+                    Try
+                        tak_Data(sql)
+                    Catch ex As Exception
+                        payam_msgbox(ex.Message)
+                    End Try
                 End If
             Next
 
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
