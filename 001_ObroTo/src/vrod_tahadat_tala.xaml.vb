@@ -84,13 +84,14 @@ Public Class vrod_tahadat_tala
 
     Private Sub save_data()
         Dim exec As Object
-        For i As Integer = 0 To grid1.VisibleRowCount - 1
-            ' Rows with a zero amount are not written.
-            If grid1.GetCellValue(i, "ril") <> 0 Then
+        ' All rows of the table are written, including those hidden by a grid filter or search.
+        For Each r As DataRow In CType(grid1.ItemsSource, DataTable).Select()
+            ' Rows with an empty or zero amount are not written.
+            If Not IsDBNull(r("ril")) AndAlso r("ril") <> 0 Then
                 ' Quotes are doubled, and an empty cell becomes an empty string, before the value
                 ' goes into the SQL text.
                 exec = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) " _
-                     & "VALUES ('" & Replace(grid1.GetCellValue(i, "kod_kharidar") & "", "'", "''") & "','" & Replace(grid1.GetCellValue(i, "tarikh_sarresid") & "", "'", "''") & "','" & Replace(grid1.GetCellValue(i, "ril") & "", "'", "''") & "',3)"
+                     & "VALUES ('" & Replace(r("kod_kharidar") & "", "'", "''") & "','" & Replace(r("tarikh_sarresid") & "", "'", "''") & "','" & Replace(r("ril") & "", "'", "''") & "',3)"
 
                 sqlExecute(exec)
             End If
