@@ -158,9 +158,10 @@ Partial Public Class windows_kala
     End Sub
 
     ''' <summary>
-    ''' Fires for either combo box, so changing the group or the category reloads the list.
+    ''' Fires for either combo box, so changing the group or the category reloads the list once both have a selection.
     ''' </summary>
     Private Sub ComboBoxEdit_groh_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles ComboBoxEdit_groh.SelectedIndexChanged, ComboBoxEdit_dasteh.SelectedIndexChanged
+        If ComboBoxEdit_groh.SelectedItemValue Is Nothing OrElse ComboBoxEdit_dasteh.SelectedItemValue Is Nothing Then Exit Sub
         data_enter(0)
     End Sub
 
