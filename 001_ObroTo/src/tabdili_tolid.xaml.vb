@@ -82,6 +82,7 @@ Public Class tabdili_tolid
             payam_msgbox("این امکان برای شما تعریف نشده")
             Exit Sub
         End If
+        If grid.CurrentItem Is Nothing Then Exit Sub
 
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", MsgBoxStyle.YesNo, "حذف رکورد") <> MsgBoxResult.Yes Then
             Exit Sub
