@@ -38,7 +38,7 @@ Public Class yaddasht
 
         If name_hesab_daftar > "" Then
             comboashkhas.Text = name_hesab_daftar
-            grid.FilterString = "name='" & name_hesab_daftar & "'"
+            grid.FilterString = "name='" & Replace(name_hesab_daftar, "'", "''") & "'"
             TextBox_yaddasht.Text = ""
         End If
     End Sub
@@ -98,8 +98,8 @@ Public Class yaddasht
         End If
         __id = CType(e.Row, DataRowView)("id").ToString
         Try
-            old_value = e.OldValue.ToString
-            new_value = e.Value.ToString
+            old_value = Convert.ToString(e.OldValue)
+            new_value = Convert.ToString(e.Value)
             row_chang = e.RowHandle
             col_chang_name = CType(e.Column, GridColumn).FieldName
             save_chang()
@@ -157,7 +157,7 @@ Public Class yaddasht
     End Sub
     Private Sub grid_SelectedItemChanged(sender As Object, e As SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
-            comboashkhas.Text = CStr(CType(e.NewItem, DataRowView)("name"))
+            comboashkhas.Text = Convert.ToString(CType(e.NewItem, DataRowView)("name"))
             TextBox_yaddasht.Text = CStr(CType(e.NewItem, DataRowView)("text"))
         Catch ex As Exception
 
