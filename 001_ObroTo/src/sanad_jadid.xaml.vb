@@ -82,7 +82,7 @@ Class sanad_jadid
             End Using
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 
@@ -169,9 +169,12 @@ Class sanad_jadid
 
     Private Sub grid_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles grid.MouseDoubleClick
         ' The type code is the sixth character of shomareh_auto (for "123456789" it is "6"); a
-        ' shorter value yields its last character. A non-digit here throws, and this line is not
-        ' inside a Try.
-        noe_factor_bazdidi = Convert.ToInt32(Right(Left(DirectCast(grid.CurrentItem, DataRowView)("shomareh_auto").ToString(), 6), 1))
+        ' shorter value yields its last character. Without a current row or with a non-digit,
+        ' nothing is opened.
+        Dim satr As DataRowView = TryCast(grid.CurrentItem, DataRowView)
+        Dim code As Integer
+        If satr Is Nothing OrElse Not Integer.TryParse(Right(Left(satr("shomareh_auto").ToString(), 6), 1), code) Then Exit Sub
+        noe_factor_bazdidi = code
         ' Codes 1 to 5 pick the ledger, purchase, sale, receipt or payment entry; any other code
         ' only records the account name.
         If noe_factor_bazdidi = 1 Then
@@ -188,8 +191,7 @@ Class sanad_jadid
                 shomareh_factor_kharid = DirectCast(grid.CurrentItem, DataRowView)("shomareh_factor").ToString()
                 tarikh_factor_kharid = DirectCast(grid.CurrentItem, DataRowView)("tarikh").ToString()
                 wind_nemoneh_box.Text = "خرید"
-            End If
-            If noe_factor_bazdidi = 3 Then
+            ElseIf noe_factor_bazdidi = 3 Then
                 shomareh_factor_frosh = DirectCast(grid.CurrentItem, DataRowView)("shomareh_factor").ToString()
                 tarikh_factor_frosh = DirectCast(grid.CurrentItem, DataRowView)("tarikh").ToString()
                 wind_nemoneh_box.Text = "فروش"
@@ -281,6 +283,8 @@ Class sanad_jadid
 
 
         Catch ex As Exception
+            grid.ItemsSource = Nothing
+            payam_msgbox(ex.Message)
         End Try
         ' This runs even when the reload threw, so a failed pair is not tried again until the date
         ' or number changes.
