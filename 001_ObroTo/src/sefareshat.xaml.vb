@@ -300,7 +300,7 @@ Public Class sefareshat
             End If
 
             Try
-                takdata_execute_table.sqlExecute("insert sefaresh " &
+                takdata_execute_table.tak_Data("insert sefaresh " &
                                "SELECT '0','" & matn_sql(tarikh_persianDatePicker.text) & "','" & matn_sql(tarikh_persian_tahvil.text) & "','" & matn_sql(comboashkhas.value_combo) & "','" &
                                Replace(shomareh.Text, "'", "''") & "','" & sal_mali & "','" & id_user & "','" &
                                matn_sql(combokala.value_combo) & "','" & combo_noe_anbar.SelectedValue & "','" & Replace(sharh_kala_dar_in_kharid.Text, "'", "''") & "','" &
@@ -331,6 +331,8 @@ Public Class sefareshat
                 Return True
             End If
         Catch ex As Exception
+            payam_msgbox(ex.Message)
+            Return False
         End Try
         Return True
     End Function
@@ -514,6 +516,7 @@ Public Class sefareshat
                 End Using
             End With
         Catch ex As Exception
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub
@@ -810,7 +813,7 @@ Public Class sefareshat
 
     Private Sub comboashkhas_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles comboashkhas.PreviewKeyDown
         If e.Key = Key.RightAlt Or e.Key = Key.LeftAlt Then
-            Dim frm As New ashkhas_new(" این نام { " & combokala.Text & " } قبلا تعریف نشده است ", comboashkhas.Text)
+            Dim frm As New ashkhas_new(" این نام { " & comboashkhas.Text & " } قبلا تعریف نشده است ", comboashkhas.Text)
 
             comboashkhas.Text = name_hesab_daftar
 
@@ -1077,6 +1080,7 @@ Public Class sefareshat
                     Exit Sub
                 End If
             Catch ex As Exception
+                payam_msgbox(ex.Message)
                 Exit Sub
             End Try
             payam_msgbox(" سفارشات انتخاب شده تحویل داده شد و طی فاکتور فروش شماره  " & shomareh_ & " در تاریخ  " & tarikh_ & " ثبت شد ")
