@@ -279,7 +279,7 @@ Public Class kala_table
 
             date_update()
             grid.SelectedItem = Nothing
-            view.MoveFocusedRow(jj - 1)
+            view.MoveFocusedRow(Math.Max(jj - 1, 0))
             grid.SelectItem(view.FocusedRowHandle)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام21 سیستم", 0)

@@ -310,7 +310,7 @@ Public Class ahkam_hoghogh
                 grid.ItemsSource = databasetable("SELECT dbo.hoghogh_ahkam.*, dbo.ashkhas.name,isnull( item1,0)+isnull( item2,0)+isnull( item3,0)+isnull( item4,0)+isnull( item5,0)+ isnull(item6,0)+isnull( item7,0)+isnull( item8,0)+isnull( item9,0)+isnull( item10,0)+isnull( item11,0)+isnull( item12,0)+isnull( item13,0)+isnull( item14,0)+isnull( item15,0) as jam FROM  dbo.hoghogh_ahkam LEFT OUTER JOIN   dbo.ashkhas ON dbo.hoghogh_ahkam.id_ashkhas = dbo.ashkhas.id  WHERE dbo.hoghogh_ahkam.bayegani = '" & sal_mali & "'")
 
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(n - 1)
+                view.MoveFocusedRow(Math.Max(n - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
 
             Catch ex As Exception

@@ -311,7 +311,7 @@ Partial Public Class ashkhas_form
                 indexnum = view.FocusedRowHandle
                 grid.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.View_ashkhas_shahr")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(indexnum - 1)
+                view.MoveFocusedRow(Math.Max(indexnum - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As System.Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)

@@ -216,7 +216,7 @@ a:
                 radif = view.FocusedRowHandle
                 grid.ItemsSource = takdata_execute_table.DataBasetable("select * from dbo.View_vahed_andazegiri")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(radif - 1)
+                view.MoveFocusedRow(Math.Max(radif - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
 
             Catch ex As Exception

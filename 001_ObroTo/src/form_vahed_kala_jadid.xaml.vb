@@ -161,7 +161,7 @@ Public Class form_vahed_kala_jadid
                 Dim mn As Integer = view.FocusedRowHandle
                 grid.ItemsSource = takdata_execute_table.databasetable("select * from vahed_meghdari")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(mn - 1)
+                view.MoveFocusedRow(Math.Max(mn - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام20 سیستم", 0)

@@ -261,7 +261,7 @@ Partial Public Class itemhaye_ezafehkar
                 Dim i As Integer = view.FocusedRowHandle
                 grid.ItemsSource = databasetable("select 	*  from hoghogh_itemhayeh_mashmol_ezafehkar").DefaultView
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(i - 1)
+                view.MoveFocusedRow(Math.Max(i - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)

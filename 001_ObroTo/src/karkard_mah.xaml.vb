@@ -182,7 +182,7 @@ Partial Public Class karkard_mah
                              " dbo.ashkhas ON dbo.hoghogh_karkard.kod_karkonan = dbo.ashkhas.id  WHERE dbo.hoghogh_karkard.sal = '" & sal_mali & "'" & _
                              " and  dbo.hoghogh_karkard.mah = '" & combo_mah.SelectedValue & "'")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(foc_row - 1)
+                view.MoveFocusedRow(Math.Max(foc_row - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)

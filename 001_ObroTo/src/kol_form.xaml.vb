@@ -235,7 +235,7 @@ Public Class kol_form
         grid.ItemsSource = databasetable("select * from dbo.View_koding_groh_kol")
 
         grid.SelectedItem = Nothing
-        view.MoveFocusedRow(row_focus - 1)
+        view.MoveFocusedRow(Math.Max(row_focus - 1, 0))
         grid.SelectItem(view.FocusedRowHandle)
       Catch ex As Exception
         payam_msgbox(ex.Message)

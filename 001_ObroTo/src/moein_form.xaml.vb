@@ -223,7 +223,7 @@ Public Class moein_form
                 y = view.FocusedRowHandle
                 grid.ItemsSource = databasetable("select * from dbo.View_koding_kol_moein")
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(y - 1)
+                view.MoveFocusedRow(Math.Max(y - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 payam_msgbox(ex.Message)

@@ -31,7 +31,7 @@ Public Class moin_tafzil123
                                              & " WHERE (dbo.hesab_asnad_auto.bayegani = N'" & sal_mali & "')")
             ' The account is filtered in the grid rather than in the query, so clearing the filter
             ' shows every account for the year.
-            grid.FilterString = "moi='" & _moi_name & "'"
+            grid.FilterString = "moi='" & Replace(_moi_name, "'", "''") & "'"
 
         Catch ex As Exception
 

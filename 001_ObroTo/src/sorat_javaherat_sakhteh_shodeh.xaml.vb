@@ -15,6 +15,7 @@ Public Class sorat_javaherat_sakhteh_shodeh
     Dim old_value As String
     Dim new_value As String
     Dim col_chang_name As String
+    Dim row_chang As Integer
     Dim _id As String
     Dim nerkh_old As Double = arzesh_roz_tala
 
@@ -104,8 +105,9 @@ Public Class sorat_javaherat_sakhteh_shodeh
 
         Try
 
-            old_value = e.OldValue.ToString
-            new_value = e.Value.ToString
+            old_value = Convert.ToString(e.OldValue)
+            new_value = Convert.ToString(e.Value)
+            row_chang = e.RowHandle
             col_chang_name = (e.Column.FieldName)
             save_chang()
         Catch ex As Exception
@@ -120,6 +122,8 @@ Public Class sorat_javaherat_sakhteh_shodeh
         End If
         If dasrasi_sabt_save(Uid, tarikh_roz) = False Then 'دسترسی ها 
             payam_msgbox("این امکان  برای شما تعریف نشده")
+            ' Only the saved columns are put back; the select tick is never saved and stays.
+            If col_chang_name = "frosh_kol" Or col_chang_name = "frosh_kol_ba_tala" Or col_chang_name = "sharh_kala_dar_in_kharid" Then bargasht_cell(grid, row_chang, col_chang_name, old_value)
             Exit Sub
         End If
         If col_chang_name = "frosh_kol" Then

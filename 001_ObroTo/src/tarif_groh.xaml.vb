@@ -187,6 +187,7 @@ Partial Public Class tarif_groh
 
         If dasrasi_user.dasrasi_sabt_save(Uid, tarikh_roz) = False Then
             payam_msgbox("این امکان برای شما تعریف نشده")
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
             Exit Sub
         End If
 
@@ -206,13 +207,12 @@ Partial Public Class tarif_groh
         + " where id_groh = " + __id
 
         Try
-            sqlExecute(sqL)
+            tak_Data(sqL)
         Catch ex As Exception
-            ' On a failed update the cell is put back to old_value, so the grid keeps showing what
-            ' is in the table.
+            ' On a failed update the cell is put back to old_value through its row (no second save),
+            ' so the grid keeps showing what is in the table.
             msgbox1(ex.Message, "پیام 5 سیستم", 0)
-            grid.SetCellValue(row_chang, col_chang_name, old_value)
-            grid.RefreshRow(row_chang)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
         End Try
         grid.RefreshRow(row_chang)
 
@@ -243,7 +243,7 @@ Partial Public Class tarif_groh
 
                 grid.ItemsSource = databasetable("select 	id_groh as id,name_groh as name,kod_markaz_hazineh, kod_mohasebeh_bimeh,kod_mohasebeh_maliat,kod_mohasebeh_ezafeh_kari,kod_mohasebeh_item_kamel,kar_code,kar_rate from hoghogh_groh").DefaultView
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(f_row - 1)
+                view.MoveFocusedRow(Math.Max(f_row - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
 
             Catch ex As Exception

@@ -291,7 +291,7 @@ Partial Public Class tarif_noe_bimeh
 
             grid.ItemsSource = databasetable("select 	*  from hoghogh_zarib_bimeh").DefaultView
             grid.SelectedItem = Nothing
-            view.MoveFocusedRow(row_index - 1)
+            view.MoveFocusedRow(Math.Max(row_index - 1, 0))
             grid.SelectItem(view.FocusedRowHandle)
 
 

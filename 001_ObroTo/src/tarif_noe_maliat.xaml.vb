@@ -140,7 +140,7 @@ Public Class tarif_noe_maliat
                 Dim ind As Integer = view.FocusedRowHandle
                 grid.ItemsSource = databasetable("select 	*  from hoghogh_zarib_maliat").DefaultView
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(ind - 1)
+                view.MoveFocusedRow(Math.Max(ind - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)

@@ -139,7 +139,7 @@ Public Class yaddasht
             Dim i As Integer = view.FocusedRowHandle
             grid.ItemsSource = databasetable("SELECT  dbo.yaddasht.id, dbo.yaddasht.kod, dbo.yaddasht.text, CAST(tarikh AS time(0)) AS saat, dbo.Fardate(dbo.yaddasht.tarikh) AS tarikh, dbo.ashkhas.name  FROM  dbo.yaddasht LEFT OUTER JOIN  dbo.ashkhas ON dbo.yaddasht.kod = dbo.ashkhas.id").DefaultView
             grid.SelectedItem = Nothing
-            view.MoveFocusedRow(i - 1)
+            view.MoveFocusedRow(Math.Max(i - 1, 0))
             grid.SelectItem(view.FocusedRowHandle)
         Catch ex As Exception
             msgbox1(ex.Message, "پیام6 سیستم", 0)
