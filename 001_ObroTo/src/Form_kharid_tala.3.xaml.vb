@@ -33,6 +33,7 @@ Partial Public Class form_kharid_tala
 
     Private Sub bargashtkharid()
         If sabt.ischecked = False Then msgbox1(" این کالا ثبت نشده است , در صورت تمایل  به برگشت خرید , شما میتواند رکورد را حذف کنید", "پیام سیستم", 0) : Exit Sub
+        If grid.CurrentItem Is Nothing Then Exit Sub
         If CStr(CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht").ToString) > "" Then
             If msgbox_hazf("این کالا در تاریخ " & CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht") & " برگشت شده است . آیا مایلید برگشتی آن لغو شود ؟", MessageBoxButton.YesNo, "حذف کالای برگشتی") = MessageBoxResult.Yes Then
                 Dim d As Object = "delete  hesab_asnad_auto where id_other='" & CType(grid.CurrentItem, System.Data.DataRowView)("id") & "' and noe=8  and tarikh='" & CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht") & "'"

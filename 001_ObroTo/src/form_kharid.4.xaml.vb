@@ -55,6 +55,7 @@ Partial Public Class form_kharid
         If sabt.ischecked = False Then
             msgbox1(" این کالا ثبت نشده است , در صورت تمایل  به برگشت خرید , شما میتواند رکورد را حذف کنید", "پیام سیستم", 0)
         Else
+            If Grid.CurrentItem Is Nothing Then Exit Sub
 
 
             ' A row that already has a return date offers to undo the return instead. Only an

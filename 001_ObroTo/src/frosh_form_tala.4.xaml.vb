@@ -110,6 +110,7 @@ nextt:
             Exit Sub
 
         End If
+        If grid.CurrentItem Is Nothing Then Exit Sub
 
         If CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht").ToString > "" Then
             If msgbox_hazf("این کالا در تاریخ " & CType(grid.CurrentItem, System.Data.DataRowView)("tarikh_bargasht") & " برگشت شده است . آیا مایلید برگشتی آن لغو شود ؟", 4, "لغو برگشت از فروش") = vbYes Then

@@ -40,6 +40,7 @@ Public Class sorat_motalebat_shenavar_tala
     End Sub
 
     Private Sub button_hazf_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles button_hazf.Click
+        If grid.CurrentItem Is Nothing Then Exit Sub
 
         ' Single quotes are doubled so the id stays inside one SQL string literal. The database
         ' row goes first; the grid row is then dropped only if the focused handle is valid.
@@ -64,7 +65,7 @@ Public Class sorat_motalebat_shenavar_tala
 
         ' PreviewKeyDown tunnels, so Delete reaches this handler before the focused child control
         ' handles the key.
-        If (e.Key = Key.Delete) Then
+        If (e.Key = Key.Delete AndAlso grid.CurrentItem IsNot Nothing) Then
 
 
             sqlExecute("delete hesab_aghsati where id='" & Replace(Convert.ToString(DirectCast(grid.CurrentItem, System.Data.DataRowView).Item("id")), "'", "''") & "'")

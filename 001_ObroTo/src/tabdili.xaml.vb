@@ -87,7 +87,7 @@ Public Class tabdili
 
     Private Sub view_PreviewKeyDown1(sender As Object, e As KeyEventArgs) Handles view.PreviewKeyDown
 
-        If e.Key = Key.Delete Then
+        If e.Key = Key.Delete AndAlso view.ActiveEditor Is Nothing Then
             del_record_MouseDown(Nothing, Nothing)
         End If
     End Sub
