@@ -231,6 +231,9 @@ Partial Public Class form_sakht_javaher
         Dim sql As String
         Dim kod_kala As String
         Dim kod_kharid As Integer
+        ' Type 30 rows left by a run that stopped on a failed piece are removed first, so a rerun
+        ' does not duplicate them.
+        sqlExecute("delete kharid  where   kod_noe_kharid =30  and  tarikh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text))
         For i = 0 To CInt(grid_kol.DataController.VisibleListSourceRowCount - 1)
             kod_kala = grid_kol.GetCellValue(i, "kod_javaher").ToString
             kod_kharid = CInt(grid_kol.GetCellValue(i, "kod_kharid"))
@@ -239,12 +242,12 @@ Partial Public Class form_sakht_javaher
             ' all four types.
             sql = "INSERT INTO dbo.kharid  (kod_noe_kharid,tarikh,shomareh_factor,barcode_froshandeh,barcode_kala,kod_anbardar ,kod_anbar,kod_kala,sharh_kala_dar_in_kharid,vazn,tedad,ayar_tala,standard_vazn,ojrat_ril,ojrat_darsad_tala,arzesh_kol,arzesh_roz_tala,kod_froshandeh,darsad_arzesh_amani,mojodi_aval_doreh,kharid_ba_tala,bayegani,kodjavaher) (SELECT  " & kod_kharid & " ,tarikh,shomareh_factor,kod_javaher,kod_javaher, kod_anbardar,max(kod_anbar),kod_javaher,'مدل ' as sharh, SUM( CONVERT(money,barcode_froshandeh)) AS vazn,1 AS tedad, MAX(ayar_tala) AS ayar_tala,SUM(standard_vazn) AS standard_vazn,SUM(case when kod_noe_kharid in(33,35)  then  ril else 0 end)  AS ojrat_ril,max(ojrat_darsad_tala) as ojrat_darsad_tala, sum(ril) as arzesh_kol, max(arzesh_roz_tala) as arzesh_roz_tala  ,max(kod_mekhrajkar) as kod_froshandeh,max(darsad_arzesh_amani) as darsad_arzesh_amani ,max(case when mojodi_aval_doreh='true' then 1 else 0 end) as mojodi_aval_doreh ,max(case when kharid_ba_tala='true' then 1 else 0 end) as kharid_ba_tala ,'" & sql_matn(sal_mali) & "' as bayegani,30 as kodjavaher FROM view_javaher()  where  kod_noe_kharid in(31,32,35,33) and kod_javaher='" & sql_matn(kod_kala) & "' and shomareh_factor='" & Convert.ToInt32(shomareh.Text) & "'  and tarikh='" & sql_matn(tarikh_persianDatePicker.text) & "' GROUP BY tarikh, shomareh_factor, kod_javaher,kod_anbar , kod_anbardar, name_javaher, isnull(id_kharid,0))"
             Try
-                sqlExecute(sql)
+                tak_Data(sql)
                 ' The new purchase row is located as the highest id in kharid.
                 Dim navar As String = tak_Data("(select max(id) from kharid )")
 
                 ' char(6) pads or cuts the id to six characters after the 'مدل ' prefix.
-                sqlExecute("update kharid set sharh_kala_dar_in_kharid='مدل '+convert (char(6),id)  where id=" + navar)
+                tak_Data("update kharid set sharh_kala_dar_in_kharid='مدل '+convert (char(6),id)  where id=" + navar)
                 ' Subtracts the gram weight of type 32 and 35 components from the piece. For
                 ' example, 10 summed minus 2 units at a factor of 0.2 gives 9.6. A unit with no
                 ' factor counts as grams.
@@ -255,21 +258,21 @@ Partial Public Class form_sakht_javaher
 " WHERE (dbo.javaher.bayegani = '" & sql_matn(sal_mali) & "') AND (dbo.javaher.tarikh = '" & sql_matn(tarikh_persianDatePicker.text) & "') AND " + _
 "(dbo.javaher.shomareh_factor = '" & Convert.ToInt32(shomareh.Text) & "') AND (dbo.javaher.kod_noe_kharid in (32,35))  ) a " + _
 "where kharid.id=" + navar + "  and   kharid.bayegani =a.bayegani and  kharid.kod_kala =a.kod_javaher and kharid.shomareh_factor =a.shomareh_factor  and kharid.kod_noe_kharid  ='30' "
-                sqlExecute(sql)
+                tak_Data(sql)
 
                 ' Links the components to the new purchase row; unposting clears this link again.
                 sql = "update  javaher  set id_kharid = " + navar + "   where kod_noe_kharid in(31,32,35,33) and kod_javaher='" & sql_matn(kod_kala) & "' and  tarikh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
-                sqlExecute(sql)
-                sqlExecute("exec dbo.sang_javaher_afzodan_sakht_javaher '" & sql_matn(kod_kala) & "'," & navar & "")
-                sqlExecute("exec dbo.update_arzesh_frosh_javaher_sakhteh_shodeh '" & sql_matn(kod_kala) & "','" & sql_matn(tarikh_persianDatePicker.text) & "','" & Convert.ToInt32(shomareh.Text) & "'")
+                tak_Data(sql)
+                tak_Data("exec dbo.sang_javaher_afzodan_sakht_javaher '" & sql_matn(kod_kala) & "'," & navar & "")
+                tak_Data("exec dbo.update_arzesh_frosh_javaher_sakhteh_shodeh '" & sql_matn(kod_kala) & "','" & sql_matn(tarikh_persianDatePicker.text) & "','" & Convert.ToInt32(shomareh.Text) & "'")
                 update_row()
             Catch ms As Exception
-                ' A failing piece is reported and the loop goes on with the next piece.
+                ' A failing piece is reported and stops the posting, so no component gets marked.
                 ms_payam(ms.Message & "    شماره 17 " & Name)
+                Exit Sub
             End Try
         Next
-        ' Every component on the invoice is marked posted, including those of a piece whose insert
-        ' failed.
+        ' Every component on the invoice is marked posted only when every piece above succeeded.
         sql = "update  javaher  set sabt ='True' where kod_noe_kharid in(31,32,35,33)  and tarikh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text)
         sqlExecute(sql)
         Try
@@ -285,7 +288,7 @@ Partial Public Class form_sakht_javaher
                 End If
 
                 sql = "exec dbo.update_asnad_kharid 2," & Convert.ToDouble(grid_kol.GetCellValue(i, "id_kharid")) & "," & mojodi
-                sqlExecute(sql)
+                tak_Data(sql)
             Next
         Catch ms As Exception
             ms_payam(ms.Message & "    شماره 18 " & Name)
