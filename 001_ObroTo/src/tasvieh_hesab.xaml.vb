@@ -193,7 +193,7 @@ Public Class tasvieh_hesab
             Dim ted_bed, ted_bes As Integer
             Dim bed, bes As Double
             bed = 0 : ted_bes = 0 : bes = 0 : ted_bed = 0
-            For i As Integer = 0 To grid.VisibleRowCount() - 1
+            For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
                 If grid.GetCellValue(i, "tasvieh") = 0 Then
                     If grid.GetCellValue(i, "noe") = 2 Then 'bed
                         ted_bed += 1
@@ -288,9 +288,9 @@ Public Class tasvieh_hesab
         ' The bulk action runs only when the dialog returns 6. The row count is read once. Marking
         ' a row only flips its tasvieh value, so row positions stay the same after each reload.
         If msgbox_eslah(" آیا مایلید تمام فاکتور ها تیک بزنید ؟ ", 6, "انتخاب همه فاکتورها") = 6 Then
-            For i As Integer = 0 To grid.VisibleRowCount() - 1
+            For i As Integer = 0 To grid.DataController.VisibleListSourceRowCount - 1
                 If grid.GetCellValue(i, "tasvieh") = 0 Then
-                    view.MoveFocusedRow(i)
+                    view.FocusedRowHandle = i
                     grid.SelectItem(view.FocusedRowHandle)
                     ' The handler reads only the focused row, not its arguments, so it can be
                     ' called with Nothing.
