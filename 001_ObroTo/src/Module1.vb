@@ -220,9 +220,9 @@ Module Module1
         Dim farvardin_kabise As New Class_date
         ' Mid(tarikh, 6, 5) assumes a four-digit year followed by "/". A "12/" end only arises in
         ' the same-year branch, so rebuilding with sal_mali keeps the year. Kabiseh 0 turns 12/30
-        ' into 12/29 and -1 turns 12/29 into 12/30.
+        ' into 12/29 and 1 turns 12/29 into 12/30.
         If farvardin_kabise.Kabiseh(sal_mali) = 0 And Mid(tarikh, 6, 5) = "12/30" Then tarikh = sal_mali & "/12/29"
-        If farvardin_kabise.Kabiseh(sal_mali) = -1 And Mid(tarikh, 6, 5) = "12/29" Then tarikh = sal_mali & "/12/30"
+        If farvardin_kabise.Kabiseh(sal_mali) = 1 And Mid(tarikh, 6, 5) = "12/29" Then tarikh = sal_mali & "/12/30"
         tarikh = tarikh
 
         Return tarikh
@@ -870,8 +870,9 @@ Module Module1
         shoroe_sal = sal1
         Dim farvardin_kabise As New Class_date
         ' This overwrites the shared sal_payan itself, so later readers see "12/29", not only
-        ' payan_sal.
+        ' payan_sal; a leap year turns it back into "12/30".
         If farvardin_kabise.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then sal_payan = "12/29"
+        If farvardin_kabise.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         ' This compares the dates as text. Any start after "01/01" means the fiscal year ends in
         ' the next calendar year: sal_mali 1402 with start "07/01" gives payan_sal "1403/" plus
         ' sal_payan. payansal_mali decides this from the end month instead.

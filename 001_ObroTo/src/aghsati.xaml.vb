@@ -301,14 +301,14 @@ Public Class aghsati
 
 
     Private Sub save_data()
-        Dim i As Integer
         Dim sql
-        For i = 0 To Me.grid1.VisibleRowCount - 1
-            ' Zero-amount rows are not stored.
-            If grid1.GetCellValue(i, "ril") <> 0 Then
+        ' Every row of the table is stored, also rows that a filter or the search panel hides.
+        For Each r As DataRow In CType(Me.grid1.ItemsSource, DataTable).Select()
+            ' Empty and zero-amount rows are not stored.
+            If Not IsDBNull(r("ril")) AndAlso r("ril") <> 0 Then
                 sql = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) " &
                       "VALUES ('" & sql_matn(Me._kod_ashkhas) &
-                      "','" & sql_matn(grid1.GetCellValue(i, "tarikh_sarresid")) & "','" & sql_matn(grid1.GetCellValue(i, "ril")) & "',0)"
+                      "','" & sql_matn(r("tarikh_sarresid")) & "','" & sql_matn(r("ril")) & "',0)"
                 takdata_execute_table.sqlExecute(sql)
             End If
 

@@ -306,12 +306,13 @@ Public Class aghsati_tala
         save_ok = True
     End Sub
     Private Sub save_data()
-        For i As Integer = 0 To grid1.VisibleRowCount - 1
-            ' Rows with a zero amount are skipped, so they do not survive a save.
-            If grid1.GetCellValue(i, "ril") <> 0 Then
+        ' Every row of the table is stored, also rows that a filter or the search panel hides.
+        For Each r As DataRow In CType(grid1.ItemsSource, DataTable).Select()
+            ' Rows with an empty or zero amount are skipped, so they do not survive a save.
+            If Not IsDBNull(r("ril")) AndAlso r("ril") <> 0 Then
                 Dim sql As Object
                 sql = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) VALUES ('" & Replace(_kod_ashkhas, "'", "''") & "','" & _
-                Replace(Convert.ToString(grid1.GetCellValue(i, "tarikh_sarresid")), "'", "''") & "','" & Replace(Convert.ToString(grid1.GetCellValue(i, "ril")), "'", "''") & "',1)"
+                Replace(Convert.ToString(r("tarikh_sarresid")), "'", "''") & "','" & Replace(Convert.ToString(r("ril")), "'", "''") & "',1)"
                 takdata_execute_table.sqlExecute(sql)
             End If
         Next

@@ -188,7 +188,7 @@ Public Class ashkhas_form_edari
                 grid.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.View_ashkhas_shahr")
 
                 grid.SelectedItem = Nothing
-                view.MoveFocusedRow(focused_index - 1)
+                view.MoveFocusedRow(Math.Max(focused_index - 1, 0))
                 grid.SelectItem(view.FocusedRowHandle)
             Catch ex As Exception
                 msgbox1(ex.Message, "پیام6 سیستم", 0)
@@ -297,11 +297,12 @@ Public Class ashkhas_form_edari
 
                     Dim pic As String = CurDir() & "\" & filename_pic & tedad_aks.ToString & ".png"
                     print_tool.PrintingSystem.ExportToImage(pic)
+                    Dim filename_exe As String = read_Write_IniFile("frosh", "telegram", "", False)
                     Try
-                        Dim filename_exe As String = read_Write_IniFile("frosh", "telegram", "", False)
 
                         Dim bmp As New Media.Imaging.BitmapImage()
                         bmp.BeginInit()
+                        bmp.CacheOption = Media.Imaging.BitmapCacheOption.OnLoad
                         bmp.UriSource = New Uri(pic)
                         bmp.EndInit()
                         Clipboard.SetImage(bmp)
@@ -320,7 +321,10 @@ Public Class ashkhas_form_edari
                         p.StartInfo.FileName = file__
                         p.Start()
                     Catch ex As Exception
-
+                        If InStr(filename_exe, "***") = 0 Then
+                            read_Write_IniFile("frosh", "telegram", "", True)
+                        End If
+                        payam_msgbox(ex.Message)
                     End Try
                     Exit Sub
                 End If

@@ -299,12 +299,13 @@ Partial Public Class bors
         Try
             Dim b As New System.Windows.Media.Imaging.BitmapImage()
             b.BeginInit()
+            b.CacheOption = System.Windows.Media.Imaging.BitmapCacheOption.OnLoad
             b.UriSource = New System.Uri(strJPGFile)
             b.EndInit()
             Clipboard.SetImage(b)
             ' tel holds "folder***exe". For "C:\T\a.exe***a.exe", dirapp is "C:\T\a.exe" and
-            ' appname is "a.exe". Without "***", InStr returns 0, Left throws, and the Catch ends
-            ' the click silently.
+            ' appname is "a.exe". Without "***", InStr returns 0, Left throws, and the Catch clears
+            ' the stored entry and shows the error.
             Dim dirapp As String = Left(tel, InStr(tel, "***") - 1)
             Dim appname As String = Right(tel, Len(tel) - (Len(dirapp) + 3))
             If appname.ToString = "" Then
@@ -320,7 +321,10 @@ Partial Public Class bors
             proc.StartInfo.FileName = appname
             proc.Start()
         Catch ex As Exception
-
+            If InStr(tel, "***") = 0 Then
+                read_Write_IniFile("frosh", "telegram", "", True)
+            End If
+            payam_msgbox(ex.Message)
         End Try
 
     End Sub

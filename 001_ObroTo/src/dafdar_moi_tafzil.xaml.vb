@@ -773,6 +773,9 @@ Public Class dafdar_moi_tafzil
         Dim str As String = "update acc_user set user_sal_change='" & sal_mali & "'    where  id ='" & id_user & "'"
         takdata_execute_table.sqlExecute(str)
         shoroe_sal = CStr(sal_mali) & "/" & sal_shoroe
+        Dim k As New Class_date
+        If k.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then sal_payan = "12/29"
+        If k.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         If sal_shoroe > "01/01" Then
             payan_sal = CStr(sal_mali + 1) & "/" & sal_payan
         Else
@@ -806,6 +809,7 @@ Public Class dafdar_moi_tafzil
 
         Dim k As New Class_date
         If k.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then sal_payan = "12/29"
+        If k.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         If sal_shoroe > "01/01" Then
             payan_sal = CStr(sal_mali + 1) & "/" & sal_payan
         Else

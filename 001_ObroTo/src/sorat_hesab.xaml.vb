@@ -547,6 +547,7 @@ Public Class sorat_hesab
         If mdate.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
         End If
+        If mdate.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         If sal_shoroe > "01/01" Then
             payan_sal = (sal_mali + 1) & "/" & sal_payan
         Else
@@ -574,6 +575,7 @@ Public Class sorat_hesab
         If mdate.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
         End If
+        If mdate.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
 
         If sal_shoroe > "01/01" Then
             payan_sal = (sal_mali + 1) & "/" & sal_payan

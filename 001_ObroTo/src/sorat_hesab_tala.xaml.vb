@@ -394,6 +394,7 @@ Public Class sorat_hesab_tala
                 printtali.PrintingSystem.Document.AutoFitToPagesWidth = 1
                 printtali.ShowRibbonPreviewDialog()
             End Using
+            If report.XrPictureBox1.Image IsNot Nothing Then report.XrPictureBox1.Image.Dispose()
 
 
         Catch ex As Exception
@@ -545,6 +546,7 @@ Public Class sorat_hesab_tala
                 printtali.Report.CreateDocument(False)
                 printtali.PrintingSystem.ExportToXls(temp_path)
             End Using
+            If report.XrPictureBox1.Image IsNot Nothing Then report.XrPictureBox1.Image.Dispose()
 
             Send_Email(comboashkhas.value_combo, " حساب  صورت جناب : " & comboashkhas.Text, "با عرض سلام - صورت حساب شما  به پیوست تقدیم میگردد   با تشکر  : " & name_sherkat, temp_path)
 
@@ -688,6 +690,7 @@ Public Class sorat_hesab_tala
             sal_payan = "12/29"
 
         End If
+        If date_pic.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         ' String comparison of "mm/dd". A year starting after 01/01 ends in the next year.
         ' Example: start "07/01" with year 1400 gives 1400/07/01, and the end falls in 1401.
         If sal_shoroe > "01/01" Then
@@ -721,6 +724,7 @@ Public Class sorat_hesab_tala
         If date_pic.Kabiseh(sal_mali) = 0 And sal_payan = "12/30" Then
             sal_payan = "12/29"
         End If
+        If date_pic.Kabiseh(sal_mali) = 1 And sal_payan = "12/29" Then sal_payan = "12/30"
         If sal_shoroe > "01/01" Then
             payan_sal = sal_mali + 1 & "/" & sal_payan
         Else

@@ -93,7 +93,12 @@ Public Class vrod_tahadat_tala
                 exec = "INSERT INTO hesab_aghsati (kod_kharidar, tarikh_sarresid, ril,noe_ghest) " _
                      & "VALUES ('" & Replace(r("kod_kharidar") & "", "'", "''") & "','" & Replace(r("tarikh_sarresid") & "", "'", "''") & "','" & Replace(r("ril") & "", "'", "''") & "',3)"
 
-                sqlExecute(exec)
+                ' tak_Data lets an error through (sqlExecute hides it), so a row not written is shown.
+                Try
+                    tak_Data(exec)
+                Catch ex As Exception
+                    payam_msgbox(ex.Message)
+                End Try
             End If
         Next
     End Sub
