@@ -11,6 +11,20 @@ Public Class FiscalYearTests
         Assert.False(ObroTo.controlha.kontrol_tarikh_salmali("1403/07/01"))
     End Sub
 
+    ' Changing the fiscal year (F7, the system screen) runs taein_sal again: after a common year
+    ' narrowed the year end to Esfand 29, a leap year ends on Esfand 30 again.
+    <Fact>
+    Public Sub leap_year_ends_on_esfand_30_after_a_common_year()
+        ObroTo.Module_dadeha.sal_shoroe = "01/01"
+        ObroTo.Module_dadeha.sal_payan = "12/30"
+        ObroTo.Module_dadeha.sal_mali = 1402
+        ObroTo.Module1.taein_sal()
+        Assert.Equal("1402/12/29", ObroTo.Module_dadeha.payan_sal)
+        ObroTo.Module_dadeha.sal_mali = 1403
+        ObroTo.Module1.taein_sal()
+        Assert.Equal("1403/12/30", ObroTo.Module_dadeha.payan_sal)
+    End Sub
+
     ' A receipt's date is checked by ok_tarikh before it is saved (frosh_form, frosh_restoran.5).
     <Fact>
     Public Sub date_check_follows_the_solar_calendar()
