@@ -321,10 +321,7 @@ Public Class ashkhas_form_edari
                         p.StartInfo.FileName = file__
                         p.Start()
                     Catch ex As Exception
-                        If InStr(filename_exe, "***") = 0 Then
-                            read_Write_IniFile("frosh", "telegram", "", True)
-                        End If
-                        payam_msgbox(ex.Message)
+                        khata_telegram(filename_exe, ex)
                     End Try
                     Exit Sub
                 End If

@@ -321,10 +321,7 @@ Partial Public Class bors
             proc.StartInfo.FileName = appname
             proc.Start()
         Catch ex As Exception
-            If InStr(tel, "***") = 0 Then
-                read_Write_IniFile("frosh", "telegram", "", True)
-            End If
-            payam_msgbox(ex.Message)
+            khata_telegram(tel, ex)
         End Try
 
     End Sub

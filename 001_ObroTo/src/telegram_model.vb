@@ -128,10 +128,7 @@ Module telegram_model
 
             P.Start()
         Catch ex As Exception
-            If InStr(telegram, "***") = 0 Then
-                read_Write_IniFile("frosh", "telegram", "", True)
-            End If
-            payam_msgbox(ex.Message)
+            khata_telegram(telegram, ex)
         End Try
 
     End Sub
@@ -140,6 +137,14 @@ Module telegram_model
     ''' Exports the report as HTML and puts the file itself, not its text, on the clipboard as a
     ''' file drop list. Then it starts Telegram the same way telegram_safheh does.
     ''' </summary>
+    ''' <summary>
+    ''' Shows why Telegram did not start; a stored setting without "***" (folder***exe) is cleared.
+    ''' </summary>
+    Sub khata_telegram(ByVal telegram As String, ByVal ex As Exception)
+        If InStr(telegram, "***") = 0 Then read_Write_IniFile("frosh", "telegram", "", True)
+        payam_msgbox(ex.Message)
+    End Sub
+
     Sub telegram_html(ByVal report As DevExpress.XtraReports.UI.XtraReport)
         ' Reset on entry, whatever the outcome below.
         ersal_to_telegram = False
@@ -225,10 +230,7 @@ Module telegram_model
 
             P.Start()
         Catch ex As Exception
-            If InStr(telegram, "***") = 0 Then
-                read_Write_IniFile("frosh", "telegram", "", True)
-            End If
-            payam_msgbox(ex.Message)
+            khata_telegram(telegram, ex)
         End Try
 
     End Sub
