@@ -9,7 +9,7 @@ Public Class SystemScreenTests
     ' before the check, and the main menu, which always opens.
     <Fact>
     Public Sub every_screen_that_view_form_select_checks_has_a_seeded_access_row()
-        Dim code = File.ReadAllText(Path.Combine(XamlResourceTests.RepoRoot(), "001_ObroTo", "src", "Sharik_MainWindows.3.xaml.vb"))
+        Dim code = File.ReadAllText(Path.Combine(XamlResourceTests.RepoRoot(), "001_ObroTo", "src", "Sharik_MainWindows.view_form_select.xaml.vb"))
         Dim start = code.IndexOf("Private Sub view_form_select(")
         Dim check = code.IndexOf("dasrasi_user.dasrasi_user_form_loaded(name_dasrasi)", start)
         Dim body = code.Substring(start, code.IndexOf("End Sub", check) - start)

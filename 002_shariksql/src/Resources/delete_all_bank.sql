@@ -1,4 +1,4 @@
--- Wipe all data of every fiscal year (Sharik_MainWindows.5, delete_all_record, behind the super-user password).
+-- Wipe all data of every fiscal year (Sharik_MainWindows.keydown, delete_all_record, behind the super-user password).
 -- The caller splits the text at lines reading GO and runs each batch on its own.
 -- Documents, vouchers, payroll and the work tables go; the settings (options), users and permissions,
 -- the chart of accounts, detail accounts, persons, items and reference tables stay.
