@@ -1,4 +1,4 @@
--- Import items from an Excel workbook (Kala.2, image_insert_excel). The caller replaces C:\temp\kala.xlsx with
+-- Import items from an Excel workbook (kala_table, image_insert_excel). The caller replaces C:\temp\kala.xlsx with
 -- the chosen file and runs the text after dastrasi_mdb_file, as one batch.
 -- Sheet kala, first row = column names: name (required), kod, groh, dasteh, vahed, ril (numbers of the
 -- system's coding). Names already in the item list are skipped. An item without kod gets the next number
