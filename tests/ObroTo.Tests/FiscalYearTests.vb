@@ -25,7 +25,7 @@ Public Class FiscalYearTests
         Assert.Equal("1403/12/30", ObroTo.Module_dadeha.payan_sal)
     End Sub
 
-    ' A receipt's date is checked by ok_tarikh before it is saved (frosh_form, frosh_restoran.5).
+    ' A receipt's date is checked by ok_tarikh before it is saved (frosh_form, frosh_restoran.daryaft).
     <Fact>
     Public Sub date_check_follows_the_solar_calendar()
         Assert.True(ObroTo.Module_dataclass.ok_tarikh("1408/12/30"))
