@@ -44,11 +44,11 @@ Partial Public Class MainViewPage
 
     Friend WithEvents Tite_401 As DevExpress.Xpf.LayoutControl.Tile
 
-    Friend WithEvents gozaresh_jameh As DevExpress.Xpf.Core.FrameworkElements
+    Friend WithEvents gozaresh_jameh As System.Windows.FrameworkElement
 
     Friend WithEvents Tite_4011 As DevExpress.Xpf.LayoutControl.Tile
 
-    Friend WithEvents gozaresh_jameh_frosh As DevExpress.Xpf.Core.FrameworkElements
+    Friend WithEvents gozaresh_jameh_frosh As System.Windows.FrameworkElement
 
     Friend WithEvents Tite_423 As DevExpress.Xpf.LayoutControl.Tile
 

@@ -1,6 +1,6 @@
 Partial Public Class MainViewPage
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents Framework_alarm As DevExpress.Xpf.Core.FrameworkElements
+    Friend WithEvents Framework_alarm As System.Windows.FrameworkElement
 
 End Class

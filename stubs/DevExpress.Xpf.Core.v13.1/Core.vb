@@ -192,10 +192,5 @@ Namespace DevExpress.Xpf.Core
         Sub SetProgressState(isIndeterminate As Boolean)
     End Interface
 
-    ''' A plain container of framework elements laid out one after another.
-    Public Class FrameworkElements
-        Inherits StackPanel
-    End Class
-
 End Namespace
 
