@@ -6,7 +6,7 @@ Partial Public Class Sharik_MainWindows
 #Region "xaml"
     ''' <summary>
     ''' Sharik_MainWindows.xaml has no x:Class: the fields are declared in the designer file and in
-    ''' Sharik_Main.xaml.vb, and the designer's InitializeComponent loads the markup. When it is
+    ''' Sharik_MainWindows.menu_fields.xaml.vb, and the designer's InitializeComponent loads the markup. When it is
     ''' loaded (Initialized), each field takes the element of its x:Name and the menu items and
     ''' side images get the handlers the markup cannot name.
     ''' </summary>
