@@ -53,14 +53,14 @@ Partial Public Class MainViewPage
     ''' <summary>
     ''' The tile-choice window closed: the tiles follow what it saved.
     ''' </summary>
-    Private Sub kp(sender As Object, e As RoutedEventArgs)
+    Private Sub bastan_entekhab_titr(sender As Object, e As RoutedEventArgs)
         titr_remove_insert()
     End Sub
 
     ''' <summary>
     ''' "All" in the tile-choice window: Window_titl saves every entry, the tiles follow at once.
     ''' </summary>
-    Private Sub kq(sender As Object, e As RoutedEventArgs)
+    Private Sub entekhab_kol_titr(sender As Object, e As RoutedEventArgs)
         titr_remove_insert()
     End Sub
 

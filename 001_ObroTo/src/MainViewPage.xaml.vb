@@ -344,8 +344,8 @@ Partial Public Class MainViewPage
             End If
 
             Dim winn As New Window_titl
-            AddHandler winn.Unloaded, AddressOf kp
-            AddHandler winn.chek_kol.Click, AddressOf kq
+            AddHandler winn.Unloaded, AddressOf bastan_entekhab_titr
+            AddHandler winn.chek_kol.Click, AddressOf entekhab_kol_titr
 
             Dim ghi As Integer = layoutItems_ha.Children.Count
             Dim matkol1(ghi, 2)
