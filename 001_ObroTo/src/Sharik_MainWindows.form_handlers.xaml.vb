@@ -192,8 +192,8 @@ Partial Public Class Sharik_MainWindows
     ''' <summary>
     ''' A screen left the frame: its content is dropped so it does not stay alive behind the menu.
     ''' </summary>
-    Private Sub fg(sender As Object, e As RoutedEventArgs)
-        RemoveHandler CType(sender, UserControl).Unloaded, AddressOf fg
+    Private Sub pak_hafezeh_form(sender As Object, e As RoutedEventArgs)
+        RemoveHandler CType(sender, UserControl).Unloaded, AddressOf pak_hafezeh_form
         If _main_form.Content Is sender Then Exit Sub
         Dim j1 As New clear_memory.clsMemory
         j1 = Nothing

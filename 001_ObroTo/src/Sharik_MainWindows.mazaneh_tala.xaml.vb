@@ -47,9 +47,9 @@ Partial Public Class Sharik_MainWindows
                     start_page = False
                     _main_form.Visibility = Windows.Visibility.Hidden
                 Else
-                    ' A handler is attached on each call, so fg runs when this form is unloaded
+                    ' A handler is attached on each call, so pak_hafezeh_form runs when this form is unloaded
                     ' from the frame.
-                    AddHandler form_loading.Unloaded, AddressOf fg
+                    AddHandler form_loading.Unloaded, AddressOf pak_hafezeh_form
 
                     ' The menu frame is hidden and the chosen form replaces the content of
                     ' _main_form.
