@@ -69,29 +69,29 @@ Partial Public Class amval_ghabz
     End Sub
 
     ' The party box's selection changed: show that party's address, phone and note icon.
-    Private Sub fk(sender As Object, e As System.Windows.RoutedEventArgs)
+    Private Sub namayesh_etelaat_ashkhas(sender As Object, e As System.Windows.RoutedEventArgs)
         ashkhas_SelectedIndexChanged()
     End Sub
 
     ' The item card opened from the grid is closed: this slip comes back.
-    Private Sub fl(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub exit_kart_anbar(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         namayesh_menu_asli()
     End Sub
 
     ' The deleted-sales screen (F8) is closed: this slip comes back, then the deleted and edited
     ' rows may be cleared.
-    Private Sub fm(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub exit_frosh_del(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         namayesh_menu_asli()
         frosh_hazf_eslah_shodehha()
     End Sub
 
     ' Double click in the price tab's grid: its price goes to fi.
-    Private Sub fn(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub taein_nerkh_entekhabi(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         taein_nerkh_kala()
     End Sub
 
     ' A past sale clicked in the price tab: that slip is opened.
-    Private Sub fo(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub namayesh_faktor_entekhabi(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         fakor_entekhab()
     End Sub
 

@@ -22,7 +22,7 @@ Partial Public Class amval_ghabz
             If dasrasi_user.dasrasi_user_form_loaded(kart_anbar.Uid) = False Then
                 Exit Sub
             End If
-            AddHandler kart_anbar.image_exit.MouseDown, AddressOf fl
+            AddHandler kart_anbar.image_exit.MouseDown, AddressOf exit_kart_anbar
             Me.Content = kart_anbar
         Catch ex As Exception
         End Try
@@ -71,7 +71,7 @@ Partial Public Class amval_ghabz
                 Exit Sub
 
             End If
-            AddHandler frosh_pak_konam.image_exit.MouseDown, AddressOf fm
+            AddHandler frosh_pak_konam.image_exit.MouseDown, AddressOf exit_frosh_del
             Me.Content = frosh_pak_konam
         End If
     End Sub

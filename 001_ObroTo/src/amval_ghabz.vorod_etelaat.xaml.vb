@@ -103,8 +103,8 @@ Partial Public Class amval_ghabz
             If e.NewSelectedIndex = 0 Then dayaft_shodeh()
             If e.NewSelectedIndex = 1 Then
                 ff2 = New frosh_kala With {.kod_ashkhas = comboashkhas.value_combo, .kod_kala = combokala.value_combo, .tarikh = tarikh_persianDatePicker.text}
-                AddHandler ff2.grid.MouseDoubleClick, AddressOf fn
-                AddHandler ff2.stack_nerkh_ha.MouseDown, AddressOf fo
+                AddHandler ff2.grid.MouseDoubleClick, AddressOf taein_nerkh_entekhabi
+                AddHandler ff2.stack_nerkh_ha.MouseDown, AddressOf namayesh_faktor_entekhabi
                 tab_2.Content = ff2
             End If
             If e.NewSelectedIndex = 2 Then
@@ -137,7 +137,7 @@ Partial Public Class amval_ghabz
         faktor_moshakhas()
 
     End Sub
-    Private Sub frosh_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub amval_ghabz_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then faktor_badi() : Exit Sub
             If e.Key = Key.Right Then faktor_ghabli() : Exit Sub
@@ -228,7 +228,7 @@ Partial Public Class amval_ghabz
 
 
     End Sub
-    Private Sub frosh_form_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+    Private Sub amval_ghabz_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         ClearControls(Me)
         Me._Content = Nothing
         ff2 = Nothing

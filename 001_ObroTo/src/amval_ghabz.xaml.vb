@@ -129,7 +129,7 @@ Partial Public Class amval_ghabz
             ' Newest lines, by id, are listed first.
             CType(fild_id, DevExpress.Xpf.Grid.ColumnBase).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
             group_tedad.Visibility = Visibility.Visible
-            AddHandler comboashkhas.SelectedIndexChanged, AddressOf fk
+            AddHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
             tedad.Mask = "n0"
 
             ' Both isnull calls are needed: the outer one covers an empty options table, the inner
@@ -173,7 +173,7 @@ Partial Public Class amval_ghabz
     Private old_name As String
 
     Private Grid_SelectedI_temChanged As Boolean
-    Private Sub form_kharid_javaher_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
+    Private Sub amval_ghabz_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
 
         ' GotFocus bubbles up from child controls. This refresh from arzesh_roz_tala therefore
         ' runs whenever focus moves inside the page, and it replaces the "1" set at load and
