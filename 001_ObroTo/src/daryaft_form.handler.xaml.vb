@@ -7,7 +7,7 @@ Partial Public Class daryaft_form
     ''' The payment screen opened from label_ril (return of an overpayment) was unloaded: the
     ''' invoices' balances have changed, so the invoice list is rebuilt.
     ''' </summary>
-    Private Sub gm(sender As Object, e As RoutedEventArgs)
+    Private Sub exit_pardakht(sender As Object, e As RoutedEventArgs)
         Unloaded_pardakht()
     End Sub
 
@@ -15,7 +15,7 @@ Partial Public Class daryaft_form
     ''' A receipt was chosen in the list of receipts (shomareh_kharid_frosh, noe 3): it has set
     ''' shomareh_factor_daryaft and tarikh_factor_daryaft, and the screen shows that receipt.
     ''' </summary>
-    Private Sub gn()
+    Private Sub namayesh_faktor_entekhabi()
         faktor_moshakhas()
     End Sub
 
@@ -42,16 +42,16 @@ Partial Public Class daryaft_form
     ''' The edit window of one grid cell (eslah_kharid_frosh) for the receipt shown: when it
     ''' closes, the receipt is read again and the row that was edited gets the focus back.
     ''' </summary>
-    Private Class i
+    Private Class eslah_ok_closure
         ''' <summary>The receipt screen.</summary>
-        Public ms As daryaft_form
+        Public form As daryaft_form
         ''' <summary>The focused row handle when the edit began.</summary>
-        Public mr As Integer
+        Public focused_row As Integer
 
-        Public Sub mt()
-            ms.tarikh_shomareh_old = ""
-            ms.namayesh_factor()
-            ms.view.FocusedRowHandle = mr
+        Public Sub namayesh_mojadad()
+            form.tarikh_shomareh_old = ""
+            form.namayesh_factor()
+            form.view.FocusedRowHandle = focused_row
         End Sub
     End Class
 

@@ -319,7 +319,7 @@ Partial Public Class daryaft_form
                 pardakht_form1.ril1.Text = -Convert.ToDouble(label_ril.Text).ToString
                 pardakht_form1.ril2.Text = -Convert.ToDouble(label_ril.Text).ToString
                 pardakht_form1.ril3.Text = -Convert.ToDouble(label_ril.Text).ToString
-                AddHandler pardakht_form1.Unloaded, AddressOf gm
+                AddHandler pardakht_form1.Unloaded, AddressOf exit_pardakht
                 win_nemoneh1.user_control = pardakht_form1
 
             End If

@@ -97,7 +97,7 @@ Partial Public Class daryaft_form
 
     End Sub
 
-    Private Sub label_shomareh_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
         ' An empty number is sent as 0 so CInt does not fail. Any other non-numeric text still
         ' throws here, because this handler has no Try.
         If shomareh.Text = "" Then
@@ -105,9 +105,9 @@ Partial Public Class daryaft_form
         End If
         Dim mon1 As New shomareh_kharid_frosh(3, CInt(shomareh.Text), tarikh_persianDatePicker.text)
 
-        ' gn is attached before ShowDialog so a choice made in the dialog is handled before
+        ' namayesh_faktor_entekhabi is attached before ShowDialog so a choice made in the dialog is handled before
         ' faktor_moshakhas runs once it closes.
-        AddHandler mon1.entekhab_Event, AddressOf gn
+        AddHandler mon1.entekhab_Event, AddressOf namayesh_faktor_entekhabi
 
         mon1.ShowDialog()
         faktor_moshakhas()

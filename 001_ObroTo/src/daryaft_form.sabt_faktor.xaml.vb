@@ -130,8 +130,8 @@ Partial Public Class daryaft_form
 
     Private Sub grid_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles grid.MouseDoubleClick
         Try
-            Dim ii As New i
-            ii.ms = Me
+            Dim ii As New eslah_ok_closure
+            ii.form = Me
             ' Rows of a posted receipt can't be edited. It must be unposted first.
             If sabt.ischecked = True Then
                 payam_msgbox("برای اصلاح بایستی فاکتور را از ثبت خارج نماپید ")
@@ -157,7 +157,7 @@ Partial Public Class daryaft_form
             If grid.CurrentColumn.FieldType.Name = "String" Then noe = 1
 
 
-            ii.mr = view.FocusedRowHandle
+            ii.focused_row = view.FocusedRowHandle
             ' A description containing an asterisk marks a receipt taken from a sales invoice.
             ' Such rows are not editable.
             If InStr(grid.CurrentItem("sharh"), "*") > 0 Then
@@ -171,9 +171,9 @@ Partial Public Class daryaft_form
             End If
 
             Dim w As New eslah_kharid_frosh(sharh_row, field_name, old_value, new_value, 8, id_row, noe)
-            ' ii.mt runs when the edit window confirms. ii.ms and ii.mr hold the form and the
+            ' ii.namayesh_mojadad runs when the edit window confirms. ii.form and ii.focused_row hold the form and the
             ' focused row handle for it.
-            AddHandler w.okEvent, AddressOf ii.mt
+            AddHandler w.okEvent, AddressOf ii.namayesh_mojadad
         Catch ex As Exception
             Exit Sub
         End Try
