@@ -24,7 +24,7 @@ Partial Public Class form_kharid
                 my_Content = Content
                 Dim aaa = New form_kart_anbar_riz()
                 If dasrasi_user.dasrasi_user_form_loaded(aaa.Uid) = False Then Exit Sub
-                AddHandler aaa.image_exit.MouseDown, AddressOf next1
+                AddHandler aaa.image_exit.MouseDown, AddressOf exit_kart_anbar
                 Content = aaa
             ElseIf Not grid.CurrentColumn.FieldName = "name" Then
                 If sabt.ischecked = True Then payam_msgbox("برای اصلاح بایستی فاکتور را از ثبت خارج نماپید ") : Exit Sub

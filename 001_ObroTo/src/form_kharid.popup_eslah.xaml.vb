@@ -6,8 +6,9 @@ Imports DevExpress.Xpf.Editors
 
 ''' <summary>
 ''' Handlers of the purchase screen whose bodies were missing: the lambda targets of the other
-''' pieces (jq, next1, eslah_born_roo_ce, set_tedad_ezafat_kosorat_New_line, tarikh_chang_kharid),
-''' the edit popup of a grid row (popup_eslah) and the events of the entry boxes.
+''' pieces (namayesh_etelaat_ashkhas, exit_kart_anbar, eslah_born_roo_ce,
+''' set_tedad_ezafat_kosorat_New_line, tarikh_chang_kharid), the edit popup of a grid row
+''' (popup_eslah) and the events of the entry boxes.
 ''' </summary>
 Partial Public Class form_kharid
     Inherits System.Windows.Controls.UserControl
@@ -17,12 +18,12 @@ Partial Public Class form_kharid
 
 #Region "lambda targets"
     ''' <summary>comboashkhas.SelectedIndexChanged (wired in page_Loaded): refreshes the supplier's details.</summary>
-    Private Sub jq(sender As Object, e As RoutedEventArgs)
+    Private Sub namayesh_etelaat_ashkhas(sender As Object, e As RoutedEventArgs)
         ashkhas_SelectedIndexChanged()
     End Sub
 
     ''' <summary>image_exit of the stock card opened from the grid: puts the invoice back on screen.</summary>
-    Private Sub next1(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_kart_anbar(sender As Object, e As MouseButtonEventArgs)
         namayesh_menu_asli()
         grid_update()
     End Sub
@@ -295,7 +296,7 @@ Partial Public Class form_kharid
         del_record_Click(Nothing, Nothing)
     End Sub
 
-    ''' <summary>Stock card of the row's item (form_kart_anbar_riz); its exit comes back through next1.</summary>
+    ''' <summary>Stock card of the row's item (form_kart_anbar_riz); its exit comes back through exit_kart_anbar.</summary>
     Private Sub image_kart_anbar_MouseDown(sender As Object, e As MouseButtonEventArgs)
         bastan_popup()
         Dim row As DataRowView = TryCast(grid.CurrentItem, DataRowView)
@@ -306,7 +307,7 @@ Partial Public Class form_kharid
         Dim kart = New form_kart_anbar_riz()
         If dasrasi_user.dasrasi_user_form_loaded(kart.Uid) = False Then Exit Sub
         my_Content = Content
-        AddHandler kart.image_exit.MouseDown, AddressOf next1
+        AddHandler kart.image_exit.MouseDown, AddressOf exit_kart_anbar
         Content = kart
     End Sub
 #End Region

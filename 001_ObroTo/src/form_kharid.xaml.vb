@@ -167,8 +167,8 @@ Partial Public Class form_kharid
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
 
 
-        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf jq
-        AddHandler comboashkhas.SelectedIndexChanged, AddressOf jq
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
+        AddHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
 
         image_frosh.Visibility = Windows.Visibility.Collapsed
         image_porsant.Visibility = Windows.Visibility.Collapsed
@@ -233,7 +233,7 @@ Partial Public Class form_kharid
 
 #End Region
 
-    Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub form_kharid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         ' When tedad is in state 2, Return is deliberately not turned into Tab.
         If tedad.num_focus = 2 Then
