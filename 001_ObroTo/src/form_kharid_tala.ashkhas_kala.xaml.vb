@@ -45,7 +45,7 @@ Partial Public Class form_kharid_tala
             a1.kod_ashkhas = comboashkhas.value_combo
             a1.kod_kala = combokala.value_combo
             a1.tarikh = tarikh_persianDatePicker.text
-            AddHandler a1.grid.MouseDoubleClick, AddressOf ostad
+            AddHandler a1.grid.MouseDoubleClick, AddressOf namayesh_faktor_entekhabi
             Me.tab_2.Content = a1
         End If
         If e.NewSelectedIndex = 2 Then

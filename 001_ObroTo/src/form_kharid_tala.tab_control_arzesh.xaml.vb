@@ -428,8 +428,8 @@ Partial Public Class form_kharid_tala
             ' name, or any failure above, falls through to the stock-card form.
             If grid.CurrentColumn.FieldName <> "name" Then
 
-                Dim j As New an
-                j.qn = Me
+                Dim j As New eslah_ok_closure
+                j.form = Me
 
                 ' ثبت فاکتور موقت
                 If sabt.ischecked Then
@@ -452,9 +452,9 @@ Partial Public Class form_kharid_tala
                 Dim id As Object = CType(grid.CurrentItem, DataRowView).Item("id")
                 Dim name As Object = CType(grid.CurrentItem, DataRowView).Item("name")
 
-                j.qm = CType(view, TableView).FocusedRowHandle
+                j.focused_row = CType(view, TableView).FocusedRowHandle
                 Dim t As New eslah_kharid_frosh(name, tit, cap, val1, 1, id, 0)
-                AddHandler t.okEvent, AddressOf j.qo
+                AddHandler t.okEvent, AddressOf j.namayesh_mojadad
                 Exit Sub
             End If
 
@@ -467,7 +467,7 @@ Partial Public Class form_kharid_tala
         my_Content = Me.Content
         Dim kh As New form_kart_anbar()
         If Not dasrasi_user.dasrasi_user_form_loaded(kh.Uid) Then Exit Sub
-        AddHandler kh.image_exit.MouseDown, AddressOf jy
+        AddHandler kh.image_exit.MouseDown, AddressOf exit_kart_anbar
         Me.Content = kh
 
     End Sub
