@@ -72,7 +72,7 @@ Partial Public Class form_sakht_javaher
         atf_textBox.Focus()
     End Sub
 
-    Private Sub afzodan2_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan1.Click, afzodan1.DragEnter
+    Private Sub afzodan1_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan1.Click, afzodan1.DragEnter
         If kontrol_tarikh_salmali(tarikh_persianDatePicker.text) = False Then
             msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 0)
             tarikh_persianDatePicker.Focus()
@@ -83,7 +83,7 @@ Partial Public Class form_sakht_javaher
         atf_textBox.Focus()
     End Sub
 
-    Private Sub afzodan3_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan2.Click, afzodan2.DragEnter
+    Private Sub afzodan2_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles afzodan2.Click, afzodan2.DragEnter
         If kontrol_tarikh_salmali(tarikh_persianDatePicker.text) = False Then
             msgbox1("تاریخ فوق در محدوده سال مالی  " & shoroe_sal & " تا " & payan_sal & "  نمی باشد", "پیام سیستم", 0)
             tarikh_persianDatePicker.Focus()

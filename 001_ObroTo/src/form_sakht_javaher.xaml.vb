@@ -166,7 +166,7 @@ Partial Public Class form_sakht_javaher
         Dim form1 As New form_kart_anbar
         ' Without access to the stock card the screen stays as it is.
         If dasrasi_user_form_loaded(form1.Uid) = False Then Exit Sub
-        AddHandler form1.image_exit.MouseDown, AddressOf kc
+        AddHandler form1.image_exit.MouseDown, AddressOf exit_kart_anbar_grid_joz
         Me.Content = form1
     End Sub
     Private Sub grid_1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid_kol.MouseDoubleClick
@@ -181,7 +181,7 @@ Partial Public Class form_sakht_javaher
             tarikh_kart_anbar = tarikh_persianDatePicker.text
             Dim form1 As New form_kart_anbar
             If dasrasi_user_form_loaded(form1.Uid) = False Then Exit Sub
-            AddHandler form1.image_exit.MouseDown, AddressOf kd
+            AddHandler form1.image_exit.MouseDown, AddressOf exit_kart_anbar_grid_kol
             Me.Content = form1
         End If
     End Sub
@@ -195,13 +195,13 @@ Partial Public Class form_sakht_javaher
     ''' <summary>
     ''' image_exit of the stock card opened from grid_joz: this screen comes back.
     ''' </summary>
-    Private Sub kc(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub exit_kart_anbar_grid_joz(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         namayesh_menu_asli()
     End Sub
     ''' <summary>
     ''' image_exit of the stock card opened from grid_kol: this screen comes back.
     ''' </summary>
-    Private Sub kd(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub exit_kart_anbar_grid_kol(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         namayesh_menu_asli()
     End Sub
 End Class
