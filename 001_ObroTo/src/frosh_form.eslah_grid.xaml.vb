@@ -282,7 +282,7 @@ Partial Public Class frosh_form
                             ll.Tag = 0
                             ll.titl = "+" + "کالای جدید"
                             Dim h As label_text = ll
-                            AddHandler h.border_1.MouseDown, AddressOf hb
+                            AddHandler h.border_1.MouseDown, AddressOf tarif_kala_jadid
                             stack_groh_riz.Children.Add(h)
                         End If
 

@@ -454,21 +454,21 @@ Partial Public Class frosh_form
                 update_poz_ril()
             End If
             If e.NewSelectedIndex = 1 Then
-                Dim khod_nerkh As New l
-                khod_nerkh.ne = Me
-                Dim gool As New frosh_kala
-                khod_nerkh.nd = gool
+                Dim khod_nerkh As New nerkh_kala_closure
+                khod_nerkh.form = Me
+                Dim frosh_kala_new As New frosh_kala
+                khod_nerkh.frosh_kala_form = frosh_kala_new
                 ' Users with noe_user above 2 cannot see the last-price group and cannot open the
                 ' statement tab.
                 If noe_user > 2 Then
-                    khod_nerkh.nd.group_akharin_nerkh.Visibility = Windows.Visibility.Hidden
+                    khod_nerkh.frosh_kala_form.group_akharin_nerkh.Visibility = Windows.Visibility.Hidden
                 End If
-                khod_nerkh.nd.kod_ashkhas = comboashkhas.value_combo
-                khod_nerkh.nd.kod_kala = combokala.value_combo
-                khod_nerkh.nd.tarikh = tarikh_persianDatePicker.text
-                AddHandler khod_nerkh.nd.grid.MouseDoubleClick, AddressOf Calculate
-                AddHandler khod_nerkh.nd.stack_nerkh_ha.MouseDown, AddressOf khod_nerkh.mikhaad_nerkh
-                tab_2.Content = khod_nerkh.nd
+                khod_nerkh.frosh_kala_form.kod_ashkhas = comboashkhas.value_combo
+                khod_nerkh.frosh_kala_form.kod_kala = combokala.value_combo
+                khod_nerkh.frosh_kala_form.tarikh = tarikh_persianDatePicker.text
+                AddHandler khod_nerkh.frosh_kala_form.grid.MouseDoubleClick, AddressOf namayesh_faktor_entekhabi
+                AddHandler khod_nerkh.frosh_kala_form.stack_nerkh_ha.MouseDown, AddressOf khod_nerkh.mikhaad_nerkh
+                tab_2.Content = khod_nerkh.frosh_kala_form
             End If
             If e.NewSelectedIndex = 2 Then
 

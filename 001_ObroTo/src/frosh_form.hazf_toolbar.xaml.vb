@@ -142,36 +142,36 @@ Partial Public Class frosh_form
     End Sub
 
     ' The "+ new item" tile: define the item that the search did not find.
-    Private Sub hb(sender As Object, e As MouseButtonEventArgs)
+    Private Sub tarif_kala_jadid(sender As Object, e As MouseButtonEventArgs)
         kala_tarif_nashodeh()
     End Sub
 
     ' Double click on a past sale in the price tab opens that invoice.
-    Private Sub Calculate(sender As Object, e As MouseButtonEventArgs)
+    Private Sub namayesh_faktor_entekhabi(sender As Object, e As MouseButtonEventArgs)
         faktor_moshakhas()
     End Sub
 
-    Private Sub gw(sender As Object, e As RoutedEventArgs)
+    Private Sub namayesh_etelaat_ashkhas(sender As Object, e As RoutedEventArgs)
         ashkhas_SelectedIndexChanged()
     End Sub
 
-    Private Sub gx(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_frosh_sabt_mojadad(sender As Object, e As MouseButtonEventArgs)
         frosh_sabt_mojadad_exit()
     End Sub
 
-    Private Sub gy(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_frosh_del(sender As Object, e As MouseButtonEventArgs)
         frosh_hazf_eslah_shodehha()
     End Sub
 
     ''' <summary>
     ''' Holds the price tab's frosh_kala so that a price clicked in it goes to this screen's fi.
     ''' </summary>
-    Private Class l
-        Public ne As frosh_form
-        Public nd As frosh_kala
+    Private Class nerkh_kala_closure
+        Public form As frosh_form
+        Public frosh_kala_form As frosh_kala
 
         Public Sub mikhaad_nerkh(sender As Object, e As MouseButtonEventArgs)
-            ne.frosh_kala_nerkh(nd)
+            form.frosh_kala_nerkh(frosh_kala_form)
         End Sub
     End Class
 
@@ -179,24 +179,24 @@ Partial Public Class frosh_form
 
 #Region "commands"
 
-    Private Sub a_CanExecute(sender As Object, e As CanExecuteRoutedEventArgs)
+    Private Sub grid_CanExecute(sender As Object, e As CanExecuteRoutedEventArgs)
         e.CanExecute = grid.CurrentColumn IsNot Nothing
     End Sub
 
     ' Copy: the current cell's text.
-    Private Sub فروش_Executed(sender As Object, e As ExecutedRoutedEventArgs)
+    Private Sub grid_copy(sender As Object, e As ExecutedRoutedEventArgs)
         Clipboard.SetText(If(grid.CurrentCellValue, "").ToString)
     End Sub
 
     ' Paste: into the current cell when the column is editable and the invoice is open.
-    Private Sub a_Executed(sender As Object, e As ExecutedRoutedEventArgs)
+    Private Sub grid_paste(sender As Object, e As ExecutedRoutedEventArgs)
         If sabt.ischecked Or Not grid.CurrentColumn.AllowEditing Then Exit Sub
         If Clipboard.ContainsText Then grid.CurrentCellValue = Clipboard.GetText
     End Sub
 
     ' Cut: copy, then delete the line.
     Private Sub grid_cut(sender As Object, e As ExecutedRoutedEventArgs)
-        فروش_Executed(sender, e)
+        grid_copy(sender, e)
         _delete(0)
     End Sub
 

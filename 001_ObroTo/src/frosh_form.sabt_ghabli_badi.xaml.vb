@@ -381,7 +381,7 @@ Partial Public Class frosh_form
         End If
 
 
-        AddHandler frm.image_exit.MouseDown, AddressOf Me.gx
+        AddHandler frm.image_exit.MouseDown, AddressOf Me.exit_frosh_sabt_mojadad
         Me.Content = frm
 
     End Sub
@@ -403,7 +403,7 @@ Partial Public Class frosh_form
                 Exit Sub
             End If
 
-            AddHandler frm.image_exit.MouseDown, AddressOf Me.gy
+            AddHandler frm.image_exit.MouseDown, AddressOf Me.exit_frosh_del
             Me.Content = frm
 
         End If

@@ -180,8 +180,8 @@ Partial Public Class frosh_form
             group_arzesh.Visibility = Windows.Visibility.Visible
 
             chekbox_tak_vahed.Visibility = Windows.Visibility.Visible
-            RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf gw
-            AddHandler comboashkhas.SelectedIndexChanged, AddressOf gw
+            RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
+            AddHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
 
             tedad.mask = "n0"
             RemoveHandler combokala.LostFocus, AddressOf combokala_LostFocus
