@@ -1,7 +1,8 @@
 Imports System.Windows
 Imports System.Windows.Input
 
-' Handlers the other pieces attach by AddressOf (hj, hk, hl, hm, hp) and the closure of the
+' Handlers the other pieces attach by AddressOf (namayesh_etelaat_ashkhas, exit_kart_anbar,
+' exit_frosh_sabt_mojadad, exit_frosh_hazf_eslah_shodehha, exit_kala_new_add) and the closure of the
 ' line-correction dialog (eslah_ok_closure); their bodies were lost and are written from the call sites.
 Partial Public Class frosh_form_tala
     Inherits System.Windows.Controls.UserControl
@@ -9,28 +10,28 @@ Partial Public Class frosh_form_tala
 #Region "child screens"
 
     ' Another buyer picked in comboashkhas: load the buyer's fields.
-    Private Sub hj(sender As Object, e As RoutedEventArgs)
+    Private Sub namayesh_etelaat_ashkhas(sender As Object, e As RoutedEventArgs)
         ashkhas_SelectedIndexChanged()
     End Sub
 
     ' Leaving the item's stock card (form_kart_anbar_riz): back to the invoice.
-    Private Sub hk(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_kart_anbar(sender As Object, e As MouseButtonEventArgs)
         namayesh_menu_asli()
     End Sub
 
     ' Leaving the re-registration of invoices opened from the toolbar: back to the invoice, lines reloaded.
-    Private Sub hl(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_frosh_sabt_mojadad(sender As Object, e As MouseButtonEventArgs)
         frosh_sabt_mojadad_exit()
     End Sub
 
     ' Leaving the re-registration of invoices opened by F6: back to the invoice, and the deleted or
     ' corrected sales may be cleared.
-    Private Sub hm(sender As Object, e As MouseButtonEventArgs)
+    Private Sub exit_frosh_hazf_eslah_shodehha(sender As Object, e As MouseButtonEventArgs)
         frosh_hazf_eslah_shodehha()
     End Sub
 
     ' The item-details dialog (kala_new_add) closed: show the item it saved.
-    Private Sub hp(sender As Object, e As RoutedEventArgs)
+    Private Sub exit_kala_new_add(sender As Object, e As RoutedEventArgs)
         kala_new_add_close()
     End Sub
 

@@ -366,7 +366,7 @@ Partial Public Class frosh_form_tala
 
     End Sub
 
-    Private Sub lab_hesab_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles label_kharidar.MouseDown
+    Private Sub label_kharidar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles label_kharidar.MouseDown
         Dim ss As ashkhas_sayer = New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
 
 

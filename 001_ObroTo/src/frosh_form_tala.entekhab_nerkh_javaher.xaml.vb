@@ -102,8 +102,8 @@ Partial Public Class frosh_form_tala
             ' Without an item name no dialog is opened.
             If combokala.Text = "" Then Exit Sub
             Dim new_ac As New kala_new_add
-            ' hp runs when the dialog unloads.
-            AddHandler new_ac.Unloaded, New RoutedEventHandler(AddressOf hp)
+            ' exit_kala_new_add runs when the dialog unloads.
+            AddHandler new_ac.Unloaded, New RoutedEventHandler(AddressOf exit_kala_new_add)
             new_ac.kodkala = combokala.value_combo
             new_ac.namekala = combokala.Text
             new_ac.ShowDialog()

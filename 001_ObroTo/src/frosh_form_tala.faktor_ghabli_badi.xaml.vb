@@ -33,7 +33,7 @@ Partial Public Class frosh_form_tala
             my_Content = Content
             Dim frm As New form_kart_anbar_riz
             If Not dasrasi_user_form_loaded(frm.Uid) Then Exit Sub
-            AddHandler frm.image_exit.MouseDown, AddressOf hk
+            AddHandler frm.image_exit.MouseDown, AddressOf exit_kart_anbar
             Content = frm
         End If
 
@@ -134,15 +134,15 @@ Partial Public Class frosh_form_tala
         my_Content = Content
         Dim frm As New frosh_sabt_mojadad
         If Not dasrasi_user_form_loaded(frm.Uid) Then Exit Sub
-        AddHandler frm.image_exit.MouseDown, AddressOf hl
+        AddHandler frm.image_exit.MouseDown, AddressOf exit_frosh_sabt_mojadad
         Content = frm
     End Sub
-    Private Sub grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frosh_form_tala_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
         If e.Key = Key.F6 Then
             my_Content = Content
             Dim frm As New frosh_sabt_mojadad
             If Not dasrasi_user_form_loaded(frm.Uid) Then Exit Sub
-            AddHandler frm.image_exit.MouseDown, AddressOf hm
+            AddHandler frm.image_exit.MouseDown, AddressOf exit_frosh_hazf_eslah_shodehha
             Content = frm
 
         End If

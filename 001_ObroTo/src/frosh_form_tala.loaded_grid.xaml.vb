@@ -78,8 +78,8 @@ Partial Public Class frosh_form_tala
 
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Descending
 
-        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf hj
-        AddHandler comboashkhas.SelectedIndexChanged, AddressOf hj
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
+        AddHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
 
         tedad.Mask = "n0"
 

@@ -344,7 +344,7 @@ Partial Public Class frosh_form_tala
         faktor_moshakhas()
     End Sub
 
-    Private Sub frosh_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub frosh_form_tala_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         ' Ctrl shortcuts work while Ctrl is held down with the arrow, Home, End or P.
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
@@ -460,7 +460,7 @@ Partial Public Class frosh_form_tala
         If e.Key = Windows.Input.Key.Enter Then grid.Focus()
     End Sub
 
-    Private Sub frosh_form_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+    Private Sub frosh_form_tala_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         ' References to the saved content and the item-price view are dropped so they are not held
         ' after unload.
         ClearControls(Me)

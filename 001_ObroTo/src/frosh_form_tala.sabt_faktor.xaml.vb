@@ -164,7 +164,7 @@ nextt:
 
     End Sub
 
-    Private Sub vrod_etelaat_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
+    Private Sub stack_vorod_data_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
 
     End Sub
 
