@@ -392,7 +392,7 @@ Partial Public Class frosh_restoran
                                 Dim backbutton As Button = New Button
                                 backbutton.Width = 155 : backbutton.Height = 65
                                 backbutton.Content = "BACK"
-                                AddHandler backbutton.Click, AddressOf yel
+                                AddHandler backbutton.Click, AddressOf bazgasht_jostejo
                                 stack_groh_riz.Children.Add(backbutton)
                                 If dsroozaneh.Count = 0 Then
                                     Dim new_label As New label_text
@@ -411,7 +411,7 @@ Partial Public Class frosh_restoran
                                         Dim backbutton2 As Button = New Button
                                         backbutton2.Width = 155 : backbutton2.Height = 65
                                         backbutton2.Content = "BACK"
-                                        AddHandler backbutton2.Click, AddressOf ya
+                                        AddHandler backbutton2.Click, AddressOf bazgasht_jostejo_har_20
                                         stack_groh_riz.Children.Add(backbutton2)
                                     End If
 

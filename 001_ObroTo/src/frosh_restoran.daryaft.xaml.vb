@@ -156,7 +156,7 @@ Partial Public Class frosh_restoran
 
     End Sub
 
-    Private Sub stack_kol_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles group_vorod.PreviewKeyDown
+    Private Sub group_vorod_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles group_vorod.PreviewKeyDown
 
         Try
             If e.Key = Key.Enter Then

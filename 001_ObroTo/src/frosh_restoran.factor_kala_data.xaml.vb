@@ -30,41 +30,41 @@ Partial Public Class frosh_restoran
         Return Convert.ToDecimal(value, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
     End Function
 
-    Partial Friend Class ae
+    Partial Friend Class taghir_ril_data
 
         ''' <summary>
         ''' Applies an edited value. A discount goes straight into the focused row. A changed
         ''' selling price can also become the item's default price once the user agrees.
         ''' </summary>
         Public Sub taghir_ril()
-            If pa = "takhfif_ril" Then
-                pf.grid.SetCellValue(pf.view.FocusedRowHandle, "takhfif_ril", oz.ril.Text)
-                pf.text_barcode.Focus()
+            If field_name = "takhfif_ril" Then
+                form_frosh.grid.SetCellValue(form_frosh.view.FocusedRowHandle, "takhfif_ril", eslah_form.ril.Text)
+                form_frosh.text_barcode.Focus()
             Else
-                If pa = "fi_frosh" Then
-                    If pb.ToString() <> oz.ril.Text Then
+                If field_name = "fi_frosh" Then
+                    If ril_ghabli.ToString() <> eslah_form.ril.Text Then
                         ' 4 asks Yes/No, and 6 is the Yes result.
-                        If module_payamha.msgbox_eslah(" آیا مایلید قیمت پیش فرض    " & pd & " به مبلغ " & oz.ril.Text & "  تغییر داده شود ؟  ", 4, "تغییر قیمت پیش فرض") = 6 Then
-                            Dim kod_adad As String = sql_adad(pc)
+                        If module_payamha.msgbox_eslah(" آیا مایلید قیمت پیش فرض    " & name_kala & " به مبلغ " & eslah_form.ril.Text & "  تغییر داده شود ؟  ", 4, "تغییر قیمت پیش فرض") = 6 Then
+                            Dim kod_adad As String = sql_adad(kod_kala)
                             ' A price kept per barcode takes precedence. When exactly one
                             ' kala_new_barcode row matches the code and barcode, only that row
                             ' changes. Otherwise the item's own price and its purchase default are
                             ' both updated.
-                            If takdata_execute_table.tak_Data("select sum(1) from kala_new_barcode  where full_kod = " & kod_adad & " and barcode ='" & sql_matn(oy) & "'").ToString() = "1" Then
-                                takdata_execute_table.sqlExecute("update kala_new_barcode set ril=N'" & sql_matn(oz.ril.Text) & "' where full_kod = " & kod_adad & " and barcode ='" & sql_matn(oy) & "'")
+                            If takdata_execute_table.tak_Data("select sum(1) from kala_new_barcode  where full_kod = " & kod_adad & " and barcode ='" & sql_matn(barcode) & "'").ToString() = "1" Then
+                                takdata_execute_table.sqlExecute("update kala_new_barcode set ril=N'" & sql_matn(eslah_form.ril.Text) & "' where full_kod = " & kod_adad & " and barcode ='" & sql_matn(barcode) & "'")
                             Else
-                                takdata_execute_table.sqlExecute("update kala set ril=N'" & sql_matn(oz.ril.Text) & "' where full_kod = " & kod_adad)
-                                takdata_execute_table.sqlExecute("update kharid set pish_farz_1_frosh=N'" & sql_matn(oz.ril.Text) & "' where kod_kala = " & kod_adad)
+                                takdata_execute_table.sqlExecute("update kala set ril=N'" & sql_matn(eslah_form.ril.Text) & "' where full_kod = " & kod_adad)
+                                takdata_execute_table.sqlExecute("update kharid set pish_farz_1_frosh=N'" & sql_matn(eslah_form.ril.Text) & "' where kod_kala = " & kod_adad)
                             End If
                         End If
                     End If
                 End If
-                ' Runs whether or not the default price changed; pe puts focus back on the row
+                ' Runs whether or not the default price changed; radif puts focus back on the row
                 ' that was being edited.
-                pf.grid_update()
-                pf.update_poz_ril()
-                pf.view.MoveFocusedRow(pe)
-                pf.text_barcode.Focus()
+                form_frosh.grid_update()
+                form_frosh.update_poz_ril()
+                form_frosh.view.MoveFocusedRow(radif)
+                form_frosh.text_barcode.Focus()
             End If
         End Sub
     End Class

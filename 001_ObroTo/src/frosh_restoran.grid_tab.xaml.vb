@@ -331,7 +331,7 @@ Partial Public Class frosh_restoran
         End If
     End Sub
 
-    Private Sub lab_hesab_MouseDown(sender As Object, e As Input.MouseButtonEventArgs) Handles label_kharidar.MouseDown
+    Private Sub label_kharidar_MouseDown(sender As Object, e As Input.MouseButtonEventArgs) Handles label_kharidar.MouseDown
         If daryaft_shod.IsChecked = True Then factorjadid()
 
         Dim ashkhas As New ashkhas_jadid

@@ -412,15 +412,15 @@ Partial Public Class frosh_restoran
 
     End Class
 
-    Partial Friend Class ae
-        Public oy As Object
-        Public oz As eslah_kharid_frosh
-        Public pa As String
-        Public pb As Object
-        Public pc As Object
-        Public pd As Object
-        Public pe As Integer
-        Public pf As frosh_restoran
+    Partial Friend Class taghir_ril_data
+        Public barcode As Object
+        Public eslah_form As eslah_kharid_frosh
+        Public field_name As String
+        Public ril_ghabli As Object
+        Public kod_kala As Object
+        Public name_kala As Object
+        Public radif As Integer
+        Public form_frosh As frosh_restoran
 
     End Class
 

@@ -294,11 +294,11 @@ Partial Public Class frosh_restoran
         namayesh_stackkol()
     End Sub
 
-    Private Sub yel(sender As Object, e As RoutedEventArgs)
+    Private Sub bazgasht_jostejo(sender As Object, e As RoutedEventArgs)
         namayesh_stackkol()
     End Sub
 
-    Private Sub ya(sender As Object, e As RoutedEventArgs)
+    Private Sub bazgasht_jostejo_har_20(sender As Object, e As RoutedEventArgs)
         namayesh_stackkol()
     End Sub
 #End Region
