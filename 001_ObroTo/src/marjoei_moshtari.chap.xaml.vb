@@ -8,7 +8,7 @@ Imports System.Windows.Media
 Partial Public Class marjoei_moshtari
     Inherits System.Windows.Controls.UserControl
 
-    Private Sub lab_hesab_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
+    Private Sub label_name_froshandeh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
         Dim frm As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
     End Sub
     Private Sub group_lookup_kala_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles group_lookup_kala.MouseDown
@@ -76,7 +76,7 @@ Partial Public Class marjoei_moshtari
 
     End Sub
 
-    Private Sub label_shomareh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
 
         ' An empty number box becomes "0" because CInt throws on an empty string; other
         ' non-numeric text still throws.
@@ -84,9 +84,9 @@ Partial Public Class marjoei_moshtari
             shomareh.Text = "0"
         End If
         Dim frm As New shomareh_kharid_frosh(5, CInt(shomareh.Text), tarikh_persianDatePicker.text)
-        ' kv receives the selection, and ShowDialog blocks, so faktor_moshakhas runs only after
+        ' namayesh_faktor_entekhabi receives the selection, and ShowDialog blocks, so faktor_moshakhas runs only after
         ' the dialog has closed.
-        AddHandler frm.entekhab_Event, AddressOf kv
+        AddHandler frm.entekhab_Event, AddressOf namayesh_faktor_entekhabi
         frm.ShowDialog()
         faktor_moshakhas()
 

@@ -79,8 +79,8 @@ Partial Public Class marjoei_moshtari
 
         fild_id.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
 
-        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf kr
-        AddHandler comboashkhas.SelectedIndexChanged, AddressOf kr
+        RemoveHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
+        AddHandler comboashkhas.SelectedIndexChanged, AddressOf namayesh_etelaat_ashkhas
         image_frosh.Visibility = 2
         image_porsant.Visibility = 2
         tab_control_1.SelectedIndex = 0
@@ -118,7 +118,7 @@ Partial Public Class marjoei_moshtari
         start = False
     End Sub
 
-    Private Sub form_kharid_javaher_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
+    Private Sub marjoei_moshtari_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
         ghimat_roz_tala.Text = arzesh_roz_tala.ToString
 
     End Sub
@@ -138,7 +138,7 @@ Partial Public Class marjoei_moshtari
         If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
-    Private Sub kharid_form_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub marjoei_moshtari_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         If e.Key = Key.Insert = True Then
             factorjadid()

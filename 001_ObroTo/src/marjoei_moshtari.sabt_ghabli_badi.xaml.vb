@@ -263,7 +263,7 @@ Partial Public Class marjoei_moshtari
 
                 Exit Sub
             End If
-            AddHandler control.image_exit.MouseDown, AddressOf ks
+            AddHandler control.image_exit.MouseDown, AddressOf exit_kart_anbar
             Me.Content = control
         Catch ex As Exception
         End Try

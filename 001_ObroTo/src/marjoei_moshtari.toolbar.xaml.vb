@@ -25,17 +25,17 @@ Partial Public Class marjoei_moshtari
     End Sub
 
     ' The seller box's selection changed: show that party's details.
-    Private Sub kr(sender As Object, e As System.Windows.RoutedEventArgs)
+    Private Sub namayesh_etelaat_ashkhas(sender As Object, e As System.Windows.RoutedEventArgs)
         ashkhas_SelectedIndexChanged()
     End Sub
 
     ' The item card opened by a double click on the grid is closed: this invoice comes back.
-    Private Sub ks(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub exit_kart_anbar(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         namayesh_menu_asli()
     End Sub
 
     ' An invoice was picked in the list of return invoices: it is shown at once.
-    Private Sub kv()
+    Private Sub namayesh_faktor_entekhabi()
         faktor_moshakhas()
     End Sub
 
