@@ -158,11 +158,11 @@ Partial Public Class pardakht_form
         combo_tasvieh()
     End Sub
 
-    Private Sub label_shomareh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
         ' An empty number becomes 0 so CInt does not throw.
         If shomareh.Text = "" Then shomareh.Text = "0"
         Dim shomareh_form = New shomareh_kharid_frosh(4, CInt(Me.shomareh.Text), Me.tarikh_persianDatePicker.text)
-        AddHandler shomareh_form.entekhab_Event, AddressOf ky
+        AddHandler shomareh_form.entekhab_Event, AddressOf namayesh_faktor_entekhabi
         shomareh_form.ShowDialog()
         ' The dialog is modal, so the grid reloads only after it closes.
         Call faktor_moshakhas()

@@ -12,7 +12,7 @@ Partial Public Class pardakht_form
     ''' <summary>
     ''' The payee list's selection changed: the description list follows the payee.
     ''' </summary>
-    Private Sub kx(sender As Object, e As RoutedEventArgs)
+    Private Sub taein_list_sharh(sender As Object, e As RoutedEventArgs)
         combo_daryaftkonandeh1_SelectedIndexChanged()
     End Sub
 
@@ -20,7 +20,7 @@ Partial Public Class pardakht_form
     ''' A payment was chosen in the list of payments (shomareh_kharid_frosh, noe 4): it has set
     ''' shomareh_factor_pardakht and tarikh_factor_pardakht, and the screen shows that payment.
     ''' </summary>
-    Private Sub ky()
+    Private Sub namayesh_faktor_entekhabi()
         faktor_moshakhas()
     End Sub
 

@@ -108,8 +108,8 @@ Partial Public Class pardakht_form
         view.NavigationStyle = DevExpress.Xpf.Grid.GridViewNavigationStyle.Cell
         checbox_eslah.Visibility = Windows.Visibility.Collapsed
         combo_daryaftkonandeh1.add_item = True
-        RemoveHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf kx
-        AddHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf kx
+        RemoveHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf taein_list_sharh
+        AddHandler combo_daryaftkonandeh1.SelectedIndexChanged, AddressOf taein_list_sharh
         ' The blank first row (id 0) lets the description stay empty. text_only allows free text
         ' too.
         sharh1.sql_data_String = "SELECT '' as name,0 as id union all SELECT name,id FROM sharh_pishfarz"
