@@ -25,7 +25,7 @@ Public Class aghsati_tala
         Me.ShowDialog()
     End Sub
 
-    Private Sub aghsati_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub aghsati_tala_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' Columns ending in 1 hold the stored gold amounts divided by 1000, and mohasebeh uses
         ' only these. Rows with no gold movement are filtered out.
         grid.ItemsSource = takdata_execute_table.databasetable("select bedehi_talaei/1000 as bedehi_talaei1,talab_talaei/1000 as talab_talaei1,mandeh_tala/1000 as mandeh_tala1,* from dbo.sorat_hesab_tarikh_vagheei('" & Replace(_kod_ashkhas, "'", "''") & "'," & noe_hesabdari & ") where bedehi_talaei+talab_talaei>0")
@@ -38,7 +38,7 @@ Public Class aghsati_tala
         mohasebeh()
     End Sub
 
-    Private Sub aghsati_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub aghsati_tala_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Escape Then Me.Close()
     End Sub
 
@@ -46,7 +46,7 @@ Public Class aghsati_tala
     ''' Closing without pressing save still replaces the stored plan with the grid contents. save_ok
     ''' is set only by the save button, to stop a second write here; any later change clears it.
     ''' </summary>
-    Private Sub aghsati_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+    Private Sub aghsati_tala_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         If save_ok Then Return
         ' Delete must run before save_data, otherwise the rows inserted earlier would be
         ' duplicated.

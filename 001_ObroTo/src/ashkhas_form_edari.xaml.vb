@@ -239,7 +239,7 @@ Public Class ashkhas_form_edari
         Content = _Content
     End Sub
 
-    Private Sub ashkhas_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub ashkhas_form_edari_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         _eslah = True
         view.AllowEditing = True
         view.NavigationStyle = GridViewNavigationStyle.Row

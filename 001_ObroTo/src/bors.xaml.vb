@@ -22,7 +22,7 @@ Partial Public Class bors
         InitializeComponent()
         Me.Uid = "تراز ماهیانه حساب ها"
     End Sub
-    Private Sub traz_derakhti_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub bors_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         text_kargozar.Text = read_Write_IniFile("bors", "kod_kargozar", "1003", False)
 
 

@@ -14,7 +14,7 @@ Class daraei_daftar
 
 #End Region
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_daftar_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
         Dim s = file_dll_read("daraei_daftar") 'خواندن فایل ام اس کیوال
         ' The query file holds the placeholder sal_bayegani, which is replaced with the fiscal

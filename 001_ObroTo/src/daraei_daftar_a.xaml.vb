@@ -3,7 +3,7 @@ Imports System.Windows.Input
 
 Class daraei_daftar_a
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_daftar_a_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' The query yields twelve rows whose ids are two-digit text "01" to "12", the same shape
         ' as the month slice taken from tarikh_roz below.
         Dim sqll As String = " select * from (  select '01' as id ,'فروردین' as name union select '02' as id ,'اردیبهشت' as name  union  select '03' as id ,'خرداد' as name union select '04' as id ,'تیر' as name  union  select '05' as id ,'مرداد' as name union select '06' as id ,'شهریور' as name  union  select '07' as id ,'مهر' as name union select '08' as id ,'آبان' as name  union  select '09' as id ,'آذر' as name union select '10' as id ,'دی' as name  union  select '11' as id ,'بهمن' as name union select '12' as id ,'اسفند' as name  ) as noe"

@@ -13,7 +13,7 @@ Class daraei_daftar_fasli
         Me.Uid = "سند حسابداری"
     End Sub
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_daftar_fasli_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' For a value ending in "07/15", Right gives "07/15", Left gives "07", and the month is 7,
         ' which is quarter index 2.
         Dim mah_num As Integer = CType(Left(Right(tarikh_roz_sal(), 5), 2), Integer)

@@ -14,7 +14,7 @@ Partial Public Class daraei_daftar_roznameh
         Me.Uid = "سند حسابداری"
     End Sub
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_daftar_roznameh_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         Dim strsqlN As String = " select * from (" _
                & "  select '01' as id ,'فروردین' as name" _
          & " union select '02' as id ,'اردیبهشت' as name " _

@@ -34,7 +34,7 @@ Public Class daraei_kharid_frosh_fasli
     End Sub
 
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_kharid_frosh_fasli_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         namayesh(noe)
 
     End Sub

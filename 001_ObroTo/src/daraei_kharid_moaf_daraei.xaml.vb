@@ -20,7 +20,7 @@ Public Class daraei_kharid_moaf_daraei
 
     End Sub
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_kharid_moaf_daraei_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
 
         Dim s As String

@@ -2,7 +2,7 @@ Imports System.Windows.Input
 
 Public Class daraei_kharid_not_kod
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub daraei_kharid_not_kod_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
         Dim st1 As String = ""
 
         ' Every column is selected because the grid builds its columns from whatever the view

@@ -116,7 +116,7 @@ Public Class daryaft_frosh
     End Sub
 
 
-    Private Sub shomareh_kharid_frosh_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub daryaft_frosh_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
 
 
         If e.Key = Key.Escape Then

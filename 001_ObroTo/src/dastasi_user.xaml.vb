@@ -181,7 +181,7 @@ Partial Public Class dastasi_user
         If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
-    Private Sub form_kharid_fi_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub dastasi_user_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         If e.Key = Key.Escape Then
             ' Escape sets whole-row navigation. A mouse click on the grid sets cell navigation

@@ -11,7 +11,7 @@ Public Class form_kart_anabar_2_vahed
 
 
     Const VK_TAB As Byte = &H9
-    Private Sub form_kart_anbar_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub form_kart_anabar_2_vahed_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)

@@ -125,7 +125,7 @@ Public Class form_kart_anbar_riz
         combo_ask.SelectedValue = kod
     End Sub
 
-    Private Sub form_kart_anbar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub form_kart_anbar_riz_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)
             keybd_event(VK_TAB, 0, 2, 0)

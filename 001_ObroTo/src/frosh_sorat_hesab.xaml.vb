@@ -14,7 +14,7 @@ Public Class frosh_sorat_hesab
             _kod_ashkhas = value
         End Set
     End Property
-    Private Sub frosh_kala_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub frosh_sorat_hesab_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
         ' When noe_hesabdari is 1 the gold columns and gold balance are hidden, but the gold sum
         ' is still queried.

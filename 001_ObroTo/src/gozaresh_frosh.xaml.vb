@@ -22,7 +22,7 @@ Public Class gozaresh_frosh
         End If
     End Sub
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub gozaresh_frosh_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' The date is set before the index, so the query run by the index change uses it.
         tarikh1.text = tarikh_roz_sal()
         entekhab.SelectedIndex = 1

@@ -25,7 +25,7 @@ Public Class hoghogh_list_bank
         model_print_grid.printgrid(grid, "لیست حقوق کارکنان در  " & num_mah(CType(grid.CurrentItem, DataRowView)("mah").ToString()) & " سال " & sal_mali.ToString(), " پرداخت در شعبه  " & CType(grid.CurrentItem, DataRowView)("name_bank").ToString())
     End Sub
 
-    Private Sub sorat_motalebat_shenavar_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub hoghogh_list_bank_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         Try
 
             ' kod_bank is matched against MCode and SCode joined; the left joins keep payments
@@ -42,7 +42,7 @@ Public Class hoghogh_list_bank
     End Sub
 
 
-    Private Sub sorat_motalebat_shenavar_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub hoghogh_list_bank_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Windows.Input.Key.Escape Then
             ww.Close()
 

@@ -1469,7 +1469,7 @@ Public Class jabejaei_anbar
         faktor_moshakhas()
     End Sub
 
-    Private Sub frosh_form_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub jabejaei_anbar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
 
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
             If e.Key = Key.Left Then
@@ -1569,7 +1569,7 @@ Public Class jabejaei_anbar
 
     End Sub
 
-    Private Sub frosh_form_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+    Private Sub jabejaei_anbar_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
 
         ClearControls(Me)
 

@@ -74,7 +74,7 @@ Public Class kharid_kala_jostejo
 
     End Sub
 
-    Private Sub kharid_kala_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub kharid_kala_jostejo_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
         combo_noe_anbar.ItemsSource = takdata_execute_table.databasetable(" select * from dbo.anbar").DefaultView
         stak_grid.Width = GroupFrame1.ActualWidth - stack_nerkh_ha.ActualWidth - 20
@@ -106,7 +106,7 @@ Public Class kharid_kala_jostejo
 
     End Sub
 
-    Private Sub kharid_kala_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+    Private Sub kharid_kala_jostejo_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
 
     End Sub
 

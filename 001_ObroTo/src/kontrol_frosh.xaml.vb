@@ -11,7 +11,7 @@ Public Class kontrol_frosh
 
     End Sub
 
-    Private Sub dafdar_tafzil_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub kontrol_frosh_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' This must match the "tarikh" alias in the query, or the filter finds no column.
         filter_grid.n_fild = "tarikh"
         filter_grid.n_grid = grid

@@ -1276,7 +1276,7 @@ Partial Public Class masraf_tolid
 
 
     End Sub
-    Private Sub frosh_form_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+    Private Sub masraf_tolid_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         ClearControls(Me)
         _Content = Nothing
         ff2 = Nothing

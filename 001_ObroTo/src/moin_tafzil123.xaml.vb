@@ -14,7 +14,7 @@ Public Class moin_tafzil123
     End Sub
     Private ReadOnly ww As New Win_Nemoneh
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub moin_tafzil123_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
         Dim s = file_dll_read("daraei_daftar") 'خواندن فایل ام اس کیوال
         s = Replace(s, "sal_bayegani", sal_mali.ToString)

@@ -70,7 +70,7 @@ Partial Public Class msgbox_wait
     Private Sub SetProgressState(isIndeterminate As Boolean) Implements DevExpress.Xpf.Core.ISplashScreen.SetProgressState
 
     End Sub
-    Private Sub msgbox_windows_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
+    Private Sub msgbox_wait_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
         Close()
     End Sub
     Private Sub dispatcherTimer_Tick(sender As Object, e As EventArgs)

@@ -51,10 +51,10 @@ Public Class msgbox_windows_hoshdar
     Private Sub SetProgressState(isIndeterminate As Boolean) Implements DevExpress.Xpf.Core.ISplashScreen.SetProgressState
 
     End Sub
-    Private Sub msgbox_windows_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
+    Private Sub msgbox_windows_hoshdar_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
         Close()
     End Sub
-    Private Sub msgbox_windows_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub msgbox_windows_hoshdar_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         If closeTimer IsNot Nothing Then closeTimer.Stop()
         If fadeTimer IsNot Nothing Then fadeTimer.Stop()
     End Sub

@@ -20,7 +20,7 @@ Public Class payam_ok
         Hide()
     End Sub
 
-    Private Sub payam_hazf_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub payam_ok_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' Focus starts on the button so keys reach it at once.
         hazf_button.Focus()
     End Sub

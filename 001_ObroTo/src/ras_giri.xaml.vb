@@ -22,14 +22,14 @@ Public Class ras_giri
     End Sub
 #Region "funxion"
     Private start As Boolean
-    Private Sub aghsati_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub ras_giri_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         grid1.ItemsSource = takdata_execute_table.databasetable("select * from hesab_aghsati where kod_kharidar=0")
         tarikh_mandeh_hesab.Text = tarikh_roz
         start = True
         mohasebeh()
     End Sub
 
-    Private Sub aghsati_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub ras_giri_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Escape Then
             Me.Close()
         End If

@@ -12,7 +12,7 @@ Public Class sefaresh_kharid
     Dim start As Boolean = False
     Dim text_edit As Boolean
 
-    Private Sub sharik_gozaresh_kol_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub sefaresh_kharid_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         start = True
         namayesh()
     End Sub

@@ -12,7 +12,7 @@ Partial Public Class sharik_gozaresh_sarmayeh
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub sharik_gozaresh_sarmayeh_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
         Dim str As String
         ' Only a positive debit is labelled a withdrawal; every other row, including one with
         ' debit and credit both zero, is labelled a deposit.

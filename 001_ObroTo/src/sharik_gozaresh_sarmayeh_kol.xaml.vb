@@ -11,7 +11,7 @@ Partial Public Class sharik_gozaresh_sarmayeh_kol
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub sharik_gozaresh_sarmayeh_kol_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
 
         Dim str As String = "SELECT  tafzil_1, tafzil_1_name, gardesh_sarmayeh_kol, mian_sarmayeh_doreh FROM dbo._gardesh_sarmayeh_kol"
 

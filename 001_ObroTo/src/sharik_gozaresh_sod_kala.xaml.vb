@@ -11,7 +11,7 @@ Partial Public Class sharik_gozaresh_sod_kala
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub sharik_gozaresh_sod_kala_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
         Dim str As String
         str = "SELECT        dbo._sod_zian_kala.row AS ردیف, dbo.anbar.name AS [نام انبار/فروشگاه], dbo.View_kala.groh_kala_name AS [نام گروه کالا], " _
              & "  dbo._sod_zian_kala.tarikh AS تاریخ, dbo._sod_zian_kala.ril_sader AS [قیمت خرید], dbo._sod_zian_kala.ril_frosh AS [قیمت فروش], dbo._sod_zian_kala.sod_nakhales AS [سود ناخالص], " _

@@ -703,7 +703,7 @@ Public Class sorat_hesab_tala
     ''' <summary>
     ''' Leaving the screen puts the original fiscal year back, both in memory and in acc_user.
     ''' </summary>
-    Private Sub sorat_hesab_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+    Private Sub sorat_hesab_tala_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
         bargasht_salmali()
     End Sub
 

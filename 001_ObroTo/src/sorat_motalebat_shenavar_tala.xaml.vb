@@ -52,7 +52,7 @@ Public Class sorat_motalebat_shenavar_tala
 
     End Sub
 
-    Private Sub sorat_motalebat_shenavar_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub sorat_motalebat_shenavar_tala_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' Runs before the query below, so rows with ril of zero are removed from the table before
         ' the list is built; Refresh does not repeat this step.
         sqlExecute("delete hesab_aghsati where ril=0")
@@ -60,7 +60,7 @@ Public Class sorat_motalebat_shenavar_tala
 
     End Sub
 
-    Private Sub sorat_motalebat_shenavar_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub sorat_motalebat_shenavar_tala_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
 
         ' PreviewKeyDown tunnels, so Delete reaches this handler before the focused child control

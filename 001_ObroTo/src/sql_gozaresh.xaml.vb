@@ -43,7 +43,7 @@ Partial Public Class sql_gozaresh
 
     Dim sql As String
     Dim start As Boolean
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub sql_gozaresh_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         tarikh_persianDatePicker.Text = tarikh_roz_sal()
         Dim sql As String
 

@@ -21,7 +21,7 @@ Public Class tasvieh_pardakht
     End Sub
     Dim new_value As String
     Dim col_chang_name As String
-    Private Sub traz_moein_tafzili_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub tasvieh_pardakht_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
 
         view.AllowEditing = True
 

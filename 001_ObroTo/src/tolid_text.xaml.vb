@@ -10,7 +10,7 @@ Public Class tolid_text
     ReadOnly rabg_abi As New Media.SolidColorBrush
     ReadOnly rabg_red As New Media.SolidColorBrush
 
-    Private Sub trazo_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub tolid_text_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         rabg_abi.Color = Media.Colors.Blue
         rabg_red.Color = Media.Colors.Red
         AddHandler timer.Tick, AddressOf Timer_Tick

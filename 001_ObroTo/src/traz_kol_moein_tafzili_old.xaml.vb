@@ -33,7 +33,7 @@ Public Class traz_kol_moein_tafzili_old
         Me.Uid = "تراز ماهیانه حساب ها"
 
     End Sub
-    Private Sub traz_kol_moein_tafzili_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub traz_kol_moein_tafzili_old_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
 
         Try
             tarikh_persianDatePicker.Text = payansal_mali()

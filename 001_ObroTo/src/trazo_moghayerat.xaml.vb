@@ -22,7 +22,7 @@ Public Class trazo_moghayerat
     ''' </summary>
     Dim safheh As Integer = 1
 
-    Private Sub trazo_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub trazo_moghayerat_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Try
             update_grid()
 

@@ -26,7 +26,7 @@ End Sub
 
     End Sub
 
-    Private Sub aghsati_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
+    Private Sub vrod_tahadat_ril_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
 
 
         If noe_hesabdari = 0 Then
@@ -49,14 +49,14 @@ End Sub
 
     End Sub
 
-    Private Sub aghsati_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub vrod_tahadat_ril_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Escape Then
             ww.Close()
         End If
     End Sub
 
 
-    Private Sub aghsati_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+    Private Sub vrod_tahadat_ril_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
 
         ' After an explicit save, unloading does not rewrite the rows; any later change clears save_ok.
         If save_ok = True Then

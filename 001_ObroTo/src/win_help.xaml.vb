@@ -53,7 +53,7 @@ Public Class Win_help
   End Sub
 #End Region
 
-  Private Sub Win_Nemoneh_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
+  Private Sub Win_help_PreviewMouseDown(sender As Object, e As MouseButtonEventArgs) Handles Me.PreviewMouseDown
     Try
       ' CType fails for any source that is not an Image, and the empty Catch makes that a no-op.
       ' So only a click on image_exit closes the window.

@@ -72,7 +72,7 @@ Public Class win_new_askkhas
         End If
     End Sub
 
-    Private Sub windows_kala_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub win_new_askkhas_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.Key = Key.Escape Then
             win_exit = True
             textbox_name.Focus()
