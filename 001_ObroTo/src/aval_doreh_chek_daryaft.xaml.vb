@@ -32,7 +32,7 @@ Partial Public Class aval_doreh_chek_daryaft
         End If
         start = False
     End Sub
-    Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack3.PreviewKeyDown
+    Private Sub stack3_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack3.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
             keybd_event(VK_TAB, 0, 2, 0)

@@ -340,7 +340,7 @@ Public Class frosh_del_form
     Private Sub combo_noe_anbar_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles combo_noe_anbar.PreviewKeyDown
 
     End Sub
-    Private Sub vrod_etelaat_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
+    Private Sub stack_vorod_data_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
     End Sub
 
     Private Sub afzodan_Click(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles afzodan.Click

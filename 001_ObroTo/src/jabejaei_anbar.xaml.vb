@@ -770,7 +770,7 @@ Public Class jabejaei_anbar
 
     End Sub
 
-    Private Sub vrod_etelaat_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
+    Private Sub stack_vorod_data_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
 
     End Sub
 

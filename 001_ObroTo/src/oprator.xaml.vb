@@ -350,7 +350,7 @@ Class oprator
     ''' <summary>
     ''' Despite its name, this handles the business-type combo.
     ''' </summary>
-    Private Sub combo_shahr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles combo_noe_faaliat.SelectedIndexChanged
+    Private Sub combo_noe_faaliat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles combo_noe_faaliat.SelectedIndexChanged
         If start = True Then
             _chang = True
         End If

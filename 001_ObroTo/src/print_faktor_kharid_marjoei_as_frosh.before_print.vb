@@ -46,7 +46,7 @@ Partial Public Class print_faktor_kharid_marjoei_as_frosh
 
 
     End Sub
-    Private Sub XrLabel1_PreviewDoubleClick(ByVal sender As Object, ByVal e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles name_sherkat.PreviewDoubleClick
+    Private Sub name_sherkat_PreviewDoubleClick(ByVal sender As Object, ByVal e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles name_sherkat.PreviewDoubleClick
 
     End Sub
     Private Sub meghdar_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles meghdar.BeforePrint

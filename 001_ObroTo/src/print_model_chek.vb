@@ -138,10 +138,10 @@ Partial Public Class print_model_chek
     ''' as the target for resize, font and text edits. The double-click handlers rely on the
     ''' MouseDown before each double click having set lab.
     ''' </summary>
-    Private Sub Label1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDown
+    Private Sub Label_tarikh_adad_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDown
         lab = Label_tarikh_adad
     End Sub
-    Private Sub Label2_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDown
+    Private Sub Label_tarikh_h_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDown
         lab = Label_tarikh_h
     End Sub
     Private Sub Label3_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_ril_harf_ril.MouseDown
@@ -170,12 +170,12 @@ Partial Public Class print_model_chek
         lab = Label_sayer2
     End Sub
 
-    Private Sub Label1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDoubleClick
+    Private Sub Label_tarikh_adad_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_adad.MouseDoubleClick
         text_input(lab)
 
     End Sub
 
-    Private Sub Label2_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDoubleClick
+    Private Sub Label_tarikh_h_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh_h.MouseDoubleClick
         text_input(lab)
     End Sub
 

@@ -191,11 +191,11 @@ Public Class print_model_faktor
         End If
     End Sub
 
-    Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown
+    Private Sub Label_tarikh_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown
         lab = Label_tarikh
     End Sub
 
-    Private Sub Label2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDown
+    Private Sub Label_ril_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDown
         lab = Label_ril
     End Sub
 
@@ -235,11 +235,11 @@ Public Class print_model_faktor
     ''' The MouseDown of the same click has already set lab, so the edit applies to the label that
     ''' was double-clicked.
     ''' </summary>
-    Private Sub Label1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDoubleClick
+    Private Sub Label_tarikh_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDoubleClick
         text_input(lab)
     End Sub
 
-    Private Sub Label2_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDoubleClick
+    Private Sub Label_ril_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_ril.MouseDoubleClick
         text_input(lab)
     End Sub
 

@@ -165,7 +165,7 @@ Public Class print_model_vagozai_chek
     Private Sub Label1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown
         lab = Label_tarikh
     End Sub
-    Private Sub Label2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_shomareh_hesab_ma.MouseDown
+    Private Sub Label_shomareh_hesab_ma_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_shomareh_hesab_ma.MouseDown
         lab = Label_shomareh_hesab_ma
     End Sub
     Private Sub Label3_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_nam_saheb_hesab.MouseDown

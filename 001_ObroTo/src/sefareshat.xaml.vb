@@ -569,7 +569,7 @@ Public Class sefareshat
         End If
     End Sub
 
-    Private Sub vrod_etelaat_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
+    Private Sub stack_vorod_data_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
 
 
     End Sub
