@@ -209,8 +209,8 @@ Partial Public Class amval_ghabz
             Me.grid.Focus()
         Else
             Me.tarikh_persianDatePicker.t_mah.Focus()
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         Me.tab_control_1.SelectedIndex = 0
 

@@ -123,8 +123,8 @@ Partial Public Class daryaft_form
 
         End Try
         tarikh_persianDatePicker.t_mah.Focus()
-        keybd_event(9, 0, 0, 0)
-        keybd_event(9, 0, 2, 0)
+        keybd_event(VK_TAB, 0, 0, 0)
+        keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub tarikh_persianDatePicker_t_sal_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs)
@@ -266,8 +266,8 @@ Partial Public Class daryaft_form
 
     Private Sub daryaft_form_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter And new_record = False Then
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
 

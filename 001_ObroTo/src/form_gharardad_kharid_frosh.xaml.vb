@@ -94,7 +94,7 @@ L0:
 #End Region
 
     Private Sub view_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles view.PreviewKeyDown
-        If e.Key = Key.Enter And Not new_record Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
     Private Sub del_record_Click(sender As Object, e As RoutedEventArgs) Handles del_record.Click
         _delete()
@@ -242,14 +242,14 @@ L0:
 
 #Region "!!!!!!!!!!!!!!!!!!!! messen KEYDOWN  ================================================== FUNKTION"
     Private Sub group_vorod_data_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles stack_vorod_data.PreviewKeyDown
-        If e.Key = Key.Enter And Not new_record Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
     Private Sub group_vorod_data2_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles stack_vorod_data2.PreviewKeyDown
-        If e.Key = Key.Enter And Not new_record Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub group_vorod_1_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles group_vorod_1.PreviewKeyDown
-        If e.Key = Key.Enter And Not new_record Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
 #End Region

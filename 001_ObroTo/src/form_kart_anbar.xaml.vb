@@ -171,12 +171,12 @@ Dim start As Boolean = True
     End Sub
     Private Sub form_kart_anbar_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Enter Then
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         If e.Key = Key.Escape Then
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
             _Escape = True
         End If
 

@@ -111,8 +111,8 @@ Partial Public Class form_kharid_fi
         ' Enter is turned into a simulated Tab key press (virtual key 9), so it moves to the next
         ' cell.
         If e.Key = Key.Enter And Not new_record Then
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 
@@ -348,8 +348,8 @@ Partial Public Class form_kharid_fi
 
     Private Sub group_kol_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles group_kol.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

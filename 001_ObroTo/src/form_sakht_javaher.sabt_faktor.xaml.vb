@@ -176,8 +176,8 @@ Partial Public Class form_sakht_javaher
         If e.Key = Key.Enter And new_record = False Then
             ' Key code 9 is Tab, so Enter moves focus to the next field except while a new record
             ' is being entered.
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
     End Sub
 

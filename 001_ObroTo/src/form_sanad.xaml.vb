@@ -45,7 +45,7 @@ Partial Public Class form_sanad
     End Sub
     Private Sub view_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
         ' 9 is VK_TAB, so Enter moves focus as Tab does.
-        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
 
     End Sub
     Private Sub Image_MouseDown_1(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
@@ -393,7 +393,7 @@ Partial Public Class form_sanad
     ''' layout is RightToLeft.
     ''' </summary>
     Private Sub stack_vorod_data_1_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles MyBase.PreviewKeyDown
-        If e.Key = Key.Enter Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
 
 
         If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then

@@ -100,8 +100,8 @@ Partial Public Class frosh_form
             combo_noe_anbar.Focus()
             ' Sends a Tab key press (virtual key 9) so focus moves on from the warehouse combo to
             ' the next control.
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
         tab_control_1.SelectedIndex = 0
         combokala.Text = ""

@@ -234,8 +234,8 @@ Partial Public Class frosh_form
         ' Enter acts as Tab only when single-unit mode is off and new_record is False.
         If chekbox_tak_vahed.IsChecked = False And e.Key = Key.Enter And new_record = False = True Then
             ' Virtual key 9 is Tab, so focus moves to the next cell. Only a key-down is sent.
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
         End If
 
     End Sub

@@ -210,7 +210,7 @@ nextt:
 
         ' Enter sends a Tab key press (virtual key 9) and moves to the next field, but only when
         ' editing an existing record outside single-unit mode.
-        If e.Key = System.Windows.Input.Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = System.Windows.Input.Key.Enter And new_record = False And chekbox_tak_vahed.IsChecked = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
     Private Sub darsad_amani_GotFocus(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles darsad_amani.GotFocus

@@ -21,7 +21,7 @@ Partial Public Class pardakht_form
 
     Private Sub DocumentPanel5_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles DocumentPanel5.PreviewKeyDown
         ' Enter moves focus like Tab (virtual key 9), except while a new record is being entered.
-        If e.Key = Key.Return And Not new_record Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Return And Not new_record Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
      End Sub
     Private Sub nerkh_arz_EditValueChanging(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Editors.EditValueChangingEventArgs) Handles nerkh_arz.EditValueChanging
         ' Uses e.NewValue because the rate's EditValue still holds the old value while changing.

@@ -189,8 +189,8 @@ Partial Public Class pardakht_form
 		tarikh_persianDatePicker.t_mah.Focus()
 		' Virtual key 9 is Tab, so only a Tab key-down is sent to move focus on from the month
 		' field.
-		Call keybd_event(9, 0, 0, 0)
-		Call keybd_event(9, 0, 2, 0)
+		Call keybd_event(VK_TAB, 0, 0, 0)
+		Call keybd_event(VK_TAB, 0, 2, 0)
 	End Sub
 
 	Private Sub tarikh_persianDatePicker_t_sal_KeyDown(sender As Object, e As KeyEventArgs)
@@ -331,8 +331,8 @@ Partial Public Class pardakht_form
 	End Sub
 	Private Sub pardakht_form_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
 		If e.Key = Key.Enter Then
-			Call keybd_event(9, 0, 0, 0)
-			Call keybd_event(9, 0, 2, 0)
+			Call keybd_event(VK_TAB, 0, 0, 0)
+			Call keybd_event(VK_TAB, 0, 2, 0)
 		End If
 
 		' With Ctrl held, Left goes to the next voucher and Right to the previous one.

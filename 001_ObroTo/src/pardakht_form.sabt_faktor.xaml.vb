@@ -126,7 +126,7 @@ Partial Public Class pardakht_form
     Private Sub group_vorod_data_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles stack1.PreviewKeyDown, stack2.PreviewKeyDown, stack3.PreviewKeyDown, stack4.PreviewKeyDown, stack5.PreviewKeyDown, stack_sharh.PreviewKeyDown
         ' Enter sends virtual key 9 (Tab), moving to the next field, but only while new_record is
         ' False.
-        If e.Key = Key.Enter And new_record = False Then keybd_event(9, 0, 0, 0) : keybd_event(9, 0, 2, 0)
+        If e.Key = Key.Enter And new_record = False Then keybd_event(VK_TAB, 0, 0, 0) : keybd_event(VK_TAB, 0, 2, 0)
     End Sub
     Private Sub afzodan_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles afzodan1.Click, afzodan2.Click, afzodan3.Click, afzodan4.Click, afzodan5.Click, afzodan1.DragEnter, afzodan2.DragEnter, afzodan3.DragEnter, afzodan4.DragEnter
         If TypeOf e Is System.Windows.DragEventArgs Then Exit Sub

@@ -25,8 +25,8 @@ Public Class traz_moein_tafzili
         If e.Key = Key.Enter Then
             ' Enter is turned into a Tab keystroke (9 is VK_TAB) so focus moves to the next
             ' control.
-            keybd_event(9, 0, 0, 0)
-            keybd_event(9, 0, 2, 0)
+            keybd_event(VK_TAB, 0, 0, 0)
+            keybd_event(VK_TAB, 0, 2, 0)
             Exit Sub
         End If
     End Sub
