@@ -1,4 +1,0 @@
-Partial Public Class daryaft_form
-    Inherits System.Windows.Controls.UserControl
-
-End Class

@@ -1,4 +1,0 @@
-Partial Public Class form_kharid
-    Inherits System.Windows.Controls.UserControl
-
-End Class

@@ -1,4 +1,0 @@
-Partial Public Class frosh_form_tala
-    Inherits System.Windows.Controls.UserControl
-
-End Class

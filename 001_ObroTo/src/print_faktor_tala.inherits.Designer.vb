@@ -1,4 +1,0 @@
-Partial Class print_faktor_tala
-    Inherits DevExpress.XtraReports.UI.XtraReport
-
-End Class

@@ -1,5 +1,0 @@
-Partial Class print_grid
-    Inherits DevExpress.XtraReports.UI.XtraReport
-
-
-End Class
