@@ -233,7 +233,7 @@ Partial Public Class form_kharid
 
 #End Region
 
-    Private Sub form_kharid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub view_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         ' When tedad is in state 2, Return is deliberately not turned into Tab.
         If tedad.num_focus = 2 Then

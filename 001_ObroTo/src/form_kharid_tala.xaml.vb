@@ -182,7 +182,7 @@ Partial Public Class form_kharid_tala
     ''' <summary>
     ''' Attached to the whole control, so it sees keys from every child before they handle them.
     ''' </summary>
-    Private Sub form_kharid_tala_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If TextBox_new_kala.IsFocused And e.Key = System.Windows.Input.Key.Enter Then
             tedad.Focus()
             Exit Sub
