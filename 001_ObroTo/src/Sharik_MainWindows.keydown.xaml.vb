@@ -18,7 +18,7 @@ Imports POS_PC
 Partial Public Class Sharik_MainWindows
     Inherits System.Windows.Window
 
-    Private Sub MainWindow_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub Sharik_MainWindows_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         Try
             ' Top-row digits (Key.D0 to Key.D9 are 34 to 43) return here. This happens before the
@@ -170,7 +170,7 @@ Partial Public Class Sharik_MainWindows
         End Try
     End Sub
 
-    Private Sub MainWindow_PreviewKeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyUp
+    Private Sub Sharik_MainWindows_PreviewKeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyUp
         If _Escape Then
             name_form_ejra = "منوی اصلی"
             _Escape = False
@@ -184,7 +184,7 @@ Partial Public Class Sharik_MainWindows
 
     End Sub
 
-    Private Sub MainWindow_PreviewTextInput(ByVal sender As System.Object, ByVal e As System.Windows.Input.TextCompositionEventArgs) Handles Me.PreviewTextInput
+    Private Sub Sharik_MainWindows_PreviewTextInput(ByVal sender As System.Object, ByVal e As System.Windows.Input.TextCompositionEventArgs) Handles Me.PreviewTextInput
         Try
 
             If _Escape Then

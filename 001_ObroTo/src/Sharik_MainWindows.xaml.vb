@@ -40,7 +40,7 @@ Partial Public Class Sharik_MainWindows
         print_toolt.Focusable = True
     End Sub
 
-    Private Sub MainWindow_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub Sharik_MainWindows_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
         Dim logi As Login = Nothing
         Try
             ' The window stays hidden while the modal login runs. It is shown again only from

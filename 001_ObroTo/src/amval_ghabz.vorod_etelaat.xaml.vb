@@ -295,7 +295,7 @@ Partial Public Class amval_ghabz
         End Try
 
     End Sub
-    Private Sub lab_hesab_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
+    Private Sub label_kharidar_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
         Dim a As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
 
     End Sub

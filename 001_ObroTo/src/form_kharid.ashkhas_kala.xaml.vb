@@ -234,7 +234,7 @@ Partial Public Class form_kharid
 		End Try
 	End Sub
 
-    Private Sub lab_hesab_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
+    Private Sub label_name_froshandeh_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
         Dim sn As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
     End Sub
 

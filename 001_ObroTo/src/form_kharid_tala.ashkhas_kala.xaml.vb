@@ -195,7 +195,7 @@ Partial Public Class form_kharid_tala
     End Sub
 
 
-    Private Sub lab_hesab_MouseDown(sender As Object, e As Windows.Input.MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
+    Private Sub label_name_froshandeh_MouseDown(sender As Object, e As Windows.Input.MouseButtonEventArgs) Handles label_name_froshandeh.MouseDown
         Dim ashkhas_viraieshe_satri As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
 
     End Sub

@@ -80,7 +80,7 @@ Partial Public Class form_sakht_javaher
         fi_sang.Text = (Convert.ToDouble(arzesh_sang.Text) / vazn).ToString
     End Sub
 
-    Private Sub fi_EditValueChanging(ByVal sender As Object, ByVal e As DevExpress.Xpf.Editors.EditValueChangingEventArgs) Handles fi_sang.EditValueChanging
+    Private Sub fi_sang_EditValueChanging(ByVal sender As Object, ByVal e As DevExpress.Xpf.Editors.EditValueChangingEventArgs) Handles fi_sang.EditValueChanging
 
         Try
 

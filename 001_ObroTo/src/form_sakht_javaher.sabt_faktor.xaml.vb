@@ -372,7 +372,7 @@ Partial Public Class form_sakht_javaher
         sabt_chang = False
     End Sub
 
-    Private Sub grid_1_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid_kol.SelectedItemChanged
+    Private Sub grid_kol_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid_kol.SelectedItemChanged
 
         grid_joz_ItemsSource()
         ' The delivered weight is refreshed on every selection, even when the steps below return

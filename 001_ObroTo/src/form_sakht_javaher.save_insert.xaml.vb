@@ -8,7 +8,7 @@ Partial Public Class form_sakht_javaher
     Inherits System.Windows.Controls.UserControl
 
 #Region "for_grid"
-    Private Sub grid_SelectedItemChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid_joz.SelectedItemChanged
+    Private Sub grid_joz_SelectedItemChanged(ByVal sender As Object, ByVal e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid_joz.SelectedItemChanged
 
         ' While sabt_chang is set, selection changes do not reload the editors.
         If sabt_chang = True Then Exit Sub

@@ -148,7 +148,7 @@ Partial Public Class form_sakht_javaher
         End Try
     End Sub
 
-    Private Sub grid_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid_joz.MouseDoubleClick
+    Private Sub grid_joz_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid_joz.MouseDoubleClick
         ' The current content is kept so namayesh_menu_asli can put this screen back after the
         ' stock card replaces it.
         my_Content = Me.Content
@@ -169,7 +169,7 @@ Partial Public Class form_sakht_javaher
         AddHandler form1.image_exit.MouseDown, AddressOf exit_kart_anbar_grid_joz
         Me.Content = form1
     End Sub
-    Private Sub grid_1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid_kol.MouseDoubleClick
+    Private Sub grid_kol_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles grid_kol.MouseDoubleClick
         ' Only a double-click on the item-name column opens the stock card. Other columns do
         ' nothing.
         If grid_kol.CurrentColumn.Name = "fild_name_kala" Then

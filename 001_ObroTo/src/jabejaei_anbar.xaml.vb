@@ -1616,7 +1616,7 @@ Public Class jabejaei_anbar
 
     End Sub
 
-    Private Sub lab_hesab_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
+    Private Sub label_kharidar_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
 
     End Sub
 

@@ -991,7 +991,7 @@ Public Class sefareshat
         End Try
     End Sub
 
-    Private Sub lab_hesab_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
+    Private Sub label_kharidar_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles label_kharidar.MouseDown
         Dim e2 As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
     End Sub
 
