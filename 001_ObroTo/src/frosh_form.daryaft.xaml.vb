@@ -403,7 +403,7 @@ Partial Public Class frosh_form
         End Try
     End Sub
 
-    Private Sub label_kharidar_MouseDown(sender As Object, e As MouseButtonEventArgs)
+    Private Sub lab_hesab_MouseDown(sender As Object, e As MouseButtonEventArgs)
         Dim s As New ashkhas_sayer(comboashkhas.value_combo, comboashkhas.Text)
     End Sub
 
