@@ -96,7 +96,7 @@ Public Class ashkhas_jadid
         textbox_adres.SelectionLength = textbox_adres.Text.Length + 3
     End Sub
 
-    Private Sub texbox_tel_khanevadeh_GotFocus(sender As Object, e As RoutedEventArgs) Handles texbox_tel.GotFocus
+    Private Sub texbox_tel_GotFocus(sender As Object, e As RoutedEventArgs) Handles texbox_tel.GotFocus
         texbox_tel.SelectionStart = 0
         texbox_tel.SelectionLength = texbox_tel.Text.Length + 3
     End Sub

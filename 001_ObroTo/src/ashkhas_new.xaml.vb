@@ -33,7 +33,7 @@ Public Class ashkhas_new
         End Try
 
     End Sub
-    Private Sub kala_new_Loaded(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub ashkhas_new_Loaded(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         Try
             text_payam.Text = _payam
             texbox_ashkhas.Text = _nam

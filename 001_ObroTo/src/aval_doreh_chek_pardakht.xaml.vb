@@ -354,7 +354,7 @@ x1:
 
     Private start As Boolean = True
 
-    Private Sub group_vorod_data_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles stack2.PreviewKeyDown
+    Private Sub stack2_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles stack2.PreviewKeyDown
         If e.Key = Key.Enter And Not new_record Then
             keybd_event(VK_TAB, 0, 0, 0)
             keybd_event(VK_TAB, 0, 2, 0)
@@ -368,7 +368,7 @@ x1:
         keybd_event(VK_TAB, 0, 2, 0)
     End Sub
 
-    Private Sub sharh1_KeyDown(sender As Object, e As KeyEventArgs) Handles sharh2.KeyDown
+    Private Sub sharh2_KeyDown(sender As Object, e As KeyEventArgs) Handles sharh2.KeyDown
         If e.Key = Key.Enter Then
             e.Handled = True
             stack_afzodan.Focus()

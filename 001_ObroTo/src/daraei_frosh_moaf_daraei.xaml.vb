@@ -16,7 +16,7 @@ Public Class daraei_frosh_moaf_daraei
     ''' Runs on every Loaded event, so the grid is re-read from the prepared table each time the
     ''' control is shown again.
     ''' </summary>
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub daraei_frosh_moaf_daraei_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         Dim dv As DataView
         Dim dt As DataTable
 

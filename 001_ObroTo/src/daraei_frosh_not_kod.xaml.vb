@@ -19,7 +19,7 @@ Public Class daraei_frosh_not_kod
         ' Add any initialization after the InitializeComponent() call.
         Me.Uid = "سند حسابداری"
     End Sub
-    Private Sub sharik_gozaresh_kol_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub daraei_frosh_not_kod_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         Dim dv As DataView
         Dim dt As DataTable
 

@@ -13,7 +13,7 @@ Public Class daryaft_frosh
         select_factor()
 
     End Sub
-    Private Sub shomareh_kharid_frosh_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub daryaft_frosh_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
 
         update_data()
         rilnaghdi.Focus()

@@ -246,7 +246,7 @@ Partial Public Class form_kharid
 
     End Sub
 
-    Sub kharid_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Sub form_kharid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
 
         ' Insert starts a new invoice from anywhere on the form and does not update old_key.
         If e.Key = System.Windows.Input.Key.Insert Then

@@ -7,7 +7,7 @@ Partial Public Class form_kharid_tala
     Dim old_key As System.Windows.Input.Key
 
 
-    Private Sub kharid_form_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub form_kharid_tala_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Insert Then
             factorjadid()
         Else

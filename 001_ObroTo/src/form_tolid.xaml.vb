@@ -110,7 +110,7 @@ Partial Public Class form_tolid
 
     End Sub
     Private old_key As Key
-    Private Sub kharid_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub form_tolid_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Insert Then
             factorjadid()
         Else
@@ -1072,7 +1072,7 @@ Partial Public Class form_tolid
         End If
 
     End Sub
-    Private Sub label_shomareh_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
         If shomareh.Text = "" Then shomareh.Text = "0"
         Dim shomareh_ As New shomareh_kharid_frosh(8, shomareh.Text, tarikh_persianDatePicker.text)
         AddHandler shomareh_.entekhab_Event, AddressOf faktor_moshakhas

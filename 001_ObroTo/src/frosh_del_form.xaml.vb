@@ -117,7 +117,7 @@ Public Class frosh_del_form
     ''' The day's gold price is refreshed each time the form gets focus, so it follows changes made
     ''' elsewhere while the form stays open.
     ''' </summary>
-    Private Sub form_kharid_javaher_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.GotFocus
+    Private Sub frosh_del_form_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.GotFocus
         ghimat_roz_tala.Text = arzesh_roz_tala.ToString
     End Sub
     Private Sub view_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles view.PreviewKeyDown
@@ -589,7 +589,7 @@ Public Class frosh_del_form
         Dim code_ashkhas As String = payam_kod_bedehkaran_tala()
         Dim helper As Integer = 0
     End Sub
-    Private Sub grid_KeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frosh_del_form_KeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
     End Sub
 
 #Region "namayesh_faktor"

@@ -399,7 +399,7 @@ Partial Public Class frosh_restoran
                                     new_label.noe = 0
                                     new_label.Tag = 0
                                     new_label.titl = "+کالای جدید"
-                                    AddHandler new_label.border_1.MouseDown, AddressOf barcode_KeyDown_NOSTACK
+                                    AddHandler new_label.border_1.MouseDown, AddressOf tarif_kala_jadid
                                     stack_groh_riz.Children.Add(new_label)
                                 End If
                                 Dim safname As Integer = 0

@@ -288,7 +288,7 @@ Partial Public Class frosh_restoran
     End Sub
 
     ''' <summary>"+کالای جدید" in an empty search list: define the searched name as a new item.</summary>
-    Private Sub barcode_KeyDown_NOSTACK(sender As Object, e As MouseButtonEventArgs)
+    Private Sub tarif_kala_jadid(sender As Object, e As MouseButtonEventArgs)
         Dim kala_jadid As New kala_jadid_data With {.name_kala = old_string, .form_frosh = Me}
         kala_jadid.tarif_kala()
         namayesh_stackkol()

@@ -46,7 +46,7 @@ Public Class input_payam
         Me.Hide()
     End Sub
 
-    Private Sub payam_hazf_Loaded(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub input_payam_Loaded(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         ' Focusing button_ok first runs its GotFocus, which sets but_ok and the highlight. Then
         ' the whole editor text is selected, so typing replaces it.
         button_ok.Focus()

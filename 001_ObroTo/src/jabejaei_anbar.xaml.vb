@@ -140,7 +140,7 @@ Public Class jabejaei_anbar
 
     End Sub
 
-    Private Sub form_kharid_javaher_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
+    Private Sub jabejaei_anbar_GotFocus(sender As Object, e As RoutedEventArgs) Handles Me.GotFocus
 
         ghimat_roz_tala.Text = arzesh_roz_tala.ToString
     End Sub
@@ -1636,7 +1636,7 @@ Public Class jabejaei_anbar
         Dim m1 As String = format_ril(m)
         payam_msgbox("مانده موجودی " & combokala.Text & " برابر است با  =  " & m1)
     End Sub
-    Private Sub label_shomareh_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles list_factor.MouseDown
 
         If shomareh.Text = "" Then shomareh.Text = "0"
         Dim user_conrol As New shomareh_kharid_frosh(6, shomareh.Text, tarikh_persianDatePicker.text)

@@ -83,7 +83,7 @@ Public Class kol_form
   End Sub
 
 
-  Private Sub kod_moein_GotFocus(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles kod_kol.GotFocus
+  Private Sub kod_kol_GotFocus(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles kod_kol.GotFocus
 
     If Me.combo_groh.SelectedValue Is Nothing Then Exit Sub
     Me.kod_kol.Text = tak_Data("SELECT    isnull(MAX(RIGHT(id, 2)),100)+1 AS kod  FROM dbo.hesab_kol WHERE (LEFT(id, 2) = '" & Me.combo_groh.SelectedValue.ToString & "')")

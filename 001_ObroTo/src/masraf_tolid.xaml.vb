@@ -974,7 +974,7 @@ Partial Public Class masraf_tolid
 
     End Sub
 
-    Private Sub grid_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
+    Private Sub masraf_tolid_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.KeyDown
         If e.Key = Key.F6 Then
 
             sabt_mojadad_gh_t_sh_frosh_ba_kharid_jadid_va_update_sanad()
@@ -1327,7 +1327,7 @@ Partial Public Class masraf_tolid
 
     End Sub
 
-    Private Sub label_shomareh_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
+    Private Sub list_factor_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
         If shomareh.Text = "" Then shomareh.Text = "0"
         Dim shomareh_frosh As New shomareh_kharid_frosh(7, shomareh.Text, tarikh_persianDatePicker.text)
         AddHandler shomareh_frosh.entekhab_Event, AddressOf faktor_moshakhas

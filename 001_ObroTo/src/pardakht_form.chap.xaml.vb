@@ -212,7 +212,7 @@ Partial Public Class pardakht_form
         End Try
     End Sub
 
-    Private Sub label_shomareh_MouseDown1(sender As Object, e As MouseButtonEventArgs) Handles label_tarikh.MouseDoubleClick
+    Private Sub label_tarikh_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles label_tarikh.MouseDoubleClick
         Try
             If Me.grid.VisibleRowCount = 0 Then Exit Sub
             If sabt.ischecked = True Then

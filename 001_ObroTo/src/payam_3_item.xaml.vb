@@ -44,7 +44,7 @@ Public Class payam_3_item
         Me.Hide()
     End Sub
 
-    Private Sub payam_hazf_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub payam_3_item_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
 
         ' Focusing here fires that button's GotFocus handler, so the first button starts out
         ' orange.

@@ -57,7 +57,7 @@ Public Class payam_eslah
         Me.Hide()
     End Sub
 
-    Private Sub payam_hazf_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub payam_eslah_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
 
         hazf_button.Focus()
 

@@ -855,7 +855,7 @@ Public Class sefareshat
     End Sub
 
 
-    Private Sub sefaresh_form_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
+    Private Sub sefareshat_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.PreviewKeyDown
         old_key = e.Key
         If e.Key = Key.LeftCtrl Then
             mLeftCtrlDown = True
@@ -912,7 +912,7 @@ Public Class sefareshat
         End If
     End Sub
 
-    Private Sub sefaresh_form_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+    Private Sub sefareshat_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         'clear as memmory garbage collection from disposable model
         ClearControls(Me)
         _Content = Nothing

@@ -121,7 +121,7 @@ Class shomareh_tarikh_chang
     End Sub
 
    
-    Private Sub group_fi_tedad_KeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles text_shomareh.PreviewKeyDown
+    Private Sub text_shomareh_PreviewKeyDown(sender As System.Object, e As System.Windows.Input.KeyEventArgs) Handles text_shomareh.PreviewKeyDown
         If e.Key = Key.Enter Then
             ' Enter accepts only a positive number. Otherwise the key does nothing.
             If text_shomareh.EditValue > 0 Then

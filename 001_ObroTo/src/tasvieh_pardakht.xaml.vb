@@ -37,7 +37,7 @@ Public Class tasvieh_pardakht
         comboashkhas.Focus()
     End Sub
 
-    Private Sub me_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stac_vrod.PreviewKeyDown
+    Private Sub stac_vrod_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles stac_vrod.PreviewKeyDown
 
         If e.Key = Key.Enter Then
             keybd_event(VK_TAB, 0, 0, 0)

@@ -26,7 +26,7 @@ Public Class vrod_tahadat_tala
         ww.user_control = Me
     End Sub
 
-    Private Sub aghsati_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
+    Private Sub vrod_tahadat_tala_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
 
         combo_ashkhas.ItemsSource = databasetable("select id,name from ashkhas")
      
@@ -37,7 +37,7 @@ Public Class vrod_tahadat_tala
 
         start = True
     End Sub
-    Private Sub aghsati_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles MyBase.PreviewKeyDown
+    Private Sub vrod_tahadat_tala_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles MyBase.PreviewKeyDown
 
 
         If e.Key = System.Windows.Input.Key.Escape Then
@@ -46,7 +46,7 @@ Public Class vrod_tahadat_tala
 
     End Sub
 
-    Private Sub aghsati_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Unloaded
+    Private Sub vrod_tahadat_tala_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles MyBase.Unloaded
 
         ' Once button_save has run, closing does not rewrite the table; any later change clears save_ok.
         If save_ok = True Then

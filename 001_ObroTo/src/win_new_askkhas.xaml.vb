@@ -20,7 +20,7 @@ Public Class win_new_askkhas
         End If
     End Sub
 
-    Private Sub payam_ashkhas_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub win_new_askkhas_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         textbox_name.Focus()
     End Sub
 
