@@ -777,8 +777,7 @@ Module Module1
     Function file_dll_read(ByVal name_file_sql As String) As String
         Try
             Dim c As New sharik_sql.sql_file
-            Dim sql As String = c.resors_file_to_string(name_file_sql)
-            Return sql
+            Return c.resors_file_to_string(name_file_sql)
         Catch ex As Exception
             Return ""
         End Try

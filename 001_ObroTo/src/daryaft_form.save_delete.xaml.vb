@@ -49,7 +49,7 @@ Partial Public Class daryaft_form
         Dim soal_takhfif As String
 
         If StoredProcedures.num(ril_takhfif.Text) > StoredProcedures.num(ril_ezafeh.Text) Then takhfif = True
-        If RTrim(Trim(ril_ezafeh.Text)) = "" Then ril_ezafeh.Text = "0"
+        If Trim(ril_ezafeh.Text) = "" Then ril_ezafeh.Text = "0"
         If takhfif = True Then
             mablagh_takhfif_ezafeh = -CDbl(ril_takhfif.Text)
         Else

@@ -298,9 +298,9 @@ Public Class kontrol_projeh
     ''' This runs on MouseDown, not on MouseEnter.
     ''' </summary>
     Private Sub grid_titr_MouseEnter(sender As Object, e As MouseEventArgs) Handles grid_titr.MouseDown
-        Dim kol As DevExpress.Xpf.Grid.GridColumn = DirectCast(Me.grid.Columns("kol"), DevExpress.Xpf.Grid.GridColumn)
-        Dim moi As DevExpress.Xpf.Grid.GridColumn = DirectCast(Me.grid.Columns("moi"), DevExpress.Xpf.Grid.GridColumn)
-        Dim kala As DevExpress.Xpf.Grid.GridColumn = DirectCast(Me.grid.Columns("tafzil"), DevExpress.Xpf.Grid.GridColumn)
+        Dim kol As DevExpress.Xpf.Grid.GridColumn = Me.grid.Columns("kol")
+        Dim moi As DevExpress.Xpf.Grid.GridColumn = Me.grid.Columns("moi")
+        Dim kala As DevExpress.Xpf.Grid.GridColumn = Me.grid.Columns("tafzil")
 
         If grid_Group = 1 Then
             If kol IsNot Nothing Then kol.Visible = True
