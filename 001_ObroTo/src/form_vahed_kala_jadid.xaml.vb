@@ -102,7 +102,7 @@ Public Class form_vahed_kala_jadid
     End Sub
     Private Sub save_chang()
         Dim comand As String = "update vahed_meghdari set " & col_chang_name & _
-                   "='" & Replace(new_value, "'", "''") & "' where id = " & _id
+                   "=N'" & Replace(new_value, "'", "''") & "' where id = " & _id
         Try
             takdata_execute_table.tak_Data(comand)
         Catch ex As Exception
@@ -131,7 +131,7 @@ Public Class form_vahed_kala_jadid
         Try
             Dim comand As String = "INSERT INTO vahed_meghdari " & _
                    "  (id,name,zarib_tabdil_vazn_to_garam,name_kol,tedad_kol) " & _
-                   "  VALUES('" & idd & "',N'" & Replace(textbox_vahed_joz_name.Text, "'", "''") & "','1','" & _
+                   "  VALUES('" & idd & "',N'" & Replace(textbox_vahed_joz_name.Text, "'", "''") & "','1',N'" & _
                    Replace(textbox_vahed_kol_name.Text, "'", "''") & "','" & Replace(textbox_tedad_kol.Text, "'", "''") & "')"
             takdata_execute_table.sqlExecute(comand)
 

@@ -150,9 +150,9 @@ Partial Public Class frosh_form
 
             sanad_hesabdari = "delete hesab_asnad_auto where  bayegani='" & sal_mali & "' and " & _
                                      "  tarikh_factor ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' " & _
-                                     " and (noe IN (2, 88)) "
+                                     " and shomareh_factor = @shomareh and (noe IN (2, 88)) "
 
-            takdata_execute_table.sqlExecute(sanad_hesabdari)
+            takdata_execute_table.sqlExecute(sanad_hesabdari, New SqlClient.SqlParameter("@shomareh", Convert.ToInt32(shomareh.Text)))
             Update_query = "update  frosh  set sabt_hesabdari ='" & sabt.ischecked & "'" & " where tarikh_frosh ='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and  frosh_shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & "  and  not noe_frosh in(7,8,333) and not isnull(noe_ashkhas,0) =71    "
             takdata_execute_table.sqlExecute(Update_query)
 

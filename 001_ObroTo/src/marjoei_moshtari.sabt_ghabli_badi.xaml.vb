@@ -88,10 +88,10 @@ Partial Public Class marjoei_moshtari
             k = 0
 
 
-            sqlExecute("exec dbo.update_asnad_kharid_kol 2,'" & tarikh_persianDatePicker.text & "','" & shomareh.Text & "'")
+            sqlExecute("exec dbo.update_asnad_kharid_kol 2,@tarikh,@shomareh", New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
 
-            strsql = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where bayegani='" & sal_mali & "' and nahveh_tasvieh=13 and kod_noe_kharid in(0,1,2,3,9) and tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & ""
-            sqlExecute(strsql)
+            strsql = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where bayegani='" & sal_mali & "' and nahveh_tasvieh=13 and kod_noe_kharid in(0,1,2,3,9) and tarikh =@tarikh and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & ""
+            sqlExecute(strsql, New SqlParameter("@tarikh", tarikh_persianDatePicker.text))
             If msgbox_sabt Then payam_msgbox("فاکتور ثبت شد")
         Catch ex As Exception
             msgbox1(ex.Message, "پیام 25 سیستم", 1)
@@ -173,15 +173,15 @@ Partial Public Class marjoei_moshtari
 
 
 
-            strsql = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where  bayegani='" & sal_mali & "' and nahveh_tasvieh=13 and  kod_noe_kharid in(0,1,2,3,9) and tarikh ='" & tarikh_persianDatePicker.text & "' and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & ""
+            strsql = "update  kharid  set sabt_hesabdari ='" & sabt.ischecked & "' where  bayegani='" & sal_mali & "' and nahveh_tasvieh=13 and  kod_noe_kharid in(0,1,2,3,9) and tarikh =@tarikh and  shomareh_factor  = " & Convert.ToInt32(shomareh.Text) & ""
 
-            sqlExecute(strsql)
+            sqlExecute(strsql, New SqlParameter("@tarikh", tarikh_persianDatePicker.text))
 
 
             Try
-                sqlExecute("exec dbo.afzodanihaye_kharid_frosh 11,'" & shomareh.Text & "','" & tarikh_persianDatePicker.text & "'")
+                sqlExecute("exec dbo.afzodanihaye_kharid_frosh 11,@shomareh,@tarikh", New SqlParameter("@shomareh", shomareh.Text), New SqlParameter("@tarikh", tarikh_persianDatePicker.text))
 
-                sqlExecute("exec dbo.update_asnad_kharid_kol 3,'" & tarikh_persianDatePicker.text & "','" & shomareh.Text & "'")
+                sqlExecute("exec dbo.update_asnad_kharid_kol 3,@tarikh,@shomareh", New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
 
 
             Catch ex As Exception
@@ -285,13 +285,13 @@ Partial Public Class marjoei_moshtari
         Dim dt As DataTable = New DataTable()
 
         Dim str As String = file_dll_read("barkod")
-        str = Replace(str, "1111/11/11", tarikh_persianDatePicker.text)
-        str = Replace(str, "999999", shomareh.Text)
+        str = Replace(str, "N'1111/11/11'", "@tarikh")
+        str = Replace(str, "N'999999'", "@shomareh")
         str = Replace(str, "table_barcode", "_table_barcode" & id_user.ToString)
         str = Replace(str, "LEFT(dbo.kharid.tarikh, 4)", "'" & sal_mali & "'")
 
 
-        sqlExecute(str)
+        sqlExecute(str, New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
 
         dt = databasetable("select * from _table_barcode" & id_user.ToString)
         df.DataSource = dt
@@ -320,13 +320,13 @@ Partial Public Class marjoei_moshtari
         Dim tarikh1 As String
         Dim strsql As String
         tarikh1 = shomareh.Text
-        strsql = "select top(1) shomareh_factor  from kharid  where bayegani ='" & sal_mali & "'  and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)  and ((tarikh ='" & tarikh_persianDatePicker.text & "'  and shomareh_factor <'" & shomareh.Text & "' ) or (tarikh <'" & tarikh_persianDatePicker.text & "' )) order by tarikh desc ,shomareh_factor desc "
-        shomareh.Text = tak_Data(strsql)
+        strsql = "select top(1) shomareh_factor  from kharid  where bayegani ='" & sal_mali & "'  and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)  and ((tarikh =@tarikh  and shomareh_factor <@shomareh ) or (tarikh <@tarikh )) order by tarikh desc ,shomareh_factor desc "
+        shomareh.Text = tak_Data(strsql, New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             avalin_faktor()
             Exit Sub
         End If
-        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh  from kharid  where bayegani ='" & sal_mali & "' and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)  and ((tarikh ='" & tarikh_persianDatePicker.text & "'  and shomareh_factor <'" & tarikh1 & "' ) or (tarikh <'" & tarikh_persianDatePicker.text & "' )) order by tarikh desc ,shomareh_factor desc ")
+        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh  from kharid  where bayegani ='" & sal_mali & "' and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)  and ((tarikh =@tarikh  and shomareh_factor <@shomareh ) or (tarikh <@tarikh )) order by tarikh desc ,shomareh_factor desc ", New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", tarikh1))
         combo_shomareh_SelectionChanged()
     End Sub
     Private Sub faktor_badi()
@@ -334,13 +334,13 @@ Partial Public Class marjoei_moshtari
         Dim tarikh1 As String
         Dim strsql As String
         tarikh1 = shomareh.Text
-        strsql = "select top(1) shomareh_factor  from kharid  where bayegani ='" & sal_mali & "' and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)   and ((tarikh ='" & tarikh_persianDatePicker.text & "'  and shomareh_factor >'" & shomareh.Text & "' ) or (tarikh >'" & tarikh_persianDatePicker.text & "' )) order by tarikh,shomareh_factor  "
-        shomareh.Text = tak_Data(strsql)
+        strsql = "select top(1) shomareh_factor  from kharid  where bayegani ='" & sal_mali & "' and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)   and ((tarikh =@tarikh  and shomareh_factor >@shomareh ) or (tarikh >@tarikh )) order by tarikh,shomareh_factor  "
+        shomareh.Text = tak_Data(strsql, New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", shomareh.Text))
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             akharin_faktor()
             Exit Sub
         End If
-        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh  from kharid  where bayegani ='" & sal_mali & "'  and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)   and ((tarikh ='" & tarikh_persianDatePicker.text & "'  and shomareh_factor >'" & tarikh1 & "' ) or (tarikh >'" & tarikh_persianDatePicker.text & "' )) order by tarikh,shomareh_factor  ")
+        tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh  from kharid  where bayegani ='" & sal_mali & "'  and  nahveh_tasvieh=13 and  mojodi_aval_doreh='False' and isnull(tolidi,'False')='False'  and  kod_noe_kharid  in(0,1,2,3)   and ((tarikh =@tarikh  and shomareh_factor >@shomareh ) or (tarikh >@tarikh )) order by tarikh,shomareh_factor  ", New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", tarikh1))
         combo_shomareh_SelectionChanged()
     End Sub
     Private Sub avalin_faktor()
