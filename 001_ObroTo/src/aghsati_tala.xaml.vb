@@ -217,7 +217,7 @@ Public Class aghsati_tala
                 ' The 750 factors cancel, so the amount is text_jarimeh × mazaneh_tala / 4.33152.
                 mablaghe_jarimeh_24_ayar = text_jarimeh.EditValue * 750 / 750 * (mazaneh_tala / 4.331519999999999)
 
-                takdata_execute_table.sqlExecute("exe ")
+                takdata_execute_table.sqlExecute("exec dbo.asnad_shomareh_sanad_update 1")
 
                 takdata_execute_table.tak_Data(" exec dbo.sanad_tabdilat_tala '" & shomareh_update_asnad_tala + 1 & "','" & shomareh_update_asnad_tala + 1 & "','" & tarikh_roz & "','" & _
                      sal_mali.ToString & "','" & Replace(_kod_ashkhas, "'", "''") & "','" & CType(text_jarimeh.EditValue, Double) & "','" & 750 & "','" & mablaghe_jarimeh_24_ayar & "','" & kod_ashkhas & "','" & id_user.ToString & "',0")

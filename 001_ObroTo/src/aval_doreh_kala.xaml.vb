@@ -668,7 +668,7 @@ Partial Public Class aval_doreh_kala
 
             ojrat_tala = Convert.ToDouble(e.NewValue)
             If Not noe_ojrat Then
-                ojrat_tala = Int(Convert.ToDouble(e.NewValue) * vazn_tala)
+                ojrat_tala = Int(Convert.ToDouble(e.NewValue) * vazn.EditValue)
 
             End If
 

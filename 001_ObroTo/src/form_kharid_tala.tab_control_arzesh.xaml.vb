@@ -311,10 +311,10 @@ Partial Public Class form_kharid_tala
                 Dim akharin_vazn_tala As Double = (vazn.EditValue / 750) * ayar.EditValue
                 newojrat = Convert.ToDouble(e.NewValue)
 
-                ' A per-gram charge here is multiplied by the converted weight, not the raw
-                ' weight, and Int floors the result to whole units. Example: 50,000 × 12 =
-                ' 600,000.
-                If Not noe_ojrat Then newojrat = Int(Convert.ToDouble(e.NewValue) * akharin_vazn_tala)
+                ' A per-gram charge here is multiplied by the raw weight, as save_delete stores
+                ' it, and Int floors the result to whole units. Example: 50,000 × 10 =
+                ' 500,000.
+                If Not noe_ojrat Then newojrat = Int(Convert.ToDouble(e.NewValue) * vazn.EditValue)
 
                 arzesh.EditValue = newojrat + (mazaneh.ril_tala_roz * akharin_vazn_tala)
 
@@ -335,11 +335,11 @@ Partial Public Class form_kharid_tala
 
                 If noe_ojrat Then
                     ' This is the inverse of the value formula. Whatever is left after the gold's
-                    ' worth becomes the making charge, either flat or divided back per converted
-                    ' gram.
+                    ' worth becomes the making charge, either flat or divided back per gram of
+                    ' raw weight.
                     ojrat.EditValue = arzesh.EditValue - (mazaneh.ril_tala_roz * akharin_vazn_tala)
                 Else
-                    ojrat.EditValue = (arzesh.EditValue - (mazaneh.ril_tala_roz * akharin_vazn_tala)) / akharin_vazn_tala
+                    ojrat.EditValue = (arzesh.EditValue - (mazaneh.ril_tala_roz * akharin_vazn_tala)) / vazn.EditValue
                 End If
 
 

@@ -300,10 +300,10 @@ Partial Public Class frosh_form_tala
 
 
                 If noe_ojrat = False Then
-                    ' In per-gram mode the charge is multiplied by dr and floored to a whole
-                    ' number. For example, 50,000 * 12 = 600,000. With a daily rate of 2,000,000
-                    ' the value is 600,000 + 2,000,000 * 12 = 24,600,000.
-                    Dim kar As Double = Int(Convert.ToDouble(e.NewValue) * dr)
+                    ' In per-gram mode the charge is multiplied by the raw weight, as save_insert
+                    ' stores it, and floored to a whole number. For example, 50,000 * 10 = 500,000.
+                    ' With a daily rate of 2,000,000 the value is 500,000 + 2,000,000 * 12 = 24,500,000.
+                    Dim kar As Double = Int(Convert.ToDouble(e.NewValue) * vazn.EditValue)
                     yekro_tala = CDbl(kar.ToString)
                 End If
 
@@ -325,7 +325,7 @@ Partial Public Class frosh_form_tala
                 ayar.Text = "750"
             End If
             ' The making charge is added as entered in total mode. In per-gram mode it is
-            ' multiplied by the raw weight, not by dr as in ojrat_EditValueChanged.
+            ' multiplied by the raw weight, as in ojrat_EditValueChanged and save_insert.
             arzesh.Text = CStr(mazaneh.ril_tala_roz * (vazn.EditValue * ayar.EditValue / 750) + (If(noe_ojrat = True, ojrat.EditValue, vazn.EditValue * ojrat.EditValue)))
         Catch ex As Exception
 
@@ -365,13 +365,13 @@ Partial Public Class frosh_form_tala
                     ayar.Text = "750"
                 End If
                 Dim dr = CDbl(vazn.EditValue / 750 * ayar.EditValue)
-                ' This is the inverse of ojrat_EditValueChanged. For example, value 24,600,000,
-                ' rate 2,000,000 and dr 12 give 600,000 in total mode, or 600,000 / 12 = 50,000 in
-                ' per-gram mode.
+                ' This is the inverse of ojrat_EditValueChanged. For example, value 24,500,000,
+                ' rate 2,000,000, dr 12 and weight 10 give 500,000 in total mode, or 500,000 / 10
+                ' = 50,000 per gram of raw weight in per-gram mode.
                 If noe_ojrat = True Then
                     ojrat.EditValue = arzesh.EditValue - mazaneh.ril_tala_roz * dr
                 Else
-                    ojrat.EditValue = (arzesh.EditValue - mazaneh.ril_tala_roz * dr) / dr
+                    ojrat.EditValue = (arzesh.EditValue - mazaneh.ril_tala_roz * dr) / vazn.EditValue
                 End If
             End If
 
