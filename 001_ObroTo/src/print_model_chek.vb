@@ -6,7 +6,7 @@ Partial Public Class print_model_chek
     Dim Off As System.Drawing.Point
     ''' <summary>
     ''' The label pressed last. It is Nothing until a label has been pressed, and the resize, font
-    ''' and text actions all act on it.
+    ''' and text actions all act on it; until then the resize and font buttons do nothing.
     ''' </summary>
     Dim lab As System.Windows.Forms.Label
 
@@ -84,6 +84,7 @@ Partial Public Class print_model_chek
     ''' noe 0 grows the label by one pixel; any other value shrinks it by one.
     ''' </summary>
     Private Sub size_lab_Width(lab As System.Windows.Forms.Label, noe As Integer)
+        If lab Is Nothing Then Exit Sub
 
         If noe = 0 Then
             noe = 1
@@ -95,6 +96,7 @@ Partial Public Class print_model_chek
     End Sub
 
     Private Sub size_lab_Height(lab As System.Windows.Forms.Label, noe As Integer)
+        If lab Is Nothing Then Exit Sub
 
         If noe = 0 Then
             noe = 1
@@ -235,7 +237,7 @@ Partial Public Class print_model_chek
     End Function
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button_font.Click
-
+        If lab Is Nothing Then Exit Sub
 
         If FontDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The chosen font replaces the whole font of the last pressed label.

@@ -14,7 +14,7 @@ Public Class print_model_faktor
     Private Off As System.Drawing.Point
     ''' <summary>
     ''' This is the label pressed last; resize, font and double-click edits act on it. It stays
-    ''' Nothing until one of the ten labels is pressed.
+    ''' Nothing until one of the ten labels is pressed, and until then resize and font do nothing.
     ''' </summary>
     Dim lab As System.Windows.Forms.Label
     Dim noe_report_chek As Integer
@@ -76,12 +76,13 @@ Public Class print_model_faktor
     Private ReadOnly _mob As String
 
     Private Sub print_model_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        ' The first run for an ini file deletes all type 1 templates, then stores 1 so the wipe
-        ' happens only once.
+        ' The first run for an ini file deletes the type 1 rows without chap_ba_item (left by the
+        ' older cheque layouts, which wrote none; this screen cannot load them), then stores 1 so
+        ' this happens only once. Templates saved here always write chap_ba_item and stay.
         Dim _chap_tala = read_Write_IniFile("main", "chap_tala", "0", False)
 
         If _chap_tala = "0" Then
-            Call sqlExecute(" delete report_chek  where noe_report_chek=1")
+            Call sqlExecute(" delete report_chek  where noe_report_chek=1 and chap_ba_item is null")
             _chap_tala = read_Write_IniFile("main", "chap_tala", "1", True)
         End If
 
@@ -139,6 +140,7 @@ Public Class print_model_faktor
     End Sub
 
     Private Sub size_lab_Width(ByVal lab As System.Windows.Forms.Label, ByVal noe As Integer)
+        If lab Is Nothing Then Exit Sub
         ' 0 grows the label by one pixel and any other value shrinks it by one, for example 188 to
         ' 189.
         If noe = 0 Then noe = 1 Else noe = -1
@@ -146,6 +148,7 @@ Public Class print_model_faktor
     End Sub
 
     Private Sub sizelabHeight(ByVal lab As System.Windows.Forms.Label, ByVal noe As Integer)
+        If lab Is Nothing Then Exit Sub
         If noe = 0 Then noe = 1 Else noe = -1
         lab.ClientSize = New System.Drawing.Size(lab.Width, lab.Height + noe)
     End Sub
@@ -285,7 +288,7 @@ Public Class print_model_faktor
 
 
     Private Sub Button5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_font.Click
-
+        If lab Is Nothing Then Exit Sub
         If FontDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The dialog's style is dropped and Bold is forced, matching how loaded templates
             ' rebuild fonts.

@@ -67,15 +67,17 @@ Public Class print_model_vagozai_chek
 
 
     ''' <summary>
-    ''' Selecting index 0 loads the first saved layout into the labels and the background.
+    ''' Selecting the layout named after the given bank (as the constructor does) loads it into the
+    ''' labels and the background, and titr_label then fills the labels again.
     ''' </summary>
     Private Sub print_model_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Resetting to -1 first makes the change to 0 raise SelectedValueChanged even when index 0
-        ' is already selected, so the first layout is applied. Setting index 0 requires at least
-        ' one saved layout in the combo.
+        ' Resetting to -1 first makes the bank's layout raise SelectedValueChanged even when it is
+        ' already selected, so that layout is applied. With no layout of that name nothing is
+        ' selected and the labels keep the layout they hold.
         Combo_chek.SelectedIndex = -1
-        Combo_chek.SelectedIndex = 0
+        Combo_chek.Text = _nam_bank_ma
+        titr_label()
 
 
     End Sub
@@ -119,6 +121,7 @@ Public Class print_model_vagozai_chek
     ''' change width; Button3/Button4 change height.
     ''' </summary>
     Private Sub size_lab_Width(ByVal lab As System.Windows.Forms.Label, ByVal noe As Int32)
+        If lab Is Nothing Then Exit Sub
         If noe = 0 Then
             noe = 1
         Else
@@ -129,6 +132,7 @@ Public Class print_model_vagozai_chek
         lab.ClientSize = New System.Drawing.Size(lab.Width + noe, lab.Height)
     End Sub
     Private Sub size_lab_Height(ByVal lab As System.Windows.Forms.Label, ByVal noe As Int32)
+        If lab Is Nothing Then Exit Sub
         If noe = 0 Then
             noe = 1
         Else
@@ -159,8 +163,8 @@ Public Class print_model_vagozai_chek
         End If
     End Sub
     ''' <summary>
-    ''' lab holds the last clicked label. The size and font buttons act on it, and they require that
-    ''' some label has been clicked first.
+    ''' lab holds the last clicked label. The size and font buttons act on it, and they do nothing
+    ''' until some label has been clicked.
     ''' </summary>
     Private Sub Label1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label_tarikh.MouseDown
         lab = Label_tarikh
@@ -195,7 +199,7 @@ Public Class print_model_vagozai_chek
    
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_font.Click
-
+        If lab Is Nothing Then Exit Sub
         If FontDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             lab.Font = FontDialog1.Font
         End If
