@@ -7,8 +7,8 @@ Public Class IsAllRecordsConverter
 
 	Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
 
-        ' Null or empty text yields False.
-        If value Is Nothing OrElse String.IsNullOrEmpty(value.ToString()) = True Then
+        ' Null yields False; empty text (no filter: all records) yields True, any other text False.
+        If value Is Nothing Then
             Return False
         End If
 

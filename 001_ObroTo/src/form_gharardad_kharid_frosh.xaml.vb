@@ -182,7 +182,7 @@ L0:
              " ([full_kod],[kod_as],[kod_ta],[sharh],[where_ril_as],[where_ril_to],[ril_fix],[darsadi_faktor],[noe_form],[kod_moein],[tarikh_ejra_az],[tarikh_ejra_ta],[kahesh_afzayesh],[active],[kod_tafzili]) " & _
          " VALUES('" & Replace(CStr(combo_kodkhedmat.SelectedValue), "'", "''") & "','" & Replace(combo_az_kod.Text, "'", "''") & "','" & Replace(combo_ta_kod.Text, "'", "''") & "',N'" & Replace(textbox_sharh.Text, "'", "''") & "','" & Replace(combo_az_ril.Text, "'", "''") & "','" & Replace(combo_ta_ril.Text, "'", "''") & "','" & Replace(textbox_rilfix.Text, "'", "''") & "','" & (textbox_rildardasi.EditValue / 100).ToString & "','" & Replace(CStr(combo_noe.SelectedValue), "'", "''") & "','" & Replace(CStr(combo_moein.value_combo), "'", "''") & "','" & Replace(tarikh_az.Text, "'", "''") & "','" & Replace(tarikh_ta.Text, "'", "''") & "','" & radiobutton_afzayeshi.IsChecked.Value & "','" & chekbox_active.IsChecked.Value & "','" & Replace(CStr(combo_tafzil.value_combo), "'", "''") & "')"
 
-            sqlExecute(save_new)
+            tak_Data(save_new)
             If delete_ok Then
                 Try
                     save_new = "delete  afzodani_kharid_frosh  where id = " + DirectCast(grid.CurrentItem, DataRowView).Item("id").ToString
@@ -194,7 +194,8 @@ L0:
             End If
 
         Catch ex As Exception
-
+            payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")
+            Return False
         End Try
         grid.ItemsSource = databasetable("select * from View_afzodani_kharid_frosh")
         Return True

@@ -52,6 +52,7 @@ Public Class form_sharik
             checbox_eslah.IsChecked = False
             Exit Sub
         End If
+        view.AllowEditing = checbox_eslah.IsChecked.Value
 
     End Sub
 
@@ -168,6 +169,7 @@ L0:
             Return False
         End If
         new_record = False
+        delete_ok = False
 
         If Not grid.GetCellValue(0, "id") = Nothing Then
             If checbox_eslah.IsChecked = True Then
@@ -183,8 +185,8 @@ L0:
         Dim monfaat, kod_groh_kala, kod_anbar, tarikh_az, tarikh_ta, shomareh_jadval As String
 
         monfaat = StoredProcedures.str_num(textbox_darsad.Text)
-        kod_groh_kala = DirectCast(combo_groh_kala.SelectedItem, DataRowView)(("id")).ToString()
-        kod_anbar = DirectCast(combo_anbar.SelectedItem, DataRowView)(("id")).ToString()
+        If combo_groh_kala.SelectedItem IsNot Nothing Then kod_groh_kala = DirectCast(combo_groh_kala.SelectedItem, DataRowView)(("id")).ToString()
+        If combo_anbar.SelectedItem IsNot Nothing Then kod_anbar = DirectCast(combo_anbar.SelectedItem, DataRowView)(("id")).ToString()
         tarikh_az = StoredProcedures.str_num(Me.tarikh_az.Text)
         tarikh_ta = StoredProcedures.str_num(Me.tarikh_ta.Text)
 
@@ -196,7 +198,7 @@ L0:
         Dim b As Boolean
         Try
             Dim sql2 As String = "INSERT INTO sharik_sood_bar_asas_kod_kala " & "(shomareh_gharadad,kod_anbar,az_tarikh ,to_tarikh,darsah_sahm ,shomareh_jadval,kod_groh)" & " VALUES(" & "1" & ",'" & Replace(kod_anbar, "'", "''") & "','" & Replace(tarikh_az, "'", "''") & "','" & Replace(tarikh_ta, "'", "''") & "','" & Replace(monfaat, "'", "''") & "','" & Replace(shomareh_jadval, "'", "''") & "','" & Replace(kod_groh_kala, "'", "''") & "')"
-            takdata_execute_table.sqlExecute(sql2)
+            takdata_execute_table.tak_Data(sql2)
             b = True
         Catch ex As Exception
             payam_msgbox("یکی از فیلد ها  تکمیل  نشده است")

@@ -62,6 +62,7 @@ Public Class form_sharik_jadval
             checbox_eslah.IsChecked = False
             Exit Sub
         End If
+        view.AllowEditing = CBool(checbox_eslah.IsChecked)
 
     End Sub
 
@@ -170,6 +171,7 @@ L0:
 
     Function save_insert() As Boolean
         new_record = False
+        delete_ok = False
         Dim shomareh As Integer
         Dim sharh_jadval, shomareh_jadval As String
         Dim insert_ok As Boolean
@@ -194,7 +196,7 @@ L0:
         Try
             insert_str = "INSERT INTO Sharik_jadval   (sharh_jadval,shomareh,kod_sahamdar,sahm_sahamdar)" & _
             "   VALUES('" & Replace(sharh_jadval, "'", "''") & "','" & Replace(shomareh_jadval, "'", "''") & "','" & _kod_sahamdar & "','" & shomareh & "')"
-            sqlExecute(insert_str)
+            tak_Data(insert_str)
             insert_ok = True
 
         Catch ex As Exception

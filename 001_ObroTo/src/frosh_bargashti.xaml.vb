@@ -36,7 +36,7 @@ Public Class frosh_bargashti
                             Dim q As Boolean = StoredProcedures.buoght_insert("3", Module1.tarikh_roz_sal(), shomareh_b, kod_kharid, "", 13, Module_dadeha.id_user, 0, "01", "", "False", 0, Module_dadeha.id_user, Module_dadeha.id_user, Module_dadeha.id_user, "", "", kod_anbar_, kod_kala_, "برگشتی از ف ش" & shomareh & "در" & Right(tarikh, 5), 0, tedad_, "0", "0", "0", "0", "0", arzesh_kol, 0, 0, 0, True, "0")
                             If q = False Then module_payamha.payam_msgbox("ثبت برگشت کالا انجام نشد") : Exit Sub
                         Catch ex As Exception
-
+                            module_payamha.payam_msgbox("ثبت برگشت کالا انجام نشد") : Exit Sub
                         End Try
                     End If
                 Next

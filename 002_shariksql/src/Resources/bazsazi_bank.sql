@@ -50,7 +50,7 @@ CREATE TABLE dbo.[afzodani_kharid_frosh] (
     [kod_moein] int NULL,
     [tarikh_ejra_az] nvarchar(10) NULL,
     [tarikh_ejra_ta] nvarchar(10) NULL,
-    [kahesh_afzayesh] int NULL,
+    [kahesh_afzayesh] bit NULL,
     [kod_tafzili] int NULL,
     [active] bit NULL
 );
@@ -71,7 +71,7 @@ INSERT INTO @c (n, t) VALUES
     (N'kod_moein', N'int NULL'),
     (N'tarikh_ejra_az', N'nvarchar(10) NULL'),
     (N'tarikh_ejra_ta', N'nvarchar(10) NULL'),
-    (N'kahesh_afzayesh', N'int NULL'),
+    (N'kahesh_afzayesh', N'bit NULL'),
     (N'kod_tafzili', N'int NULL'),
     (N'active', N'bit NULL');
 SELECT @s += N'ALTER TABLE dbo.[afzodani_kharid_frosh] ADD [' + n + N'] ' + t + N'; ' FROM @c WHERE COL_LENGTH(N'dbo.afzodani_kharid_frosh', n) IS NULL;
