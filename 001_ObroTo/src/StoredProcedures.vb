@@ -336,9 +336,9 @@ Module StoredProcedures
         sql_str = "INSERT INTO [dbo].[daryaft] ([shomareh_ghabz_daryaft],[tarikh_ghabz_daryaft],[kod_pardakht_konandeh],[noe_daryaft] " & _
                    ",[tarikh],[shomareh_frosh],[sharh],[sabt],[ril],[ril_taffikh_ezafeh_kasri],[shomareh_chek],[shomareh_jari],[tarikh_chek],[bank_name],[kod_daryaf_konandeh],[kod_sandoghdar],[bayegani],[serial_chek],[noe_ashkhas]) " & _
                    "VALUES ( " & shomareh_ghabz_daryaft & ",'" & sql_text(tarikh_ghabz_daryaft) & "','" & sql_text(kod_pardakht_konandeh) & "'," & noe_daryaft & ",'" & _
-                   sql_text(tarikh) & "','" & shomareh_frosh & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & "," & ril_taffikh_ezafeh_kasri & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_daryaf_konandeh) & "',@kod_sandoghdar, '" & sal_mali & "','" & sql_text(sryal_chek) & "','" & sql_text(noe_ashkhas) & "' )"
+                   sql_text(tarikh) & "','" & shomareh_frosh & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "',@ril,@ril_taffikh_ezafeh_kasri,'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_daryaf_konandeh) & "',@kod_sandoghdar, '" & sal_mali & "','" & sql_text(sryal_chek) & "','" & sql_text(noe_ashkhas) & "' )"
         Try
-            tak_Data(sql_str, New SqlParameter("@kod_sandoghdar", id_user))
+            tak_Data(sql_str, New SqlParameter("@kod_sandoghdar", id_user), New SqlParameter("@ril", ril), New SqlParameter("@ril_taffikh_ezafeh_kasri", ril_taffikh_ezafeh_kasri))
             Return True
         Catch ex As Exception
             Return False
@@ -368,9 +368,9 @@ Module StoredProcedures
         sql_str = "INSERT INTO [dbo].[pardakht] ([shomareh],[tarikh],[kod_daryaft_konandeh],[noe_pardakht] " & _
                    ",[pardakht_date] ,[sharh],[sabt],[mablagh],[shomareh_chek],[shomareh_jari],[tarikh_chek],[namebank],[kod_pardakht_konandeh],[kod_sandoghdar],[bayegani],[vajhe_bargashti],[noe_ashkhas]) " & _
                    "VALUES ( " & shomareh_ghabz_pardakht & ",'" & sql_text(tarikh_ghabz_pardakht) & "','" & sql_text(kod_daryaf_konandeh) & "'," & noe_pardakht & ",'" & _
-                   sql_text(tarikh) & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "'," & ril & ",'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_pardakht_konandeh) & "','" & sql_text(kod_sandogh_dar) & "','" & sal_mali & "','" & sql_text(vajhe_bargashti) & "','" & sql_text(noe_ashkhas) & "' )"
+                   sql_text(tarikh) & "',N'" & sql_text(sharh) & "','" & sql_text(sabt) & "',@ril,'" & sql_text(shomareh_chek) & "','" & sql_text(shomareh_jari) & "','" & sql_text(tarikh_chek) & "',N'" & sql_text(bank_name) & "','" & sql_text(kod_pardakht_konandeh) & "','" & sql_text(kod_sandogh_dar) & "','" & sal_mali & "','" & sql_text(vajhe_bargashti) & "','" & sql_text(noe_ashkhas) & "' )"
         Try
-            tak_Data(sql_str)
+            tak_Data(sql_str, New SqlParameter("@ril", ril))
             Return True
         Catch ex As Exception
             Return False

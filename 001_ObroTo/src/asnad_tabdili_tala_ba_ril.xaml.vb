@@ -830,7 +830,7 @@ NewRecord:
             End If
 
 
-            sqlExecute("exec dbo.sanad_tabdilat_tala '" & shomareh_asnad_farei & "','" & shomareh_new & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "','" & sal_mali.ToString & "','" & hesab_tome & "','" & ayar_tabadol_mablagh_tala_adad & "','" & ayar & "','" & ayar_tabadol_mablagh_tala_adad_mablagh_tala & "','" & noe_tabdil_tala & "','" & id_user.ToString & "','" & hesab_havaleh & "'")
+            tak_Data("exec dbo.sanad_tabdilat_tala '" & shomareh_asnad_farei & "','" & shomareh_new & "','" & tarikh_persianDatePicker.Text.Replace("'", "''") & "','" & sal_mali.ToString & "','" & hesab_tome & "','" & ayar_tabadol_mablagh_tala_adad & "','" & ayar & "','" & ayar_tabadol_mablagh_tala_adad_mablagh_tala & "','" & noe_tabdil_tala & "','" & id_user.ToString & "','" & hesab_havaleh & "'")
             shomareh_sanad_hesabdari = CStr(shomareh_asnad_farei)
             tarikh_sanad_hesabdari = tarikh_persianDatePicker.Text
             tarikh_shomareh_old = ""

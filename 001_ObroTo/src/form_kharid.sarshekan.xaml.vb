@@ -41,6 +41,7 @@ Partial Public Class form_kharid
                 End If
                 ' Example: a total of 1,000,000 and an amount of -50,000 give a ratio of -0.05, so
                 ' each line is multiplied by 0.95.
+                If moblagh_kol_kharid = 0 Then payam_msgbox("جمع فاکتور برابر صفر است") : Return
                 Dim ratio As Double = moblagh_kol_takhfif / moblagh_kol_kharid
 
                 ' convert(int) truncates each line toward zero, so the new sum can fall short of
@@ -50,11 +51,11 @@ Partial Public Class form_kharid
                 sql = "update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & ratio & " * arzesh_kol))" & _
                 " where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' " & _
                 " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13  "
-                sqlExecute(sql)
+                tak_Data(sql)
                 sql = "update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & ratio & " * ojrat_ril))" & _
                 " where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' " & _
                 " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103  and isnull(nahveh_tasvieh,0)<>13 "
-                sqlExecute(sql)
+                tak_Data(sql)
                 sql = "select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid " & _
             " where  bayegani='" & sal_mali & "' and isnull(nahveh_tasvieh,0)<>13  and  kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "'" & _
                " and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "' and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103  and isnull(nahveh_tasvieh,0)<>13 "
@@ -68,7 +69,7 @@ Partial Public Class form_kharid
                 sql = "update top(1)  kharid  set arzesh_kol =case when ojrat_ril>0 then arzesh_kol else arzesh_kol + " & tafazol & " end, ojrat_ril =case when ojrat_ril>0 then ojrat_ril + " & tafazol & " else ojrat_ril end  where kod_noe_kharid in(0,1,2,3)" & _
                 " and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'" & _
                 " and isnull(tolidi,'false') ='false'  and  not  kod_noe_kharid=103 and isnull(nahveh_tasvieh,0)<>13 "
-                sqlExecute(sql)
+                tak_Data(sql)
 
 
                 grid_update()
@@ -80,7 +81,7 @@ Partial Public Class form_kharid
 
 
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
         End Try
     End Sub
 End Class

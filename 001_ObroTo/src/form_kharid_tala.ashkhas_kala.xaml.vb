@@ -112,14 +112,14 @@ Partial Public Class form_kharid_tala
                 If msgbox_hazf("آیا مایلید مبلغ فاکتور به  " & String.Format("{0:#,#}", arzesh_ghabli + mablagh_sarshekan.Value) & " ریال تغییر کند و مبلغ " & String.Format("{0:#,#}", mablagh_sarshekan.Value) & " ریال به تمام اقلام خریداری این فاکتور سرشکن شود ؟", 4, "تخفیفات و اضافات کلی فاکتور") <> 6 Then Exit Sub
                 If arzesh_ghabli = 0 Then Exit Sub
                 Dim nesbat_sarshekan As Double = mablagh_sarshekan.Value / arzesh_ghabli
-                sqlExecute("update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & nesbat_sarshekan & " * arzesh_kol)) where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
-                sqlExecute("update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & nesbat_sarshekan & " * ojrat_ril)) where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
+                tak_Data("update kharid  set arzesh_kol =convert(int,(arzesh_kol + " & nesbat_sarshekan & " * arzesh_kol)) where ojrat_ril =0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
+                tak_Data("update kharid  set ojrat_ril =convert(int,(ojrat_ril + " & nesbat_sarshekan & " * ojrat_ril)) where ojrat_ril >0  and   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
                 Dim arzesh_baadi As Double = tak_Data("select sum(case when ojrat_ril>0 then ojrat_ril else arzesh_kol end ) from kharid  where   kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
                 Dim mablagh_sarshekan_dar_yek_kala As Double = (arzesh_ghabli + mablagh_sarshekan.Value) - arzesh_baadi
 
-                sqlExecute("update top(1)  kharid  set arzesh_kol =case when ojrat_ril>0 then arzesh_kol else arzesh_kol + " & mablagh_sarshekan_dar_yek_kala & " end, ojrat_ril =case when ojrat_ril>0 then ojrat_ril + " & mablagh_sarshekan_dar_yek_kala & " else ojrat_ril end  where kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
+                tak_Data("update top(1)  kharid  set arzesh_kol =case when ojrat_ril>0 then arzesh_kol else arzesh_kol + " & mablagh_sarshekan_dar_yek_kala & " end, ojrat_ril =case when ojrat_ril>0 then ojrat_ril + " & mablagh_sarshekan_dar_yek_kala & " else ojrat_ril end  where kod_noe_kharid in(0,1,2,3) and   tarikh='" & Replace(tarikh_persianDatePicker.text, "'", "''") & "' and shomareh_factor= '" & Replace(shomareh.Text, "'", "''") & "'")
 
                 Me.grid.ItemsSource = databasetable(" select * from  dbo.kharid_faktor('" & Convert.ToInt32(shomareh.Text) & "','" & tarikh_persianDatePicker.text & "', 1)")
                 payam_msgbox("مبلغ فوق به تمامی اقلام خرید سرشکن و اصلاح شد")

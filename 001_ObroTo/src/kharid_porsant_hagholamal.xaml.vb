@@ -91,7 +91,7 @@ Public Class kharid_porsant_hagholamal
 
             ' The amount is taken from EditValue as a decimal, after any percentage conversion
             ' done on LostFocus.
-            takdata_execute_table.sqlExecute(" exec dbo.kharid_porsant_ezafeh '" & Convert.ToInt32(_shomareh.ToString) & "','" & sql_matn(shomareh_sanad.ToString) & "','" & sql_matn(_tarikh) & "','" & _id_ashkhas.ToString & "','" & id_tarafemo.ToString & "','" & Convert.ToDecimal(ril_faktor.EditValue.ToString) & "','" & sharh_sanad.ToString.Replace("'", "''") & "','" & id_user.ToString & "'")
+            takdata_execute_table.tak_Data(" exec dbo.kharid_porsant_ezafeh '" & Convert.ToInt32(_shomareh.ToString) & "','" & sql_matn(shomareh_sanad.ToString) & "','" & sql_matn(_tarikh) & "','" & _id_ashkhas.ToString & "','" & id_tarafemo.ToString & "','" & Convert.ToDecimal(ril_faktor.EditValue.ToString) & "','" & sharh_sanad.ToString.Replace("'", "''") & "','" & id_user.ToString & "'")
 
             If _noe = 1 Then
                 grid.ItemsSource = takdata_execute_table.databasetable("select shomareh_update,tarikh,credit as debit ,tafzil_1 as id_name,sharh,atf from hesab_asnad_auto   where bayegani='" & sal_mali & "'  and noe=1   and  atf='" & sql_matn(_shomareh) & "' and credit >0")

@@ -89,7 +89,7 @@ Public Class talaei_kardan_faktor
             Dim j_vazn_tala As Double = Convert.ToDouble(tala_vazn.Text)
             Dim j_meghdar_ril As Double = Convert.ToDouble(ril_faktor.Text)
             tala_vazn.Text = (Convert.ToDouble(ril_faktor.Text) / (ghemat_tala / 4.331519999999999)).ToString
-            sqlExecute("exec dbo.sanad_tabdilat_tala '" & shommareh_sanad & "','" & shomareh_update & "','" & sql_matn(tarikh_persianDatePicker.Text) & "','" & sal_mali.ToString & "','" & sql_matn(j_ashkhas) _
+            tak_Data("exec dbo.sanad_tabdilat_tala '" & shommareh_sanad & "','" & shomareh_update & "','" & sql_matn(tarikh_persianDatePicker.Text) & "','" & sal_mali.ToString & "','" & sql_matn(j_ashkhas) _
                        & "','" & j_vazn_tala & "','" & 750 & "','" & j_meghdar_ril & "','" & noe_sanad_tabadol & "','" & id_user.ToString & "','0'")
             payam_msgbox("سند تبادل ریالی  به طلا صادر شد  طی سند شماره  " & Convert.ToString(shomareh_update))
         Catch ex As Exception
