@@ -499,10 +499,10 @@ Public Class print_model_faktor
             "(noe_report_chek,name_report_chek,name_image ,image_size,box1_size,box2_size,box3_size,box4_size,box5_size, " & _
             "box6_size,box7_size,box8_size,box9_size,box10_size,box1_text,box2_text,box3_text,box4_text,box5_text, " & _
             "box6_text,box7_text, box8_text,box9_text,box10_text,box1_font,box2_font,box3_font,box4_font,box5_font, " & _
-            "box6_font,box7_font, box8_font,box9_font,box10_font,active,chap_ba_item)  VALUES  ('" & noe_report_chek & " ','" & sql_matn(name_report_chek) & "','" & sql_matn(name_image) & "','" & image_size & "','" & box1_size & "','" & box2_size & "','" & box3_size & "','" & box4_size & "','" & box5_size & "','" & _
-            box6_size & "','" & box7_size & "','" & box8_size & "','" & box9_size & "','" & box10_size & "','" & sql_matn(box1_text) & "','" & _
-            sql_matn(box2_text) & "','" & sql_matn(box3_text) & "','" & sql_matn(box4_text) & "','" & sql_matn(box5_text) & "','" & sql_matn(box6_text) & "','" & _
-            sql_matn(box7_text) & " ','" & sql_matn(box8_text) & "','" & sql_matn(box9_text) & "','" & sql_matn(box10_text) & "','" & _
+            "box6_font,box7_font, box8_font,box9_font,box10_font,active,chap_ba_item)  VALUES  ('" & noe_report_chek & " ',N'" & sql_matn(name_report_chek) & "',N'" & sql_matn(name_image) & "','" & image_size & "','" & box1_size & "','" & box2_size & "','" & box3_size & "','" & box4_size & "','" & box5_size & "','" & _
+            box6_size & "','" & box7_size & "','" & box8_size & "','" & box9_size & "','" & box10_size & "',N'" & sql_matn(box1_text) & "',N'" & _
+            sql_matn(box2_text) & "',N'" & sql_matn(box3_text) & "',N'" & sql_matn(box4_text) & "',N'" & sql_matn(box5_text) & "',N'" & sql_matn(box6_text) & "',N'" & _
+            sql_matn(box7_text) & " ',N'" & sql_matn(box8_text) & "',N'" & sql_matn(box9_text) & "',N'" & sql_matn(box10_text) & "','" & _
             sql_matn(box1_font) & "','" & sql_matn(box2_font) & "','" & sql_matn(box3_font) & "','" & sql_matn(box4_font) & "','" & sql_matn(box5_font) & "','" & _
             sql_matn(box6_font) & "','" & sql_matn(box7_font) & " ','" & sql_matn(box8_font) & "','" & sql_matn(box9_font) & "','" & sql_matn(box10_font) & "','" & _
             _active & "','" & CheckBox_ba_sarfals.Checked & "')"
@@ -572,13 +572,14 @@ Public Class print_model_faktor
 
 
     ''' <summary>
-    ''' Clears active on every type 1 template first, then sets it on the selected one. This leaves
-    ''' at most one default, which Load reads with top(1).
+    ''' Clears active on every type 1 template first, then sets the selected one to the box's new
+    ''' tick (Click runs after the tick changes). This leaves at most one default, which Load reads
+    ''' with top(1).
     ''' </summary>
     Private Sub CheckBox_pishfarz_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBox_pishfarz.Click
         Dim sq As String = "update report_chek set active='false'  where noe_report_chek=1"
         sqlExecute(sq)
-        sq = "update report_chek set active='true' where id='" & Combo_chek.SelectedValue & "'"
+        sq = "update report_chek set active='" & CheckBox_pishfarz.Checked & "' where id='" & Combo_chek.SelectedValue & "'"
         sqlExecute(sq)
 
     End Sub
@@ -590,10 +591,12 @@ Public Class print_model_faktor
     Private Sub button_print_Click(ByVal sender As Object, ByVal e As EventArgs) Handles button_print.Click
         If CheckBox_pishfarz.Checked = False Then
             Dim d As Boolean = msgbox_hazf(" این مدل چاپ نمونه پیش فرض انتخابی نیست . آیا مایلید پیش فرض چاپ فاکتور \ مدل انتخاب شده باشد ؟", 4, "تغییر پیش فرض چاپ") = 6
-            ' This changes only the tick. It raises CheckedChanged, not Click, so the database
-            ' default is left as it was; only CheckBox_pishfarz_Click writes it. The value 6 is
-            ' DialogResult.Yes.
-            If d = True Then CheckBox_pishfarz.Checked = True
+            ' Setting the tick raises CheckedChanged, not Click, so CheckBox_pishfarz_Click is
+            ' called to write the new default to the database. The value 6 is DialogResult.Yes.
+            If d = True Then
+                CheckBox_pishfarz.Checked = True
+                CheckBox_pishfarz_Click(CheckBox_pishfarz, EventArgs.Empty)
+            End If
         End If
 
         Call titr_label()
@@ -738,7 +741,7 @@ Public Class print_model_faktor
             Dim takhfif As String = ""
             Dim maliat As String = ""
             sood = tak_Data("SELECT        isnull(sum(dbo.frosh.arzesh_kol),0) as sood FROM  dbo.frosh LEFT OUTER JOIN   " & _
-                " dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod  WHERE (dbo.frosh.tarikh_frosh = '" & sql_matn(_tarikh) & "') AND (dbo.frosh.frosh_shomareh_factor = '" & sql_matn(_shomareh) & "') AND (LEFT(dbo.frosh.kod_kala, 3) = '999') and  kala.name like '%'+'سود'+'%' ")
+                " dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod  WHERE (dbo.frosh.tarikh_frosh = '" & sql_matn(_tarikh) & "') AND (dbo.frosh.frosh_shomareh_factor = '" & sql_matn(_shomareh) & "') AND (LEFT(dbo.frosh.kod_kala, 3) = '999') and  kala.name like '%'+N'سود'+'%' ")
             takhfif = tak_Data("SELECT        isnull(sum(dbo.frosh.arzesh_kol),0) as takhfif FROM  dbo.frosh LEFT OUTER JOIN   " & _
                 " dbo.kala ON dbo.frosh.kod_kala = dbo.kala.full_kod  WHERE (dbo.frosh.tarikh_frosh = '" & sql_matn(_tarikh) & "') AND (dbo.frosh.frosh_shomareh_factor = '" & sql_matn(_shomareh) & "') AND (LEFT(dbo.frosh.kod_kala, 3) = '999') and  kala.name like '%'+N'تخفیف'+'%' ")
             maliat = tak_Data("SELECT        isnull(sum(dbo.frosh.arzesh_kol),0) as maliat FROM  dbo.frosh LEFT OUTER JOIN   " & _

@@ -432,12 +432,12 @@ Public Class print_model_vagozai_chek
             "box2_size,box3_size,box4_size,box5_size, box6_size,box7_size,box8_size,box9_size,box10_size,box1_text," & _
             "box2_text,box3_text,box4_text,box5_text, box6_text,box7_text, box8_text,box9_text,box10_text,box1_font," & _
             "box2_font,box3_font,box4_font,box5_font, box6_font,box7_font, box8_font,box9_font,box10_font,active) " & _
-            " VALUES  ('" & 2 & "',N'" & sql_matn(name_report_chek) & "','" & sql_matn(image_name) & "','" & sql_matn(image_size) & "','" & sql_matn(box1_size) & "','" & _
+            " VALUES  ('" & 2 & "',N'" & sql_matn(name_report_chek) & "',N'" & sql_matn(image_name) & "','" & sql_matn(image_size) & "','" & sql_matn(box1_size) & "','" & _
             sql_matn(box2_size) & "','" & sql_matn(box3_size) & "','" & sql_matn(box4_size) & "','" & sql_matn(box5_size) & "','" & sql_matn(box6_size) & "','" & _
-            sql_matn(box7_size) & "','" & sql_matn(box8_size) & "','" & sql_matn(box9_size) & "','" & sql_matn(box10_size) & "','" & _
-            sql_matn(box1_text) & "','" & _
-            sql_matn(box2_text) & "','" & sql_matn(box3_text) & "','" & sql_matn(box4_text) & "','" & sql_matn(box5_text) & "','" & sql_matn(box6_text) & "','" & _
-            sql_matn(box7_text) & " ','" & sql_matn(box8_text) & "','" & sql_matn(box9_text) & "','" & sql_matn(box10_text) & "','" & _
+            sql_matn(box7_size) & "','" & sql_matn(box8_size) & "','" & sql_matn(box9_size) & "','" & sql_matn(box10_size) & "',N'" & _
+            sql_matn(box1_text) & "',N'" & _
+            sql_matn(box2_text) & "',N'" & sql_matn(box3_text) & "',N'" & sql_matn(box4_text) & "',N'" & sql_matn(box5_text) & "',N'" & sql_matn(box6_text) & "',N'" & _
+            sql_matn(box7_text) & " ',N'" & sql_matn(box8_text) & "',N'" & sql_matn(box9_text) & "',N'" & sql_matn(box10_text) & "','" & _
             sql_matn(box1_font) & "','" & _
             sql_matn(box2_font) & "','" & sql_matn(box3_font) & "','" & sql_matn(box4_font) & "','" & sql_matn(box5_font) & "','" & sql_matn(box6_font) & "','" & _
             sql_matn(box7_font) & " ','" & sql_matn(box8_font) & "','" & sql_matn(box9_font) & "','" & sql_matn(box10_font) & "','" & _
@@ -512,12 +512,12 @@ Public Class print_model_vagozai_chek
         "box2_size,box3_size,box4_size,box5_size, box6_size,box7_size,box8_size,box9_size,box10_size,box1_text," & _
         "box2_text,box3_text,box4_text,box5_text, box6_text,box7_text, box8_text,box9_text,box10_text,box1_font," & _
         "box2_font,box3_font,box4_font,box5_font, box6_font,box7_font, box8_font,box9_font,box10_font,active) " & _
-        " VALUES  ('" & 2 & " ',N'" & sql_matn(name_report_chek) & "','" & sql_matn(image_name) & "','" & sql_matn(image_size) & "','" & sql_matn(box1_size) & "','" & _
+        " VALUES  ('" & 2 & " ',N'" & sql_matn(name_report_chek) & "',N'" & sql_matn(image_name) & "','" & sql_matn(image_size) & "','" & sql_matn(box1_size) & "','" & _
         sql_matn(box2_size) & "','" & sql_matn(box3_size) & "','" & sql_matn(box4_size) & "','" & sql_matn(box5_size) & "','" & sql_matn(box6_size) & "','" & _
-        sql_matn(box7_size) & "','" & sql_matn(box8_size) & "','" & sql_matn(box9_size) & "','" & sql_matn(box10_size) & "','" & _
-        sql_matn(box1_text) & "','" & _
-        sql_matn(box2_text) & "','" & sql_matn(box3_text) & "','" & sql_matn(box4_text) & "','" & sql_matn(box5_text) & "','" & sql_matn(box6_text) & "','" & _
-        sql_matn(box7_text) & " ','" & sql_matn(box8_text) & "','" & sql_matn(box9_text) & "','" & sql_matn(box10_text) & "','" & _
+        sql_matn(box7_size) & "','" & sql_matn(box8_size) & "','" & sql_matn(box9_size) & "','" & sql_matn(box10_size) & "',N'" & _
+        sql_matn(box1_text) & "',N'" & _
+        sql_matn(box2_text) & "',N'" & sql_matn(box3_text) & "',N'" & sql_matn(box4_text) & "',N'" & sql_matn(box5_text) & "',N'" & sql_matn(box6_text) & "',N'" & _
+        sql_matn(box7_text) & " ',N'" & sql_matn(box8_text) & "',N'" & sql_matn(box9_text) & "',N'" & sql_matn(box10_text) & "','" & _
         sql_matn(box1_font) & "','" & _
         sql_matn(box2_font) & "','" & sql_matn(box3_font) & "','" & sql_matn(box4_font) & "','" & sql_matn(box5_font) & "','" & sql_matn(box6_font) & "','" & _
         sql_matn(box7_font) & " ','" & sql_matn(box8_font) & "','" & sql_matn(box9_font) & "','" & sql_matn(box10_font) & "','" & _
@@ -608,6 +608,11 @@ Public Class print_model_vagozai_chek
         gg.ReleaseHdc(hdc)
         gg.Dispose()
         gg = Nothing
+        ' The bitmap now holds the labels, so they go back to Panel1, in the same order, where
+        ' the editor shows them and they can be dragged again.
+        Do While Panel11.Controls.Count > 0
+            Panel1.Controls.Add(Panel11.Controls(0))
+        Loop
     End Sub
 
     Private Sub titr_label()
@@ -619,10 +624,9 @@ Public Class print_model_vagozai_chek
                 Dim a1 As Integer
                 a1 = InStr(Combo_chek.Text, "جار")
                 If a1 > 0 Then
-                    ' Takes the text from the marker to the end, minus the last character. For
-                    ' example, with length 20 and the marker at 11, Mid(…, 11, 9) returns
-                    ' characters 11 to 19.
-                    Label_shomareh_hesab_ma.Text = Mid(Combo_chek.Text, a1, Len(Combo_chek.Text) - a1)
+                    ' Takes the text from the marker to the end. For example, with length 20 and
+                    ' the marker at 11, Mid(…, 11, 10) returns characters 11 to 20.
+                    Label_shomareh_hesab_ma.Text = Mid(Combo_chek.Text, a1, Len(Combo_chek.Text) - a1 + 1)
 
                 Else
                     Label_shomareh_hesab_ma.Text = Combo_chek.Text
@@ -707,8 +711,8 @@ Public Class print_model_vagozai_chek
 
     ''' <summary>
     ''' Adding a control to another container removes it from its current parent. After this runs,
-    ''' the ten labels belong to Panel11 and are no longer children of Panel1. Their Location values
-    ''' are parent-relative, so they keep their places.
+    ''' the labels belong to Panel11 and are no longer children of Panel1 until PrintPanel moves
+    ''' them back. Their Location values are parent-relative, so they keep their places.
     ''' </summary>
     Private Sub panel_add()
         Panel11.Controls.Add(Me.Label_tel)
