@@ -305,14 +305,14 @@ Partial Public Class daryaft_form
             Dim index As Integer = view.FocusedRowHandle
             If eslah = True Then
                 Try
-                    Dim sql_txt = "delete  daryaft  where id = " & CType(grid.CurrentItem, DataRowView)("id").ToString
-                    takdata_execute_table.sqlExecute(sql_txt)
+                    Dim sql_txt = "delete  daryaft  where id = @id"
+                    takdata_execute_table.tak_Data(sql_txt, New SqlClient.SqlParameter("@id", CType(grid.CurrentItem, DataRowView)("id")))
                     If grid.IsValidRowHandle(view.FocusedRowHandle) Then view.DeleteRow(view.FocusedRowHandle)
                 Catch ex As Exception
                     msgbox1(ex.Message, "پیام14 سیستم", 0)
                     Try
-                        Dim sql_txt = "delete  daryaft  where id = (select max(id) from daryaft)"
-                        takdata_execute_table.sqlExecute(sql_txt)
+                        Dim sql_txt = "delete  daryaft  where id = (select max(id) from daryaft where shomareh_ghabz_daryaft = @shomareh and tarikh_ghabz_daryaft = @tarikh and kod_sandoghdar = @kod_sandoghdar)"
+                        takdata_execute_table.sqlExecute(sql_txt, New SqlClient.SqlParameter("@shomareh", shomareh_new), New SqlClient.SqlParameter("@tarikh", shenase_var), New SqlClient.SqlParameter("@kod_sandoghdar", id_user))
                     Catch ex1 As Exception
                         msgbox1(ex1.Message, "پیام15 سیستم", 0)
                     End Try

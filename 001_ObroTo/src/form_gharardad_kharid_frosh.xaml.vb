@@ -124,21 +124,21 @@ L0:
     Private Sub grid_SelectedItemChanged(sender As Object, e As SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
             row_chang = view.FocusedRowHandle
-            combo_moein.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("moi_title"))
-            combo_tafzil.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("name"))
+            combo_moein.Text = DirectCast(grid.CurrentItem, DataRowView).Item("moi_title").ToString
+            combo_tafzil.Text = DirectCast(grid.CurrentItem, DataRowView).Item("name").ToString
             combo_kodkhedmat.SelectedValue = DirectCast(grid.CurrentItem, DataRowView).Item("full_kod")
             combo_noe.SelectedValue = DirectCast(grid.CurrentItem, DataRowView).Item("noe_form")
-            textbox_sharh.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("sharh"))
-            combo_az_kod.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("kod_as"))
-            combo_ta_kod.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("kod_ta"))
+            textbox_sharh.Text = DirectCast(grid.CurrentItem, DataRowView).Item("sharh").ToString
+            combo_az_kod.Text = DirectCast(grid.CurrentItem, DataRowView).Item("kod_as").ToString
+            combo_ta_kod.Text = DirectCast(grid.CurrentItem, DataRowView).Item("kod_ta").ToString
             combo_az_ril.Text = String.Format("{0:N0}", DirectCast(grid.CurrentItem, DataRowView).Item("where_ril_as"))
             combo_ta_ril.Text = String.Format("{0:N0}", DirectCast(grid.CurrentItem, DataRowView).Item("where_ril_to"))
-            radiobutton_afzayeshi.IsChecked = CType(DirectCast(grid.CurrentItem, DataRowView).Item("kahesh_afzayesh"), Boolean?)
+            radiobutton_afzayeshi.IsChecked = DirectCast(grid.CurrentItem, DataRowView).Row.Field(Of Boolean?)("kahesh_afzayesh")
             textbox_rilfix.EditValue = DirectCast(grid.CurrentItem, DataRowView).Item("ril_fix")
-            textbox_rildardasi.EditValue = DirectCast(grid.CurrentItem, DataRowView).Item("darsadi_faktor") * 100
-            tarikh_az.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("tarikh_ejra_az"))
-            tarikh_ta.Text = CStr(DirectCast(grid.CurrentItem, DataRowView).Item("tarikh_ejra_ta"))
-            chekbox_active.IsChecked = CType(DirectCast(grid.CurrentItem, DataRowView).Item("active"), Boolean?)
+            textbox_rildardasi.EditValue = DirectCast(grid.CurrentItem, DataRowView).Row.Field(Of Double?)("darsadi_faktor") * 100
+            tarikh_az.Text = DirectCast(grid.CurrentItem, DataRowView).Item("tarikh_ejra_az").ToString
+            tarikh_ta.Text = DirectCast(grid.CurrentItem, DataRowView).Item("tarikh_ejra_ta").ToString
+            chekbox_active.IsChecked = DirectCast(grid.CurrentItem, DataRowView).Row.Field(Of Boolean?)("active")
             radiobutton_kahesh.IsChecked = Not radiobutton_afzayeshi.IsChecked
         Catch ex As Exception
 
@@ -212,7 +212,7 @@ L0:
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", vbYesNo, "حذف رکورد") = vbYes Then
             Try
                 Dim save_new As String
-                save_new = "delete  afzodani_kharid_frosh  where id = " + grid.GetCellValue(row_chang, "id").ToString
+                save_new = "delete  afzodani_kharid_frosh  where id = " + grid.GetCellValue(view.FocusedRowHandle, "id").ToString
                 sqlExecute(save_new)
                 grid.ItemsSource = databasetable("select * from View_afzodani_kharid_frosh")
             Catch ex As Exception

@@ -135,7 +135,7 @@ L0:
     Private Sub save_chang()
         Dim sql As String = "update sharik_sood_bar_asas_kod_kala set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & _id
         Try
-            takdata_execute_table.sqlExecute(sql)
+            takdata_execute_table.tak_Data(sql)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)
@@ -149,11 +149,11 @@ L0:
 
             row_chang = view.FocusedRowHandle
             textbox_darsad.Text = DirectCast(grid.CurrentItem, DataRowView)(("darsah_sahm")).ToString()
-            combo_groh_kala.Text = DirectCast(grid.CurrentItem, DataRowView)(("نام"))
-            combo_anbar.Text = DirectCast(grid.CurrentItem, DataRowView)(("name"))
+            combo_groh_kala.Text = DirectCast(grid.CurrentItem, DataRowView)(("نام")).ToString()
+            combo_anbar.Text = DirectCast(grid.CurrentItem, DataRowView)(("name")).ToString()
 
-            tarikh_az.Text = DirectCast(grid.CurrentItem, DataRowView)(("az_tarikh"))
-            tarikh_ta.Text = DirectCast(grid.CurrentItem, DataRowView)(("to_tarikh"))
+            tarikh_az.Text = DirectCast(grid.CurrentItem, DataRowView)(("az_tarikh")).ToString()
+            tarikh_ta.Text = DirectCast(grid.CurrentItem, DataRowView)(("to_tarikh")).ToString()
 
             shomareh_jadval.Text = DirectCast(grid.CurrentItem, DataRowView)(("shomareh_jadval")).ToString()
 
@@ -239,7 +239,7 @@ L0:
         If msgbox_hazf("آيا مايليد این  رکورد حذف شود", MessageBoxButton.YesNo, "حذف رکورد") = MessageBoxResult.Yes Then
             Try
                 Dim sql As String
-                sql = "delete  sharik_sood_bar_asas_kod_kala  where id = " & grid.GetCellValue(row_chang, "id")
+                sql = "delete  sharik_sood_bar_asas_kod_kala  where id = " & grid.GetCellValue(view.FocusedRowHandle, "id")
                 takdata_execute_table.sqlExecute(sql)
                 grid.ItemsSource = takdata_execute_table.databasetable(" select * from  View_sharik_sood_bar_asas_kok_kala ")
             Catch ex As Exception

@@ -142,7 +142,7 @@ L0:
     Private Sub save_chang()
         Dim save_str As String = "update Sharik_jadval set " & col_chang_name & "='" & Replace(new_value, "'", "''") & "' where id = " & _id
         Try
-            sqlExecute(save_str)
+            tak_Data(save_str)
         Catch ex As Exception
             payam_msgbox(ex.Message)
             grid.SetCellValue(row_chang, col_chang_name, old_value)
@@ -154,10 +154,10 @@ L0:
     Private Sub grid_SelectedItemChanged(ByVal sender As System.Object, ByVal e As DevExpress.Xpf.Grid.SelectedItemChangedEventArgs) Handles grid.SelectedItemChanged
         Try
             row_chang = view.FocusedRowHandle
-            combo_sahamdar.Text = CType((grid.CurrentItem), DataRowView).Item(("name"))
-            textbox_sharh.Text = CType((grid.CurrentItem), DataRowView).Item(("sharh_jadval"))
-            textbox_sahm_sahamdar.Text = CType((grid.CurrentItem), DataRowView).Item(("sahm_sahamdar"))
-            combo_shomareh.Text = CType((grid.CurrentItem), DataRowView).Item(("shomareh"))
+            combo_sahamdar.Text = CType((grid.CurrentItem), DataRowView).Item(("name")).ToString
+            textbox_sharh.Text = CType((grid.CurrentItem), DataRowView).Item(("sharh_jadval")).ToString
+            textbox_sahm_sahamdar.Text = CType((grid.CurrentItem), DataRowView).Item(("sahm_sahamdar")).ToString
+            combo_shomareh.Text = CType((grid.CurrentItem), DataRowView).Item(("shomareh")).ToString
         Catch ex As Exception
 
         End Try
@@ -245,7 +245,7 @@ L0:
         Dim answer = msgbox_hazf("آيا مايليد این  رکورد حذف شود", vbYesNo, "حذف رکورد")
         If answer = vbYes Then
             Try
-                Dim delete_str As String = "delete  Sharik_jadval  where id = " & grid.GetCellValue(row_chang, "id")
+                Dim delete_str As String = "delete  Sharik_jadval  where id = " & grid.GetCellValue(view.FocusedRowHandle, "id")
                 sqlExecute(delete_str)
 
                 If grid.IsValidRowHandle(view.FocusedRowHandle) Then

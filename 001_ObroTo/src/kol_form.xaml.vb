@@ -153,15 +153,15 @@ Public Class kol_form
 
       strsql = "update hesab_moi set id='" & sql_text(new_value) & "'+right(id,3) where left(id,4) = " & id_moein
       Try
-        sqlExecute(strsql)
+        tak_Data(strsql)
       Catch ex As Exception
-
+        payam_msgbox(ex.Message)
       End Try
       strsql = "update hesab_asnad_auto set moi_id='" & sql_text(new_value) & "'+right(moi_id,3) where left(moi_id,4) = " & id_moein
       Try
-        sqlExecute(strsql)
+        tak_Data(strsql)
       Catch ex As Exception
-
+        payam_msgbox(ex.Message)
       End Try
       grid.SetCellValue(row_chang, "id", new_value)
     Else

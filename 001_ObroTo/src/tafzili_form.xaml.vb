@@ -156,10 +156,15 @@ Public Class tafzili_form
                 Exit Sub
             End If
 
-            If tak_Data("select isnull((SELECT  sum(1)  FROM tafzil_tafkik where id='" & sql_text(_id) & "'),0)") = "0" Then
-                sqlExecute("insert tafzil_tafkik (id) select '" & sql_text(_id) & "'")
-            End If
-            sqlExecute("update tafzil_tafkik set kol='" & sql_text(CType(grid.CurrentItem, DataRowView)("kol")) & "', " & " moi='" & sql_text(CType(grid.CurrentItem, DataRowView)("moi")) & "', " & " tafzil='" & sql_text(CType(grid.CurrentItem, DataRowView)("tafzil")) & "' " & " where id='" & sql_text(_id) & "'")
+            Try
+                If tak_Data("select isnull((SELECT  sum(1)  FROM tafzil_tafkik where id='" & sql_text(_id) & "'),0)") = "0" Then
+                    tak_Data("insert tafzil_tafkik (id) select '" & sql_text(_id) & "'")
+                End If
+                tak_Data("update tafzil_tafkik set kol='" & sql_text(CType(grid.CurrentItem, DataRowView)("kol")) & "', " & " moi='" & sql_text(CType(grid.CurrentItem, DataRowView)("moi")) & "', " & " tafzil='" & sql_text(CType(grid.CurrentItem, DataRowView)("tafzil")) & "' " & " where id='" & sql_text(_id) & "'")
+            Catch ex As Exception
+                payam_msgbox(ex.Message)
+                bargasht_cell(grid, row_chang, col_chang_name, old_value)
+            End Try
             Exit Sub
         End If
         If col_chang_name = "id" Then _id = old_value
