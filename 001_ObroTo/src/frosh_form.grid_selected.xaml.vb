@@ -35,13 +35,13 @@ Partial Public Class frosh_form
             Try
                 Dim value_noe = 0
                 combo_noe_anbar.SelectedValue = (CType(grid.CurrentItem, DataRowView))("kod_anbar")
-                sabt.ischecked = (CType(grid.CurrentItem, DataRowView))("sabt_hesabdari")
+                sabt.ischecked = (CType(grid.CurrentItem, DataRowView))("sabt_hesabdari").ToString = "True"
                 fi.EditValue = (CType(grid.CurrentItem, DataRowView))("fi_frosh")
                 ' The buyer combo and account name and code are refreshed only when the buyer
                 ' differs from the last selected row, so selecting lines of the same buyer leaves
                 ' them as they are.
-                If old_name <> (CType(grid.CurrentItem, DataRowView))("kharidar_name") Then
-                    comboashkhas.Text = (CType(grid.CurrentItem, DataRowView))("kharidar_name")
+                If old_name <> (CType(grid.CurrentItem, DataRowView))("kharidar_name").ToString Then
+                    comboashkhas.Text = (CType(grid.CurrentItem, DataRowView))("kharidar_name").ToString
                     name_hesab_daftar = comboashkhas.Text
                     kode_hesab_daftar = comboashkhas.value_combo
                 End If
@@ -61,10 +61,10 @@ Partial Public Class frosh_form
                 shomareh.Text = (CType(grid.CurrentItem, DataRowView))("frosh_shomareh_factor").ToString
                 tarikh_persianDatePicker.text = (CType(grid.CurrentItem, DataRowView))("tarikh_frosh").ToString
                 tedad.kod_kala = (CType(grid.CurrentItem, DataRowView))("kod_kala").ToString
-                tedad.EditValue = CDbl((CType(grid.CurrentItem, DataRowView))("tedad"))
+                tedad.EditValue = num((CType(grid.CurrentItem, DataRowView))("tedad").ToString)
                 If vahed_andazeh_giri_dovom Then
                     tedad_farei.kod_kala = tedad.kod_kala
-                    tedad_farei.EditValue = CDbl((CType(grid.CurrentItem, DataRowView))("ojrat_ril"))
+                    tedad_farei.EditValue = num((CType(grid.CurrentItem, DataRowView))("ojrat_ril").ToString)
                 End If
                 arzesh.EditValue = (CType(grid.CurrentItem, DataRowView))("jam_ghabl_az_takhfif")
                 kod_anbar_kart_anbar = (CType(grid.CurrentItem, DataRowView))("kod_anbar").ToString

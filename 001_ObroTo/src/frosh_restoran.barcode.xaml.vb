@@ -146,7 +146,8 @@ Partial Public Class frosh_restoran
                                     Dim trazo As String = Mid(kod_kala_asli, 3, 3)
                                     Dim factor As String = Mid(kod_kala_asli, 6, 4)
                                     Dim jam As Double = Mid(kod_kala_asli, 10, 7)
-                                    Dim tedad_trazo As Integer = Mid(kod_kala_asli, 16, 3)
+                                    ' 29 + scale(3) + invoice(4) + total(7) + count(2) = 18 digits, the count two digits as in Paaz below
+                                    Dim tedad_trazo As Integer = Mid(kod_kala_asli, 17, 2)
                                     Dim ds2 As List(Of DataRow) = takdata_execute_table.databasetable("select   id, ghorfeh, trazo, factor, code, name, vazn, fi, ril, jam, time, isnull(id_frosh,0) as id_frosh from trazo " & _
                                                              "where trazo=" & CLng(trazo) & " and factor=" & CLng(factor) & " and  isnull(id_frosh,0) =0 and  jam =" & jam).Select.ToList
                                     If ds2.Count <> tedad_trazo Then payam("تعداد مندرج در بارکد با تعداد ذخیره شده در کامپیوتر مغایرت دارد")

@@ -111,13 +111,13 @@ Partial Public Class frosh_restoran
                 combo_noe_anbar.SelectedValue = grid.CurrentItem("kod_anbar")
 
 
-                sabt.ischecked = CType(grid.CurrentItem("sabt_hesabdari").ToString, Boolean)
+                sabt.ischecked = grid.CurrentItem("sabt_hesabdari").ToString = "True"
 
 
                 fi.EditValue = grid.CurrentItem("fi_frosh")
                 name_froshandeh.Content = "فروشنده : " & grid.CurrentItem("hesaber_name")
-                If old_name <> grid.CurrentItem("kharidar_name") Then
-                    comboashkhas.Text = grid.CurrentItem("kharidar_name")
+                If old_name <> grid.CurrentItem("kharidar_name").ToString Then
+                    comboashkhas.Text = grid.CurrentItem("kharidar_name").ToString
                     name_hesab_daftar = comboashkhas.Text
                     kode_hesab_daftar = comboashkhas.value_combo
                 End If
@@ -135,7 +135,7 @@ Partial Public Class frosh_restoran
                 shomareh.Text = grid.CurrentItem("frosh_shomareh_factor").ToString
                 tarikh_persianDatePicker.text = grid.CurrentItem("tarikh_frosh").ToString
 
-                tedad.Text = CStr(grid.CurrentItem("tedad"))
+                tedad.Text = grid.CurrentItem("tedad").ToString
                 arzesh.EditValue = grid.CurrentItem("jam_ghabl_az_takhfif")
                 kod_anbar_kart_anbar = grid.CurrentItem("kod_anbar").ToString
                 kod_kala_kod_kart_anbar = grid.CurrentItem("kod_kala").ToString

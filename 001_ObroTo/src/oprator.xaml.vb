@@ -41,7 +41,7 @@ Class oprator
 
     Private Sub button_salmali_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles button_salmali.Click
         Dim sal As String
-        ' Needs a selected year; SelectedValue is Nothing otherwise.
+        If list_salmali.SelectedValue Is Nothing Then msgbox1("سال مالی را انتخاب کنید", "", 0) : Exit Sub
         sal = "update acc_user set user_sal_change='" + list_salmali.SelectedValue.ToString + "'    where  id ='" & id_user & "'"
         sqlExecute(sal)
         sal_mali = list_salmali.Text
