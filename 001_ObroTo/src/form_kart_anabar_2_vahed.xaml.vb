@@ -330,13 +330,14 @@ Public Class form_kart_anabar_2_vahed
         End If
         row_chang = e.RowHandle
         Try
-            old_value = e.OldValue.ToString
-            new_value = e.Value.ToString
+            old_value = Convert.ToString(e.OldValue)
+            new_value = Convert.ToString(e.Value)
             col_chang_name = e.Column.FieldName
             save_chang()
 
         Catch ex As Exception
-
+            msgbox1(ex.Message)
+            bargasht_cell(grid, row_chang, col_chang_name, old_value)
         End Try
     End Sub
     Private Sub save_chang()
@@ -349,7 +350,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id")
             Dim new_value_double As Double = CDbl(new_value)
             Dim meghdar_joz As Double = CDbl(grid.GetCellValue(row_chang, "tedad_joz_bed"))
-            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
+            takdata_execute_table.tak_Data("update kharid set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_joz_bed" And grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -357,7 +358,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id")
             Dim meghdar_kol = CDbl(grid.GetCellValue(row_chang, "tedad_kol_bed"))
             Dim new_value_double As Double = CDbl(new_value)
-            takdata_execute_table.sqlExecute("update kharid set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
+            takdata_execute_table.tak_Data("update kharid set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_kol_bes" And Not grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -365,7 +366,7 @@ Public Class form_kart_anabar_2_vahed
             Dim id = grid.GetCellValue(row_chang, "id") - 9000000000
             Dim new_value_double As Double = CDbl(new_value)
             Dim meghdar_joz As Double = CDbl(grid.GetCellValue(row_chang, "tedad_joz_bes"))
-            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
+            takdata_execute_table.tak_Data("update frosh set ojrat_ril=" & CDbl((new_value_double * vahed_farei_tedad_kol) + meghdar_joz).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
 
         If col_chang_name = "tedad_joz_bes" And Not grid.GetCellValue(row_chang, "noe").ToString = "وارده به انبار" Then
@@ -374,7 +375,7 @@ Public Class form_kart_anabar_2_vahed
             Dim meghdar_kol = CDbl(grid.GetCellValue(row_chang, "tedad_kol_bes"))
             Dim new_value_double As Double = CDbl(new_value)
 
-            takdata_execute_table.sqlExecute("update frosh set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
+            takdata_execute_table.tak_Data("update frosh set ojrat_ril=" & CDbl(meghdar_kol * vahed_farei_tedad_kol + new_value_double).ToString(System.Globalization.CultureInfo.InvariantCulture) & " where id=" & id)
         End If
     End Sub
 

@@ -98,11 +98,11 @@ Module test_database
 
 
         ' An empty result means the connection or the query failed. ConnectionString is then left
-        ' empty.
+        ' empty. Over a working connection the program's login is made.
         If test_data("select 'ok'") = "" Then
-            sakht_login_lanvatro()
             ConnectionString = ""
         Else
+            sakht_login_lanvatro()
             sql_NO_WAIT()
         End If
     End Sub
