@@ -507,9 +507,11 @@ Public Class print_model_faktor
             sql_matn(box6_font) & "','" & sql_matn(box7_font) & " ','" & sql_matn(box8_font) & "','" & sql_matn(box9_font) & "','" & sql_matn(box10_font) & "','" & _
             _active & "','" & CheckBox_ba_sarfals.Checked & "')"
         Try
-            sqlExecute(sq)
+            ' tak_Data, unlike sqlExecute, lets a failed insert reach the Catch.
+            tak_Data(sq)
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
+            Exit Sub
         End Try
         If ok_no = True Then
             Combo_chek.DataSource = databasetable("select * from report_chek  where noe_report_chek=1")
@@ -560,9 +562,10 @@ Public Class print_model_faktor
 
         Dim sq = "delete  dbo.report_chek  where id ='" & Combo_chek.SelectedValue & "'"
         Try
-            sqlExecute(sq)
+            tak_Data(sq)
         Catch ex As Exception
-
+            payam_msgbox(ex.Message)
+            Exit Sub
         End Try
 
         Combo_chek.DataSource = databasetable("select * from report_chek  where noe_report_chek=1")
@@ -782,7 +785,7 @@ Public Class print_model_faktor
             Label_ril_nakhales.Text = String.Format("{0:N0}", Convert.ToDouble(_ril) - StoredProcedures.num(sood) - StoredProcedures.num(takhfif) - StoredProcedures.num(maliat)) & "  "
             ' Nothing in this class sets Visible back to True, so later refreshes leave the label
             ' hidden.
-            If StoredProcedures.num(sood) + StoredProcedures.num(takhfif) - StoredProcedures.num(maliat) = 0 Then Label_ril_nakhales.Visible = False
+            If StoredProcedures.num(sood) + StoredProcedures.num(takhfif) + StoredProcedures.num(maliat) = 0 Then Label_ril_nakhales.Visible = False
             Label_ril.Text = String.Format("{0:N0}", Convert.ToDouble(_ril)) & " "
             Label_tarikh.Text = _tarikh
             ' N3 prints weight with three decimals, so 25.23 becomes 25.230. A carat of 0 drops

@@ -84,12 +84,13 @@ Public Class print_model_vagozai_chek
 
     Private Sub Button_aks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_aks.Click
         Try
-            name_image = serverdir.server_dir + Open_Files_pic_chek()
+            Dim nam_aks As String = serverdir.server_dir + Open_Files_pic_chek()
 
             ' A Bitmap built from a path keeps that file open for the bitmap's lifetime. If the
-            ' file cannot be opened, the exception is thrown before anything is assigned, so the
-            ' panel stays as it was.
-            Dim bon As New System.Drawing.Bitmap(name_image)
+            ' file cannot be opened (or the dialog is cancelled), the exception is thrown before
+            ' anything is assigned, so the panel and the saved image name stay as they were.
+            Dim bon As New System.Drawing.Bitmap(nam_aks)
+            name_image = nam_aks
             Panel1.BackgroundImage = bon
             Panel1.ClientSize = New System.Drawing.Size(bon.Width, bon.Height)
             Panel1.Height = bon.Height
@@ -234,7 +235,7 @@ Public Class print_model_vagozai_chek
                     noe_report_chek = datarow("noe_report_chek").ToString
                     name_report_chek = datarow("name_report_chek").ToString
                     name_image = datarow("name_image").ToString
-                    name_image = serverdir.server_dir + name_image
+                    If Mid(name_image, 1, 1) = "\" Then name_image = serverdir.server_dir + name_image
                     image_size = datarow("image_size").ToString
                     box1_size = datarow("box1_size").ToString
                     box2_size = datarow("box2_size").ToString
@@ -422,7 +423,7 @@ Public Class print_model_vagozai_chek
             noe_report_chek = takdata_execute_table.tak_Data("select isnull(sum(1),0)+1 from report_chek")
 
             ' The stored image name has every occurrence of name_server removed. Loading prepends
-            ' serverdir.server_dir to the stored name.
+            ' serverdir.server_dir to a stored name that starts with a backslash.
             Dim image_name As String = Replace(name_image, name_server, "")
 
 
