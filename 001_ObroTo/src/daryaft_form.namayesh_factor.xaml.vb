@@ -46,11 +46,11 @@ Partial Public Class daryaft_form
     Private Sub faktor_ghabli()
         Dim shomareh_e As String
         shomareh_e = shomareh.Text
-        shomareh.Text = tak_Data("select top(1) shomareh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'  and  ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft <'" & sql_matn(shomareh.Text) & "' ) or (tarikh_ghabz_daryaft <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft desc ,shomareh_ghabz_daryaft desc ")
+        shomareh.Text = tak_Data("select top(1) shomareh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'  and  ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft <'" & num_Integer(shomareh.Text) & "' ) or (tarikh_ghabz_daryaft <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft desc ,shomareh_ghabz_daryaft desc ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             avalin_faktor()
         Else
-            tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "' and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft <'" & sql_matn(shomareh_e) & "' ) or (tarikh_ghabz_daryaft <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft desc ,shomareh_ghabz_daryaft desc ")
+            tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "' and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft <'" & num_Integer(shomareh_e) & "' ) or (tarikh_ghabz_daryaft <'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft desc ,shomareh_ghabz_daryaft desc ")
             combo_shomareh_SelectionChanged()
         End If
 
@@ -59,11 +59,11 @@ Partial Public Class daryaft_form
     Private Sub faktor_badi()
         Dim shomareh_e As String
         shomareh_e = shomareh.Text
-        shomareh.Text = tak_Data("select top(1) shomareh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'  and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft >'" & sql_matn(shomareh.Text) & "' ) or (tarikh_ghabz_daryaft >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft,shomareh_ghabz_daryaft  ")
+        shomareh.Text = tak_Data("select top(1) shomareh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'  and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft >'" & num_Integer(shomareh.Text) & "' ) or (tarikh_ghabz_daryaft >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft,shomareh_ghabz_daryaft  ")
         If shomareh.Text = Nothing Or shomareh.Text = "" Then
             akharin_faktor()
         Else
-            tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'   and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft >'" & sql_matn(shomareh_e) & "' ) or (tarikh_ghabz_daryaft >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft,shomareh_ghabz_daryaft  ")
+            tarikh_persianDatePicker.text = tak_Data("select top(1) tarikh_ghabz_daryaft  from daryaft  where bayegani ='" & sal_mali & "'   and ((tarikh_ghabz_daryaft ='" & sql_matn(tarikh_persianDatePicker.text) & "'  and shomareh_ghabz_daryaft >'" & num_Integer(shomareh_e) & "' ) or (tarikh_ghabz_daryaft >'" & sql_matn(tarikh_persianDatePicker.text) & "' )) order by tarikh_ghabz_daryaft,shomareh_ghabz_daryaft  ")
             combo_shomareh_SelectionChanged()
         End If
     End Sub
@@ -380,7 +380,7 @@ Partial Public Class daryaft_form
 
 
         Dim jam_ril_faktor As Double
-        jam_ril_faktor = Convert.ToDouble(tak_Data(" select sum(dbo.daryaft.ril + dbo.daryaft.ril_taffikh_ezafeh_kasri) from daryaft  WHERE  (dbo.daryaft.tarikh_ghabz_daryaft = '" & sql_matn(tarikh_persianDatePicker.text) & "') AND (dbo.daryaft.shomareh_ghabz_daryaft = '" & sql_matn(shomareh.Text) & "')"))
+        jam_ril_faktor = num(tak_Data(" select sum(dbo.daryaft.ril + dbo.daryaft.ril_taffikh_ezafeh_kasri) from daryaft  WHERE  (dbo.daryaft.tarikh_ghabz_daryaft = '" & sql_matn(tarikh_persianDatePicker.text) & "') AND (dbo.daryaft.shomareh_ghabz_daryaft = '" & num_Integer(shomareh.Text) & "')"))
         pereport.jam_horof.Text = " جمع کل به حروف : " & module_payamha.GetNumber(jam_ril_faktor.ToString) & " ریال "
         Dim objPT = New ReportPrintTool(pereport)
         Try

@@ -98,12 +98,12 @@ Partial Public Class daryaft_form
     End Sub
 
     Private Sub list_factor_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles list_factor.MouseDown
-        ' An empty number is sent as 0 so CInt does not fail. Any other non-numeric text still
-        ' throws here, because this handler has no Try.
+        ' An empty number is shown as 0. Any other text that is not a whole number is sent as 0
+        ' too, so the list opens with no receipt preselected.
         If shomareh.Text = "" Then
             shomareh.Text = "0"
         End If
-        Dim mon1 As New shomareh_kharid_frosh(3, CInt(shomareh.Text), tarikh_persianDatePicker.text)
+        Dim mon1 As New shomareh_kharid_frosh(3, num_Integer(shomareh.Text), tarikh_persianDatePicker.text)
 
         ' namayesh_faktor_entekhabi is attached before ShowDialog so a choice made in the dialog is handled before
         ' faktor_moshakhas runs once it closes.

@@ -326,12 +326,16 @@ Partial Public Class daryaft_form
                     saf = 0
                 End If
                 sql = "exec dbo.update_asnad_daryaft 2," & Convert.ToDouble(grid.GetCellValue(i, "id")) & "," & saf
-                sqlExecute(sql)
+                tak_Data(sql)
             Next
             If msgbox_sabt Then payam_msgbox("قبض دریافت  ثبت شد")
 
         Catch ex As Exception
             payam_msgbox(ex.Message)
+            ' A failed posting leaves the receipt unposted: the stored flag is put back, and sabt_Click,
+            ' seeing the box unchecked, removes the vouchers already made.
+            sabt.ischecked = False
+            sqlExecute("update daryaft set sabt = 0 where tarikh_ghabz_daryaft = @tarikh and shomareh_ghabz_daryaft = @shomareh", New SqlClient.SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlClient.SqlParameter("@shomareh", num_Integer(shomareh.Text)))
         End Try
 
     End Sub
@@ -373,7 +377,8 @@ Partial Public Class daryaft_form
 
         Dim hm As String
 
-        If tarikh_persianDatePicker.text < "1300/01/01" Or shomareh.Text = "" Or grid.VisibleRowCount = 0 Then
+        ' A number box that is empty or holds anything but digits is refused.
+        If tarikh_persianDatePicker.text < "1300/01/01" Or Not numer_or_string(shomareh.Text) Or grid.VisibleRowCount = 0 Then
             sabt.ischecked = Not sabt.ischecked
             Exit Sub
 
@@ -399,7 +404,8 @@ Partial Public Class daryaft_form
         sqlExecute(sql)
 
         ' The flag is stored before vouchers are created (mode 2) or removed (mode 3, one call per
-        ' row).
+        ' row). A failed posting unchecks the box and stores the flag back, so the removal runs
+        ' after it as well.
         If sabt.ischecked Then sabt_faktor()
         If Not sabt.ischecked Then
 

@@ -253,11 +253,15 @@ Partial Public Class pardakht_form
                 ' The procedure is called with 2 when posting here, and with 3 when unposting in
                 ' sabt_Click.
                 Dim sql As String = "exec dbo.update_asnad_pardakht 2," & Convert.ToDouble(grid.GetCellValue(radif, "id")) & "," & sor_akhar
-                sqlExecute(sql)
+                tak_Data(sql)
             Next
             If msgbox_sabt = True Then payam_msgbox("قبض پرداخت ثبت شد")
         Catch ex As Exception
             payam_msgbox(ex.Message)
+            ' A failed posting leaves the voucher unposted: the stored flag is put back, and sabt_Click,
+            ' seeing the box unchecked, removes the accounting lines already made.
+            sabt.ischecked = False
+            sqlExecute("update pardakht set sabt = 0 where tarikh = @tarikh and shomareh = @shomareh", New SqlParameter("@tarikh", tarikh_persianDatePicker.text), New SqlParameter("@shomareh", num_Integer(shomareh.Text)))
         End Try
 
     End Sub
@@ -305,7 +309,8 @@ Partial Public Class pardakht_form
             Exit Sub
         End If
         ' The sabt flag is set on every row of the voucher before any row is posted or unposted. A
-        ' Boolean concatenated here becomes 'True' or 'False', which SQL Server converts to bit.
+        ' Boolean concatenated here becomes 'True' or 'False', which SQL Server converts to bit. A
+        ' failed posting unchecks the box and stores the flag back, so the removal below runs too.
         Dim sql As String = "update  pardakht  set sabt ='" & sabt.ischecked & "' where  tarikh ='" & sql_matn(tarikh_persianDatePicker.text) & "' and   shomareh = " & Convert.ToInt32(shomareh.Text)
 
         sqlExecute(sql)
