@@ -139,20 +139,20 @@ Public Class eslah_kharid_frosh
             If (_noe = 1) Then
                 Dim b As String = tak_Data("select arzesh_roz_tala from kharid where id='" & _id & "'")
                 If b > 0 Then
-                    If _name_fild = "tedad" Then sqlExecute("update kharid set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
-                    If _name_fild = "vazn" Then sqlExecute("update kharid set arzesh_kol=(((arzesh_kol-ojrat_ril)/vazn)*" & ril.EditValue & ")+((ojrat_ril/vazn) * " & ril.EditValue & ")  " & " , ojrat_ril = ((ojrat_ril/vazn) * " & ril.EditValue & ") ,standard_vazn= standard_vazn/vazn*" & ril.EditValue & ", vazn=" & ril.EditValue & "  where id='" & _id & "'") : Return
-                    If _name_fild = "ojrat_ril" Then sqlExecute("update kharid set arzesh_kol=arzesh_kol-ojrat_ril + " & ril.EditValue & ", ojrat_ril = " & ril.EditValue & "  where id='" & _id & "'") : Return
-                    If _name_fild = "ojrat_darsad_tala" Then sqlExecute("update kharid set arzesh_kol=arzesh_kol-(standard_vazn*ojrat_darsad_tala*arzesh_roz_tala)+(standard_vazn* " & ril.EditValue & " *arzesh_roz_tala), ojrat_darsad_tala = " & ril.EditValue & "  where id='" & _id & "'") : Return
+                    If _name_fild = "tedad" Then sqlExecute("update kharid set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "vazn" Then sqlExecute("update kharid set arzesh_kol=(((arzesh_kol-ojrat_ril)/vazn)*@v)+((ojrat_ril/vazn) * @v)  " & " , ojrat_ril = ((ojrat_ril/vazn) * @v) ,standard_vazn= standard_vazn/vazn*@v, vazn=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "ojrat_ril" Then sqlExecute("update kharid set arzesh_kol=arzesh_kol-ojrat_ril + @v, ojrat_ril = @v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "ojrat_darsad_tala" Then sqlExecute("update kharid set arzesh_kol=arzesh_kol-(standard_vazn*ojrat_darsad_tala*arzesh_roz_tala)+(standard_vazn* @v *arzesh_roz_tala), ojrat_darsad_tala = @v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
                     If _name_fild = "ayar_tala" Then sqlExecute("update kharid set arzesh_kol=arzesh_kol-((standard_vazn+(ojrat_darsad_tala*standard_vazn)) *arzesh_roz_tala )+  " & _
-                                                                "(((vazn*" & ril.EditValue & ")/750+(ojrat_darsad_tala*(vazn*" & ril.EditValue & ")/750)) *arzesh_roz_tala )" & _
-                                                                " ,standard_vazn=(vazn*" & ril.EditValue & ")/750,ayar_tala=" & ril.EditValue & "  where id='" & _id & "'") : Return
-                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set ojrat_ril=case when ojrat_ril>0 then  ojrat_ril-(arzesh_kol-" & ril.EditValue & ")  else 0 end,arzesh_roz_tala= case when ojrat_ril=0 AND ojrat_darsad_tala=0 then  " & _
-                                                                 ril.EditValue & "/standard_vazn   else arzesh_roz_tala end  ,arzesh_kol=" & ril.EditValue & "  where id='" & _id & "'") : Return
+                                                                "(((vazn*@v)/750+(ojrat_darsad_tala*(vazn*@v)/750)) *arzesh_roz_tala )" & _
+                                                                " ,standard_vazn=(vazn*@v)/750,ayar_tala=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set ojrat_ril=case when ojrat_ril>0 then  ojrat_ril-(arzesh_kol-@v)  else 0 end,arzesh_roz_tala= case when ojrat_ril=0 AND ojrat_darsad_tala=0 then  " & _
+                                                                 "@v/standard_vazn   else arzesh_roz_tala end  ,arzesh_kol=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
                     'xaridhae 
                 Else
-                    If _name_fild = "tedad" Then sqlExecute("update kharid set arzesh_kol=case when vazn>0 then  arzesh_kol else " + ril.EditValue.ToString + "*  (arzesh_kol/ " & _name_fild & " ) end," + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
-                    If _name_fild = "vazn" Then sqlExecute("update kharid set arzesh_kol= " + ril.EditValue.ToString + "*  (arzesh_kol/ " & _name_fild & " )," + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
-                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
+                    If _name_fild = "tedad" Then sqlExecute("update kharid set arzesh_kol=case when vazn>0 then  arzesh_kol else @v*  (arzesh_kol/ " & _name_fild & " ) end," + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "vazn" Then sqlExecute("update kharid set arzesh_kol= @v*  (arzesh_kol/ " & _name_fild & " )," + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
                 End If
             End If
 
@@ -161,31 +161,31 @@ Public Class eslah_kharid_frosh
                 Dim b As String = tak_Data("select arzesh_roz_tala from frosh where id='" & _id & "'")
                 If b > 0 Then
                     If _name_fild = "tedad" Then
-                        sqlExecute("update frosh set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update frosh set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "vazn" Then
-                        sqlExecute("update frosh set arzesh_kol=(((arzesh_kol-ojrat_ril)/vazn)*" & ril.EditValue & ")+((ojrat_ril/vazn) * " & ril.EditValue & ")  " & " , ojrat_ril = ((ojrat_ril/vazn) * " & ril.EditValue & ") ,standard_vazn= standard_vazn/vazn*" & ril.EditValue & ", vazn=" & ril.EditValue & "  where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol=(((arzesh_kol-ojrat_ril)/vazn)*@v)+((ojrat_ril/vazn) * @v)  " & " , ojrat_ril = ((ojrat_ril/vazn) * @v) ,standard_vazn= standard_vazn/vazn*@v, vazn=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "ojrat_ril" Then
-                        sqlExecute("update frosh set arzesh_kol=arzesh_kol-ojrat_ril + " & ril.EditValue & ", ojrat_ril = " & ril.EditValue & "  where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol=arzesh_kol-ojrat_ril + @v, ojrat_ril = @v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "ojrat_darsad_tala" Then
-                        sqlExecute("update frosh set arzesh_kol=arzesh_kol-(standard_vazn*ojrat_darsad_tala*arzesh_roz_tala)+(standard_vazn* " & ril.EditValue & " *arzesh_roz_tala), ojrat_darsad_tala = " & ril.EditValue & "  where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol=arzesh_kol-(standard_vazn*ojrat_darsad_tala*arzesh_roz_tala)+(standard_vazn* @v *arzesh_roz_tala), ojrat_darsad_tala = @v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "ayar_tala" Then
                         sqlExecute("update frosh set arzesh_kol=arzesh_kol-((standard_vazn+(ojrat_darsad_tala*standard_vazn)) *arzesh_roz_tala )+  " & _
-                                   "(((vazn*" & ril.EditValue & ")/750+(ojrat_darsad_tala*(vazn*" & ril.EditValue & ")/750)) *arzesh_roz_tala )" & _
-                                   " ,standard_vazn=(vazn*" & ril.EditValue & ")/750,ayar_tala=" & ril.EditValue & "  where id='" & _id & "'")
+                                   "(((vazn*@v)/750+(ojrat_darsad_tala*(vazn*@v)/750)) *arzesh_roz_tala )" & _
+                                   " ,standard_vazn=(vazn*@v)/750,ayar_tala=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "arzesh_kol" Then
-                        sqlExecute("update frosh set ojrat_ril=case when ojrat_ril>0 then  ojrat_ril-(arzesh_kol-" & ril.EditValue & ")  else 0 end,arzesh_roz_tala= case when ojrat_ril=0 AND ojrat_darsad_tala=0 then  " & _
-                                   ril.EditValue & "/standard_vazn   else arzesh_roz_tala end  ,arzesh_kol=" & ril.EditValue & "  where id='" & _id & "'")
+                        sqlExecute("update frosh set ojrat_ril=case when ojrat_ril>0 then  ojrat_ril-(arzesh_kol-@v)  else 0 end,arzesh_roz_tala= case when ojrat_ril=0 AND ojrat_darsad_tala=0 then  " & _
+                                   "@v/standard_vazn   else arzesh_roz_tala end  ,arzesh_kol=@v  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
                         Return
                     End If
                     sqlExecute("ghimat_tamam_shodeh_update " & _id)
                 Else
                     If _name_fild = "tedad" Then
-                        sqlExecute("update frosh set arzesh_kol=case when vazn>0 then  arzesh_kol else " + ril.EditValue.ToString + "*  (arzesh_kol/ " & _name_fild & " ) end," + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol=case when vazn>0 then  arzesh_kol else @v*  (arzesh_kol/ " & _name_fild & " ) end," + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "vazn" Then
-                        sqlExecute("update frosh set arzesh_kol= " + ril.EditValue.ToString + "*  (arzesh_kol/ " & _name_fild & " )," + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol= @v*  (arzesh_kol/ " & _name_fild & " )," + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "arzesh_kol" Then
-                        sqlExecute("update frosh set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update frosh set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
                         Return
                     End If
@@ -195,43 +195,43 @@ Public Class eslah_kharid_frosh
             Else
                 'cons kharid
                 If (_noe = 3) Then
-                    If _name_fild = "tedad" Then sqlExecute("update kharid set arzesh_kol= " + ril.EditValue.ToString + "*  ((arzesh_kol-isnull(sahm_digaran,0))/tedad )," + "tedad = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
-                    If _name_fild = "fi_kharid" Then sqlExecute("update kharid set arzesh_kol= " + "(tedad * " + ril.EditValue.ToString + ")+isnull(sahm_digaran,0) where id='" & _id & "'") : Return
-                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set arzesh_kol = '" + ril.EditValue.ToString + "'+isnull(sahm_digaran,0)  where id='" & _id & "'") : Return
-                    If _name_fild = "arzesh_roz_tala" Then sqlExecute("update kharid set arzesh_roz_tala = '" + ril.EditValue.ToString + "' where id='" & _id & "'") : Return
+                    If _name_fild = "tedad" Then sqlExecute("update kharid set arzesh_kol= @v*  ((arzesh_kol-isnull(sahm_digaran,0))/tedad )+isnull(sahm_digaran,0)," + "tedad = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "fi_kharid" Then sqlExecute("update kharid set arzesh_kol= " + "(tedad * @v)+isnull(sahm_digaran,0) where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "arzesh_kol" Then sqlExecute("update kharid set arzesh_kol = @v+isnull(sahm_digaran,0)  where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
+                    If _name_fild = "arzesh_roz_tala" Then sqlExecute("update kharid set arzesh_roz_tala = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
                 End If
 
                 'cons frosh
                 If (_noe = 4) Then
                     If _name_fild = "tedad" Then
-                        sqlExecute("update frosh set arzesh_kol= " + ril.EditValue.ToString + "*  (arzesh_kol/tedad ),tedad = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol= @v*  (arzesh_kol/tedad ),tedad = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "fi_frosh" Then
-                        sqlExecute("update frosh set arzesh_kol= " & "tedad * " + ril.EditValue.ToString + " where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol= " & "tedad * @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     ElseIf _name_fild = "arzesh_kol" Then
-                        sqlExecute("update frosh set arzesh_kol = '" + ril.EditValue.ToString + "' where id='" & _id & "'")
+                        sqlExecute("update frosh set arzesh_kol = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
-                        If _name_fild = "arzesh_roz_tala" Then sqlExecute("update frosh set arzesh_roz_tala = '" + ril.EditValue.ToString + "' where id='" & _id & "'")
+                        If _name_fild = "arzesh_roz_tala" Then sqlExecute("update frosh set arzesh_roz_tala = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                         Return
                     End If
                     sqlExecute("ghimat_tamam_shodeh_update " & _id)
 
                 ElseIf (_noe = 5) Then
                     If _noe_type = 0 Then
-                        sqlExecute("update pardakht  set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update pardakht  set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
                         sqlExecute("update pardakht  set " + _name_fild & " = '" & Replace(text_box.Text, "'", "''") & "' where id='" & _id & "'")
 
                     End If
                 ElseIf (_noe = 8) Then
                     If _noe_type = 0 Then
-                        sqlExecute("update daryaft  set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update daryaft  set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
                         sqlExecute("update daryaft  set " + _name_fild & " = '" & Replace(text_box.Text, "'", "''") & "' where id='" & _id & "'")
 
                     End If
                 ElseIf (_noe = 6) Then
                     If _noe_type = 0 Then
-                        sqlExecute("update sard_gharardad  set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'")
+                        sqlExecute("update sard_gharardad  set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue))
                     Else
                         sqlExecute("update sard_gharardad  set " + _name_fild & " = '" & Replace(text_box.Text, "'", "''") & "' where id='" & _id & "'")
                     End If
@@ -240,12 +240,12 @@ Public Class eslah_kharid_frosh
                     If (_noe = 7) Then
                         If _noe_type = 0 Then
                             If _name_fild = "vazn_vared" Then
-                                sqlExecute("update sard_in_out  set vazn = '" + ril.EditValue.ToString + "',in_out=1 where id='" & _id & "'") : Return
+                                sqlExecute("update sard_in_out  set vazn = @v,in_out=1 where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
                             ElseIf _name_fild = "vazn_sader" Then
-                                sqlExecute("update sard_in_out  set vazn = '" + ril.EditValue.ToString + "',in_out=0 where id='" & _id & "'") : Return
+                                sqlExecute("update sard_in_out  set vazn = @v,in_out=0 where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
 
                             Else
-                                sqlExecute("update sard_in_out  set " + _name_fild & " = '" & ril.EditValue.ToString & "' where id='" & _id & "'") : Return
+                                sqlExecute("update sard_in_out  set " + _name_fild & " = @v where id='" & _id & "'", New SqlClient.SqlParameter("@v", ril.EditValue)) : Return
 
                             End If
 
